@@ -1,0 +1,11 @@
+Namespace BaseForms
+''' <summary>
+''' Explicit numbers keep each mode's value fixed even if members are reordered.
+''' </summary>
+Public Enum TiposDeGrillas
+    eConsulta = 10
+    eEditable = 20
+    eEditableCompleta = 30
+End Enum
+
+End Namespace

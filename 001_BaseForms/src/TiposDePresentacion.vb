@@ -1,0 +1,15 @@
+Namespace BaseForms
+''' <summary>
+''' eNormal is zero, so an unset value falls back to it; bold variants sit at 10 to 15.
+''' </summary>
+Public Enum TiposDePresentacion
+    eNormal = 0
+    eBold = 10
+    eBoldRight = 11
+    eBoldLeft = 12
+    eBold2 = 13
+    eBold2Right = 14
+    eBold2Left = 15
+    eResaltado = 20
+End Enum
+End Namespace

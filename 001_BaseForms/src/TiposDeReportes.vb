@@ -1,0 +1,12 @@
+Namespace BaseForms
+''' <summary>
+''' Gaps of ten let new report layouts fit between existing values without renumbering.
+''' </summary>
+Public Enum TiposDeReportes
+    eClasico = 10
+    eDatosYNumeros = 20
+    eMasterDetail = 30
+    eChartBarras = 40
+    eChartTorta = 50
+End Enum
+End Namespace

@@ -1,0 +1,64 @@
+using System;
+using System.Data;
+using Comunes;
+using SylaVel;
+
+public class ESTADOS_CONTRATOS : Tabla
+{
+	/// <summary>
+	/// Propiedad NUMERO.
+	/// </summary>
+	public Int16 NUMERO_ { get; set; }
+	/// <summary>
+	/// Propiedad NOMBRE.
+	/// </summary>
+	public System.String NOMBRE_ { get; set; }
+	/// <summary>
+	/// Propiedad GENERA.
+	/// </summary>
+	public Int16 GENERA_ { get; set; }
+	public override void SetTable()
+	{
+		// The table is cleared so it never holds more than this one record.
+		Rows.Clear();
+		DataRow fwRow = NewRow();
+		fwRow[a.ai.뀀()] = NUMERO_;
+		// The text is cut to 40 characters so it fits the column's MaxLength.
+		fwRow[a.ai.뀻뀙()] = FuncionesComunes.Left(NOMBRE_, 40);
+		// The GENERA column allows null, but the property always writes a number.
+		fwRow[a.ai.뀒끢()] = GENERA_;
+		Rows.Add(fwRow);
+	}
+
+	public override void SetProperty(DataRow fwRow)
+	{
+		try {
+			// A null argument means the first row, which must be present.
+			if (fwRow == null) fwRow = Rows[0];
+			NUMERO_ = FuncionesComunes.NNInt16(fwRow[a.ai.뀀()]);
+			NOMBRE_ = FuncionesComunes.NNString(fwRow[a.ai.뀻뀙()]);
+			GENERA_ = FuncionesComunes.NNInt16(fwRow[a.ai.뀒끢()]);
+		} catch (Exception) { }
+	}
+	
+	public ESTADOS_CONTRATOS(Entorno ENr) : base(ENr) { Nueva(); }
+
+	private void Nueva()
+	{
+		TableName = a.ai.뀒뀼();
+		DataColumn aaf_NUMERO_ = Columns.Add(a.ai.뀀(), Type.GetType(a.ai.뀧끕()));
+		aaf_NUMERO_.Caption = a.ai.뀧끗();
+		aaf_NUMERO_.AllowDBNull = false;
+		
+		DataColumn aaf_NOMBRE_ = Columns.Add(a.ai.뀻뀙(), Type.GetType(a.ai.뀟끦()));
+		aaf_NOMBRE_.Caption = a.ai.뀧끨();
+		aaf_NOMBRE_.MaxLength = 40;
+		NOMBRE_ = a.ai.끣();
+		
+		DataColumn aaf_GENERA_ = Columns.Add(a.ai.뀒끢(), Type.GetType(a.ai.뀧끕()));
+		aaf_GENERA_.Caption = a.ai.뀒뀱();
+		
+		//primary key of table
+		PrimaryKey = new DataColumn[] { Columns[a.ai.뀀()] };
+	}
+}

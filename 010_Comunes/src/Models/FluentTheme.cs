@@ -1,0 +1,11 @@
+namespace Comunes.Models
+{
+    /// <summary>
+    /// Both members have defaults, so a new instance needs no setup before use.
+    /// </summary>
+    public class FluentTheme
+    {
+        public string mode { get; set; } = "light";
+        public string? primarycolor { get; set; } = "#ff adc73f";
+    }
+}

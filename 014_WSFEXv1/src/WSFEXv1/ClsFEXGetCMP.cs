@@ -1,0 +1,60 @@
+namespace WSFEXv1
+{
+    using System.Xml.Serialization;
+
+
+    /// <remarks/>
+    [System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.Tools.ServiceModel.Svcutil", "2.0.3")]
+    [System.Diagnostics.DebuggerStepThroughAttribute()]
+    [System.Xml.Serialization.XmlTypeAttribute(Namespace="http://ar.gov.afip.dif.fexv1/")]
+    public class ClsFEXGetCMP
+    {
+        private short cbte_tipoField;
+
+        private int punto_vtaField;
+
+        private long cbte_nroField;
+
+        /// <remarks/>
+        [System.Xml.Serialization.XmlElementAttribute(Order=0)]
+        public short Cbte_tipo
+        {
+            get
+            {
+                return this.cbte_tipoField;
+            }
+            set
+            {
+                this.cbte_tipoField = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlElementAttribute(Order=1)]
+        public int Punto_vta
+        {
+            get
+            {
+                return this.punto_vtaField;
+            }
+            set
+            {
+                this.punto_vtaField = value;
+            }
+        }
+        
+        /// <remarks/>
+        [System.Xml.Serialization.XmlElementAttribute(Order=2)]
+        public long Cbte_nro
+        {
+            get
+            {
+                return this.cbte_nroField;
+            }
+            set
+            {
+                this.cbte_nroField = value;
+            }
+        }
+    }
+}

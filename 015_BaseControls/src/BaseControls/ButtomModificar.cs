@@ -1,0 +1,16 @@
+using Wisej.Web;
+
+namespace BaseControls
+{
+    /// <summary>
+    /// Edit button using the shared button style.
+    /// </summary>
+    public class ButtomModificar : ButtomModel
+    {
+        public ButtomModificar()
+        {
+            this.Name = "btnModificar";
+            this.Text = "Modificar";
+        }
+    }
+}

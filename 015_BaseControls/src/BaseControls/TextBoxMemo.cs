@@ -1,0 +1,27 @@
+using System;
+using Wisej.Web;
+
+namespace BaseControls
+{
+    /// <summary>
+    /// Memo box whose label defaults to "Observacion".
+    /// </summary>
+    public class TextBoxMemo : BaseControls.TextBoxModel
+    {
+        public TextBoxMemo() : base()
+        {
+            this.LabelText = "Observacion";
+        }
+
+        /// <summary>
+        /// Si es de solo lectura
+        /// </summary>
+        public bool SoloLectura { get; internal set; }
+        public int LargoMaximo { get; internal set; }
+        public bool MultiLine { get; internal set; }
+        public Action<Object, EventArgs> Validar { get; internal set; }
+
+        
+
+    }
+}

@@ -1,0 +1,91 @@
+/// <summary>
+/// Control kinds. The numeric values are not in declaration order, so code must match on the value,
+/// never on the position.
+/// </summary>
+public enum TiposDeControl
+{
+	eTextBox = 10,
+	eTextBoxMemo = 15,
+	eTextBoxClave = 100,
+	eTextBoxMail = 240,
+	eNumerico = 20,
+	eCUIT = 30,
+	eFecha = 40,
+	eHora = 45,
+	eBuscador = 50,
+	eCheckBox = 60,
+	eBoton = 70,
+	eAnos = 80,
+	eMeses = 90,
+	eComboBox = 110,
+	eRadioButton = 120,
+	eEspacioBlanco = 130,
+	eColorCombo = 140,
+	eNumeroCompro = 150,
+	eGrilla = 160,
+	eCategoriasMeLi = 170,
+	eNroCuenta = 180,
+	eLabel = 190,
+	eLink = 200,
+	eLineaEnBlanco = 210,
+	eSubTitulo = 220,
+	eImagen = 230,
+	eUploadFilesControl = 250
+}
+
+/// <summary>
+/// Values in the tens group together variants of the same style. For example, 10 to 12 are bold
+/// with different alignments.
+/// </summary>
+public enum TiposDePresentacion
+{
+	eNormal = 0,  //Normal
+	eBold = 10,
+	eBoldRight = 11,
+	eBoldLeft = 12,
+	eBold2 = 13,
+	eBold2Right = 14,
+	eBold2Left = 15,
+	eResaltado = 20
+}
+public enum TiposDePanel
+{
+	eHorizontal = 10,  //Horizontal
+	eVertical = 20
+}
+
+public enum TiposDeGrillas
+{
+	eConsulta = 10, //Modo Consulta
+	eEditable = 20, //Editable
+	eEditableCompleta = 30 //Editable con opcion de Alta Bajar y Eliminar
+}
+/// <summary>
+/// eManual is 1 and sits apart from the preset button sets, which are spaced by tens.
+/// </summary>
+public enum TiposDeBotoneras
+{
+	eManual = 1,
+	eABMSimple = 10, //A,M,B
+	eABMFull = 20, //A,M,L^,L.,B
+	eAceptarCancelar = 30, //Aceptar,Cancelar
+	eAceptarCancelarSalir = 40, //Aceptar, Cancelar, Salir
+	eSalir = 50 //Salir
+}
+
+public enum TiposDeReportes
+{
+	eClasico = 10,
+	eDatosYNumeros = 20,
+	eMasterDetail = 30,
+	eChartBarras = 40,
+	eChartTorta = 50
+}
+
+///Estados del Panel: Consulta, Editable, Agregando
+public enum EstadosPanel
+{
+	eConsulta = 10,
+	eEditable = 20,
+	eAgregando = 30
+}

@@ -1,0 +1,3 @@
+Partial Class FrmLiqTar
+    Inherits FrmCobPag
+End Class

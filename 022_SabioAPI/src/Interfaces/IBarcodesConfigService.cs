@@ -1,0 +1,9 @@
+using SabioAPI.DTOs.ConfigCodigosBarra;
+
+namespace SabioAPI.Interfaces
+{
+	public interface IBarcodesConfigService
+	{
+		Task<ObtenerConfigCodigosBarraResponseDTO> ObtenerConfigDeCodBarAsync();
+	}
+}

@@ -1,0 +1,9 @@
+using SabioAPI.DTOs.Login;
+
+namespace SabioAPI.Interfaces
+{
+    public interface ILoginService
+    {
+        Task<AuthenticationResponseDTO> Login(LoginDTO dto);
+    }
+}

@@ -1,0 +1,16 @@
+using SabioAPI.DTOs.DTOModels;
+using SabioAPI.DTOs.Transacciones;
+
+namespace SabioAPI.Interfaces.Transacciones
+{
+	/// <summary>
+	/// Inserts, removes or voids accounting entries; the removal and void calls take only a string
+	/// key.
+	/// </summary>
+	public interface IContablesService
+	{
+		ResponseModelDTO InsertarMovimientoContable(TransacContableDTO dto);
+		ResponseModelDTO EliminarMovimientoContable(string r);
+		ResponseModelDTO AnularMovimientoContable(string r);
+	}
+}

@@ -1,0 +1,24 @@
+#!/usr/bin/env bash
+# Installs what is missing, starts the local servers, builds the solution and runs every test project.
+set -euo pipefail
+cd "$(dirname "$0")/.."
+export MONO_IOMAP=all
+
+bash scripts/setup.sh
+for s in scripts/postgres.sh scripts/afip-server.sh; do [ -f "$s" ] && bash "$s"; done
+
+dotnet build Sabio.sln -v q -clp:ErrorsOnly -nologo
+
+fail=0
+for p in tests/*/*.csproj tests/*/*.vbproj; do
+  [ -f "$p" ] || continue
+  if grep -q '<TargetFramework>net48</TargetFramework>' "$p"; then
+    # .NET Framework tests run on Mono with xunit's console runner.
+    dir=$(dirname "$p"); name=$(basename "${p%.*}")
+    runner=$(ls ~/.nuget/packages/xunit.runner.console/*/tools/net472/xunit.console.exe | tail -n 1)
+    xvfb-run -a mono "$runner" "$dir/bin/Debug/net48/$name.dll" -parallel none || fail=1
+  else
+    dotnet test "$p" --no-build -v q --nologo || fail=1
+  fi
+done
+exit $fail

@@ -1,4 +1,3 @@
-using Comunes.Clases;
 using WSLSP;
 
 namespace LiquidacionSinPrecio

@@ -274,34 +274,36 @@ namespace WSLSP {
     
     /// <remarks/>
     [System.CodeDom.Compiler.GeneratedCodeAttribute("Microsoft.ServiceModel.WSDL.Wizard", "18.6.0.1")]
+    [System.ServiceModel.ServiceContractAttribute(Namespace="http://serviciosjava.afip.gob.ar/wslsp/", ConfigurationName="WSLSP.LspPortType")]
+    [System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults=true)]
     public interface LspPortType {
         
         // CODEGEN: Generating message contract since the operation dummy is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/dummy", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/dummyFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/dummyFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/dummyFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<dummyResponse> dummyAsync(dummyRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarProvincias is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarProvincias", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarProvinciasFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarProvinciasFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarProvinciasFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarProvinciasResponse> consultarProvinciasAsync(consultarProvinciasRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarLocalidadesPorProvincia is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarLocalidadesPorProvincia", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarLocalidadesPorProvinciaFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarLocalidadesPorProvinciaFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarLocalidadesPorProvinciaFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarLocalidadesPorProvinciaResponse> consultarLocalidadesPorProvinciaAsync(consultarLocalidadesPorProvinciaRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarPuntosVenta is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarPuntosVenta", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarPuntosVentaFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarPuntosVentaFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarPuntosVentaFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarPuntosVentaResponse> consultarPuntosVentaAsync(consultarPuntosVentaRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarUltimoNroComprobantePorPtoVta is neither RPC nor document wrapped.
@@ -310,91 +312,91 @@ namespace WSLSP {
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarUltimoNroComprobantePorPtoVtaFault" +
             "", Name="FaultLSP")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarUltimoNroComprobantePorPtoVtaFault" +
-            "1", Name="FaultLSP")]
+            "1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarUltimoNroComprobantePorPtoVtaResponse> consultarUltimoNroComprobantePorPtoVtaAsync(consultarUltimoNroComprobantePorPtoVtaRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarOperaciones is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarOperaciones", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarOperacionesFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarOperacionesFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarOperacionesFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarOperacionesResponse> consultarOperacionesAsync(consultarOperacionesRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarTiposComprobante is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarTiposComprobante", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarTiposComprobanteFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarTiposComprobanteFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarTiposComprobanteFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarTiposComprobanteResponse> consultarTiposComprobanteAsync(consultarTiposComprobanteRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarTiposLiquidacion is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarTiposLiquidacion", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarTiposLiquidacionFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarTiposLiquidacionFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarTiposLiquidacionFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarTiposLiquidacionResponse> consultarTiposLiquidacionAsync(consultarTiposLiquidacionRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarCaracteresParticipante is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCaracteresParticipante", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCaracteresParticipanteFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCaracteresParticipanteFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCaracteresParticipanteFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarCaracteresParticipanteResponse> consultarCaracteresParticipanteAsync(consultarCaracteresParticipanteRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarCategorias is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCategorias", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCategoriasFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCategoriasFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCategoriasFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarCategoriasResponse> consultarCategoriasAsync(consultarCategoriasRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarCategoriasPorMotivo is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCategoriasPorMotivo", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCategoriasPorMotivoFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCategoriasPorMotivoFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCategoriasPorMotivoFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarCategoriasPorMotivoResponse> consultarCategoriasPorMotivoAsync(consultarCategoriasPorMotivoRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarMotivos is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarMotivos", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarMotivosFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarMotivosFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarMotivosFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarMotivosResponse> consultarMotivosAsync(consultarMotivosRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarRazas is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarRazas", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarRazasFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarRazasFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarRazasFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarRazasResponse> consultarRazasAsync(consultarRazasRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarCortes is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCortes", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCortesFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCortesFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarCortesFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarCortesResponse> consultarCortesAsync(consultarCortesRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarGastos is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarGastos", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarGastosFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarGastosFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarGastosFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarGastosResponse> consultarGastosAsync(consultarGastosRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarTributos is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarTributos", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarTributosFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarTributosFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarTributosFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarTributosResponse> consultarTributosAsync(consultarTributosRequest request);
         
         // CODEGEN: Generating message contract since the operation generarLiquidacion is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/generarLiquidacion", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/generarLiquidacionFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/generarLiquidacionFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/generarLiquidacionFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<generarLiquidacionResponse> generarLiquidacionAsync(generarLiquidacionRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarLiquidacionPorNroComprobante is neither RPC nor document wrapped.
@@ -403,28 +405,28 @@ namespace WSLSP {
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarLiquidacionPorNroComprobanteFa" +
             "ult", Name="FaultLSP")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarLiquidacionPorNroComprobanteFa" +
-            "ult1", Name="FaultLSP")]
+            "ult1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarLiquidacionPorNroComprobanteResponse> consultarLiquidacionPorNroComprobanteAsync(consultarLiquidacionPorNroComprobanteRequest request);
         
         // CODEGEN: Generating message contract since the operation generarAjuste is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/generarAjuste", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/generarAjusteFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/generarAjusteFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/generarAjusteFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<generarAjusteResponse> generarAjusteAsync(generarAjusteRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarConceptosAvicola is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/consultarConceptosAvicola", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarConceptosAvicolaFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarConceptosAvicolaFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarConceptosAvicolaFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarConceptosAvicolaResponse> consultarConceptosAvicolaAsync(consultarConceptosAvicolaRequest request);
         
         // CODEGEN: Generating message contract since the operation generarLiquidacionAvicola is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/generarLiquidacionAvicola", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/generarLiquidacionAvicolaFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/generarLiquidacionAvicolaFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/generarLiquidacionAvicolaFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<generarLiquidacionAvicolaResponse> generarLiquidacionAvicolaAsync(generarLiquidacionAvicolaRequest request);
         
         // CODEGEN: Generating message contract since the operation consultarLiquidacionAvicolaPorNroComp is neither RPC nor document wrapped.
@@ -433,14 +435,14 @@ namespace WSLSP {
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarLiquidacionAvicolaPorNroCompFaul" +
             "t", Name="FaultLSP")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/consultarLiquidacionAvicolaPorNroCompFaul" +
-            "t1", Name="FaultLSP")]
+            "t1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<consultarLiquidacionAvicolaPorNroCompResponse> consultarLiquidacionAvicolaPorNroCompAsync(consultarLiquidacionAvicolaPorNroCompRequest request);
         
         // CODEGEN: Generating message contract since the operation generarAjusteAvicola is neither RPC nor document wrapped.
         /// <remarks/>
         [System.ServiceModel.OperationContractAttribute(Action="http://serviciosjava.afip.gob.ar/wslsp/generarAjusteAvicola", ReplyAction="*")]
         [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPBusinessFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/generarAjusteAvicolaFault", Name="FaultLSP")]
-        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/generarAjusteAvicolaFault1", Name="FaultLSP")]
+        [System.ServiceModel.FaultContractAttribute(typeof(WSLSP.LSPSystemFaultException), Action="http://serviciosjava.afip.gob.ar/wslsp/generarAjusteAvicolaFault1", Name="FaultLSPSystem")]
         System.Threading.Tasks.Task<generarAjusteAvicolaResponse> generarAjusteAvicolaAsync(generarAjusteAvicolaRequest request);
     }
     

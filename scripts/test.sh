@@ -10,8 +10,8 @@ for s in scripts/postgres.sh scripts/afip-server.sh; do [ -f "$s" ] && bash "$s"
 dotnet build Sabio.sln -v q -clp:ErrorsOnly -nologo
 
 fail=0
-for p in tests/*/*.csproj tests/*/*.vbproj; do
-  [ -f "$p" ] || continue
+# Every test project that the solution lists.
+for p in $(dotnet sln Sabio.sln list | grep '^tests/'); do
   if grep -q '<TargetFramework>net48</TargetFramework>' "$p"; then
     # .NET Framework tests run on Mono with xunit's console runner.
     dir=$(dirname "$p"); name=$(basename "${p%.*}")

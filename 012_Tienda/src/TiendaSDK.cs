@@ -1,4 +1,4 @@
-using ComunesWeb;
+using Comunes;
 using System;
 using System.Collections.Generic;
 using System.Data;

@@ -376,6 +376,11 @@ namespace UtilData.SQL
             cmd.Parameters.Clear();
         }
 
+        /// <summary> Marca de los parámetros con nombre del cliente de Firebird. </summary>
+        public string ParamPrefix() => "@";
+
+        public string GP() => ParamPrefix();
+
         // Lista de parámetros preparada
         public string ObtenerParametrosComoString()
         {
@@ -551,6 +556,9 @@ namespace UtilData.SQL
                 LiberarCnSiEfimera();
             }
         }
+
+        /// <summary> Ejecutar una sentencia DML sin Query. </summary>
+        public bool ExecuteDMLNonQuery(string str) => Execute(str);
 
         /// <summary>
         /// Ejecuta una consulta y devuelve las filas afectadas. Devuelve 0 en caso de excepción.

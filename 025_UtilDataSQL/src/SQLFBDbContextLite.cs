@@ -166,6 +166,11 @@ namespace UtilData.SQL
             // One "name = value" line per parameter, for logging.
             return string.Join("\r\n", lista);
         }
+
+        /// <summary> Marca de los parámetros con nombre del cliente de Firebird. </summary>
+        public string ParamPrefix() => "@";
+
+        public string GP() => ParamPrefix();
         #endregion
 
 
@@ -446,6 +451,9 @@ namespace UtilData.SQL
             }
         }
         public bool Execute(string str, bool NoParar) => Execute(str);
+
+        /// <summary> Ejecutar una sentencia DML sin Query. </summary>
+        public bool ExecuteDMLNonQuery(string str) => Execute(str);
         public bool Execute(string str, bool NoParar, ref string strErr)
         {
             try { return Execute(str); }

@@ -262,6 +262,11 @@ namespace UtilData.SQL
             cmd.Parameters.Clear();
         }
         /// <summary>
+        /// Marca de los parámetros con nombre, la misma que usa ImportParameters.
+        /// </summary>
+        public string ParamPrefix() => "@";
+        public string GP() => ParamPrefix();
+        /// <summary>
         /// Obtiene los parámetros que hayamos agregado al Command 
         /// </summary>
         /// <returns></returns>
@@ -444,6 +449,10 @@ namespace UtilData.SQL
                 return false;
             }
         }
+        /// <summary>
+        /// Ejecuta una sentencia DML sin retorno.
+        /// </summary>
+        public bool ExecuteDMLNonQuery(string str) => Execute(str);
         /// <summary>
         /// Ejecuta un Command y devuelve la cantidad de filas afectadas
         /// </summary>

@@ -9,7 +9,7 @@ using Newtonsoft.Json;
 using Newtonsoft.Json.Linq;
 
 /**
- * namespace: ComunesWeb
+ * namespace: Comunes
  * class: FuncionesHTTP
  * 
  *  @version 1.0
@@ -17,11 +17,11 @@ using Newtonsoft.Json.Linq;
  * 	Adicionalmente se cuentan con métodos para re/conversion de Objetos DataTable, String, Datadaset, Json.
  * 	type : Clase
  */
-namespace ComunesWeb
+namespace Comunes
 {
 
 
-    public class FuncionesHTTP
+    public partial class FuncionesHTTP
     {
         #region Conversión de Tipos
 

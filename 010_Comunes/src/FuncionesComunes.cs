@@ -9,10 +9,10 @@ using System.Collections.Generic;
 using System.Threading.Tasks;
 using System.Reflection;
 
-namespace ComunesWeb
+namespace Comunes
 {
 
-    public class FuncionesComunes
+    public partial class FuncionesComunes
     {
         private static Dictionary<string, Exception> LastErrors_;
 
@@ -259,6 +259,10 @@ namespace ComunesWeb
             ecRechazado = 6,
             ecAnulado = 7,
             ecCancelado = 8
+            ,
+            // Spellings the callers use.
+            Default = 0, EnCartera = 1, Cartera = 1, CARTERA_ = 1, Stock = 1, State1CobroSinConf = 1,
+            Entregado = 3, State3EmisDadoBaja = 3, Emitido = 5, Anulado = 7, ANULADAS = 7
         }
 
         public enum EForPag : short
@@ -267,6 +271,8 @@ namespace ComunesWeb
             fpCtaCte = 2,
             fpTodas = 3,
             fpNinguna = 4
+            ,
+            Contado = 1, Efectivo = 1, Cta_Cte = 2
         }
 
         public enum EForPagos : short
@@ -283,6 +289,9 @@ namespace ComunesWeb
             /// COBRANZAS: Financiacion Propia | PAGOS: Anticipo Prov.
             /// </summary>
             fpFinanciacionPropia = 3
+            ,
+            ContadoSoloEfectivo = 4,
+            ContadoSinEfectivo = 5
         }
 
         public enum EIdentificadores
@@ -331,6 +340,14 @@ namespace ComunesWeb
             iPercepciones_Ganancias = 32,
             iPercepciones_Varias = 33,
             iImpuestosInternos = 34
+            ,
+            // Spellings the callers use.
+            Compras = 1, Neto1 = 1, Iva1 = 2, Proveedores = 3, Ventas = 4, Neto2 = 4, Iva2 = 5, Clientes = 6,
+            PercepcionesIva = 7, Percepciones = 7, Descuentos = 8, Efectivo = 9, ChequesTerceros = 10, Transferencias = 11,
+            PercepcionesIIBB = 12, RetIva = 13, RetDgr = 14, RetGanancias = 15, RetencionesIva = 16, RetencionesIIBB = 17,
+            RetencionesGanancias = 18, Tarjetas = 26, CuponesALiquidar = 27, RetencionesMunicipales = 29,
+            RetencionesOtras = 31, PercepcionesGanancias = 32, PercepcionesOtras = 33, ImpuestosInternos = 34,
+            RetencionesSuss = 35
         }
 
         public enum ELibIVA : short
@@ -347,6 +364,8 @@ namespace ComunesWeb
             tpCompras = 2,
             tpNinguno = 3,
             tpAmbos = 4
+            ,
+            TODOS = 4
         }
 
         public enum ETipCue : short
@@ -379,6 +398,10 @@ namespace ComunesWeb
             tcInternos = 6,
             tcRetencionesPagos = 7,
             tcRetencionesCobros = 8
+            ,
+            // Spellings the callers use.
+            Ventas = 1, Etvcliente = 1, Compras = 2, Stock = 3, Cobros = 4, Pagos = 5, Egreso = 5,
+            Modulo = 6, Varios = 6, RetPago = 7, RetCobro = 8
         }
 
         public enum ETipoAsientos
@@ -387,6 +410,8 @@ namespace ComunesWeb
             taDiariosManuales = 2,
             taInicioEjercicio = 3,
             taCierreEjercicio = 4
+            ,
+            Auxiliar = 1, Manual = 2, Cierre_de_cuentas_de_resultados = 4, Presupuestario = 5
         }
 
         public enum ETipoRespuesta
@@ -448,6 +473,8 @@ namespace ComunesWeb
             etPresentado = 2,
             etLiquidado = 3,
             etEntregado = 4
+            ,
+            Recibida = 1, Liquidada = 3, Entregada = 4
         }
 
         public enum ReportesSistema : int

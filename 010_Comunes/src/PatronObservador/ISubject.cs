@@ -1,0 +1,9 @@
+namespace Comunes.PatronObservador
+{
+    public interface ISubject
+    {
+        void Notify();
+        void Subscribe(IObserver observer);
+        void Unsubscribe(IObserver observer);
+    }
+}

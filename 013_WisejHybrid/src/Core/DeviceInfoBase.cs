@@ -68,7 +68,7 @@ namespace Wisej.Hybrid.Core
 
             // A null result means no stored state, so the instance stays unchanged.
             if (o != null)
-                this.UpdateInternal(o);
+                this.UpdateInternal((string)o);
         }
 
         /// <summary>

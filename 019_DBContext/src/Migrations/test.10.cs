@@ -6,12 +6,10 @@ using Microsoft.EntityFrameworkCore.Migrations;
 namespace DBContext.Migrations
 {
     /// <inheritdoc />
-    [DbContext(typeof(dbContext))]
-    [Migration("20230714203851_test")]
     public partial class test : Migration
     {
         /// <inheritdoc />
-        protected override void Up(MigrationBuilder migrationBuilder)
+        private void UpMovcupones(MigrationBuilder migrationBuilder)
         {
             // Creates the details table first; it has no foreign keys, so its order relative to
             // MOVCUPONES does not matter, but CUPONES and DETASIENTOS must already exist before

@@ -1,12 +1,17 @@
 using FirebirdSql.EntityFrameworkCore.Firebird.Metadata;
+using Microsoft.EntityFrameworkCore.Infrastructure;
 using Microsoft.EntityFrameworkCore.Migrations;
 
 #nullable disable
 
 namespace DBContext.Migrations
 {
-    /// <inheritdoc />
-    public partial class test : Migration
+    /// <summary>
+    /// A later migration, after the initial one (test): the ID columns of USUXGRU and PERUSUARIOS become BIGINT.
+    /// </summary>
+    [DbContext(typeof(dbContext))]
+    [Migration("20230714203852_test11")]
+    public partial class test11 : Migration
     {
         /// <inheritdoc />
         protected override void Up(MigrationBuilder migrationBuilder)

@@ -10,7 +10,7 @@ namespace DBContext.Migrations
     public partial class test : Migration
     {
         /// <summary>
-        /// Up creates two independent tables. Each one links to tables that must already be in the
+        /// This part of Up creates two independent tables. Each one links to tables that must already be in the
         /// database: EMPRESAS for PARAMETROS, and USECASE and GRUPOS for PERGRUPOS. If any of them
         /// is absent, or its key column type does not match, the constraint creation fails and the
         /// migration stops there. Running Up a second time against the same database fails, because
@@ -18,7 +18,7 @@ namespace DBContext.Migrations
         /// PK_PARAMETROS, FK_PARAMETROS_EMPRES, PK_PERGRUPOS, FK_PERGRUPOS_CASOUS and
         /// FK_PERGRUPOS_GRUPO must stay unique within the database.
         /// </summary>
-        protected override void Up(MigrationBuilder migrationBuilder)
+        private void UpParametrosPergrupos(MigrationBuilder migrationBuilder)
         {
             // Apart from EMPRES and CODIGO, each column is created nullable and without a default.
             // Existing code that reads these columns has to allow for null on rows that never set

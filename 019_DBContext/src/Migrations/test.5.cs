@@ -6,12 +6,10 @@ using Microsoft.EntityFrameworkCore.Migrations;
 namespace DBContext.Migrations
 {
     /// <inheritdoc />
-    [Microsoft.EntityFrameworkCore.Infrastructure.DbContext(typeof(dbContext))]
-    [Migration("20230714203851_test")]
     public partial class test : Migration
     {
         /// <inheritdoc />
-        protected override void Up(MigrationBuilder migrationBuilder)
+        private void UpDetaplicaciones(MigrationBuilder migrationBuilder)
         {
             // Link table between a source and a target document. Its row identity is the pair
             // itself, so the same ORIGEN/DESTIN pair can be stored only once.

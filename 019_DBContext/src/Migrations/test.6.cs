@@ -6,12 +6,10 @@ using Microsoft.EntityFrameworkCore.Migrations;
 namespace DBContext.Migrations
 {
     /// <inheritdoc />
-    [DbContext(typeof(dbContext))]
-    [Migration("20230714203851_test")]
     public partial class test : Migration
     {
         /// <inheritdoc />
-        protected override void Up(MigrationBuilder migrationBuilder)
+        private void UpDetasientos(MigrationBuilder migrationBuilder)
         {
             migrationBuilder.CreateTable(
                 name: "DETASIENTOS",

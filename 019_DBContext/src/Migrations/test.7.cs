@@ -6,11 +6,9 @@ using  Microsoft.EntityFrameworkCore.Migrations;
 namespace  DBContext.Migrations
 {
     /// <inheritdoc />
-    [DbContext(typeof(dbContext))]
-    [Migration("20230714203851_test")]
     public partial class test : Migration
     {
-        protected override void Up(MigrationBuilder migrationBuilder)
+        private void UpMovbancos(MigrationBuilder migrationBuilder)
         {
             migrationBuilder.CreateTable(
                 name: "MOVBANCOS",

@@ -7,15 +7,11 @@ using Microsoft.EntityFrameworkCore.Migrations;
 namespace DBContext.Migrations
 {
     /// <inheritdoc />
-    [DbContext(typeof(dbContext))]
-    [Migration("20230714203851_test")]
     public partial class test : Migration
     {
         /// <inheritdoc />
-        protected override void Up(MigrationBuilder migrationBuilder)
+        private void UpMovcheques3(MigrationBuilder migrationBuilder)
         {
-            // Only Up is shown here, so this migration creates MOVCHEQUES3 without a matching
-            // drop.
             migrationBuilder.CreateTable(
                 name: "MOVCHEQUES3",
                 columns: table => new

@@ -7,12 +7,10 @@ using DBContext;
 namespace DBContext.Migrations
 {
     /// <inheritdoc />
-    [DbContext(typeof(dbContext))]
-    [Migration("20230714203851_test")]
     public partial class test : Migration
     {
         /// <inheritdoc />
-        protected override void Up(MigrationBuilder migrationBuilder)
+        private void UpMovchequespro(MigrationBuilder migrationBuilder)
         {
             migrationBuilder.CreateTable(
                 name: "MOVCHEQUESPRO",

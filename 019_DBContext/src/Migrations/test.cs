@@ -5,6 +5,21 @@ namespace DBContext.Migrations
     /// <inheritdoc />
     public partial class test : Migration
     {
+        /// <summary>
+        /// The initial migration's Up, whose parts stand in the files beside this one: each table is created after
+        /// the tables its foreign keys point to in this migration (DETASIENTOS before the movements on its lines).
+        /// </summary>
+        protected override void Up(MigrationBuilder migrationBuilder)
+        {
+            UpParametrosPergrupos(migrationBuilder);
+            UpDetasientos(migrationBuilder);
+            UpDetaplicaciones(migrationBuilder);
+            UpMovbancos(migrationBuilder);
+            UpMovcheques3(migrationBuilder);
+            UpMovchequespro(migrationBuilder);
+            UpMovcupones(migrationBuilder);
+        }
+
         /// <inheritdoc />
         protected override void Down(MigrationBuilder migrationBuilder)
         {

@@ -5,9 +5,6 @@ using System.Reflection;
 
 namespace Comunes
 {
-    /// <summary>Asks the caller for the value of a variable named in a formula.</summary>
-    public delegate void GetVariableEventHandler(string name, ref object value);
-
     /// <summary>
     /// Evaluates the formulas of the system: numbers, texts in quotes, variables (asked through
     /// GetVariable), the functions of EvalFunctions, + - * / ^ &amp;, comparisons (= &lt;&gt; &lt; &gt; &lt;= &gt;=),
@@ -15,6 +12,9 @@ namespace Comunes
     /// </summary>
     public class Evaluator
     {
+        /// <summary>Asks the caller for the value of a variable named in a formula.</summary>
+        public delegate void GetVariableEventHandler(string name, ref object value);
+
         public event GetVariableEventHandler GetVariable;
 
         private readonly EvalFunctions funciones = new EvalFunctions();

@@ -79,7 +79,7 @@ namespace SylaVel
                              EN.Empresa.CUIT_ + "/" +
                              Comunes.FuncionesComunes.NNInt32(EN.UH.GetNumSucursal()).ToString();
 
-                object respuesta = Comunes.FuncionesHTTP.HttpGet(url, null, null);
+                object respuesta = Comunes.FuncionesHTTP.HttpGet(url, null);
 
                 return !Comunes.FuncionesComunes.NNBoolean(respuesta);
             }
@@ -104,7 +104,7 @@ namespace SylaVel
 
             try
             {
-                var respuesta = Comunes.FuncionesHTTP.HttpGet(UrlAPI + CONFIGS.GetConfigValue(EGruposConfigFile.AplicationSettings, "#ConsultaTiposConfig"), null, null);
+                var respuesta = Comunes.FuncionesHTTP.HttpGet(UrlAPI + CONFIGS.GetConfigValue(EGruposConfigFile.AplicationSettings, "#ConsultaTiposConfig"), null);
                 DataTable respuestaDt = Comunes.FuncionesHTTP.JsonToDataTable(respuesta);
                 DataRow dr = null;
                 foreach (DataRow row in respuestaDt.Rows)
@@ -322,7 +322,7 @@ namespace SylaVel
                              EN.Empresa.CUIT_ + "/" +
                              EN.UH.GetNumSucursal().ToString();
 
-                var respuesta = Comunes.FuncionesHTTP.HttpGet(url, null, null);
+                var respuesta = Comunes.FuncionesHTTP.HttpGet(url, null);
                 DataTable respuestaDt = Comunes.FuncionesHTTP.JsonToDataTable(respuesta);
 
                 // Clone copies only the schema, so the date and time columns can be retyped before
@@ -363,7 +363,7 @@ namespace SylaVel
                 string url = UrlAPI +
                             EN.Empresa.CUIT_ + "/" + sucurs.ToString() + "/" + Comunes.FuncionesComunes.NNInt32(grupo).ToString();
 
-                var respuesta = Comunes.FuncionesHTTP.HttpGet(url, null, null);
+                var respuesta = Comunes.FuncionesHTTP.HttpGet(url, null);
 
                 if (respuesta != null && !string.IsNullOrEmpty(respuesta.ToString()))
                 {
@@ -390,7 +390,7 @@ namespace SylaVel
                              EN.Empresa.CUIT_ + "/" +
                              EN.UH.GetNumSucursal().ToString() + "/" +
                              ((int)tipo).ToString();
-                var respuesta = Comunes.FuncionesHTTP.HttpGet(url, null, null);
+                var respuesta = Comunes.FuncionesHTTP.HttpGet(url, null);
                 dt = Comunes.FuncionesHTTP.JsonToDataTable(respuesta);
 
             }
@@ -426,7 +426,7 @@ namespace SylaVel
                     };
                     try
                     {
-                        response = Comunes.FuncionesHTTP.HttpPost(UrlAPI, envio, null);
+                        response = Comunes.FuncionesHTTP.HttpPost(UrlAPI, envio);
                         // A non-numeric or empty answer converts to less than 1 and counts as a
                         // failure for that table.
                         if (Comunes.FuncionesComunes.NNInt32(response) < 1)
@@ -1838,7 +1838,7 @@ namespace SylaVel
                              sucurs.ToString() + "/" +
                              Comunes.FuncionesComunes.NNInt32(grupo).ToString();
 
-                res = Comunes.FuncionesComunes.NNString(Comunes.FuncionesHTTP.HttpGet(url, null, null));
+                res = Comunes.FuncionesComunes.NNString(Comunes.FuncionesHTTP.HttpGet(url, null));
             }
             catch (Exception ex)
             {
@@ -1878,7 +1878,7 @@ namespace SylaVel
                 // reported as an empty configuration.
                 if (envio == null) { throw new Exception("Config erp vacia."); }
 
-                response = Comunes.FuncionesHTTP.HttpPost(UrlAPI + EN.Empresa.CUIT_ + "/" + sucurs.ToString(), envio, null);
+                response = Comunes.FuncionesHTTP.HttpPost(UrlAPI + EN.Empresa.CUIT_ + "/" + sucurs.ToString(), envio);
 
                 // Any non-empty answer from the portal counts as success.
                 if (!string.IsNullOrEmpty(((System.Object)response).ToString()))
@@ -2001,7 +2001,7 @@ namespace SylaVel
 
             try
             {
-                var response = Comunes.FuncionesHTTP.HttpPost(url, envio, null);
+                var response = Comunes.FuncionesHTTP.HttpPost(url, envio);
                 var valor = Comunes.FuncionesComunes.NNBoolean(response);
             }
             catch (Exception ex)
@@ -2049,7 +2049,7 @@ namespace SylaVel
             DataTable dtResultado;
             try
             {
-                var respuesta = Comunes.FuncionesHTTP.HttpGet(UrlAPI + CONFIGS.GetConfigValue(EGruposConfigFile.AplicationSettings, "#ConsultaTiposConfig"), null, null);
+                var respuesta = Comunes.FuncionesHTTP.HttpGet(UrlAPI + CONFIGS.GetConfigValue(EGruposConfigFile.AplicationSettings, "#ConsultaTiposConfig"), null);
                 dtResultado = Comunes.FuncionesHTTP.JsonToDataTable(respuesta);
 
             }

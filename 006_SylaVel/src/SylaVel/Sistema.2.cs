@@ -9,7 +9,7 @@ using SqlKata;
 
 namespace SylaVel
 {
-    public class Sistema
+    public partial class Sistema
     {
         public Entorno EN;
         public List<TRegla> lReglas;

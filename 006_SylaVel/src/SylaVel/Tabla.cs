@@ -8,7 +8,7 @@ using Comunes;
 
 namespace SylaVel
 {
-    public abstract class Tabla : DataTable
+    public abstract partial class Tabla : DataTable
     {
         public Entorno EN;
         public DataTable dt;

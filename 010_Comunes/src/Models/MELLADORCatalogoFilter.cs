@@ -6,7 +6,7 @@ namespace Comunes.Models
     /// Null in the nullable ints means no filter on that field. Cliente is int, so 0 is its unset
     /// value.
     /// </summary>
-    public class MELLADORCatalogoFilter
+    public partial class MELLADORCatalogoFilter
     {
         [Display(Name = "Cliente")]
         public int Cliente { get; set; }

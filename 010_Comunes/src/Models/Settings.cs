@@ -8,7 +8,7 @@ namespace Comunes.Models;
 /// Root options object. Every nested section is created in its initializer, so a missing config
 /// section yields defaults instead of null.
 /// </summary>
-public class Settings
+public partial class Settings
 {
     [Description("Clave simétrica para firmar/validar tokens JWT. Debe tener 256+ bits en producción.")]
     [Display(Name = "Llave")]

@@ -8,7 +8,7 @@ namespace Comunes.Models.Stock
     /// Only the members marked [EsVisible] are shown. FecVen, Saldo and the others are still
     /// carried with each row.
     /// </summary>
-    public class Pedido
+    public partial class Pedido
     {
         public DateTime FecVen { get; set; }
 

@@ -1,0 +1,2 @@
+// The table files of the global namespace use the SylaVel types without importing them.
+global using SylaVel;

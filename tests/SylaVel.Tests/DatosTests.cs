@@ -1,0 +1,140 @@
+using System;
+using System.Data;
+using System.Linq;
+using SylaVel;
+using Xunit;
+
+namespace SylaVel.Tests
+{
+    /// <summary>
+    /// The data layer on the demo database that scripts/setup.sh makes from db/ (schema and seed).
+    /// </summary>
+    public class DatosTests
+    {
+        private static Entorno NuevoEntorno()
+        {
+            return new Entorno(Comunes.FuncionesComunes.EMotores.Firebird)
+            {
+                EntornoUnico = true,
+                Server = Environment.GetEnvironmentVariable("SABIO_DB_SERVER") ?? "127.0.0.1",
+                Base = Environment.GetEnvironmentVariable("SABIO_DB_BASE") ?? "demo",
+                User = "SYSDBA",
+                Pass = Environment.GetEnvironmentVariable("SABIO_DB_PASS") ?? "masterkey",
+                Port = 3050
+            };
+        }
+
+        [Fact]
+        public void Articulo_Agregar_Consultar_Modificar_Eliminar()
+        {
+            using (Entorno en = NuevoEntorno())
+            {
+                en.Conectar();
+                string codigo = "T" + DateTime.Now.Ticks.ToString().Substring(8);
+                string err = "";
+                ARTICULOS nuevo = new ARTICULOS(en) { CODIGO_ = codigo, DESCRI_ = "Prueba", SUBRUB_ = 1, TIPMOV_ = 1, PRESEN_ = 1, PRELIS_ = 12.5m };
+                Assert.True(nuevo.Agregar(false, ref err), err);
+
+                DataTable dt = new DataTable();
+                en.DB.ClearAllParameters();
+                en.DB.AddParameter("@COD", codigo);
+                nuevo.Consultar(dt, "CODIGO_ = @COD");
+                Assert.Single(dt.Rows);
+                Assert.Equal("Prueba", dt.Rows[0]["DESCRI_"]);
+
+                ARTICULOS leido = new ARTICULOS(en) { CODIGO_ = codigo };
+                Assert.True(leido.Validar());
+                Assert.Equal(12.5m, leido.PRELIS_);
+                leido.DESCRI_ = "Cambiado";
+                Assert.True(leido.Modificar("", ref err), err);
+                ARTICULOS otraVez = new ARTICULOS(en) { CODIGO_ = codigo };
+                Assert.True(otraVez.Validar());
+                Assert.Equal("Cambiado", otraVez.DESCRI_);
+
+                ARTICULOS duplicado = new ARTICULOS(en) { CODIGO_ = codigo, DESCRI_ = "Otro", SUBRUB_ = 1, TIPMOV_ = 1, PRESEN_ = 1 };
+                err = "";
+                Assert.False(duplicado.Agregar(false, ref err));
+                Assert.Contains("PRIMARY", err);
+
+                Assert.True(otraVez.Eliminar("", false, ref err), err);
+                Assert.False(new ARTICULOS(en) { CODIGO_ = codigo }.Validar());
+            }
+        }
+
+        [Fact]
+        public void Cuenta_Agregar_Modificar_Eliminar()
+        {
+            using (Entorno en = NuevoEntorno())
+            {
+                en.Conectar();
+                int numint = 900000 + (int)(DateTime.Now.Ticks % 90000);
+                string err = "";
+                CUENTAS cta = new CUENTAS(en) { NUMINT_ = numint, TIPO_ = 1, NUMERO_ = numint, NOMBRE_ = "Cuenta de prueba", HABILI_ = true };
+                Assert.True(cta.Agregar(false, ref err), err);
+
+                CUENTAS leida = new CUENTAS(en) { NUMINT_ = numint };
+                Assert.True(leida.Validar());
+                Assert.Equal("Cuenta de prueba", leida.NOMBRE_);
+                leida.NOMBRE_ = "Cuenta cambiada";
+                Assert.True(leida.Modificar("", ref err), err);
+                CUENTAS otraVez = new CUENTAS(en) { NUMINT_ = numint };
+                Assert.True(otraVez.Validar());
+                Assert.Equal("Cuenta cambiada", otraVez.NOMBRE_);
+
+                Assert.False(new CUENTAS(en) { NUMINT_ = numint, TIPO_ = 1, NOMBRE_ = "Otra" }.Agregar(false, ref err));
+
+                Assert.True(otraVez.Eliminar("", false, ref err), err);
+                Assert.False(new CUENTAS(en) { NUMINT_ = numint }.Validar());
+            }
+        }
+
+        [Fact]
+        public void SetUser_ConLaClaveDelSeed_DaUsuarioYEmpresa()
+        {
+            using (Entorno en = NuevoEntorno())
+            {
+                Assert.Equal("OK", en.SetUser("admin", "admin123"));
+                Assert.True(en.Logueado);
+                Assert.Equal("Administrador", en.Usuario.NOMBRE_);
+                Assert.Equal("Empresa Demo", en.Empresa.NOMBRE_);
+            }
+        }
+
+        [Fact]
+        public void SetUser_Y_SetCliente_RechazanClaveIncorrectaYUsuarioDesconocido()
+        {
+            using (Entorno en = NuevoEntorno())
+            {
+                Assert.Equal("MAL", en.SetUser("admin", "otra"));
+                Assert.False(en.Logueado);
+                Assert.Equal("MAL", en.SetUser("nadie", "admin123"));
+                Assert.Equal("MAL", en.SetCliente("cliente@demo.local", "otra"));
+                Assert.False(en.Logueado);
+                Assert.Equal("OK", en.SetCliente("cliente@demo.local", "cliente123"));
+                Assert.Equal("Cliente Demo", en.CuentaB2B.NOMBRE_);
+            }
+        }
+
+        [Fact]
+        public void Menu_DelUsuarioYDelCliente_SaleDelSeed()
+        {
+            using (Entorno en = NuevoEntorno())
+            {
+                Assert.Equal("OK", en.SetUser("admin", "admin123"));
+                DataTable arbol = en.GetArbol();
+                Assert.Equal("Gestion", arbol.Rows[0]["CODIGO"]);
+                Assert.Contains(arbol.Rows.Cast<DataRow>(), r => (string)r["CODIGO"] == "VENTAS" && (string)r["PADRE"] == "Gestion");
+                DataTable nodos = en.GetNodos();
+                Assert.Contains(nodos.Rows.Cast<DataRow>(), r => (string)r["FORMUL"] == "FrmVenCom" && (string)r["CODRAM"] == "VENTAS");
+                Assert.Contains(nodos.Rows.Cast<DataRow>(), r => (string)r["FORMUL"] == "PedidoFarmaPanel");
+            }
+            using (Entorno cli = NuevoEntorno())
+            {
+                Assert.Equal("OK", cli.SetCliente("cliente@demo.local", "cliente123"));
+                DataTable nodos = cli.GetNodos();
+                Assert.Contains(nodos.Rows.Cast<DataRow>(), r => (string)r["FORMUL"] == "PedidoFarmaPanel");
+                Assert.DoesNotContain(nodos.Rows.Cast<DataRow>(), r => (string)r["FORMUL"] == "FrmVenCom");
+            }
+        }
+    }
+}

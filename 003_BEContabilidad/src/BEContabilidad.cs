@@ -50,6 +50,7 @@ namespace BE_Contabilidad
                 Asi_ = value;
             }
         }
+        public ASIENTOS Asi { get => Journal; set => Journal = value; }
         public System.Data.DataTable ConsultarPlanCuentas(string filtro = "")
         {
             System.Data.DataTable result;

@@ -61,7 +61,7 @@ namespace BE_Stock
                                     // as a duplicate, because SerialExiste is called with numint
                                     // 0.
                                     if (SerialExiste(0, numSer)) throw new Exception("El Serial " + serial.SERIAL_, new Exception(strErr));
-                                    if (!serial.Agregar(false, out strErr)) throw new Exception("Error al insertar el serial " + serial.SERIAL_, new Exception(strErr));
+                                    if (!serial.Agregar(false, ref strErr)) throw new Exception("Error al insertar el serial " + serial.SERIAL_, new Exception(strErr));
                                     
                                     // Tx.MOCNO links the serial to an accounting entry line
                                     // (ASIENT, REGLON). Any other table value links it to a
@@ -72,12 +72,12 @@ namespace BE_Stock
                                         // depends on Agregar having filled in the new internal
                                         // number.
                                         MOVSERIALESCONTABLES movSerialContables = new MOVSERIALESCONTABLES(Context) { ASIENT_ = FuncionesComunes.NNInt32(dr[Tx.ASIENT]), REGLON_ = FuncionesComunes.NNInt16(dr[Tx.REGLON]), NROSER_ = serial.NUMINT_, CANTID_ = cantidad };
-                                        if (!movSerialContables.Agregar(false, out strErr)) throw new Exception("Error al insertar el serial del movimiento contable " + serial.SERIAL_ + "-" + movSerialContables.ASIENT_.ToString() + "-" + movSerialContables.REGLON_.ToString(), new Exception(strErr));
+                                        if (!movSerialContables.Agregar(false, ref strErr)) throw new Exception("Error al insertar el serial del movimiento contable " + serial.SERIAL_ + "-" + movSerialContables.ASIENT_.ToString() + "-" + movSerialContables.REGLON_.ToString(), new Exception(strErr));
                                     }
                                     else
                                     {
                                         MOVSERIALESNOCON movSerialNoContables = new MOVSERIALESNOCON(Context) { NOCONT_ = FuncionesComunes.NNInt32(dr[Tx._NOC]), NROSER_ = serial.NUMINT_, CANTID_ = cantidad };
-                                        if (!movSerialNoContables.Agregar(false, out strErr)) throw new Exception("Error al insertar el serial del movimiento no contable " + serial.SERIAL_ + "-" + movSerialNoContables.NOCONT_.ToString(), new Exception(strErr));
+                                        if (!movSerialNoContables.Agregar(false, ref strErr)) throw new Exception("Error al insertar el serial del movimiento no contable " + serial.SERIAL_ + "-" + movSerialNoContables.NOCONT_.ToString(), new Exception(strErr));
                                     }
                                 }
                                 break;
@@ -85,7 +85,7 @@ namespace BE_Stock
                                 // On modify, the text counts as a duplicate only if it belongs to
                                 // a serial other than this row's own NUMINT.
                                 if (SerialExiste(FuncionesComunes.NNInt32(dr[Tx.NUMINT]), numSer)) throw new Exception("El Serial " + serial.SERIAL_, new Exception(strErr));
-                                if (!serial.Modificar(Tx.Nules, out strErr)) throw new Exception("Error al modificar el serial " + serial.SERIAL_, new Exception(strErr));
+                                if (!serial.Modificar(Tx.Nules, ref strErr)) throw new Exception("Error al modificar el serial " + serial.SERIAL_, new Exception(strErr));
                                 break;
                             case Tx.ELI:
                                 // The movement link is deleted before the serial itself, so no
@@ -93,15 +93,15 @@ namespace BE_Stock
                                 if (Tabla == Tx.MOCNO)
                                 {
                                     MOVSERIALESCONTABLES movSerialContables = new MOVSERIALESCONTABLES(Context) { ASIENT_ = FuncionesComunes.NNInt32(dr[Tx.ASIENT]), REGLON_ = FuncionesComunes.NNInt16(dr[Tx.REGLON]), NROSER_ = serial.NUMINT_ };
-                                    if (!movSerialContables.Eliminar(Tx.Nules, false, out strErr)) throw new Exception("Error al eliminar el serial del " + Tabla + "||" + serial.SERIAL_, new Exception(strErr));
+                                    if (!movSerialContables.Eliminar(Tx.Nules, false, ref strErr)) throw new Exception("Error al eliminar el serial del " + Tabla + "||" + serial.SERIAL_, new Exception(strErr));
                                 }
                                 else
                                 {
                                     MOVSERIALESNOCON movSerialNoCon = new MOVSERIALESNOCON(Context) { NOCONT_ = FuncionesComunes.NNInt32(dr[Tx._NOC]), NROSER_ = serial.NUMINT_ };
-                                    if (!movSerialNoCon.Eliminar(Tx.Nules, false, out strErr)) throw new Exception("Error al eliminar el serial del " + Tabla + "||" + serial.SERIAL_, new Exception(strErr));
+                                    if (!movSerialNoCon.Eliminar(Tx.Nules, false, ref strErr)) throw new Exception("Error al eliminar el serial del " + Tabla + "||" + serial.SERIAL_, new Exception(strErr));
                                 }
 
-                                if (!serial.Eliminar(Tx.Nules, false, out strErr)) throw new Exception("Error al eliminar el serial. " + serial.SERIAL_, new Exception(strErr));
+                                if (!serial.Eliminar(Tx.Nules, false, ref strErr)) throw new Exception("Error al eliminar el serial. " + serial.SERIAL_, new Exception(strErr));
 
                                 break;
                         }
@@ -241,17 +241,17 @@ namespace BE_Stock
         /// </summary>
         internal bool AgregarLote(DataRow drSer, string Tabla, decimal CanLote, string strErr = Tx.Nules)
         {
-            if (!Serial.Agregar(false, out strErr)) throw new Exception("Error al insertar el lote " + Serial.SERIAL_, new Exception(strErr));
+            if (!Serial.Agregar(false, ref strErr)) throw new Exception("Error al insertar el lote " + Serial.SERIAL_, new Exception(strErr));
 
             if (Tabla == Tx.MOCNO)
             {
                 MOVSERIALESCONTABLES movSerialContables = new MOVSERIALESCONTABLES(Context) { ASIENT_ = FuncionesComunes.NNInt32(drSer[Tx.ASIENT]), REGLON_ = FuncionesComunes.NNInt16(drSer[Tx.REGLON]), NROSER_ = Serial.NUMINT_, CANTID_ = CanLote };
-                if (!movSerialContables.Agregar(false, out strErr)) throw new Exception("Error al insertar el serial del movimiento contable " + Serial.SERIAL_ + "-" + movSerialContables.ASIENT_.ToString() + "-" + movSerialContables.REGLON_.ToString(), new Exception(strErr));
+                if (!movSerialContables.Agregar(false, ref strErr)) throw new Exception("Error al insertar el serial del movimiento contable " + Serial.SERIAL_ + "-" + movSerialContables.ASIENT_.ToString() + "-" + movSerialContables.REGLON_.ToString(), new Exception(strErr));
             }
             else
             {
                 MOVSERIALESNOCON movSerialNoCon = new MOVSERIALESNOCON(Context) { NOCONT_ = FuncionesComunes.NNInt32(drSer[Tx._NOC]), NROSER_ = Serial.NUMINT_, CANTID_ = CanLote };
-                if (!movSerialNoCon.Agregar(false, out strErr)) throw new Exception("Error al insertar el serial del movimiento no contable " + Serial.SERIAL_ + "-" + movSerialNoCon.NOCONT_.ToString(), new Exception(strErr));
+                if (!movSerialNoCon.Agregar(false, ref strErr)) throw new Exception("Error al insertar el serial del movimiento no contable " + Serial.SERIAL_ + "-" + movSerialNoCon.NOCONT_.ToString(), new Exception(strErr));
             }
             return true;
         }
@@ -261,17 +261,17 @@ namespace BE_Stock
         /// </summary>
         internal bool ModificarLote(DataRow drSer, string Tabla, decimal CanLote, string strErr = Tx.Nules)
         {
-            if (!Serial.Modificar(Tx.Nules, out strErr)) throw new Exception("Error al modificar el serial " + Serial.SERIAL_, new Exception(strErr));
+            if (!Serial.Modificar(Tx.Nules, ref strErr)) throw new Exception("Error al modificar el serial " + Serial.SERIAL_, new Exception(strErr));
 
             if (Tabla == Tx.MOCNO)
             {
                 MOVSERIALESCONTABLES movSerialContables = new MOVSERIALESCONTABLES(Context) { ASIENT_ = FuncionesComunes.NNInt32(drSer[Tx.ASIENT]), REGLON_ = FuncionesComunes.NNInt16(drSer[Tx.REGLON]), NROSER_ = Serial.NUMINT_, CANTID_ = CanLote };
-                if (!movSerialContables.Modificar(Tx.Nules, out strErr)) throw new Exception("Error al modificar el lote en el movimiento contable " + Serial.SERIAL_ + "-" + movSerialContables.ASIENT_.ToString() + "-" + movSerialContables.REGLON_.ToString(), new Exception(strErr));
+                if (!movSerialContables.Modificar(Tx.Nules, ref strErr)) throw new Exception("Error al modificar el lote en el movimiento contable " + Serial.SERIAL_ + "-" + movSerialContables.ASIENT_.ToString() + "-" + movSerialContables.REGLON_.ToString(), new Exception(strErr));
             }
             else
             {
                 MOVSERIALESNOCON movSerialNoCon = new MOVSERIALESNOCON(Context) { NOCONT_ = FuncionesComunes.NNInt32(drSer[Tx._NOC]), NROSER_ = Serial.NUMINT_, CANTID_ = CanLote };
-                if (!movSerialNoCon.Modificar(Tx.Nules, out strErr)) throw new Exception("Error al modificar el lote no contable " + Serial.SERIAL_ + "-" + movSerialNoCon.NOCONT_.ToString(), new Exception(strErr));
+                if (!movSerialNoCon.Modificar(Tx.Nules, ref strErr)) throw new Exception("Error al modificar el lote no contable " + Serial.SERIAL_ + "-" + movSerialNoCon.NOCONT_.ToString(), new Exception(strErr));
             }
             return true;
         }
@@ -285,20 +285,20 @@ namespace BE_Stock
             if (Tabla == Tx.MOCNO)
             {
                 MOVSERIALESCONTABLES movSerialContables = new MOVSERIALESCONTABLES(Context) { ASIENT_ = FuncionesComunes.NNInt32(drSer[Tx.ASIENT]), REGLON_ = FuncionesComunes.NNInt16(drSer[Tx.REGLON]), NROSER_ = FuncionesComunes.NNInt32(drSer[Tx.NUMINT]) };
-                if (!movSerialContables.Eliminar(Tx.Nules, false, out strErr))
+                if (!movSerialContables.Eliminar(Tx.Nules, false, ref strErr))
                     throw new Exception("Error al eliminar el serial del " + Tabla + "||" + Serial.SERIAL_, new Exception(strErr));
             }
             else
             {
                 MOVSERIALESNOCON movSerialNoCon = new MOVSERIALESNOCON(Context) { NOCONT_ = FuncionesComunes.NNInt32(drSer[Tx._NOC]), NROSER_ = FuncionesComunes.NNInt32(drSer[Tx.NUMINT]) };
-                if (!movSerialNoCon.Eliminar(Tx.Nules, false, out strErr))
+                if (!movSerialNoCon.Eliminar(Tx.Nules, false, ref strErr))
                     throw new Exception("Error al eliminar el serial del " + Tabla + "||" + Serial.SERIAL_, new Exception(strErr));
             }
 
             // Serial's NUMINT_ is overwritten so the delete targets this row's lot whatever Serial
             // held before.
             Serial.NUMINT_ = FuncionesComunes.NNInt32(drSer[Tx.NUMINT]);
-            if (!Serial.Eliminar(Tx.Nules, false, out strErr))
+            if (!Serial.Eliminar(Tx.Nules, false, ref strErr))
                 throw new Exception("Error al eliminar el lote. " + Serial.SERIAL_, new Exception(strErr));
 
             return true;
@@ -324,7 +324,7 @@ namespace BE_Stock
                 {
                     // The delete is skipped when the table is empty, so an empty table leaves the
                     // line's existing links unchanged.
-                    if (!MovSerNoC.Eliminar(Tx.COL_NOC + FuncionesComunes.NNInt32(dtSeriales.Rows[0][Tx._NOC]).ToString(), false, out strErr)) throw new Exception("Error al actualizar el serial de la línea.", new Exception(strErr));
+                    if (!MovSerNoC.Eliminar(Tx.COL_NOC + FuncionesComunes.NNInt32(dtSeriales.Rows[0][Tx._NOC]).ToString(), false, ref strErr)) throw new Exception("Error al actualizar el serial de la línea.", new Exception(strErr));
 
                     foreach (DataRow dr in dtSeriales.Rows)
                     {
@@ -339,7 +339,7 @@ namespace BE_Stock
                             if (EsLote) MovSerNoC.CANTID_ = FuncionesComunes.NNDecimal(dr[Tx.CANTIDAD]);
                             else MovSerNoC.CANTID_ = 1;
 
-                            if (!MovSerNoC.Agregar(false, out strErr)) throw new Exception("Error al agregar el serial " + FuncionesComunes.NNString(dr[Tx.SERIAL]) + "-" + FuncionesComunes.NNString(MovSerNoC.NOCONT_), new Exception(strErr));
+                            if (!MovSerNoC.Agregar(false, ref strErr)) throw new Exception("Error al agregar el serial " + FuncionesComunes.NNString(dr[Tx.SERIAL]) + "-" + FuncionesComunes.NNString(MovSerNoC.NOCONT_), new Exception(strErr));
                         }
                     }
                 }
@@ -352,7 +352,7 @@ namespace BE_Stock
                     if (!MovNoCont.Validar()) throw new Exception("Error al actualizar el estado.");
 
                     MovNoCont.ESTADO_ = FuncionesComunes.NNInt16(NumEst);
-                    if (!MovNoCont.Modificar(Tx.Nules, out strErr)) throw new Exception("Error al actualizar el registro.", new Exception(strErr));
+                    if (!MovNoCont.Modificar(Tx.Nules, ref strErr)) throw new Exception("Error al actualizar el registro.", new Exception(strErr));
                 }
 
                 Context.DB.FinTransaccion();
@@ -406,7 +406,7 @@ namespace BE_Stock
 
                 // The query returns only the article code. Validar on that code decides whether
                 // the article was found.
-                Articulos.CODIGO_ = Context.DB.GetString(sql, false, out strErr);
+                Articulos.CODIGO_ = Context.DB.GetString(sql, false, ref strErr);
                 if (!Articulos.Validar()) throw new Exception("Error en la base de datos al buscar los seriales", new Exception(strErr));
             }
             catch (Exception ex)
@@ -529,7 +529,7 @@ namespace BE_Stock
                 Context.DB.ClearAllParameters();
                 Context.DB.AddParameter<int>(Q.N.NROSER, nroSer);
 
-                value = Context.DB.GetString(sql, false, out strErr);
+                value = Context.DB.GetString(sql, false, ref strErr);
             }
             catch (Exception ex)
             {

@@ -17,11 +17,9 @@ using Comunes.Models.Stock;
 
 namespace BE_Stock
 {
-    public class BEStock
+    public partial class BEStock
     {
         #region Miembros
-        public Entorno Context;
-        public FirebirdCompiler compiler;
         #endregion
 
         public int ObtenerPosicionXDefecto(string Articulo, bool EsVenta, short Deposito)

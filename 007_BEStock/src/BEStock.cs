@@ -15,7 +15,7 @@ namespace BE_Stock
     /// Business layer for stock: saves an article with its related rows in one database transaction
     /// and gives lazily created access to the stock table objects, all sharing the same Entorno.
     /// </summary>
-    public class BEStock
+    public partial class BEStock
     {
         public Entorno Context;
         ARTICULOS Articu_;
@@ -37,6 +37,10 @@ namespace BE_Stock
         }
         public DataTable VehicleTable { get; set; }
         public DataTable OrderTable { get; set; }
+        public Entorno EN { get => Context; set => Context = value; }
+        public DataTable DtVeh { get => VehicleTable; set => VehicleTable = value; }
+        public DataTable DtPed { get => OrderTable; set => OrderTable = value; }
+        public DataTable DetPed { get => orderDetails; set => orderDetails = value; }
         /// <summary>
         /// Reads and writes the dt of the shared GRUPO_ART. Unlike GrupoArt, a first access here
         /// creates the object without assigning an empty table, so the getter can return whatever
@@ -138,6 +142,7 @@ namespace BE_Stock
                 Articu_ = value;
             }
         }
+        public ARTICULOS Art { get => Articles; set => Articles = value; }
         public LISTAPRECIOS ListaPre
         {
             get

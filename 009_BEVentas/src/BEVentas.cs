@@ -6,7 +6,7 @@ namespace BE_Ventas
     {
         public SylaVel.Entorno EN;
         public System.Data.DataTable dtDescuentosObtenidos;
-        private BE_Ventas.MOTIVOS_VISITAS mv_;
+        private global::MOTIVOS_VISITAS mv_;
         private System.Data.DataTable Turnos_;
         public SqlKata.Compilers.FirebirdCompiler compiler = new SqlKata.Compilers.FirebirdCompiler();
         public enum EEstados_Visitas
@@ -1242,10 +1242,10 @@ namespace BE_Ventas
             }
         }
 
-        public BE_Ventas.MOTIVOS_VISITAS Motivo_Visita { 
+        public global::MOTIVOS_VISITAS Motivo_Visita { 
             get {
                 if(mv_ == null)
-                    mv_ = new BE_Ventas.MOTIVOS_VISITAS(EN);
+                    mv_ = new global::MOTIVOS_VISITAS(EN);
     
                 return mv_;
             }
@@ -1293,12 +1293,12 @@ namespace BE_Ventas
             try {    
                 EN.InicioTransaccion();
 
-                var vis = new BE_Ventas.VISITAS(EN);
+                var vis = new global::VISITAS(EN);
     
                 vis.MOTIVO_ = Motivo_Visita.NUMERO_;
                 vis.CODIGO_ = GenCodigo();
 
-                var vis_mov = new BE_Ventas.VISITAS_MOV(EN);
+                var vis_mov = new global::VISITAS_MOV(EN);
                 vis_mov.FECHA_ = EN.FechaServer(); 
                 vis_mov.HORA_ = EN.HoraServer();
                 vis_mov.ESTADO_ = (int)nroEstadoInicial;
@@ -1316,7 +1316,7 @@ namespace BE_Ventas
                         vis_mov.NUMINT_ = EN.Gen_ID(Literals.끮꿻(), 1);
                         vis_mov.Agregar();
 
-                        var vxt = new BE_Ventas.VISITA_X_TURNOS(EN);
+                        var vxt = new global::VISITA_X_TURNOS(EN);
                         vxt.VISITA_ = vis_mov.NUMINT_;
                         vxt.TURNO_ = Comunes.FuncionesComunes.NNInt32(item[Literals.끮끳()]);
                         vxt.Agregar();
@@ -1352,7 +1352,7 @@ namespace BE_Ventas
                 if(ContarVisitas(0,(int)NuevoEstado,idVisita) > 0)
                     throw new System.Exception(Literals.끮뀑());
 
-                var vis_mov = new BE_Ventas.VISITAS_MOV(EN);
+                var vis_mov = new global::VISITAS_MOV(EN);
                 vis_mov.VISITA_ = idVisita; 
                 vis_mov.FECHA_ = EN.FechaServer();
                 vis_mov.HORA_ = EN.HoraServer();
@@ -1366,7 +1366,7 @@ namespace BE_Ventas
                     throw new System.Exception(Literals.끮끭());
 
                 if(idTurno != 0) {
-                    var vxt = new BE_Ventas.VISITA_X_TURNOS(EN);
+                    var vxt = new global::VISITA_X_TURNOS(EN);
                     vxt.VISITA_ = vis_mov.NUMINT_;
                     vxt.TURNO_ = idTurno;
                     if(!vxt.Agregar()) 
@@ -1463,7 +1463,7 @@ namespace BE_Ventas
 
         public void MarcarVistoEnTV(int numint)
         {
-            var vm = new BE_Ventas.VISITAS_MOV(EN);
+            var vm = new global::VISITAS_MOV(EN);
             vm.NUMINT_ = numint;
             if(vm.Validar())
             {

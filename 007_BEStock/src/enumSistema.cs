@@ -1,0 +1,11 @@
+// The names BEStock.9 imports with "using BE;" and "using static SylaVel.enumSistema;": nothing of either is used, so both stand empty.
+namespace BE
+{
+}
+
+namespace SylaVel
+{
+    internal static class enumSistema
+    {
+    }
+}

@@ -1,0 +1,2 @@
+// BEVentas.cs names the table classes of SylaVel without a using of its own.
+global using SylaVel;

@@ -20,5 +20,6 @@ namespace Comunes
         public static TimeSpan NNTimeSpan(this object obj) => FuncionesComunes.NNTimeSpan(obj);
         public static byte[] NNByte(this object obj) => FuncionesComunes.NNByte(obj);
         public static string Left(this string s, int nLargo) => FuncionesComunes.Left(s, nLargo);
+        public static bool IsNumeric(this object obj) => FuncionesComunes.IsNumeric(obj);
     }
 }

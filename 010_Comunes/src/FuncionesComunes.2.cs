@@ -267,8 +267,8 @@ namespace Comunes
             }
         }
 
-        /// <summary>Operating system, runtime, machine, user and processors, in one line.</summary>
-        public static string SysInfo =>
+        /// <summary>Operating system, runtime, machine, user and processors, in one line; the web programs set their own.</summary>
+        public static string SysInfo { get; set; } =
             Environment.OSVersion.VersionString + " | " + System.Runtime.InteropServices.RuntimeInformation.FrameworkDescription +
             " | " + Environment.MachineName + " | " + Environment.UserName + " | " + Environment.ProcessorCount + " CPU" +
             " | " + (Environment.Is64BitProcess ? "64" : "32") + " bits";

@@ -39,6 +39,15 @@ public class DataItems : ObservableCollection<DataItem>
     }
 
     /// <summary>
+    /// The same with the row ending in place of the column span.
+    /// </summary>
+    public DataItem Add(string aNombre, string aEtiqueta, TiposDeControl aTipoControl, int aLargoMaximo, bool aAceptaNulos,
+        System.Data.PropertyCollection sParametros, System.Type aTipoDato, object aValor, string sGrupo, bool bSoloLectura, BaseControls.EnterFlowBreak salto, short nRowSpan = 0)
+    {
+        return Add(aNombre, aEtiqueta, aTipoControl, aLargoMaximo, aAceptaNulos, sParametros, aTipoDato, aValor, sGrupo, bSoloLectura, (short)salto, nRowSpan);
+    }
+
+    /// <summary>
     /// This overload always appends and has no reference-name placement.
     /// </summary>
     public DataItem Add(string aNombre, string aEtiqueta, int aAncho, string aFormato = "", System.Type aTipoDato = null)

@@ -30,7 +30,22 @@ public enum TiposDeControl
 	eLineaEnBlanco = 210,
 	eSubTitulo = 220,
 	eImagen = 230,
-	eUploadFilesControl = 250
+	eUploadFilesControl = 250,
+	// The portal's panels name the same kinds with their own words.
+	Texto = eTextBox, TEXTO = eTextBox, Texto___ = eTextBox, TextBox = eTextBox, txt = eTextBox, TC_Texto = eTextBox, tdc_TextBox = eTextBox, TextBoxModelExt = eTextBox,
+	TC_Memo_Basico = eTextBoxMemo,
+	Password = eTextBoxClave,
+	Numerico = eNumerico, Numerico_ = eNumerico, Numerico5 = eNumerico, NUMERO = eNumerico, TextoEntero = eNumerico, TC_Decimales = eNumerico, NumericTextBoxExt = eNumerico, tdc_NumericUpDown = eNumerico,
+	TC_CUIT = eCUIT,
+	Fecha = eFecha, Fecha___ = eFecha, FechaNormal = eFecha, DTDESDE_HASTA = eFecha, TC_DateBox = eFecha,
+	Buscador_ = eBuscador, Rubro = eBuscador, AyudaCombo = eBuscador, tdc_TextBoxFinder = eBuscador,
+	CheckBox = eCheckBox, Check____ = eCheckBox, TC_Check = eCheckBox, CheckBoxModelExt = eCheckBox, tdc_CheckBox = eCheckBox,
+	Boton = eBoton, BOTON = eBoton, boton = eBoton, BotonAceptar = eBoton, TC_Boton = eBoton, ButtomModelExt = eBoton, tdc_Button = eBoton,
+	Combo = eComboBox, COMBO = eComboBox, Combo__ = eComboBox, cuadro_combinado = eComboBox, ComboBoxModelExt = eComboBox, ComboBoxLibre = eComboBox, TC_Combo_Basico = eComboBox, TC_Moneda = eComboBox,
+	Espacio = eEspacioBlanco, Espacio__ = eEspacioBlanco, TC_Separador = eEspacioBlanco, MARCADOR = eEspacioBlanco,
+	Label = eLabel,
+	PictureBoxModel = eImagen,
+	UploadControl = eUploadFilesControl
 }
 
 /// <summary>
@@ -46,7 +61,8 @@ public enum TiposDePresentacion
 	eBold2 = 13,
 	eBold2Right = 14,
 	eBold2Left = 15,
-	eResaltado = 20
+	eResaltado = 20,
+	None = eNormal, Codigo = eNormal, Mediano = eNormal, Importe = eNormal
 }
 public enum TiposDePanel
 {
@@ -58,7 +74,9 @@ public enum TiposDeGrillas
 {
 	eConsulta = 10, //Modo Consulta
 	eEditable = 20, //Editable
-	eEditableCompleta = 30 //Editable con opcion de Alta Bajar y Eliminar
+	eEditableCompleta = 30, //Editable con opcion de Alta Bajar y Eliminar
+	DG_SoloVisualizar = eConsulta, ELEGIR_YA = eConsulta, Simple____ = eConsulta, GrillaExtendida2 = eConsulta,
+	DataFlowPanel = eEditable, GrillaExtendida1 = eEditable
 }
 /// <summary>
 /// eManual is 1 and sits apart from the preset button sets, which are spaced by tens.
@@ -82,10 +100,16 @@ public enum TiposDeReportes
 	eChartTorta = 50
 }
 
+namespace BaseControls
+{
 ///Estados del Panel: Consulta, Editable, Agregando
 public enum EstadosPanel
 {
 	eConsulta = 10,
 	eEditable = 20,
-	eAgregando = 30
+	eAgregando = 30,
+	Consulta = eConsulta, CONSULTA = eConsulta, Inicial = eConsulta, PART = eConsulta,
+	Editando = eEditable, Filtro = eEditable,
+	Nuevo = eAgregando
+}
 }

@@ -19,8 +19,8 @@ namespace BE_Comprobantes
         /// subtotals through CalcSubTot, then adds it to the table and returns it. Quantity is
         /// rounded to 4 decimals and unit price and discount to 6 before any use.
         /// </summary>
-        public DataRow AddArt(string codart, decimal can, decimal preuni, decimal iva,
-                                decimal pordto, string descri = "", decimal ImpInt = 0,
+        public DataRow AddArt(string codart, decimal can, decimal preuni, decimal iva = -1,
+                                decimal pordto = 0, string descri = "", decimal ImpInt = 0,
                                 Int16 AUnidad = 0, decimal AUniPre = 0, decimal APresen = 0, string ACtaCon = "", decimal AValAdi = 0, string AGenArt = "",
                                 int nLisPre = 0, decimal Comisi = 0, decimal MaxBon = 0, int TipPro = 0, int ConSer = 0, bool EsComp = false, int RegPad = 0,
                                 int NumintRegla=0, Int16 ACenCos = 1, string ANomCen="")

@@ -14,7 +14,7 @@ namespace BE_Comprobantes
         public void ImportFromNoCon(int id, bool ConRegla = false)
         {
             BEComproNoCon beComproNo = new BEComproNoCon(base.EN);
-            beComproNo.SetearDatos(id, "", _RecuperarDatosRelacionados: true);
+            beComproNo.SetearDatos(id, "");
             this.EsApartirDe = beComproNo.DescriCorta + " Nº" + beComproNo.NroComMostrar + " Ref: " + id.ToString();
             NroCtaCte = beComproNo.NroCuenta;
             Cab.FORPAG_ = beComproNo.Cab.FORPAG_;

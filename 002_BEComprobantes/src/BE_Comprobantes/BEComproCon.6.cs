@@ -165,7 +165,7 @@ namespace BE_Comprobantes
 				// fetched.
 				if (NroComGraba.Length != 13)
 				{
-					GetProximoNro(0, 0, blnBlanco_: false);
+					GetProximoNro(0, 0, false);
 				}
 				Cta.NUMINT_ = Cab.CTACTE_;
 				if (!((Tabla)Cta).Validar())

@@ -13,7 +13,7 @@ namespace BE_Comprobantes
             try
             {
                 this.EN.DB.InicioTransaccion();
-                if (base.YaExiste())
+                if (this.YaExiste())
                 {
                     throw new Exception("El comprobante " + this.DescriCorta  + " ya existe en la base de datos.");
                 }
@@ -36,7 +36,7 @@ namespace BE_Comprobantes
                 {
                     throw new Exception("El cheque no pudo ser encontrado para generar el rechazo con éxito");
                 }
-                base.RechazarCheque3ro();
+                this.RechazarCheque3ro();
                 this.EN.DB.FinTransaccion();
                 flag = true;
             }
@@ -62,7 +62,7 @@ namespace BE_Comprobantes
             try
             {
                 this.EN.DB.InicioTransaccion();
-                if (base.YaExiste())
+                if (this.YaExiste())
                 {
                     throw new Exception("El comprobante " + this.DescriCorta + " ya existe en la base de datos.");
                 }
@@ -74,7 +74,7 @@ namespace BE_Comprobantes
                 {
                     throw new Exception("El cheque no pudo ser encontrado para generar el rechazo con éxito");
                 }
-                base.RechazarChequePropio();
+                this.RechazarChequePropio();
                 this.EN.DB.FinTransaccion();
                 flag = true;
             }
@@ -236,7 +236,7 @@ namespace BE_Comprobantes
             {
                 this.EN.Worker.ReportProgress(0, "Validando grabación de " + this.Com.CODIGO_ + "...");
             }
-            if (base.ValidarGrabacion(ref strErr))
+            if (this.ValidarGrabacion(ref strErr))
             {
                 if (this.EN.Worker != null && this.EN.Worker.CancellationPending)
                 {
@@ -419,7 +419,7 @@ namespace BE_Comprobantes
                     if (this.CancelarCabeceraFiscal > 0)
                     {
                         this.Numero = this.CancelarCabeceraFiscal;
-                        base.GrabarCancelado();
+                        this.GrabarCancelado();
                     }
                     return 0;
                 }

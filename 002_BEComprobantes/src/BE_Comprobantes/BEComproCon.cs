@@ -647,10 +647,6 @@ namespace BE_Comprobantes
         DataRow[] arrayRet = null;
 
         DataSet dsComposiciones_;
-        public  DataSet DsComposiciones { get
-            {
-                return dsComposiciones_;
-            } }
         #region Métodos
         /// <summary>
         /// Calcula el recargo o la bonificación aplicados a un artículo.
@@ -832,8 +828,6 @@ namespace BE_Comprobantes
                     }
                     dtDet_.AcceptChanges();
 
-                    // DsComposiciones is cleared here, so the dataset must exist before a reload
-                    // with a non-zero entry number.
                     DsComposiciones.Tables.Clear();
 
                     //Revisamos los renglones de Compuestos

@@ -14,7 +14,7 @@ namespace BE_Comprobantes {
     /// <summary>
     /// Help para generar y consultar comprobantes
     /// </summary>
-    public class BEComprobantes {
+    public partial class BEComprobantes {
         #region Campos
         private COMPROBANTES Com_;
         private TALONARIOS Tal_;
@@ -1419,9 +1419,9 @@ namespace BE_Comprobantes {
         /// result.
         /// </summary>
         public DataTable ConsultarComprobantesPaginados(Dictionary<string, object> cp, int tipoCta = 0, bool SoloCantidad = false, int nroPagina = 0, int nRegistros = 100, long ConPedidoFriar = 0) {
+            string sql;
             try {
                 string R_SQL = nul.S;
-                string sql;
                 if (cp.ContainsKey(QueryComprobantes.Where.Tipo)) {
                     R_SQL = R_SQL + SQLNumero(NNInt32(cp[QueryComprobantes.Where.Tipo])) + mysql.COMA;
                 } else {

@@ -42,7 +42,7 @@ namespace BE_Comprobantes
 			WSFE_FECompTotXRequestAsync();
 
 			//Puede ser que en un solo Registro Informativo se necesiten mandar REGIS INFORMATIVOS de distintos PTO VTA y TIPO COMPRO ya que en un solo WebMethod no se puede
-			var grupos = Comprobantes.Where(c => c.estado == (short)ESTADO_CAEA.Informado).GroupBy(c => new { c.ptovta, c.tipcom});
+			var grupos = Comprobantes.Where(c => c.estado == ((short)ESTADO_CAEA.Informado).ToString()).GroupBy(c => new { c.ptovta, c.tipcom});
 			foreach (var grupo in grupos)
 			{
 				// Splits each point-of-sale/type group into batches of at most MaxRegCAEA entries

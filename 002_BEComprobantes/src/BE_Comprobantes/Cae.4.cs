@@ -28,7 +28,7 @@ namespace BE_Comprobantes
                 // Sets the process-wide certificate callback, so it affects every HTTPS call in
                 // the process, not only this client.
                 ServicePointManager.ServerCertificateValidationCallback = ValidarCertificado;
-                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServicePort, UrlService);
+                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServiceSOAP, UrlService);
 
                 AuthRequestType auth = new AuthRequestType
                 {
@@ -144,7 +144,7 @@ namespace BE_Comprobantes
                 lstrB.Append(ConectoConsultas());
 
                 ServicePointManager.ServerCertificateValidationCallback = ValidarCertificado;
-                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServicePort, UrlService);
+                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServiceSOAP, UrlService);
 
                 AuthRequestType auth = new AuthRequestType
                 {
@@ -229,7 +229,7 @@ namespace BE_Comprobantes
                 lstrB.Append(ConectoConsultas());
 
                 ServicePointManager.ServerCertificateValidationCallback = ValidarCertificado;
-                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServicePort, UrlService);
+                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServiceSOAP, UrlService);
                 
                 AuthRequestType auth = new AuthRequestType
                 {
@@ -438,7 +438,7 @@ namespace BE_Comprobantes
                 Remito.arrayMercaderias = mercRem;
 
                 ServicePointManager.ServerCertificateValidationCallback = ValidarCertificado;
-                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServicePort, UrlService);
+                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServiceSOAP, UrlService);
 
                 AuthRequestType auth = new AuthRequestType
                 {
@@ -537,7 +537,7 @@ namespace BE_Comprobantes
                 lstrB.Append(ConectoConsultas());
 
                 ServicePointManager.ServerCertificateValidationCallback = ValidarCertificado;
-                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServicePort, UrlService);
+                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServiceSOAP, UrlService);
 
                 AuthRequestType auth = new AuthRequestType
                 {
@@ -570,7 +570,7 @@ namespace BE_Comprobantes
                 lstrB.Append(ConectoConsultas());
 
                 ServicePointManager.ServerCertificateValidationCallback = ValidarCertificado;
-                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServicePort, UrlService);
+                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServiceSOAP, UrlService);
 
                 AuthRequestType auth = new AuthRequestType
                 {
@@ -606,7 +606,7 @@ namespace BE_Comprobantes
                 lstrB.Append(ConectoConsultas());
 
                 ServicePointManager.ServerCertificateValidationCallback = ValidarCertificado;
-                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServicePort, UrlService);
+                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServiceSOAP, UrlService);
 
                 AuthRequestType auth = new AuthRequestType
                 {
@@ -640,7 +640,7 @@ namespace BE_Comprobantes
                 lstrB.Append(ConectoConsultas());
 
                 ServicePointManager.ServerCertificateValidationCallback = ValidarCertificado;
-                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServicePort, UrlService);
+                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServiceSOAP, UrlService);
 
                 AuthRequestType auth = new AuthRequestType
                 {
@@ -675,7 +675,7 @@ namespace BE_Comprobantes
                 lstrB.Append(ConectoConsultas());
 
                 ServicePointManager.ServerCertificateValidationCallback = ValidarCertificado;
-                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServicePort, UrlService);
+                RemCarneServicePortTypeClient wsRemCarne = new RemCarneServicePortTypeClient(RemCarneServicePortTypeClient.EndpointConfiguration.RemCarneServiceSOAP, UrlService);
 
                 AuthRequestType auth = new AuthRequestType
                 {

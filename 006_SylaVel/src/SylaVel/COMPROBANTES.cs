@@ -8,7 +8,7 @@ using System.Data;
 	/// Holds one document-type record as typed properties and mirrors it to a single-row table
 	/// whose schema is built in the constructor.
 	/// </summary>
-	public class COMPROBANTES : SylaVel.Tabla
+	public partial class COMPROBANTES : SylaVel.Tabla
 	{
 		public string CODIGO_ { get; set; }
 		public string DESCRI_ { get; set; }

@@ -415,9 +415,9 @@ namespace SylaVel
             return DB.GetDecimal(sql);
         }
 
-        public object GetEscalar(string sql)
+        public int GetEscalar(string sql)
         {
-            return DB.ExecuteScalar(sql);
+            return FuncionesComunes.NNInt32(DB.ExecuteScalar(sql));
         }
 
         public int Gen_ID(string gen, int i)

@@ -1,7 +1,6 @@
 using Comunes;
 using System;
 using System.Drawing;
-using System.Windows.Forms;
 
 namespace BaseControls
 {
@@ -51,7 +50,7 @@ namespace BaseControls
             set
             {
                 base.Font = value;
-                ((System.Windows.Forms.Control)this).Font = ((System.Windows.Forms.Control)this).Font;
+                base.Font = base.Font;
             }
         }
 

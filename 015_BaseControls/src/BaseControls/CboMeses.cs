@@ -1,7 +1,6 @@
 using Comunes;
 using System;
 using System.Drawing;
-using System.Windows.Forms;
 
 namespace BaseControls
 {
@@ -67,7 +66,7 @@ namespace BaseControls
             set
             {
                 base.Font = value;
-                ((System.Windows.Forms.Control)this).Font = value;
+                base.Font = value;
             }
         }
 

@@ -10,12 +10,12 @@ namespace BaseControls
         /// <summary>
         /// Read once when the control is built; mobile gets 40 instead of 30.
         /// </summary>
-        public int AltoNormal = Comunes.EnvironmentHelper.SoyMobile ? 40 : 30;
+        public int AltoNormal = EnvironmentHelper.SoyMobile ? 40 : 30;
         public ComboBoxModel()
         {
             // The first layout follows the device type; later resizes switch the layout by the
             // parent's width.
-            Iniciar(Comunes.EnvironmentHelper.SoyMobile);
+            Iniciar(EnvironmentHelper.SoyMobile);
             this.Appear += ComboBoxModel_Appear;
         }
 

@@ -242,6 +242,11 @@ namespace BaseControls
         }
 
 
+        /// <summary>
+        /// When set, an edited grid cell must hold a value that already exists on the server.
+        /// </summary>
+        public bool ValidaEnServidor { get; set; }
+
         private string tab_;
 
         public string Tab
@@ -428,6 +433,15 @@ namespace BaseControls
                         }
                         break;
                 }
+        }
+
+        /// <summary>
+        /// The field's value: GetValue reads it and SetValue writes it.
+        /// </summary>
+        public object Valor
+        {
+            get { return GetValue(); }
+            set { SetValue(value); }
         }
 
         /// <summary>

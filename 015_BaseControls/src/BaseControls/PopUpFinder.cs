@@ -23,6 +23,38 @@ namespace BaseControls
             Load += PopUpFinder_Load;
         }
 
+        /// <summary>
+        /// A finder for the helper's search, as an edited grid cell opens it.
+        /// </summary>
+        public PopUpFinder(Comunes.IBuscadorHelper bh) : this()
+        {
+            BH = bh;
+        }
+
+        public Comunes.IBuscadorHelper BH { get; set; }
+
+        /// <summary>
+        /// Name of the finder's layout file.
+        /// </summary>
+        public string XML_NOMBRE;
+
+        /// <summary>
+        /// The text searched for.
+        /// </summary>
+        public TextBox txtBuscador = new TextBox();
+
+        /// <summary>
+        /// Runs the helper's search for the text and shows what it found, as TextBoxFinder.Buscar
+        /// does.
+        /// </summary>
+        public void RefreshData()
+        {
+            BH.ValidaTexto(txtBuscador.Text);
+            DG.Items.ImportFromColumns(BH.Campos);
+            DG.DSource = BH.Dt;
+            DG.SetearGrilla();
+        }
+
         public TextBoxFinder TextBoxFinderReference { get; set; }
 
         public event EventHandler<bool> PopupResultChanged;

@@ -11,7 +11,7 @@ using Wisej.Web;
 
 namespace B2B.Panels
 {
-    public class ConsultaPEDPanel : BasePanel
+    public class ConsultaPedPanel : BasePanel
     {
         #region "Campos"
         // =========================
@@ -49,7 +49,7 @@ namespace B2B.Panels
         #endregion
 
         #region "Constructor"
-        public ConsultaPEDPanel()
+        public ConsultaPedPanel()
         {
             InitializeComponent();
             this.Load += ConsultaPedPanel_Load;
@@ -466,11 +466,11 @@ namespace B2B.Panels
             this.DP.Size = new System.Drawing.Size(940, 20);
             this.DP.TabIndex = 1;
             // 
-            // ConsultaPEDPanel
+            // ConsultaPedPanel
             // 
             this.Controls.Add(this.MainFlow);
             this.Controls.Add(this.DP);
-            this.Name = "ConsultaPEDPanel";
+            this.Name = "ConsultaPedPanel";
             this.Size = new System.Drawing.Size(940, 701);
             ((System.ComponentModel.ISupportInitialize)(this.DGDatos)).EndInit();
             this.MainFlow.ResumeLayout(false);

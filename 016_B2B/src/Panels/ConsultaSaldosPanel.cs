@@ -140,7 +140,7 @@ namespace B2B.Panels
                         }
                         switch ((TiposDeArchivo)det.TIPO_)
                         {
-                            case TiposDeArchivo.TEXTO:
+                            case TiposDeArchivo.TxtAnchoFijo:
                                 if (tipoBase != 1)
                                 {
                                     MessageBox.Show("Todos los archivos deben ser del mismo tipo para ser combinados.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error);
@@ -155,7 +155,7 @@ namespace B2B.Panels
                                 }
                                 txtExportados.Add(System.IO.Path.Combine(FuncionesComunes.LOCAL_PATH, rutaSalida));
                                 break;
-                            case TiposDeArchivo.COMAS:
+                            case TiposDeArchivo.Csv:
                                 if (tipoBase != 2)
                                 {
                                     MessageBox.Show("Todos los archivos deben ser del mismo tipo para ser combinados.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error);
@@ -186,12 +186,12 @@ namespace B2B.Panels
                 // Combina los archivos exportados
                 string PathOutputFile = System.IO.Path.GetTempPath();
                 // If no detail produced a type, tipoBase stays null and no file is downloaded.
-                if (tipoBase == (int)TiposDeArchivo.COMAS)
+                if (tipoBase == (int)TiposDeArchivo.Csv)
                 {
                     string filename = expo.NOMBRE_ + (!expo.NOMBRE_.Contains(".csv") ? ".csv" : "");
                     DownloadCsv(PathOutputFile, filename);
                 }
-                else if (tipoBase == (int)TiposDeArchivo.TEXTO)
+                else if (tipoBase == (int)TiposDeArchivo.TxtAnchoFijo)
                 {
                     string filename = expo.NOMBRE_ + (!expo.NOMBRE_.Contains(".txt") ? ".txt" : "");
                     DownloadTxt(PathOutputFile, filename);

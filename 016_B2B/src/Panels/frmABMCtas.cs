@@ -165,7 +165,7 @@ namespace B2B.Panels
             ucMODI = Comunes.FuncionesComunes.Trim("MODI" + Comunes.FuncionesComunes.Mid(UseCase, 4, 6));
             ucELIM = Comunes.FuncionesComunes.Trim("ELIM" + Comunes.FuncionesComunes.Mid(UseCase, 4, 6));
             ucIMPR = Comunes.FuncionesComunes.Trim("IMPR" + Comunes.FuncionesComunes.Mid(UseCase, 4, 6));
-            SylaVel.USECASE usecase = new(EnvironmentHelper.Ent) { CODIGO_ = ucALTA };
+            USECASE usecase = new(EnvironmentHelper.Ent) { CODIGO_ = ucALTA };
             // An action whose use case does not validate has its button hidden. Its code is also
             // collected so that the user gets one warning listing every missing code, instead of
             // one warning per code.

@@ -101,13 +101,14 @@ namespace B2B.Panels
         public frmMainCajas()
         {
             InitializeComponent();
+            Load += FrmMainCajas_Load;
         }
 
         #region EVENTOS DE LOS CONTROLES
 
 
         /// <summary>
-        /// This handler is not attached to Load in the code shown. When it runs, it rebuilds the
+        /// On Load it rebuilds the
         /// helpers and reads the budget-accounting flag, leaving it false when the CONTAPRESU
         /// parameter cannot be set.
         /// </summary>

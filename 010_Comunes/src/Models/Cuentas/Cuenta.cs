@@ -170,7 +170,7 @@ namespace Comunes.Models.Cuentas
     {
         [Display(Name = "Cuenta")]
         [Finder]
-        public int Cuenta { get; set; }
+        public string Cuenta { get; set; }
         [Display(Name = "Desde")]
         public DateTime FechaDesde { get; set; } = DateTime.Now.AddMonths(-1);
         [Display(Name = "Hasta")]

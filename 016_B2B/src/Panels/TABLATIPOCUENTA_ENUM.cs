@@ -1,0 +1,12 @@
+namespace B2B.Panels
+{
+    /// <summary>
+    /// Names of the balance filters (nameof(TABLATIPOCUENTA_ENUM.CUENTA) is "CUENTA"): written plainly from their use.
+    /// </summary>
+    public enum TABLATIPOCUENTA_ENUM
+    {
+        CUENTA,
+        TIPCTA,
+        FECDSD
+    }
+}

@@ -1,0 +1,112 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Net.Http;
+using System.Text;
+using System.Text.Json;
+using Microsoft.AspNetCore.Mvc.Testing;
+using Xunit;
+
+namespace B2B.Tests
+{
+    /// <summary>
+    /// The portal's jobs, driven through the Wisej stand-in's HTTP interface on the program's own host,
+    /// against the demo database that scripts/setup.sh makes from db/.
+    /// </summary>
+    public class PortalTests : IClassFixture<PortalTests.Portal>
+    {
+        public class Portal : WebApplicationFactory<B2B.Startup>
+        {
+            public Portal()
+            {
+                string dir = AppContext.BaseDirectory;
+                while (!File.Exists(Path.Combine(dir, "Sabio.sln")))
+                    dir = Path.GetDirectoryName(dir);
+                Environment.SetEnvironmentVariable("ASPNETCORE_TEST_CONTENTROOT_B2B", Path.Combine(dir, "016_B2B", "src"));
+            }
+        }
+
+        private readonly HttpClient http;
+        private string session;
+
+        public PortalTests(Portal portal)
+        {
+            http = portal.CreateClient();
+        }
+
+        private JsonElement Send(string verb, params string[] args)
+        {
+            var form = new List<KeyValuePair<string, string>> { new("session", session) };
+            form.AddRange(args.Select(a => new KeyValuePair<string, string>(a.Substring(0, a.IndexOf('=')), a.Substring(a.IndexOf('=') + 1))));
+            var answer = http.PostAsync("/wisej/" + verb, new FormUrlEncodedContent(form)).Result;
+            var json = JsonDocument.Parse(answer.Content.ReadAsStringAsync().Result).RootElement;
+            Assert.False(json.TryGetProperty("errors", out var errors), errors.ToString());
+            return json;
+        }
+
+        private JsonElement Start()
+        {
+            var json = JsonDocument.Parse(http.GetStringAsync("/wisej/start").Result).RootElement;
+            session = json.GetProperty("session").GetString();
+            return json;
+        }
+
+        private JsonElement SignIn(string user, string pass)
+        {
+            Assert.Equal("LoginPage", Start().GetProperty("page").GetProperty("type").GetString());
+            Send("set", "id=txtUsuario", "value=" + user);
+            Send("set", "id=txtPass", "value=" + pass);
+            return Send("click", "id=btnLogin");
+        }
+
+        private static string Message(JsonElement state)
+        {
+            return state.TryGetProperty("windows", out var w) ? w[0].GetProperty("children")[0].GetProperty("text").GetString() : null;
+        }
+
+        [Fact]
+        public void Cliente_Ingresa_Y_Ve_El_Menu_Del_Seed()
+        {
+            var state = SignIn("cliente@demo.local", "cliente123");
+            Assert.Equal("MainNavPage", state.GetProperty("page").GetProperty("type").GetString());
+            string page = state.GetProperty("page").ToString();
+            Assert.Contains("\"UC_B2BPEDIDO\"", page);
+            Assert.Contains("Bienvenido a Empresa Demo", page);
+        }
+
+        [Fact]
+        public void Clave_Erronea_Es_Rechazada()
+        {
+            var state = SignIn("cliente@demo.local", "otra");
+            Assert.Equal("Credenciales no validas.", Message(state));
+            Assert.Equal("LoginPage", state.GetProperty("page").GetProperty("type").GetString());
+        }
+
+        [Fact]
+        public void ValidarPage_Envia_Y_Verifica_El_Codigo()
+        {
+            SignIn("cliente@demo.local", "cliente123");
+            Send("click", "id=mnuCambiarClave");
+            string mails = Path.Combine(Comunes.FuncionesComunes.LOCAL_PATH, "Mails");
+            DateTime antes = DateTime.Now.AddSeconds(-1);
+            Assert.StartsWith("Se envió el codigo", Message(Send("click", "id=BTNCODIGO")));
+            Send("click", "id=OK");
+
+            // The code travels in the mail's body (base64, as the mail says).
+            string eml = new DirectoryInfo(mails).GetFiles("*.eml").Where(f => f.LastWriteTime >= antes).OrderBy(f => f.LastWriteTime).Last().FullName;
+            string cuerpo = File.ReadAllText(eml).Replace("\r", "");
+            cuerpo = Encoding.UTF8.GetString(Convert.FromBase64String(cuerpo.Substring(cuerpo.IndexOf("\n\n") + 2).Replace("\n", "")));
+            string codigo = System.Text.RegularExpressions.Regex.Match(cuerpo, "[0-9]{6}").Value;
+
+            Send("set", "id=CONTRA1", "value=cliente123");
+            Send("set", "id=CONTRA2", "value=cliente123");
+            Send("set", "id=CODIGO", "value=" + (codigo == "111111" ? "222222" : "111111"));
+            Assert.Equal("El código no es correcto.", Message(Send("click", "id=BTNVERIFICA")));
+            Send("click", "id=OK");
+            Send("set", "id=CODIGO", "value=" + codigo);
+            Assert.StartsWith("Verificación realizada", Message(Send("click", "id=BTNVERIFICA")));
+            Assert.Equal("LoginPage", Send("click", "id=OK").GetProperty("page").GetProperty("type").GetString());
+        }
+    }
+}

@@ -34,8 +34,12 @@ if ! (exec 3<>/dev/tcp/127.0.0.1/3050) 2>/dev/null; then
   for _ in $(seq 1 30); do (exec 3<>/dev/tcp/127.0.0.1/3050) 2>/dev/null && break; sleep 1; done
 fi
 
-# The database is made anew from the schema and the seed each time.
-rm -f "$DB_FILE"
+# The database is made anew from the schema and the seed each time (programs still attached are
+# shut out first).
+if [ -f "$DB_FILE" ]; then
+  gfix -shut full -force 0 -user SYSDBA -password "$FB_PASS" "127.0.0.1/3050:$DB_FILE" 2>/dev/null || true
+  rm -f "$DB_FILE"
+fi
 {
   echo "SET SQL DIALECT 3; CREATE DATABASE '127.0.0.1/3050:$DB_FILE' USER 'SYSDBA' PASSWORD '$FB_PASS' PAGE_SIZE 8192 DEFAULT CHARACTER SET ISO8859_1;"
   for f in db/*.sql; do [ -e "$f" ] && cat "$f"; done

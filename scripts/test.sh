@@ -5,7 +5,7 @@ cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 
 bash scripts/setup.sh
-for s in scripts/postgres.sh scripts/afip-server.sh; do [ -f "$s" ] && bash "$s"; done
+for s in scripts/postgres.sh scripts/afip-server.sh scripts/jaldavan-dbs.sh scripts/jaldavan-sftp.sh; do [ -f "$s" ] && bash "$s"; done
 
 dotnet build Sabio.sln -v q -clp:ErrorsOnly -nologo
 
@@ -15,8 +15,8 @@ for p in $(dotnet sln Sabio.sln list | grep '^tests/'); do
   if grep -q '<TargetFramework>net48</TargetFramework>' "$p"; then
     # .NET Framework tests run on Mono with xunit's console runner.
     dir=$(dirname "$p"); name=$(basename "${p%.*}")
-    runner=$(ls ~/.nuget/packages/xunit.runner.console/*/tools/net472/xunit.console.exe | tail -n 1)
-    xvfb-run -a mono "$runner" "$dir/bin/Debug/net48/$name.dll" -parallel none || fail=1
+    runner=$(ls ~/.nuget/packages/xunit.runner.console/*/tools/net48/xunit.console.exe | tail -n 1)
+    xvfb-run -a mono "$runner" "$dir/bin/Debug/net48/$name.dll" -parallel none -noshadow || fail=1
   else
     dotnet test "$p" --no-build -v q --nologo || fail=1
   fi

@@ -12,7 +12,7 @@ using System.Xml;
 
 namespace JaldaVan
 {
-    public class ImportBW
+    public class ImportBW : IDisposable
     {
 
         #region Constructores
@@ -36,6 +36,11 @@ namespace JaldaVan
             bwHelper = new FuncionesBW(tareaActual_); 
             ftpHelper = new FuncionesFTP(tareaActual_);
             archTransacHelper = null;
+        }
+
+        /// <summary>Nothing of its own to release: the environment belongs to the caller.</summary>
+        public void Dispose()
+        {
         }
 
         #endregion
@@ -2025,7 +2030,7 @@ namespace JaldaVan
             }
         }
 
-        public async Task ImportarPedidos_elnoFen(SylaVel.ModelObjects.ConfigImport config, SylaVel.ModelObjects.DatosMail datosMail = null, String Tipo = "BE_PEDIDOS")
+        public async Task ImportarPedidos_eForest(SylaVel.ModelObjects.ConfigImport config, SylaVel.ModelObjects.DatosMail datosMail = null, String Tipo = "BE_PEDIDOS")
         {
             try
             {
@@ -2054,7 +2059,7 @@ namespace JaldaVan
                 // validated and closed.
                 if (Tipo != "BE_ARTICULO")
                 {
-                    await oComprobante.ImportarPedidosAPITorrilinAsync(config, datosMail, archLogImport_, tareaActual_, appPathImport_);
+                    await oComprobante.ImportarPedidosAPIDigitalmaAsync(config, datosMail, archLogImport_, tareaActual_, appPathImport_);
                 }
                 return;
             }

@@ -634,7 +634,7 @@ namespace JaldaVan
                     switch (CERTFile)
                     {
                         case _ServiceCAE.CAE_REQUEST_SABE_CURSORV1:
-                            SendCAERequestV1_CSV(sCertLocation, sCertFile, Version, CERTFile, KeyFile, sSigner, sSignerTarget, (sPVSalesForce == _ServiceCAE.MODO_SF_P2M), CUIT);
+                            SendCAERequestV1_CSV(sCertLocation, sCertFile, Version, CERTFile, KeyFile, sSigner, sSignerTarget, (sPVSalesForce == _ServiceCAE.MODO_SF_P2M));
                             break;
                         // These two formats are accepted in email mode but do nothing, and they
                         // are not logged as invalid.

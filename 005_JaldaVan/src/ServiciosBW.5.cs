@@ -3,7 +3,7 @@ using System.Data;
 using System.Net;
 using System.Net.Security;
 using JaldaVan.ServiciosEncriptados;
-using JaldaVan.WSFEXv1;
+using WSFEXv1;
 using JaldaVan.WSMTXCA;
 using SylaVel;
 using Comunes;

@@ -459,8 +459,8 @@ namespace JaldaVan
                 oEntornoLocal.Conectar();
 
                 // Like the domestic dummy, this uses the proxy's default endpoint.
-                JaldaVan.WSFEXv1.Service _fexv1 = new JaldaVan.WSFEXv1.Service();
-                JaldaVan.WSFEXv1.DummyResponse ret = new WSFEXv1.DummyResponse();
+                WSFEXv1.Service _fexv1 = new WSFEXv1.Service();
+                WSFEXv1.DummyResponse ret = new WSFEXv1.DummyResponse();
                 try
                 {
                     oText = oText + FuncionesComunes.Now().ToString() + " >> Inicio Dummy";
@@ -552,8 +552,8 @@ namespace JaldaVan
 
                         sText = sText + FuncionesComunes.Now().ToString() + " >> Fin Asignación";
 
-                        JaldaVan.WSFEXv1.Service _fexv1 = new JaldaVan.WSFEXv1.Service() { Url = sUrl };
-                        JaldaVan.WSFEXv1.ClsFEXAuthRequest oFEXAuthRequest = new WSFEXv1.ClsFEXAuthRequest()
+                        WSFEXv1.Service _fexv1 = new WSFEXv1.Service() { Url = sUrl };
+                        WSFEXv1.ClsFEXAuthRequest oFEXAuthRequest = new WSFEXv1.ClsFEXAuthRequest()
                         {
                             Cuit = FuncionesComunes.NNInt64(sCuit),
                             Sign = sSign,

@@ -81,15 +81,15 @@ namespace JaldaVan
                     // logged, e.g. "3|1500". The voucher type CodCom is not included.
                     str += FuncionesComunes.Now().ToString() + ": Consulta CAE_Tipo_Comp=" + PtoVta.ToString() + "|" + Numero.ToString() + ";";
 
-                    JaldaVan.WSFEXv1.Service WSPrueba = new JaldaVan.WSFEXv1.Service();
+                    WSFEXv1.Service WSPrueba = new WSFEXv1.Service();
                     WSPrueba.Url = urlFile;
-                    JaldaVan.WSFEXv1.ClsFEXAuthRequest request = new JaldaVan.WSFEXv1.ClsFEXAuthRequest
+                    WSFEXv1.ClsFEXAuthRequest request = new WSFEXv1.ClsFEXAuthRequest
                     {
                         Token = token,
                         Sign = sign,
                         Cuit = FuncionesComunes.NNInt64(Cuit)
                     };
-                    JaldaVan.WSFEXv1.ClsFEXGetCMP wsDatos = new JaldaVan.WSFEXv1.ClsFEXGetCMP
+                    WSFEXv1.ClsFEXGetCMP wsDatos = new WSFEXv1.ClsFEXGetCMP
                     {
                         Cbte_nro = Numero,
                         Cbte_tipo = CodCom,
@@ -104,7 +104,7 @@ namespace JaldaVan
                     // Inicio de conexion.
                     try
                     {
-                        JaldaVan.WSFEXv1.FEXGetCMPResponse wsResp;
+                        WSFEXv1.FEXGetCMPResponse wsResp;
                         wsResp = WSPrueba.FEXGetCMP(request, wsDatos);
 
                         if (wsResp != null)
@@ -121,7 +121,7 @@ namespace JaldaVan
                             str += wsResp.FEXResultGet.Fecha_cbte + ";" + wsResp.FEXResultGet.Cliente + ";";
                             str += wsResp.FEXResultGet.Permiso_existente + ";" + wsResp.FEXResultGet.Cuit_pais_cliente.ToString() + ";";
 
-                            foreach (JaldaVan.WSFEXv1.Item item in wsResp.FEXResultGet.Items)
+                            foreach (WSFEXv1.Item item in wsResp.FEXResultGet.Items)
                             {
                                 str += item.Pro_codigo + ";" + item.Pro_ds + ";" + item.Pro_total_item.ToString() + ";";
                             }

@@ -501,7 +501,7 @@ namespace JaldaVan
             // Parameters left from earlier queries on the same environment are cleared so they do
             // not leak into this one.
             ENr.DB.ClearAllParameters();
-            ENr.DB.AddParameter("@fecha", nDias);
+            ENr.DB.AddParameter("@fecha", DateTime.Today.AddDays(-nDias));
             ENr.DB.AddParameter("@nID", nID);
             DataTable dtbLocal = new DataTable();
             ENr.DB.Query("Select * From GRL_TRANSACCIONES Where " + sWhere, dtbLocal);
@@ -521,13 +521,13 @@ namespace JaldaVan
                 switch (r["ACCION_"].ToString())
                 {
                     case ModulosAlderaBW.TransacAcciones.Agregar:
-                        ContableBW CBW = new BE_Comprobantes.ContableBW(ENr);
+                        ContableBW CBW = new ContableBW(ENr);
                         DataSet dsLocal = new DataSet();
                         CBW.GetMovContable(FuncionesComunes.NNInt32(r["REGISTRO_"]), dsLocal, FuncionesComunes.NNInt16(r["CHECK_"]) == 1);
                         nNew = CBW.SaveMovContables(dsLocal, ENdes, FuncionesComunes.NNInt16(r["EMP_"]));
                         break;
                     case ModulosAlderaBW.TransacAcciones.Borrar:
-                        ContableBW CBWDEST = new BE_Comprobantes.ContableBW(ENdes);
+                        ContableBW CBWDEST = new ContableBW(ENdes);
                         int PKDEST = FuncionesComunes.NNInt32(r["PKDEST_"]);
                         // With no stored destination key, the key is taken from the earlier
                         // "Agregar" transaction for the same REGISTRO_ and EMP_.
@@ -558,7 +558,7 @@ namespace JaldaVan
                         }
                         break;
                     case ModulosAlderaBW.TransacAcciones.Anular:
-                        ContableBW CBWA = new BE_Comprobantes.ContableBW(ENdes);
+                        ContableBW CBWA = new ContableBW(ENdes);
                         int PKNUME = FuncionesComunes.NNInt32(r["PKDEST_"]);
                         if (PKNUME == 0)
                         {
@@ -643,13 +643,13 @@ namespace JaldaVan
                 switch (r["ACCION_"].ToString())
                 {
                     case ModulosAlderaBW.TransacAcciones.Agregar:
-                        ContableBW CBW = new BE_Comprobantes.ContableBW(ENr);
+                        ContableBW CBW = new ContableBW(ENr);
                         DataSet dsLocal = new DataSet();
                         CBW.GetAsiManual(FuncionesComunes.NNInt32(r["REGISTRO_"]), dsLocal);
                         nNew = CBW.SaveAsiManual(dsLocal, ENdes);
                         break;
                     case ModulosAlderaBW.TransacAcciones.Borrar:
-                        ContableBW CBWDEST = new BE_Comprobantes.ContableBW(ENdes);
+                        ContableBW CBWDEST = new ContableBW(ENdes);
                         int PKDEST = FuncionesComunes.NNInt32(r["PKDEST_"]);
                         if (PKDEST == 0)
                         {
@@ -707,13 +707,13 @@ namespace JaldaVan
                 switch (r["ACCION_"].ToString())
                 {
                     case ModulosAlderaBW.TransacAcciones.Agregar:
-                        NoContableBW NBW = new BE_Comprobantes.NoContableBW(ENr);
+                        NoContableBW NBW = new NoContableBW(ENr);
                         DataSet dsLocal = new DataSet();
                         NBW.GetMovNoContable(FuncionesComunes.NNInt32(r["REGISTRO_"]), dsLocal);
                         nNew = NBW.SaveMovNoContables(dsLocal, ENdes);
                         break;
                     case ModulosAlderaBW.TransacAcciones.Borrar:
-                        NoContableBW NBWDEST = new BE_Comprobantes.NoContableBW(ENdes);
+                        NoContableBW NBWDEST = new NoContableBW(ENdes);
                         int PKDEST = FuncionesComunes.NNInt32(r["PKDEST_"]);
                         if (PKDEST == 0)
                         {
@@ -742,7 +742,7 @@ namespace JaldaVan
                         }
                         break;
                     case ModulosAlderaBW.TransacAcciones.Anular:
-                        NoContableBW NBWA = new BE_Comprobantes.NoContableBW(ENdes);
+                        NoContableBW NBWA = new NoContableBW(ENdes);
                         int PKANUL = FuncionesComunes.NNInt32(r["PKDEST_"]);
                         if (PKANUL == 0)
                         {
@@ -796,7 +796,7 @@ namespace JaldaVan
                     case ModulosAlderaBW.TransacAcciones.Modificar:
                         // The source movement is read through ENr and written over the destination
                         // record PKNUME in ENdes.
-                        NoContableBW NBWM = new BE_Comprobantes.NoContableBW(ENr);
+                        NoContableBW NBWM = new NoContableBW(ENr);
                         int PKNUME = FuncionesComunes.NNInt32(r["PKDEST_"]);
                         if (PKNUME == 0)
                         {

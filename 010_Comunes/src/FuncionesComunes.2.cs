@@ -212,6 +212,14 @@ namespace Comunes
                 return "Error al enviar mail: " + ex.Message;
             }
         }
+
+        /// <summary>The same send with the addresses as collections (null for none).</summary>
+        public static string SendMail(MailAddress from, MailAddressCollection tos, string sAsunto, string sCuerpo, string sServidor, int nPuerto,
+            string sUsuario, string sPass, MailAddressCollection ccs, MailAddressCollection bccs, string sArchivo = "")
+        {
+            return SendMail(from, tos?.ToString() ?? "", sAsunto, sCuerpo, sServidor, nPuerto, sUsuario, sPass,
+                ccs?.ToString() ?? "", bccs?.ToString() ?? "", sArchivo);
+        }
         #endregion
 
         #region Valores de la sesión y del sistema

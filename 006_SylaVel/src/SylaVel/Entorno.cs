@@ -267,6 +267,7 @@ namespace SylaVel
                 if (Parametro_ == null) Parametro_ = new PARAMETROS(this);
                 return Parametro_;
             }
+            set { Parametro_ = value; }
         }
 
         /// <summary>Reads the parameter row of the company with that code into Parametro.</summary>

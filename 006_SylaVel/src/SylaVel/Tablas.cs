@@ -426,6 +426,8 @@ namespace SylaVel
 		public string MEMO1_ { get; set; }
 		public string MEMO2_ { get; set; }
 		public string CONFIG_ { get; set; }
+		/// <summary>Code of the parameter row of the first form footer (ContableBW reads it).</summary>
+		public string PIE_FORMULARIO_1 { get { return "PIE_FORM_1"; } }
 		/// <summary>
 		/// Values are written as-is apart from the string truncations. The generic NUMERx, FECHAx,
 		/// BOOLEx, TEXTOx and MEMOx slots carry no meaning of their own; each code decides how they

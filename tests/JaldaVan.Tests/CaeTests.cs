@@ -1,0 +1,41 @@
+using System;
+using System.IO;
+using System.Linq;
+using Xunit;
+
+namespace JaldaVan.Tests
+{
+    public class CaeTests
+    {
+        /// <summary>
+        /// File mode of DoCAE: each voucher of an *ERROR.txt file is asked of the AFIP stand-in
+        /// (scripts/afip-server.sh) and its CAE stored in the *EXITO.txt file.
+        /// </summary>
+        [Fact]
+        public void ModoArchivosPideYGuardaElCae()
+        {
+            string d = Lugar.Temporal(), entrada = Path.Combine(d, "in") + "/", salida = Path.Combine(d, "out") + "/";
+            Directory.CreateDirectory(entrada);
+            Directory.CreateDirectory(salida);
+            int ptoVta = new Random().Next(1000, 9999);
+            // tipo;ptovta;numero;fecha;concepto;vto;desde;hasta;tipodoc;nrodoc;nogravado;iva;base;importe;iva;base;importe
+            File.WriteAllText(Path.Combine(entrada, "LOTEERROR.txt"), "1;" + ptoVta + ";1;" + DateTime.Today.ToString("yyyyMMdd") + ";1;;;;80;20111111112;0;5;100;21;0;0;0\n");
+            ServiciosBW.ArchLogCAE = Path.Combine(d, "CAE.txt");
+            string ajustes = Lugar.Ajustes(d, "CAE", "BASE", "ARCHIVOS",
+                "CAE_VERSION", "http://127.0.0.1:8180/ws/services/LoginCms", "CAE_CRT", "wsfe",
+                "CAE_KEY", Path.Combine(Lugar.Raiz, "stubs/AfipServer/certs/client.pfx"),
+                "CAE_SIGNER", "http://127.0.0.1:8180/wsfev1/service.asmx", "CAE_SIGNER_TARGET", "20111111112",
+                "CAE_AUTHER", entrada, "CAE_CERTFILE", salida);
+
+            new ServiciosBW().DoCAE(ajustes, "CAE");
+
+            string linea = File.ReadAllLines(Path.Combine(salida, "LOTEEXITO.txt")).First();
+            string[] campos = linea.Split(';');
+            Assert.Equal("1", campos[0]);
+            Assert.Equal(ptoVta.ToString(), campos[1]);
+            Assert.Matches("^[0-9]{14}$", campos[3]);
+            Assert.StartsWith("EXITO", campos[5]);
+            Assert.True(File.Exists(Path.Combine(entrada, "LOTEIMPORTADO.txt")));
+        }
+    }
+}

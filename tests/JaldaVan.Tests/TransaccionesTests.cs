@@ -1,0 +1,50 @@
+using System;
+using System.Data;
+using System.IO;
+using SylaVel;
+using Xunit;
+
+namespace JaldaVan.Tests
+{
+    public class TransaccionesTests
+    {
+        [Fact]
+        public void ClaveErroneaDeLaFuenteQuedaEnElLog()
+        {
+            string d = Lugar.Temporal();
+            ServiciosBW.ArchLogTransac = Path.Combine(d, "TransaccionesLog.txt");
+            var srv = new ServiciosBW();
+            string ajustes = Lugar.Ajustes(d, "Transacciones", "EPFuente", "127.0.0.1", "BDFuente", Lugar.Fuente, "PortFuente", "3050",
+                "UserFuente", Lugar.Usuario, "PassFuente", srv.EncriptarCadena("~y~"), "Days", "365");
+
+            srv.DoTransacciones(ajustes, "Transacciones");
+
+            // The connection error's own text is a hidden string of UtilData (String.Empty), so the
+            // line carries none; no transaction is read.
+            string log = File.ReadAllText(ServiciosBW.ArchLogTransac);
+            Assert.Contains("-ERROR:DO PLANILLA-", log);
+            Assert.DoesNotContain("Transacciones --> Transacciones", log);
+        }
+
+        [Fact]
+        public void PendientesSonLasDeLosUltimosDias()
+        {
+            int reciente = new Random().Next(100000, 900000), vieja = reciente + 1;
+            Lugar.Ejecutar("INSERT INTO GRL_TRANSACCIONES (NUMERO_, ESTADO_, ULTFCH_) VALUES (@p0, 1, @p1)", reciente, DateTime.Today);
+            Lugar.Ejecutar("INSERT INTO GRL_TRANSACCIONES (NUMERO_, ESTADO_, ULTFCH_) VALUES (@p0, 1, @p1)", vieja, DateTime.Today.AddDays(-400));
+            var en = new Entorno(Comunes.FuncionesComunes.EMotores.Firebird) { EntornoUnico = true, ConPool = false, Server = "127.0.0.1", Port = 3050, Base = Lugar.Fuente, User = Lugar.Usuario, Pass = Lugar.Clave };
+            en.Conectar();
+            try
+            {
+                DataTable dt = new ServiciosBW().GetTransaccionesPendientes(en, 365);
+                Assert.Single(dt.Select("NUMERO_ = " + reciente));
+                Assert.Empty(dt.Select("NUMERO_ = " + vieja));
+            }
+            finally
+            {
+                en.DesConectar();
+                Lugar.Ejecutar("DELETE FROM GRL_TRANSACCIONES WHERE NUMERO_ IN (@p0, @p1)", reciente, vieja);
+            }
+        }
+    }
+}

@@ -69,13 +69,13 @@ namespace SabioAPI.Services
                 var dParams = new Dictionary<string, object>
                 {
                     { "ESTADO", _entorno.PH.NUMER1_ },
-                    { "FECDES", DateTime.UtcNow.AddDays((-_entorno.PH.NUMER2_)) },
+                    { "FECDES", DateTime.UtcNow.AddDays((double)(-_entorno.PH.NUMER2_)) },
                     { "FECHAS", DateTime.UtcNow }
                 };
 
                 var listaPedidos = new List<PedidoDTO>();
 
-                DataTable dtPedidos = StockHelper.ConsultarPedidos(dParams, false, _entorno.PH.TEXTO1_);
+                DataTable dtPedidos = StockHelper.ConsultarPedidos(dParams, false, _entorno.PH.TEXTO1_, "", 0, 0);
 
                 if (dtPedidos != null && dtPedidos.Rows.Count > 0)
                 {

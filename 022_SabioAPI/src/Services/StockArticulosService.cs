@@ -59,7 +59,7 @@ namespace SabioAPI.Services
 
                     // The position is matched by its code, but the stock query filters by its
                     // number, so the code has to be resolved to that record first.
-                    UBICACIONES_ART? posicionSelect = await _context.UBICACIONES_ARTs.FirstOrDefaultAsync(x => x.CODIGO == posicion);
+                    DBContext.UBICACIONES_ART? posicionSelect = await _context.UBICACIONES_ARTs.FirstOrDefaultAsync(x => x.CODIGO == posicion);
                     if (posicionSelect == null) { response.Success = false; response.Errors = new ErrorDetailModel { State = "Not Found", Code = 404, Type = "https://httpstatuses.com/404", Detail = "No se ha encontrado la posicion ingresada.", Errors = new List<ErrorModel> { new ErrorModel { Code = 404, Detail = "No se ha encontrado la posicion ingresada." } } }; return response; }
 
                     // Sums every movement quantity per article at the position to give its current

@@ -36,7 +36,7 @@ namespace SabioAPI.UtilData
             table.Columns.Add("CODBAR", typeof(string));
             table.Columns.Add("WEIGHT", typeof(decimal));
             table.Columns.Add("PRODUCTID", typeof(string));
-            CreateMap<CONFIGS_CODIGOSBARRA, ConfigCodigosBarraDTO>().ReverseMap();
+            CreateMap<DBContext.CONFIGS_CODIGOSBARRA, ConfigCodigosBarraDTO>().ReverseMap();
 
             CreateMap<CUENTA, CuentaDTO>().ReverseMap();
 
@@ -72,7 +72,7 @@ namespace SabioAPI.UtilData
 
             // Codigo is configured twice with the same source; the later call is the one that
             // takes effect, so both must be changed together.
-            CreateMap<UBICACIONES_ART, UbicacionArticuloDTO>()
+            CreateMap<DBContext.UBICACIONES_ART, UbicacionArticuloDTO>()
                 .ForMember(dest => dest.Codigo, opt => opt.MapFrom(src => src.CODIGO))
                 .ForMember(dest => dest.Nombre, opt => opt.MapFrom(src => src.NOMBRE))
                 .ForMember(dest => dest.Codigo, opt => opt.MapFrom(src => src.CODIGO))

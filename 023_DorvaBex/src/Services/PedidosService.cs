@@ -107,7 +107,7 @@ namespace DorvaBex.Services
 
                 // TEXTO1_ comes from the same PEDPICKING parameter row, so it is only meaningful
                 // after Setear has succeeded.
-                DataTable dt = StockHelper.ConsultarPedidos(filtros,false, _entorno.PH.TEXTO1_, null);
+                DataTable dt = StockHelper.ConsultarPedidos(filtros,false, _entorno.PH.TEXTO1_, null, 0, 0);
 
                 if (dt != null && dt.Rows.Count > 0)
                 {

@@ -23,7 +23,7 @@ public class MaestroProductos2MinimalController
         {
             try
             {
-                // Arguments are positional here: false matches Parcial and 1 matches page in the
+                // Arguments are positional here: false matches conPaginacion and 1 matches page in the
                 // named call of the sibling controller.
                 var result = await _maestroProductosService.ObtenerMaestroProductosAsync(false,1);
                 return result.Success ? Results.Ok(result) : Results.BadRequest(result.Errors);

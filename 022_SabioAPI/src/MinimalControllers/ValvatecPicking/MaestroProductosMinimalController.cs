@@ -21,8 +21,8 @@ public class MaestroProductosMinimalController
 
         app.MapGet("/maestroproductos/get", [Authorize(AuthenticationSchemes = "Bearer")] async (IMaestroProductosService productMasterService) =>
         {
-            // Parcial false requests the whole master, so page 1 here does not limit it.
-            var result = await productMasterService.ObtenerMaestroProductosAsync(Parcial:false, page:1);
+            // conPaginacion false requests the whole master, so page 1 here does not limit it.
+            var result = await productMasterService.ObtenerMaestroProductosAsync(conPaginacion:false, page:1);
             return result.Success ? Results.Ok(result) : Results.BadRequest(result.Errors);
         });
 
@@ -30,7 +30,7 @@ public class MaestroProductosMinimalController
         // the int constraint rejects non-numeric pages.
         app.MapGet("/maestroproductos/get/page/{page:int}", [Authorize(AuthenticationSchemes = "Bearer")]async (IMaestroProductosService productMasterService, [FromRoute] int page = 1) =>
         {
-            var result = await productMasterService.ObtenerMaestroProductosAsync(Parcial: true, page);
+            var result = await productMasterService.ObtenerMaestroProductosAsync(conPaginacion: true, page);
             return result.Success ? Results.Ok(result) : Results.BadRequest(result.Errors);
         });
     }

@@ -1,0 +1,7 @@
+namespace DorvaBex.Interfaces
+{
+    public interface IBarcodesConfigService
+    {
+        Task<ObtenerConfigCodigosBarraResponseDTO> ObtenerConfigDeCodBarAsync(string alias, string user);
+    }
+}

@@ -1,0 +1,7 @@
+namespace DorvaBex.Interfaces
+{
+    public interface ILoginService
+    {
+        Task<AuthenticationResponseDTO> Login(LoginDTO dto);
+    }
+}

@@ -1,0 +1,7 @@
+namespace DorvaBex.Interfaces
+{
+    public interface IMaestroProductosService
+    {
+        Task<ObtenerMaestroProductosResponseDTO> ObtenerMaestroProductosAsync(string alias, string usuario);
+    }
+}

@@ -1,0 +1,7 @@
+namespace DorvaBex.Interfaces
+{
+    public interface ITestService
+    {
+        ObtenerTestResponseDTO RealizarTest();
+    }
+}

@@ -1,6 +1,6 @@
 using System;
 
-namespace Comunes
+namespace Comunes.Extensiones
 {
     /// <summary>
     /// The NN conversions and Left of FuncionesComunes as extension methods (value.NNString()).

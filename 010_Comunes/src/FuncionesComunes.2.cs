@@ -146,6 +146,33 @@ namespace Comunes
             throw new MissingMemberException(t.Name, sNombre);
         }
 
+        /// <summary>Visual Basic's CallByName: gets, sets or calls the named member of the object.</summary>
+        public static object CallByName(object obj, string sNombre, Microsoft.VisualBasic.CallType tipo, params object[] args) =>
+            Microsoft.VisualBasic.Interaction.CallByName(obj, sNombre, tipo, args);
+
+        /// <summary>The text without its accents (á -> a, ü -> u, ñ -> n).</summary>
+        public static string EliminarAcentos(string texto)
+        {
+            StringBuilder sb = new StringBuilder();
+            foreach (char c in (texto ?? "").Normalize(NormalizationForm.FormD))
+                if (CharUnicodeInfo.GetUnicodeCategory(c) != UnicodeCategory.NonSpacingMark) sb.Append(c);
+            return sb.ToString().Normalize(NormalizationForm.FormC);
+        }
+
+        /// <summary>
+        /// The rows of the table as CSV text, one line a row, the values joined by sSeparador and
+        /// each enclosed in sCalificador; with bCabecera the first line holds the column names.
+        /// </summary>
+        public static string DataTableACsv(DataTable dt, bool bCabecera, string sSeparador, string sCalificador)
+        {
+            StringBuilder sb = new StringBuilder();
+            if (bCabecera)
+                sb.AppendLine(string.Join(sSeparador, dt.Columns.Cast<DataColumn>().Select(c => sCalificador + c.ColumnName + sCalificador)));
+            foreach (DataRow r in dt.Rows)
+                sb.AppendLine(string.Join(sSeparador, r.ItemArray.Select(v => sCalificador + NNString(v) + sCalificador)));
+            return sb.ToString();
+        }
+
         public static string GetMd5HashNew(MD5 md5Hash, string input)
         {
             byte[] data = md5Hash.ComputeHash(Encoding.UTF8.GetBytes(input));
@@ -219,6 +246,25 @@ namespace Comunes
         {
             return SendMail(from, tos?.ToString() ?? "", sAsunto, sCuerpo, sServidor, nPuerto, sUsuario, sPass,
                 ccs?.ToString() ?? "", bccs?.ToString() ?? "", sArchivo);
+        }
+
+        /// <summary>
+        /// Sends with the company's account, the parameter row "Ent.AdminMails" of PH (server
+        /// TEXTO2_, user TEXTO1_, password MEMO1_, sender MEMO2_ when it holds an "@", port NUMER1_),
+        /// the rule the preview's own senders follow; with no PH or no such account, with the
+        /// support account.
+        /// </summary>
+        public static string SendMail(IParametrosHelper PH, string cuerpo = "", string para = "", string sCC = "", string bCC = "",
+            string subject = "", string pathAttach = "", Stream fileAttach = null, string fileAttachName = "")
+        {
+            if (PH == null || !PH.Setear("Ent.AdminMails") || PH.TEXTO2_ == "" || PH.TEXTO1_ == "" || PH.MEMO1_ == "")
+                return SendMailSoporte(cuerpo, para, sCC, bCC, subject, pathAttach, fileAttach, fileAttachName);
+            var configs = new Dictionary<string, object>
+            {
+                ["EMAIL"] = PH.MEMO2_.Contains("@") ? PH.MEMO2_ : PH.TEXTO1_, ["EMPRESA"] = PH.DESCRI_,
+                ["SMTPHO"] = PH.TEXTO2_, ["SMTPPO"] = PH.NUMER1_, ["SMTPUS"] = PH.TEXTO1_, ["SMTPPW"] = PH.MEMO1_
+            };
+            return SendMailEmpresa(configs, "", cuerpo, para, sCC, bCC, subject, false, pathAttach, fileAttach, fileAttachName);
         }
         #endregion
 

@@ -507,14 +507,14 @@ namespace Comunes
         }
 
         /// <summary>
-        /// Only whole numbers in the Int32 range count. Text such as "1.5" or "3000000000" gives
-        /// false, and a null argument throws.
+        /// Any number a Double holds counts, as in Visual Basic (an 11-digit CUIT, "1.5"); a null
+        /// argument throws.
         /// </summary>
         public static bool IsNumeric(object valor)
         {
-            int score;
+            double score;
 
-            bool esNum = Int32.TryParse(valor.ToString(), out score);
+            bool esNum = Double.TryParse(valor.ToString(), out score);
             return esNum;
         }
 

@@ -177,7 +177,7 @@ namespace BE_Comprobantes
         /// <summary>
         /// Último número autorizado por el WSFEv1 para el tipo y punto de venta, o -1 con error.
         /// </summary>
-        private int WSFE_UltimoNumero(short codCom, int ptoVta)
+        public int WSFE_UltimoNumero(short codCom, int ptoVta)
         {
             try
             {
@@ -219,5 +219,45 @@ namespace BE_Comprobantes
         public string WSREMCARNE_ConsultaCompro(short ptoVta, int nro, short codCom, long cuit, DataTable dtArt, long cuitEmisor, long cuitReceptor) { SinCliente("consultarRemito"); return "(ERROR) sin cliente de remitos"; }
         public string WSREMCARNE_RegistrarRecepcion(long codRemito, string estado, ref bool ok) { ok = SinCliente("registrarRecepcion"); return "(ERROR) sin cliente de remitos"; }
         private CUENTAS WSPCI_ConsultarPersona(long cuitPersona, ref string strErr) { strErr = "Sin cliente del padrón"; SinCliente("getPersona"); return null; }
+        public void WSPCI_Dummy() { }
+        public bool SePuedeAjustarLSP() { string tex = ""; return SePuedeAjustarLSP(ref tex); }
+        public bool SePuedeAjustarLSPAvicola() { string tex = ""; return SePuedeAjustarLSPAvicola(ref tex); }
+        public string WSFE_ConsultaMonedas() { SinCliente("FEParamGetTiposMonedas"); return "(ERROR) sin cliente de parámetros"; }
+        public string WSFE_ConsultaTiposCbte() { SinCliente("FEParamGetTiposCbte"); return "(ERROR) sin cliente de parámetros"; }
+        public string WSFE_ConsultaTrubutos() { SinCliente("FEParamGetTiposTributos"); return "(ERROR) sin cliente de parámetros"; }
+        public string WSFE_ConsultaOpcionales() { SinCliente("FEParamGetTiposOpcional"); return "(ERROR) sin cliente de parámetros"; }
+        public string WSREMCARNE_ConsultaCompro(short ptoVta, int nro, short codCom, long cuitEmisor, DataTable dtArt) => WSREMCARNE_ConsultaCompro(ptoVta, nro, codCom, cuitEmisor, dtArt, cuitEmisor, 0);
+        public string WSREMCARNE_ConsultaEmitidos(short ptoVta, short codCom, DateTime desde, DateTime hasta, int nroPag, string estado) => WSREMCARNE_ConsultaEmitidos(ptoVta, codCom, desde, hasta, nroPag, estado, null);
+        public string WSREMCARNE_ConsultaEmitidos(short ptoVta, short codCom, DateTime desde, DateTime hasta, int nroPag) => WSREMCARNE_ConsultaEmitidos(ptoVta, codCom, desde, hasta, nroPag, "1", null);
+        public string WSREMCARNE_ConsultaEmitidos(short ptoVta, short codCom, DateTime desde, DateTime hasta) => WSREMCARNE_ConsultaEmitidos(ptoVta, codCom, desde, hasta, 1, "1", null);
+        public string WSREMCARNE_ConsultarUltimo(int ptoVta, short codCom, ref long ultNro) { string r = WSREMCARNE_ConsultarUltimo(ptoVta, codCom); ultNro = UltimoNroConsultado; return r; }
+
+        /// <summary>
+        /// Consulta el comprobante en el WSFEv1: si AFIP lo tiene con el mismo IVA, copia su CAE y
+        /// vencimiento al movimiento.
+        /// </summary>
+        public bool WSFE_TieneCAE(ref MOVCONTABLES mov, int numero, short codCom, int ptoVta)
+        {
+            try
+            {
+                ServicePointManager.ServerCertificateValidationCallback = ValidarCertificado;
+                var cliente = new WSFEv1.ServiceSoapClient(WSFEv1.ServiceSoapClient.EndpointConfiguration.ServiceSoap, UrlService);
+                var auth = new WSFEv1.FEAuthRequest { Cuit = CUIT, Token = StrTokenAut, Sign = StrSignAut };
+                var r = cliente.FECompConsultarAsync(auth, new WSFEv1.FECompConsultaReq { CbteNro = numero, CbteTipo = codCom, PtoVta = ptoVta }).GetAwaiter().GetResult().Body.FECompConsultarResult;
+                if (r.ResultGet != null && (double)(mov.IVA1_ + mov.IVA2_) == r.ResultGet.ImpIVA)
+                {
+                    mov.NROCAE_ = r.ResultGet.CodAutorizacion;
+                    mov.FECCAE_ = DateTime.ParseExact(r.ResultGet.FchVto, "yyyyMMdd", System.Globalization.CultureInfo.InvariantCulture);
+                    return true;
+                }
+                if (r.Errors != null) foreach (var e in r.Errors) HayError?.Invoke(e.Code.ToString(), "Cod: " + e.Code + " - " + e.Msg);
+                if (r.Events != null) foreach (var e in r.Events) HayAviso?.Invoke(e.Code.ToString(), "Cod: " + e.Code + " - " + e.Msg);
+            }
+            catch (Exception ex)
+            {
+                FuncionesComunes.WriteServiceLog(ArchLog, "Error: " + ex.Message);
+            }
+            return false;
+        }
     }
 }

@@ -17,11 +17,11 @@ namespace SabioWeb.Components {
         [Inject] private IAppSettingsService AppSettingsService { get; set; } = default!;
 
         protected override void BuildRenderTree(RenderTreeBuilder builder) {
-            // Routes are searched in this assembly and the client assembly, so pages from both
-            // projects resolve.
+            // Routes are searched in this assembly and the shared component assembly, so pages from
+            // both projects resolve.
             builder.OpenComponent<Router>(0);
             builder.AddAttribute(1, "AppAssembly", typeof(Program).Assembly);
-            builder.AddAttribute(2, "AdditionalAssemblies", new[] { typeof(Client._Imports).Assembly });
+            builder.AddAttribute(2, "AdditionalAssemblies", new[] { typeof(SabioWeb.Shared._Imports).Assembly });
             builder.AddAttribute(3, "Found", (RenderFragment<RouteData>)(routeData => foundBuilder => {
                 foundBuilder.OpenComponent<AuthorizeRouteView>(4);
                 foundBuilder.AddAttribute(5, "RouteData", routeData);

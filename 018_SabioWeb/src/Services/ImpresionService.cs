@@ -30,7 +30,7 @@ namespace SabioWeb.Services
             using (var EN = _entornoFactoryService.GetNuevoEntorno())
             {
                 var comproHelper = new BEComprobantes(EN);
-                var sistemaHelper = new Sistema(EN);
+                var sistemaHelper = new SylaVel.Sistema(EN);
                 // NroCom is split by position: the letter is character 1 and the booklet number
                 // the four characters from position 3.
                 var tal = NNInt16(Mid(NNString(pedidoSeleccionado.NroCom), 3, 4));

@@ -62,15 +62,14 @@ namespace SabioWeb.Services
             }
         }
         /// <summary>
-        /// Quantities are sent as decimal; for non-clients NroCuenta keeps its default value. The
-        /// result is discarded.
+        /// Quantities are sent as decimal; for non-clients NroCuenta keeps its default value.
         /// </summary>
         public void AgregarProductosAlCarritoAsync(string codart, int cantidad)
         {
             using (var EN = _entornoFactoryService.GetNuevoEntorno())
             {
                 SetearNoConHelper(EN);
-                _ = _comproNoConHelper.AgregarOEditarCarrito(codart, (decimal)cantidad, _comproNoConHelper.NroCuenta.ToString());
+                _comproNoConHelper.AgregarOEditarCarrito(codart, (decimal)cantidad, _comproNoConHelper.NroCuenta.ToString());
             }
         }
         public async Task<List<Pedido>> ConsultarPedidosWebAsync(Dictionary<string, object> filtros, string filtroCom, int nroPagina = 0, int nRegistros = 100)

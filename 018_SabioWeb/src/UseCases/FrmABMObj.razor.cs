@@ -18,6 +18,7 @@ using System.Threading.Tasks;
 namespace SabioWeb.UseCases
 {
     [Route("/frmabmobj")]
+    [FrmABMObj.InteractiveServerRenderMode]
     public class FrmABMObj : ComponentBase
     {
         private IEnumerable<object> entities;
@@ -97,7 +98,7 @@ namespace SabioWeb.UseCases
             _context = EntornoFactoryService.GetDBContext("");
             _logger = ServiceProvider.GetService<ILogger<FrmABMObj>>();
 
-            Clase = "DBContext.DBContext." + (Clase.ToUpper()).Replace("EG.", "");
+            Clase = "DBContext." + (Clase.ToUpper()).Replace("EG.", "") + ", DBContext";
 
             // Obtener el tipo dinámicamente
             _logger.LogInformation("Resolviendo tipo de entidad para: " + Clase);
@@ -112,7 +113,7 @@ namespace SabioWeb.UseCases
             if (clase != null)
             {
                 _logger.LogInformation("Tipo de entidad encontrado: " + clase.FullName);
-                var method = typeof(DbContext).GetMethod("Set").MakeGenericMethod(clase);
+                var method = typeof(DbContext).GetMethod("Set", Type.EmptyTypes).MakeGenericMethod(clase);
                 var query = (IQueryable<object>)method.Invoke(_context, null);
                 entities = await query.ToListAsync();
             }
@@ -152,7 +153,7 @@ namespace SabioWeb.UseCases
 
                 // Refrescar la lista de entidades
                 var clase = selectedEntity.GetType();
-                var method = typeof(DbContext).GetMethod("Set").MakeGenericMethod(clase);
+                var method = typeof(DbContext).GetMethod("Set", Type.EmptyTypes).MakeGenericMethod(clase);
                 var query = (IQueryable<object>)method.Invoke(_context, null);
                 entities = await query.ToListAsync();
                 selectedEntity = null;
@@ -169,11 +170,19 @@ namespace SabioWeb.UseCases
 
                 // Refrescar la lista de entidades
                 var clase = selectedEntity.GetType();
-                var method = typeof(DbContext).GetMethod("Set").MakeGenericMethod(clase);
+                var method = typeof(DbContext).GetMethod("Set", Type.EmptyTypes).MakeGenericMethod(clase);
                 var query = (IQueryable<object>)method.Invoke(_context, null);
                 entities = await query.ToListAsync();
                 selectedEntity = null;
             }
+        }
+
+        /// <summary>
+        /// The buttons work only on a live connection, so the page runs in interactive server mode.
+        /// </summary>
+        private sealed class InteractiveServerRenderModeAttribute : RenderModeAttribute
+        {
+            public override IComponentRenderMode Mode => RenderMode.InteractiveServer;
         }
     }
 }

@@ -155,6 +155,11 @@ namespace FastReport
             ShowPrepared(modal);
         }
 
+        /// <summary>Prints the prepared pages; the stand-in has no printer, so nothing goes out.</summary>
+        public void PrintPrepared()
+        {
+        }
+
         public void ShowPrepared()
         {
             ShowPrepared(true);

@@ -168,6 +168,9 @@ namespace Krypton.Toolkit
         public PaletteControlState StateNormal { get; } = new PaletteControlState();
         public PaletteControlState StateActive { get; } = new PaletteControlState();
         public PaletteControlState StateDisabled { get; } = new PaletteControlState();
+
+        /// <summary>The inner text box, which here is the control itself.</summary>
+        public TextBox TextBox => this;
     }
 
     /// <summary>The grey hint text of an empty input control.</summary>

@@ -234,9 +234,10 @@ namespace SabioWeb.Shared.Components
         public Dictionary<string, Dictionary<string, object>> ControlProperties { get; set; } = new();
 
         /// <summary>
-        /// Only properties of the declared TModel are used, not those of a derived runtime type.
+        /// The properties of the model's own type, so a panel of object (FrmABMObj) shows the
+        /// entity's fields; the declared TModel while there is no model.
         /// </summary>
-        private List<PropertyInfo> ModelProperties => typeof(TModel).GetProperties().ToList();
+        private List<PropertyInfo> ModelProperties => (Model?.GetType() ?? typeof(TModel)).GetProperties().ToList();
 
         private object? GetPropertyValue(PropertyInfo property) => property.GetValue(Model);
 

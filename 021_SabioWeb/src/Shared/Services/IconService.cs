@@ -4,7 +4,7 @@ using Comunes.Models.Menu;
 using Comunes.Seguridad;
 using Microsoft.Extensions.Options;
 using Microsoft.FluentUI.AspNetCore.Components;
-using static Microsoft.FluentUI.AspNetCore.Components.Icons;
+using Microsoft.FluentUI.AspNetCore.Components.Icons;
 using static Microsoft.FluentUI.AspNetCore.Components.Icons.Regular.Size24;
 using System;
 using System.Linq;

@@ -88,10 +88,10 @@ namespace SabioWeb.Components.Pages.B2B
 
         [Inject] private IToastService ToastService { get; set; } = null!;
         [Inject] private IPedidosWebService ProductoService { get; set; } = null!;
-        [Inject] private Shared.Services.IconService IconService { get; set; } = null!;
+        [Inject] private SabioWeb.Shared.Services.IconService IconService { get; set; } = null!;
         [Inject] private EntornoFactoryService EntornoFactoryService { get; set; } = null!;
         [Inject] private UserStateService UserStateService { get; set; } = null!;
-        [Inject] private Shared.Services.IAppSettingsService AppSettingsService { get; set; } = null!;
+        [Inject] private SabioWeb.Shared.Services.IAppSettingsService AppSettingsService { get; set; } = null!;
         private string SearchValue { get; set; } = "";
         private Dictionary<string, object> filtros = null!;
         private List<CarritoModel> ProductosFiltrados = [];

@@ -103,10 +103,10 @@ namespace SabioWeb.Components.Pages.B2B
         [Inject] private IRubrosService RubrosService { get; set; } = null!;
         [Inject] private IMarcasService MarcasService { get; set; } = null!;
         [Inject] private IPedidosWebService ProductoService { get; set; } = null!;
-        [Inject] private Shared.Services.IconService IconService { get; set; } = null!;
+        [Inject] private SabioWeb.Shared.Services.IconService IconService { get; set; } = null!;
         [Inject] private EntornoFactoryService EntornoFactoryService { get; set; } = null!;
         [Inject] private UserStateService UserStateService { get; set; } = null!;
-        [Inject] private Shared.Services.IAppSettingsService AppSettingsService { get; set; } = null!;
+        [Inject] private SabioWeb.Shared.Services.IAppSettingsService AppSettingsService { get; set; } = null!;
         public enum DataDisplayMode
         {
             CardMode = 1,

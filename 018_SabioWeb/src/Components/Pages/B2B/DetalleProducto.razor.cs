@@ -2,7 +2,7 @@ using Comunes.Helpers;
 using Comunes.Models.Stock;
 using Microsoft.AspNetCore.Components;
 using Microsoft.FluentUI.AspNetCore.Components;
-using Microsoft.FluentUI.AspNetCore.Components.Icons.Regular.Size24;
+using static Microsoft.FluentUI.AspNetCore.Components.Icons.Regular.Size24;
 using SabioWeb.Services;
 using SabioWeb.Shared.Services;
 using System;

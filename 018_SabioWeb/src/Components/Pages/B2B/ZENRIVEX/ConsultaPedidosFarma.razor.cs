@@ -281,7 +281,7 @@ namespace SabioWeb.Components.Pages.B2B.ZENRIVEX
                     // ImprimirComprobante is synchronous and runs on the thread pool so the
                     // circuit can render the hidden grid before it finishes.
                     reporte = await Task.Run(() =>  ImpresionService.ImprimirComprobante(pedido));
-                    Navigation.NavigateTo("/report-preview", forceLoad: false);
+                    Navigation.NavigateTo("/reportViewer", forceLoad: false);
                 }
                 finally
                 {

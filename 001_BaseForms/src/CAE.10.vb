@@ -11,7 +11,6 @@ Namespace BaseForms
 Partial Public Class CAE
     Implements ICAE
 
-    Public Event HayError As ICAE.HayErrorEventHandler Implements ICAE.HayError
 
     Public Function WSLSP_SendAjusteDeCreditoAvicola() As Boolean
         Dim PtoVta As Integer, codCompro As String

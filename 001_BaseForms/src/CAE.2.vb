@@ -10,7 +10,6 @@ Imports System.Security.Cryptography.X509Certificates
 Namespace BaseForms
 Partial Public Class CAE
     Implements ICAE
-    Public Event HayError As ICAE.HayErrorEventHandler Implements ICAE.HayError
 
     ''' <summary>
     ''' Returns Nothing on every failure. strErr is filled only for a missing key or an unresolved

@@ -10,8 +10,6 @@ Namespace BaseForms
     Partial Public Class CAE
         Implements BE_Comprobantes.ICAE
 
-        Private Event HayError As BE_Comprobantes.ICAE.HayErrorEventHandler Implements ICAE.HayError
-        Private Event HayAviso As BE_Comprobantes.ICAE.HayAvisoEventHandler Implements ICAE.HayAviso
 
         Public Function WSFE_SendCAERequest_V1(Optional ByVal SoloXML As Boolean = False) As Boolean
 
@@ -242,7 +240,7 @@ Namespace BaseForms
                             File.WriteAllText(LOCAL_PATH + Textos.elFECAE, ReturnSerializedXML(resultado))
                         End If
 
-                        If resultado.FeCabResp IsNot Nothing AndAlso resultado.FeCabResp.Resultado <> Textos.A Then
+                        If resultado.FeCabResp IsNot Nothing AndAlso resultado.FeCabResp.Resultado = Textos.A Then
                             COM.NROCAE_ = resultado.FeDetResp(0).CAE
                             COM.FECCAE_ = New Date(NNInt32(Val(Left(resultado.FeDetResp(0).CAEFchVto, 4))), NNInt32(Val(Mid(resultado.FeDetResp(0).CAEFchVto, 5, 2))), NNInt32(Val(Right(resultado.FeDetResp(0).CAEFchVto, 2))))
                             COM.CAE_ID_ = NNInt32(resultado.FeDetResp(0).CbteDesde)

@@ -14,8 +14,6 @@ Imports Newtonsoft.Json
 Namespace BaseForms
 Partial Public Class CAE
     Implements ICAE
-    Public Event HayError As ICAE.HayErrorEventHandler Implements ICAE.HayError
-    Public Event HayAviso As ICAE.HayAvisoEventHandler Implements ICAE.HayAviso
 
 #Region "WSEFV1"
 

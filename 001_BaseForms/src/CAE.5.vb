@@ -21,7 +21,6 @@ Partial Public Class CAE
     ''' Raised by the send method with the service's error or event code and a message, once per
     ''' error and once per event.
     ''' </summary>
-    Public Event HayError As ICAE.HayErrorEventHandler Implements ICAE.HayError
 
 #Region "Web Services AFIP"
 

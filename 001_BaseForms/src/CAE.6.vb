@@ -7,8 +7,6 @@ Namespace BaseForms
 Partial Public Class CAE
     Implements BE_Comprobantes.ICAE
 
-    Public Event HayError As BE_Comprobantes.ICAE.HayErrorEventHandler Implements BE_Comprobantes.ICAE.HayError
-    Public Event HayAviso As BE_Comprobantes.ICAE.HayAvisoEventHandler Implements BE_Comprobantes.ICAE.HayAviso
 
 #Region "Nuevo LSP AFIP"
 

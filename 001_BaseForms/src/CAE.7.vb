@@ -8,8 +8,6 @@ Namespace BaseForms
 Partial Public Class CAE
     Implements BE_Comprobantes.ICAE
 
-    Public Event HayError As BE_Comprobantes.ICAE.HayErrorEventHandler Implements BE_Comprobantes.ICAE.HayError
-    Public Event HayAviso As BE_Comprobantes.ICAE.HayAvisoEventHandler Implements BE_Comprobantes.ICAE.HayAviso
 
 #Region "WSLSP"
     ''' <summary>
@@ -53,7 +51,7 @@ Partial Public Class CAE
         If EN.PH.Setear(K.cdd0) Then itemDetalleLiquidacion_cuitCliente = NNInt64(EN.PH.NUMER1_)
 
 
-        Dim Com As BE_Comprobantes.BEComprobantes
+        Dim Com As COMPROBANTES
         Dim Cta As CUENTAS
         Dim Cab As MOVCONTABLES
 

@@ -523,7 +523,7 @@ Partial Public Class CAE
 
 #Region "VERIFICACION DE EXISTENCIA y VALOR DE UN CUIT EN AFIP"
     Public Function ValidarInscripcionPersona(ByVal CUITPersona As Int64) As CUENTAS Implements ICAE.ValidarInscripcionPersona
-        Return ValidarInscripcionPersona(CUITPersona)
+        Return ValidarInscripcionPersona(CUITPersona, "")
     End Function
 
 #End Region

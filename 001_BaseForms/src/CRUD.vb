@@ -169,7 +169,7 @@ Public Class CRUD
     ''' are enabled only outside consulta; the ABM toolbar, grid and filters are enabled only in
     ''' consulta.
     ''' </summary>
-    Public Sub CambiarEstado(Optional ByVal e As String = EstadosPanel.eConsulta)
+    Public Sub CambiarEstado(Optional ByVal e As EstadosPanel = EstadosPanel.eConsulta)
 
         Estado = e
         With BotoneraAceptar

@@ -628,10 +628,13 @@ Public Class DataItem
         End Get
     End Property
 
-    Public ReadOnly Property ValString() As String
+    Public Property ValString() As String
         Get
             Return NNString(Me.Valor(True))
         End Get
+        Set(ByVal value As String)
+            Me.Valor = value
+        End Set
     End Property
 
     Public ReadOnly Property ValDateTime() As Date
@@ -695,10 +698,13 @@ Public Class DataItem
         End Get
     End Property
 
-    Public ReadOnly Property ValBoolean() As Boolean
+    Public Property ValBoolean() As Boolean
         Get
             Return NNBoolean(Me.Valor)
         End Get
+        Set(ByVal value As Boolean)
+            Me.Valor = value
+        End Set
     End Property
 
     ''' <summary>

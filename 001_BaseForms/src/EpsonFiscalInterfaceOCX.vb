@@ -369,7 +369,7 @@ Public Class EpsonFiscalInterfaceOCX
         End Select
     End Function
 
-    Public Function DatosCliente() As Boolean
+    Public Function DatosCliente() As Boolean Implements IFiscal.DatosCliente
         Return True 'Las facturas solo son reimpresas luego de facturar y tomo los datos del cliente del array
     End Function
 

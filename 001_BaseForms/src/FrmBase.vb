@@ -758,7 +758,7 @@ Public Class FrmBase
                 .DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
                 .DateTimeFormat.ShortTimePattern = "HH:mm"
                 .NumberFormat.NumberDecimalSeparator = GS
-                .NumberFormat.NumberGroupSeparator = ":"
+                .NumberFormat.NumberGroupSeparator = "."
             End With
             Application.CurrentCulture = CulturaArgento
         End If

@@ -27,10 +27,6 @@ Partial Public Class Grilla
     ''' </summary>
     Private molstHeaderCheckBox As New Dictionary(Of Integer, CheckBox)
 
-    Public Property Tipo As TiposDeGrillas
-    Public Property Titulo As String
-    Public Property OcultarColumnas As Boolean
-
     Public Sub New()
         InitializeComponent()
         ' Combines user painting, painting everything in WM_PAINT and double buffering to reduce

@@ -53,10 +53,9 @@ Partial Public Class Grilla
                         End If
 
                         If filtroConcatenado <> "" Then
-                            ' The built filter ends in ") OR ", and this trims that tail before
-                            ' the filter is applied, so a malformed result ends in the
-                            ' EvaluateException catch below.
-                            filtroConcatenado = filtroConcatenado.Substring(0, filtroConcatenado.Length - " AND ".Length)
+                            ' The built filter ends in ") OR ", and this trims the trailing " OR "
+                            ' before the filter is applied.
+                            filtroConcatenado = filtroConcatenado.Substring(0, filtroConcatenado.Length - " OR ".Length)
                             dt.DefaultView.RowFilter = filtroConcatenado
                         Else
                             dt.DefaultView.RowFilter = ""

@@ -30,5 +30,33 @@ Public Enum TiposDeControl
     eSubTitulo = 220
     eImagen = 230
     eMontos = 240
+    Text = eTextBox
+    Texto = eTextBox
+    TextBox = eTextBox
+    Txt = eTextBox
+    texto_40 = eTextBox
+    MEMO = eTextBoxMemo
+    TextoMultilinea = eTextBoxMemo
+    TextoMultilínea = eTextBoxMemo
+    Numerico = eNumerico
+    Numero = eNumerico
+    NumericTextBox = eNumerico
+    FechaCorta = eFecha
+    Booleano = eCheckBox
+    CheckBox = eCheckBox
+    CheckBox3StState = eCheckBox
+    Password = eTextBoxClave
+    PasswordText = eTextBoxClave
+    Combo = eComboBox
+    ComboBox = eComboBox
+    ComboboxChico = eComboBox
+    ComboStrings = eComboBox
+    Boton = eBoton
+    AutoDeshabilita = eBoton
+    Btn_Otro = eBoton
+    Icono = eBoton
+    Imagen = eBoton
+    MenuElementoSimple = eBoton
+    TODOS = eBoton
 End Enum
 End Namespace

@@ -9,5 +9,9 @@ Public Enum TiposDeDialogos
     FilterPanel = 40
     DataPanelyGrilla = 50
     GrillasMultiples = 60
+    DGEditable = GrillaSimple
+    GrillaUnBoton = GrillaSimple
+    GrillaUnBoton_Chico = GrillaSimple
+    DosGrillas_Pre_Post = GrillasMultiples
 End Enum
 End Namespace

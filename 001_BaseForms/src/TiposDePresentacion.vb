@@ -11,5 +11,6 @@ Public Enum TiposDePresentacion
     eBold2Right = 14
     eBold2Left = 15
     eResaltado = 20
+    Numeros = eNormal
 End Enum
 End Namespace

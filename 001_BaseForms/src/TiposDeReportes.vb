@@ -8,5 +8,7 @@ Public Enum TiposDeReportes
     eMasterDetail = 30
     eChartBarras = 40
     eChartTorta = 50
+    ReportList = eClasico
+    FastReport = eClasico
 End Enum
 End Namespace

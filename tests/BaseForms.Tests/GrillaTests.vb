@@ -1,0 +1,79 @@
+Imports BaseForms
+Imports Xunit
+
+Public Class GrillaTests
+
+    Private Shared Function Pagina(desde As Integer, hasta As Integer) As DataTable
+        Dim dt As New DataTable
+        dt.Columns.Add("CODIGO", GetType(Integer))
+        dt.Columns.Add("NOMBRE", GetType(String))
+        For i As Integer = desde To hasta
+            dt.Rows.Add(i, If(i Mod 2 = 0, "Ana ", "Luis ") & i.ToString)
+        Next
+        Return dt
+    End Function
+
+    Private Shared Function NuevaGrilla() As Grilla
+        Dim g As New Grilla
+        g.Items.Add("CODIGO", "Código", TiposDeControl.eNumerico, 0, True, Nothing, GetType(Integer))
+        g.Items.Add("NOMBRE", "Nombre", TiposDeControl.eTextBox, 0, True, Nothing, GetType(String))
+        Return g
+    End Function
+
+    ' The host pages with the four footer buttons, as FrmConsultaCom does: each one raises its event
+    ' and the handler loads that page.
+    <Fact>
+    Public Sub LlenaYPaginaConSusCuatroBotones()
+        Dim g = NuevaGrilla()
+        Using v As New Ventana(g)
+            Dim actual As Integer = 1
+            Dim cargar = Sub(n As Integer)
+                             actual = n
+                             g.DSource = Pagina((n - 1) * 10 + 1, n * 10)
+                             g.SetearGrilla()
+                         End Sub
+            AddHandler g.IrAlPrincipio, Sub() cargar(1)
+            AddHandler g.PaginaAnterior, Sub() cargar(Math.Max(1, actual - 1))
+            AddHandler g.PaginaSiguiente, Sub() cargar(actual + 1)
+            AddHandler g.IrAlFinal, Sub() cargar(5)
+            cargar(1)
+            g.ConPaginado = True
+
+            Assert.Equal(10, g.Filas.Count)
+            Assert.Equal(1, g.Filas(0).Cells("CODIGO").Value)
+            g.btnSiguiente.PerformClick()
+            Assert.Equal(11, g.Filas(0).Cells("CODIGO").Value)
+            g.btnFin.PerformClick()
+            Assert.Equal(41, g.Filas(0).Cells("CODIGO").Value)
+            g.btnAtras.PerformClick()
+            Assert.Equal(31, g.Filas(0).Cells("CODIGO").Value)
+            g.btnPrincipio.PerformClick()
+            Assert.Equal(1, g.Filas(0).Cells("CODIGO").Value)
+        End Using
+    End Sub
+
+    ' The search box keeps the rows with any of its "+" words in a text column; its clear button
+    ' shows them all again.
+    <Fact>
+    Public Sub FiltraPorSuBuscadorYLimpiaElFiltro()
+        Dim g = NuevaGrilla()
+        Using v As New Ventana(g)
+            g.DSource = Pagina(1, 10)
+            g.MostrarBuscador = True
+            g.SetearGrilla()
+
+            g.txtBuscador.Text = "ana"
+            v.CerrandoDialogos(Sub() g.TxtBuscador_KeyUp(g.txtBuscador, EventArgs.Empty))
+            Assert.Equal(5, g.Filas.Count)
+
+            g.txtBuscador.Text = "ana 2+luis 3"
+            v.CerrandoDialogos(Sub() g.TxtBuscador_KeyUp(g.txtBuscador, EventArgs.Empty))
+            Assert.Equal(2, g.Filas.Count)
+
+            g.btnLimpiarFiltros.PerformClick()
+            Assert.Equal(10, g.Filas.Count)
+            Assert.Equal("", g.txtBuscador.Text)
+        End Using
+    End Sub
+
+End Class

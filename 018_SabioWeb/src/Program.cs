@@ -13,6 +13,8 @@ using SabioWeb.Shared.Services;
 using SylaVel;
 
 var builder = WebApplication.CreateBuilder(args);
+// Dapper fills the models of 010 (Marca, Rubro, TipoProducto...) from the NAME_ columns.
+Dapper.DefaultTypeMap.MatchNamesWithUnderscores = true;
 // Serves the packages' and the framework's files (_content, _framework) from a build as well.
 builder.WebHost.UseStaticWebAssets();
 

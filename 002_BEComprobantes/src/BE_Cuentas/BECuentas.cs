@@ -114,7 +114,7 @@ namespace BE_Cuentas
         public DataTable ConsultarClientes()
         {
             EN.DB.ClearAllParameters();
-            return EN.Query(SelectCuentas + "WHERE T.ESDEUD_ = 1 ORDER BY C.NOMBRE_");
+            return EN.Query(SelectCuentas + "WHERE T.ESDEUD_ = TRUE ORDER BY C.NOMBRE_");
         }
 
         /// <summary>
@@ -140,12 +140,12 @@ namespace BE_Cuentas
         }
 
         /// <summary>
-        /// Los datos de una cuenta como modelo de la web.
+        /// Los datos de una cuenta como modelo de la web; -1 trae todas las cuentas.
         /// </summary>
         public async Task<IEnumerable<Cuenta>> ConsultarCuentasWeb(int nroCuenta)
         {
             string cols = string.Join(", ", typeof(Cuenta).GetProperties().Select(x => "C." + x.Name + "_ AS " + x.Name));
-            return await EN.DB.connection.QueryAsync<Cuenta>("SELECT " + cols + " FROM CUENTAS C WHERE C.NUMINT_ = @NUMINT", new { NUMINT = nroCuenta });
+            return await EN.DB.connection.QueryAsync<Cuenta>("SELECT " + cols + " FROM CUENTAS C WHERE C.NUMINT_ = @NUMINT OR @NUMINT = -1", new { NUMINT = nroCuenta });
         }
 
         /// <summary>
@@ -170,7 +170,7 @@ namespace BE_Cuentas
                          "M.COMPRO_ AS COMPRO, M.NROCOM_ AS NROCOM, M.OBSERV_ AS OBSERV, M.TASA_ AS TASA, M.NETO1_ + M.NETO2_ + M.NOGRAB_ AS NETO, " +
                          "CASE WHEN CO.SIGNO_ = '-' THEN -M.TOTAL_ ELSE M.TOTAL_ END AS IMPORTE " +
                          "FROM MOVCONTABLES M JOIN COMPROBANTES CO ON CO.CODIGO_ = M.COMPRO_ LEFT JOIN ASIENTOS A ON A.NUMERO_ = M.ASIENT_ " +
-                         "WHERE M.CTACTE_ = @CTACTE AND CO.AFESAL_ = 1 AND M.FECANU_ IS NULL " +
+                         "WHERE M.CTACTE_ = @CTACTE AND CO.AFESAL_ = TRUE AND M.FECANU_ IS NULL " +
                          "ORDER BY M.FECHA_, M.ASIENT_";
             DataTable mov = EN.Query(sql);
 
@@ -339,7 +339,7 @@ namespace BE_Cuentas
 
         private string ArmarCuentasCorrientes(Dictionary<string, object> cp, bool soloConSaldo, bool conAnulados, int vendedor, string orden)
         {
-            List<string> where = new List<string> { "CO.AFESAL_ = 1" };
+            List<string> where = new List<string> { "CO.AFESAL_ = TRUE" };
             List<string> having = new List<string>();
             EN.DB.ClearAllParameters();
             _parametros.Clear();

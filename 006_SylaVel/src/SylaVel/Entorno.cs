@@ -315,6 +315,13 @@ namespace SylaVel
         public bool Conectar()
         {
             DB.ConPool = ConPool;
+            // The pool limits that a web program gave this environment (none: the driver's own).
+            if (MaxPoolSize > 0)
+            {
+                DB.MaxPoolSize = MaxPoolSize;
+                DB.MinPoolSize = MinPoolSize;
+                DB.ConnectionLifeTime = ConnectionLifeTime;
+            }
             DB.AbrirConexion(GetConnectionString());
             return true;
         }

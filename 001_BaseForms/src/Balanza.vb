@@ -13,6 +13,12 @@ Public Class Balanza
         GSE350 = 3          ' Bizerba GSE 350 — usa el mismo protocolo que EL05B.
     End Enum
 
+    ' The states of ResultadoPeso.Estado that callers test: a stable reading, and no data from the port.
+    Public NotInheritable Class EstadoBalanza
+        Public Const Ok As String = "Estable"
+        Public Const Error_Conectar As String = "Sin dato"
+    End Class
+
     Public Class ResultadoPeso
         Public Property Peso As Decimal
         Public Property Estado As String   ' "Estable", "Inestable", "Sobrecarga", "Error"
@@ -65,6 +71,28 @@ Public Class Balanza
         End Select
     End Function
 
+
+    ''' <summary>
+    ''' Stop bits from the number kept in the settings: 0 none, 2 two, 15 one and a half; any other
+    ''' number gives one.
+    ''' </summary>
+    Public Shared Function ParseStopBits(n As Integer) As StopBits
+        Select Case n
+            Case 0 : Return StopBits.None
+            Case 2 : Return StopBits.Two
+            Case 15 : Return StopBits.OnePointFive
+            Case Else : Return StopBits.One
+        End Select
+    End Function
+
+    ''' <summary>The port settings in one line, and whether the port exists on this machine.</summary>
+    Public Function DescribirPuerto() As String
+        Dim nombre As String = "COM" & Puerto
+        Dim existe As Boolean = SerialPort.GetPortNames().Contains(nombre)
+        Return nombre & " " & BaudRate.ToString & " baudios, paridad " & Paridad.ToString & ", " & Bits.ToString & " bits, parada " &
+               BitsDeParada.ToString & ", modelo " & Modelo.ToString & ", divisor " & Divide.ToString &
+               If(existe, "", " (el puerto no existe en este equipo)")
+    End Function
 
     Public Function GetPeso() As ResultadoPeso
         Select Case Modelo

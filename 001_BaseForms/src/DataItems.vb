@@ -71,6 +71,22 @@ Namespace BaseForms
 		End Function
 
 		''' <summary>
+		''' Width-based numeric column shown with the given number of decimals (thousands separated).
+		''' </summary>
+		Public Overloads Function Add(aNombre As String, aEtiqueta As String, aAncho As Integer, aDecimales As Integer) As DataItem
+			Return Add(aNombre, aEtiqueta, aAncho, "N" & aDecimales.ToString, GetType(Decimal))
+		End Function
+
+		''' <summary>
+		''' A button (or plain item) that is shown or hidden from the start.
+		''' </summary>
+		Public Overloads Function Add(aNombre As String, aEtiqueta As String, aVisible As Boolean) As DataItem
+			Dim item As DataItem = Add(aNombre, aEtiqueta, TiposDeControl.Boton)
+			item.Oculto = Not aVisible
+			Return item
+		End Function
+
+		''' <summary>
 		''' Finds the item whose name matches the control's Name, ignoring case and surrounding
 		''' spaces. Returns Nothing for a Nothing sender or when no item matches. A sender that is
 		''' not a Control makes CType throw InvalidCastException.

@@ -22,5 +22,34 @@ Public Enum EstadosPanel
     Nuevo = eAgregando
     Categoria = eConsulta
     Consulta = eConsulta
+    ' Names the sales, point of sale and treasury forms use.
+    Agregando = eAgregando
+    Alta = eAgregando
+    Baja = eEliminar
+    Blanco = eEditable
+    CargaInicial = eEditable
+    ConErrores = eEditable
+    ConEstilos = eEditable
+    ConSoloLectura = eConsulta
+    Consulta_30 = eConsulta
+    Consultando = eConsulta
+    DatosDeGrillaCargados = eConsulta
+    Edicion = eEditable
+    EdicionOAltaDeCamposHabilitada = eEditable
+    EntidadSeleccionada = eConsulta
+    EsperandoDatos = eEditable
+    EsperandoOrden = eEditable
+    Grabar = eEditable
+    Hecho = eConsulta
+    Inicial = eConsulta
+    Inicio = eEditable
+    Modificacion = eEditable
+    Normal = eEditable
+    Panel = eEditable
+    Principal = eEditable
+    Puntero = eConsulta
+    SoloLectura = eConsulta
+    modoAgregar = eAgregando
+    modoEditar = eEditable
 End Enum
 End Namespace

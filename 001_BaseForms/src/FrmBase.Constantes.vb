@@ -25,5 +25,13 @@ Partial Public Class FrmBase
     Private Const LBL_BW1_SI As String = "Si"
     Private Const LBL_BW1_NO As String = "No"
 
+    ''' <summary>Separator between an address and its locality on one line.</summary>
+    Public Const CHR_BARRA As String = " / "
+
+    ' States of the information line of the status bar.
+    Public Enum enumEstado_Info
+        Disponible = 0
+    End Enum
+
 End Class
 End Namespace

@@ -252,9 +252,10 @@ Public Class FrmBase
                 Clase = Clase.Replace(US, ".")
                 Pa = ExtractValor(Clase, US)
                 If M <> "" Then
-                    ' The named method must exist on the runtime form type and take one argument.
-                    ' It runs during Load, before the size and status bar setup below.
-                    CallByName(Me, M, CallType.Method, Pa)
+                    ' The named method must exist on the runtime form type and take one argument;
+                    ' a public field of that name is set instead. It runs during Load, before the
+                    ' size and status bar setup below.
+                    CallByName(Me, M, If(Me.GetType().GetField(M) Is Nothing, CallType.Method, CallType.Let), Pa)
                 End If
             End While
         End If
@@ -693,10 +694,10 @@ Public Class FrmBase
                             Tipo = MsgBoxStyle.Exclamation Or
                             Tipo = MsgBoxStyle.Information) Then
                         .Items("Aceptar").Etiqueta = LBL_BW1_SI
-                        .Items("btnCancelar").Etiqueta = LBL_BW1_NO
+                        .Items("Cancelar").Etiqueta = LBL_BW1_NO
                         .ReCrearControles()
                     Else
-                        .Items.Remove(.Items("btnCancelar"))
+                        .Items.Remove(.Items("Cancelar"))
                         .ReCrearControles()
                     End If
                 End With

@@ -150,6 +150,7 @@ Namespace BaseForms
          ' Other buttons only raise ClickBotonera and leave the form open.
          If d.Nombre = "Aceptar" OrElse d.Nombre = "Cancelar" Then
             timer.Stop()
+            nSegundos = 0
             Me.Close()
             Me.Dispose()
          End If

@@ -14,6 +14,8 @@ Partial Public Class Grilla
     Private Const lTimeSpan As String = "System.TimeSpan"
     Private Const lDefault As String = ""
     Private Const lNumber As String = "N2"
+    ''' <summary>Two decimals with thousands separators; a zero shows as an empty cell.</summary>
+    Public Const FORMATO_DECIMALESSINCERO As String = "#,##0.00;-#,##0.00;''"
     Private Const lDate As String = "d"
     Private Const lRecursos As String = "Recursos"
     Private Const lRowBand As String = "RowBand"

@@ -38,5 +38,30 @@ Public Class IntelliReport
         Rep.PrintPrepared()
     End Sub
 
+    ''' <summary>The prepared report as a PDF, in Base64.</summary>
+    Public Function StreamPDFToBase64() As String
+        RegistrarDatos()
+        Rep.Prepare()
+        Using ms As New IO.MemoryStream()
+            Dim pdf As New FastReport.Export.Pdf.PDFExport
+            pdf.Export(Rep, ms)
+            Return Convert.ToBase64String(ms.ToArray())
+        End Using
+    End Function
+
+    ''' <summary>Sends the prepared report as a PDF to each address of Para, through the mail account of the parameters.</summary>
+    Public Sub SendMail(ByVal Para As String)
+        RegistrarDatos()
+        Dim frm As New FrmPreview With {.PH = PH}
+        frm.SendMailPdfReport(Rep, Para, Titulo, Body)
+    End Sub
+
+    ''' <summary>Sends the report as a PDF with the given subject and body.</summary>
+    Public Sub SendMail(ByVal Asunto As String, ByVal Cuerpo As String, ByVal Para As String)
+        Titulo = Asunto
+        Body = Cuerpo
+        SendMail(Para)
+    End Sub
+
 End Class
 End Namespace

@@ -6,5 +6,10 @@ Namespace BaseForms
 Public Enum ModoDialog
     Dialogo = 10
     Form = 20
+    ' Names the sales and point of sale forms use.
+    Modal = Dialogo
+    Normal = Form
+    ShowDialog = Dialogo
+    Totales_10 = Dialogo
 End Enum
 End Namespace

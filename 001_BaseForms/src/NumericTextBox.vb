@@ -76,7 +76,7 @@ Public Class NumericTextBox
             Return d
         End Get
         Set(ByVal value As Double)
-            tex.Text = value.ToString("F" & Decimales.ToString, Globalization.CultureInfo.CurrentCulture)
+            tex.Text = value.ToString(If(SeparadorMiles, "N", "F") & Decimales.ToString, Globalization.CultureInfo.CurrentCulture)
         End Set
     End Property
 
@@ -110,6 +110,23 @@ Public Class NumericTextBox
             tex.Font = value
         End Set
     End Property
+
+    ''' <summary>Shows the value with the thousands separator (1.234,00 instead of 1234,00).</summary>
+    Public SeparadorMiles As Boolean
+
+    ''' <summary>
+    ''' Presents the box as the reading of a device (large bold figures on a light background) or as
+    ''' an ordinary entry box again.
+    ''' </summary>
+    Public Sub PresentarComoLectura(lectura As Boolean)
+        If lectura Then
+            tex.Font = New Font(Font.FontFamily, Math.Max(Font.Size, 14.0F), FontStyle.Bold)
+            tex.BackColor = System.Drawing.Color.Honeydew
+        Else
+            tex.Font = Font
+            tex.BackColor = System.Drawing.SystemColors.Window
+        End If
+    End Sub
 
     Private Sub Tex_KeyPress(sender As Object, e As KeyPressEventArgs) Handles tex.KeyPress
         Dim sep As String = Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator

@@ -26,5 +26,34 @@ Public Enum TiposDeBotoneras
     SoloTextoCentrado = eManual
     Standart = eManual
     BotonerasCuadradas = eManual
+    ' Names the sales, point of sale and treasury forms use.
+    ABM = eABMFull
+    Acciones = eManual
+    AceptarSalir = eAceptarCancelarSalir
+    AgregarTopEliminarTodaSeleccion = eManual
+    BOTONERAACEPTARCANCELAR = eAceptarCancelar
+    BOTONERAOPCIONESEDICION = eManual
+    BTCerrarSalirSinGrabar = eSalir
+    BarraEstandar = eManual
+    ConAceptarCancelar = eAceptarCancelar
+    ConBotonesADM = eABMSimple
+    DatosDeGrilla = eManual
+    ExpandeConAcciones = eManual
+    Factura = eManual
+    Generales = eManual
+    Generico = eManual
+    Grabar = eManual
+    Grilla = eManual
+    Lista = eManual
+    Ninguno = eManual
+    Normal = eManual
+    OKCancelar = eAceptarCancelar
+    Opcional = eManual
+    Opciones = eManual
+    Personalizado = eManual
+    PosteriorCentrado = eManual
+    Salir = eSalir
+    SoloAcciones = eManual
+    V1 = eManual
 End Enum
 End Namespace

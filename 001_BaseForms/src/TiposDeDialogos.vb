@@ -13,5 +13,18 @@ Public Enum TiposDeDialogos
     GrillaUnBoton = GrillaSimple
     GrillaUnBoton_Chico = GrillaSimple
     DosGrillas_Pre_Post = GrillasMultiples
+    ' Names the sales, point of sale and treasury forms use.
+    Blanco = DataPanel
+    ConDataPanel = DataPanel
+    ConGrilla = GrillaSimple
+    DatosConBoton = DataPanel
+    EditarComprobante_ = DataPanel
+    Generico = DataPanel
+    Grilla = GrillaSimple
+    GrillaConImagen = GrillaSimple
+    GrillaYDatos = DataPanelyGrilla
+    ManipulacionDeDatos = DataPanel
+    ModalSimple = DataPanel
+    Reportes = GrillaSimple
 End Enum
 End Namespace

@@ -12,6 +12,33 @@ Public Enum TiposDeGrillas
     GrillaChica = eConsulta
     SoloLectura = eConsulta
     Especial = eConsulta
+    Grilla_de_datos_de_SQL = eConsulta
+    ' Names the sales, point of sale and treasury forms use.
+    Abm = eConsulta
+    BusquedaABM = eConsulta
+    Columnas = eConsulta
+    ConEditable = eEditable
+    ConSumArticulo = eConsulta
+    Consulta = eConsulta
+    Edicion = eEditable
+    EnfocadoALetras = eConsulta
+    Estandar = eConsulta
+    General = eConsulta
+    GeneralSimple = eConsulta
+    Generica = eConsulta
+    Libre = eConsulta
+    Listado = eConsulta
+    NUMERO = eConsulta
+    Outlook = eConsulta
+    Personalizada = eConsulta
+    Python = eConsulta
+    Pyxis = eConsulta
+    Simple = eConsulta
+    TGConDetalle = eConsulta
+    Tabla = eConsulta
+    V1 = eConsulta
+    Vertical = eConsulta
+    tNormal = eConsulta
 End Enum
 
 End Namespace

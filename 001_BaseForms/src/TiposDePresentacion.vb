@@ -12,5 +12,14 @@ Public Enum TiposDePresentacion
     eBold2Left = 15
     eResaltado = 20
     Numeros = eNormal
+    ' Names the sales, point of sale and treasury forms use.
+    CampoMoneda = eNormal
+    Destacado = eBold
+    MarcoDePagina = eNormal
+    Normal = eNormal
+    Numeric = eNormal
+    Resaltado = eResaltado
+    Solo = eNormal
+    replicable = eNormal
 End Enum
 End Namespace

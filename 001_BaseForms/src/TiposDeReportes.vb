@@ -10,5 +10,13 @@ Public Enum TiposDeReportes
     eChartTorta = 50
     ReportList = eClasico
     FastReport = eClasico
+    ' Names the sales, point of sale and treasury forms use.
+    ConCabeceraDeImagen = eClasico
+    Factura = eClasico
+    General = eClasico
+    Grilla = eClasico
+    NUMERO = eClasico
+    ReporteDirecto = eClasico
+    V1 = eClasico
 End Enum
 End Namespace

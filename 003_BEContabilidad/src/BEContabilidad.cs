@@ -2805,15 +2805,18 @@ namespace BE_Contabilidad
                     switch (kvp.Key)
                     {
                         case "Cuentas_":
+                        case "CUENTA_":
                             Cuentas_ = NNString(kvp.Value);
                             break;
                         case "Sucur_":
+                        case "SUCURSAL_":
                             Sucur_ = NNString(kvp.Value);
                             break;
                         case "Uninegs_":
                             UnidadesNegocio = NNString(IIf(string.IsNullOrEmpty(NNString(kvp.Value)), "0", kvp.Value));
                             break;
                         case "CenCos_":
+                        case "CENTRO_COSTO_":
                             CenCos_ = NNInt32(kvp.Value);
                             break;
                         case "CenCextC":
@@ -2826,9 +2829,11 @@ namespace BE_Contabilidad
                             Comparativo = NNBoolean(kvp.Value);
                             break;
                         case "Fecha_desde_":
+                        case "DESDE_":
                             Fecha_desde_ = "'" + NNDateTime(kvp.Value).Date.ToString("s") + "'";
                             break;
                         case "Fecha_hasta_":
+                        case "HASTA_":
                             Fecha_hasta_ = "'" + NNDateTime(kvp.Value).Date.ToString("s") + "'";
                             break;
                         case "uninegs":

@@ -9,7 +9,7 @@ using BE_Queries;
 /// <summary>
 /// One business unit record, kept as a single-row table keyed by NUMERO_.
 /// </summary>
-public class UNIDADNEGOCIO : Tabla
+public partial class UNIDADNEGOCIO : Tabla
 {
     public Int16 NUMERO_ { get; set; }
     public String NOMBRE_ { get; set; }

@@ -132,7 +132,7 @@ namespace BE_Stock
 
             return dtStr;
         }
-        public DataTable ConsultarComposicion(string codArt, int listaPrecios = 0, string strWhere = "", decimal can = 1M)
+        public DataTable ConsultarComposicion(string codArt = "", int listaPrecios = 0, string strWhere = "", decimal can = 1M)
         {
             try
             {

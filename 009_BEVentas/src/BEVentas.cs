@@ -18,7 +18,10 @@ namespace BE_Ventas
             ASISTIDO_POR_MEDICO = 5,
             POSPUESTO_POR_MEDICO = 6,
             CANCELADO_POR_SECRETARIA = 7,
-            FINALIZADO_POR_OTROS = 8
+            FINALIZADO_POR_OTROS = 8,
+            // The totem's screen lists the visits waiting to be called and those already called in.
+            Esperando = INICIAL_POR_TOTEM,
+            Atendido = ADMITIDO_POR_SECRETARIA
         }
 
         public BEVentas(SylaVel.Entorno valEN)

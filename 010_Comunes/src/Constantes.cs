@@ -139,5 +139,11 @@ namespace Comunes
         public const string PUNTO_COMA = ";";
         public const string COMILLA_SIMPLE = "'";
         public const string SIGNO_PESO = "$";
+
+        /// <summary>States of the information line of a desktop form's status bar.</summary>
+        public enum Estados_Informacion
+        {
+            _0_msg_Info = 0
+        }
     }
 }

@@ -292,7 +292,7 @@ Public Class FrmABMExportacionesArchivos
             With Me.BTSalir
                 .PH = Ent.PH
                 .Items.Clear()
-                .Items.Add(BTSALIR, MENSAJE_BOTON_SALIRSINGRABAR, BaseForms.TiposDeControl.Buttom, 0, True, Nothing, Nothing, Nothing, Nothing, False, 0, 0, String.Empty, True, String.Empty, Nothing)
+                .Items.Add(BT_SALIR, MENSAJE_BOTON_SALIRSINGRABAR, BaseForms.TiposDeControl.Buttom, 0, True, Nothing, Nothing, Nothing, Nothing, False, 0, 0, String.Empty, True, String.Empty, Nothing)
                 .ReCrearControles()
             End With
             With Me.BTAceptar

@@ -146,7 +146,7 @@ Public Class FrmABMobj
                     bh = Sis.GetBusHelperCuentas(NNInt16(TipoCuenta), fil, False)
                 End If
             Case "ARTI_DAT"
-                bh = Sis.GetBusHelperArt()
+                bh = Sis.GetBusHelperArt(False)
             Case "PLANCTAS"
                 bh = Sis.GetBusHelperPlanCuentas
             Case Else
@@ -241,13 +241,13 @@ Public Class FrmABMobj
                 For Each col As DataColumn In Tbl.PrimaryKey
                     Dim valor As Object
                     If col.DataType Is Type.GetType("System.DateTime") Then
-                        valor = CallByName(Tbl, col.ColumnName & ".Valor", CallType.Get)
+                        valor = Interaction.CallByName(Tbl, col.ColumnName, CallType.Get)
                     Else
-                        valor = NNInt32(CallByName(Tbl, col.ColumnName & ".Valor", CallType.Get)) + 1
+                        valor = NNInt32(Interaction.CallByName(Tbl, col.ColumnName, CallType.Get)) + 1
                     End If
                     Dim nuevo As Object = InputBox("Ingrese el nuevo valor de " & col.Caption, "Duplicar registro", valor.ToString)
                     If nuevo.ToString = "" Then Exit Sub
-                    CallByName(Tbl, col.ColumnName & ".Valor", CallType.Set, nuevo)
+                    Interaction.CallByName(Tbl, col.ColumnName, CallType.Set, nuevo)
                 Next
                 ' The use-case code is the action prefix plus UseCase from its 4th character, cut
                 ' to 10 characters. For example, "ABC12345" gives "US50712345". The prefix is 507
@@ -259,14 +259,14 @@ Public Class FrmABMobj
                 End If
                 Log.OBSERV_ = "Tabla:" & Tbl.TableName & " " & vbCrLf & LogDatosNuevos
                 ' The duplicate is saved on the UI thread, not through the worker.
-                Tbl.Agregar(, "", Log)
+                Tbl.Agregar(False, "", Log)
                 Consultar()
 
         End Select
     End Sub
     Private Sub BTGeneral_HizoClick(ByVal d As DataItem) Handles BTGeneral.HizoClick
         Select Case d.Nombre
-            Case "BTACEPTAR"
+            Case "Aceptar"
                 If DP.HayErrores Then Exit Sub
                 Dim dr As DataRow = DP.items.GetRow
                 AplicarFiltroCampoAlRow(dr)
@@ -352,14 +352,14 @@ Public Class FrmABMobj
                 Sis2.ConsultarConFiltros(Tbl, Filtros)
 
             Case TiposDeABM.AltaEnEdicion
-                Tbl.Agregar(, strErr, Log)
+                Tbl.Agregar(False, strErr, Log)
                 ' Any change to USUARIOS resets Ent.PH.
                 If Tbl.TableName = "USUARIOS" Then Ent.PH.Reset()
             Case TiposDeABM.SoloEdicion
-                Tbl.Modificar(, strErr, Log)
+                Tbl.Modificar("", strErr, Log)
                 If Tbl.TableName = "USUARIOS" Then Ent.PH.Reset()
             Case TiposDeABM.SoloBaja
-                Tbl.Eliminar(, , strErr, Log)
+                Tbl.Eliminar("", False, strErr, Log)
                 If Tbl.TableName = "USUARIOS" Then Ent.PH.Reset()
         End Select
     End Sub
@@ -379,9 +379,9 @@ Public Class FrmABMobj
                 For Each col As DataColumn In Tbl.PrimaryKey
                     Dim Hits As Object
                     If col.DataType Is Type.GetType("System.DateTime") Then
-                        Hits = CallByName(Tbl, col.ColumnName & ".Valor", CallType.Get)
+                        Hits = Interaction.CallByName(Tbl, col.ColumnName, CallType.Get)
                     Else
-                        Hits = NNInt32(CallByName(Tbl, col.ColumnName & ".Valor", CallType.Get))
+                        Hits = NNInt32(Interaction.CallByName(Tbl, col.ColumnName, CallType.Get))
                     End If
                     UseCaseLastPK = NNString(Hits)
                     Exit For
@@ -396,7 +396,7 @@ Public Class FrmABMobj
                 DG.SetearGrilla()
 
                 DG.Pie = "Cantidad: " & Tbl.dt.Rows.Count.ToString
-                Dim ch As String = NNString(CallByName(Tbl, CampoPK & ".Valor", CallType.Get))
+                Dim ch As String = NNString(Interaction.CallByName(Tbl, CampoPK, CallType.Get))
                 ' An empty or "0" key means there is no current record to reselect.
                 If ch <> "" And ch <> "0" Then DG.Buscar(ch, CampoPK)
                 ' Buscar is applied once, after the first load, and then cleared.
@@ -473,7 +473,7 @@ Public Class FrmABMobj
         logImg.PKTEXT_ = NNString(DG.FilaSeleccionada(CampoPK))
         logImg.OBSERV_ = "Modi:" & Tbl.TableName & " Img:" & numeroImagen & " (ant:" & actual & ")"
         strErr = ""
-        If Tbl.Modificar(, strErr, logImg) Then
+        If Tbl.Modificar("", strErr, logImg) Then
             MsgBox("Imagen asociada correctamente.", MsgBoxStyle.Information)
             Consultar()
         Else

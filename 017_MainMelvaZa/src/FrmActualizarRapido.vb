@@ -825,7 +825,7 @@ Public Class FrmActualizarRapido
         If listaPrecios <> 0 Then
             Dim itemLista As DataItem = FP.Items("ListaPre")
             itemLista.Valor(False) = listaPrecios
-            DP_BuscadorPresionaEnter(itemLista)
+            FP_BuscadorPresionaEnter(itemLista)
 
             With StockHelper.ListaPre
                 .NUMERO_ = listaPrecios
@@ -1141,7 +1141,7 @@ Public Class FrmActualizarRapido
             Dim fPVtaBonif As Decimal = 0
             Dim fMontoIvaVta As Decimal = 0
             Dim fPrecNeto As Decimal = 0
-            Dim fTotalPrecio As Decimal = 0
+            Dim fTotalPrecio As Decimal = 0, impInt As Decimal = 0, totIIn As Decimal = 0, cosRea As Decimal = 0
             If bloqArt Then
                 fPrecNeto = FuncionesComunes.NNDecimal(r.Cells(celdaInfOrigen).Value)
                 fTotalPrecio = FuncionesComunes.NNDecimal(r.Cells("PreVtaF").Value)
@@ -1172,18 +1172,18 @@ Public Class FrmActualizarRapido
 
                     If celdaEditada = celdaInfOrigen Then
                         fPrecNeto = FuncionesComunes.NNDecimal(r.Cells(celdaInfOrigen).Value)
-                        StockHelper.CalcularPrecios(porUti, fPNFinal, fPVtaFinal, iva, fPrecBonif, fMontoIva, fPVtaBonif, fMontoIvaVta, fPrecNeto, montoiva, , , fTotalPrecio, , False, True)
+                        StockHelper.CalcularPrecios(porUti, fPNFinal, fPVtaFinal, iva, fPrecBonif, fMontoIva, fPVtaBonif, fMontoIvaVta, fPrecNeto, montoiva, impInt, totIIn, fTotalPrecio, cosRea, False, True)
                     Else
                         fTotalPrecio = FuncionesComunes.NNDecimal(r.Cells("PreVtaF").Value)
-                        StockHelper.CalcularPrecios(porUti, fPNFinal, fPVtaFinal, iva, fPrecBonif, fMontoIva, fPVtaBonif, fMontoIvaVta, fPrecNeto, montoiva, , , fTotalPrecio, , False, False, True)
+                        StockHelper.CalcularPrecios(porUti, fPNFinal, fPVtaFinal, iva, fPrecBonif, fMontoIva, fPVtaBonif, fMontoIvaVta, fPrecNeto, montoiva, impInt, totIIn, fTotalPrecio, cosRea, False, False, True)
                     End If
                 ElseIf celdaEditada = celdaSupDestinoBase Then
                     fPrecNeto = FuncionesComunes.NNDecimal(r.Cells(celdaInfOrigen).Value)
-                    StockHelper.CalcularPrecios(porUti, fPNFinal, fPVtaFinal, iva, fPrecBonif, fMontoIva, fPVtaBonif, fMontoIvaVta, fPrecNeto, montoiva, , , fTotalPrecio, , True, True)
+                    StockHelper.CalcularPrecios(porUti, fPNFinal, fPVtaFinal, iva, fPrecBonif, fMontoIva, fPVtaBonif, fMontoIvaVta, fPrecNeto, montoiva, impInt, totIIn, fTotalPrecio, cosRea, True, True)
                     r.Cells(celdaSupDestino).Value = FuncionesComunes.NNString(fPVtaBonif).Replace(".", ",")
                     r.Cells("BonifVtaAdic").Value = String.Empty
                 Else
-                    StockHelper.CalcularPrecios(porUti, fPNFinal, fPVtaFinal, iva, fPrecBonif, fMontoIva, fPVtaBonif, fMontoIvaVta, fPrecNeto, montoiva, , , fTotalPrecio)
+                    StockHelper.CalcularPrecios(porUti, fPNFinal, fPVtaFinal, iva, fPrecBonif, fMontoIva, fPVtaBonif, fMontoIvaVta, fPrecNeto, montoiva, impInt, totIIn, fTotalPrecio, cosRea)
                 End If
             End If
             ' Base price cells are rounded to 2 decimals and the other price cells to 4.

@@ -35,11 +35,11 @@ Partial Public Class FrmArticulos
                         (StockHelper.Art.IVA_ <> DPPrecios.items(eDatosArt.IVA).ValDecimal)
                     Dim TipoExceptuado As Boolean = False
                     'Tipo Excepcion
-                    If Trim(BLOQTIPPRO) <> BaseForms.Comunes.Constantes.nulo Then
+                    If Trim(BLOQTIPPRO) <> Constantes.nulo Then
                         ' The first listed type that equals the item's type exempts it. It also
                         ' clears the pending edit, so no password is asked.
                         For Each Tipo As String In Split(BLOQTIPPRO, Constantes.separador, , vbTextCompare)
-                            If StockHelper.Art.TIPPRO_ = Tipo.NNInt32 Then
+                            If StockHelper.Art.TIPPRO_ = NNInt32(Tipo) Then
                                 BLOQMODI = False
                                 TipoExceptuado = True
                                 Exit For
@@ -64,13 +64,13 @@ Partial Public Class FrmArticulos
                             Frm.Mostrar()
                             If Frm.DialogResult <> Windows.Forms.DialogResult.OK Then
                                 FrmBase.MsgBox("No se ha ingresado un código habilitador, no se podrá modificar" & BLOQDESDE & " a " & BLOQHASTA & ".", MsgBoxStyle.Critical, Constantes.sistema, Application.ProductName)
-                                btAceptar.Items(e.selec).Control.PerformClick()
+                                CType(btAceptar.Items(e.selec).Control, Button).PerformClick()
                             Else
                                 ClaveOK = True
                             End If
                         Else
                             FrmBase.MsgBox("El código se encuentra dentro del rango protegido " & BLOQDESDE & " a " & BLOQHASTA & "." & vbCrLf & "Este rango no es modificable.", MsgBoxStyle.Information, Constantes.sistema, Application.ProductName)
-                            btAceptar.Items(e.selec).Control.PerformClick()
+                            CType(btAceptar.Items(e.selec).Control, Button).PerformClick()
                         End If
                     End If
                 End If
@@ -88,7 +88,7 @@ Partial Public Class FrmArticulos
         ' With no item row, or when the item is not a kit, the selectors reset to 1 and 10 and
         ' both totals show 0.
         If filaArt IsNot Nothing And EsComp Then
-            Dim TC As Short = filaArt(eDatosArt.FixOBkTCP).NNInt16
+            Dim TC As Short = NNInt16(filaArt(eDatosArt.FixOBkTCP))
             If dtComp.Rows.Count > 0 Then
                 CargarListPreComposicion(CStr(dtComp.Rows(0).Item(eComposiciones.CODCMP)))
             End If
@@ -208,7 +208,7 @@ Partial Public Class FrmArticulos
             If porDeposito Then
                 If DGStock.FilaSeleccionada IsNot Nothing Then
                     ' With no selected depot row, the query opens filtered by item only.
-                    frm.deposito_ = DGStock.FilaSeleccionada.Item(eDGDepositos.DEPOS).NNInt32
+                    frm.deposito_ = NNInt32(DGStock.FilaSeleccionada.Item(eDGDepositos.DEPOS))
                 End If
             End If
             frm.Show()

@@ -272,7 +272,7 @@ Public Class FrmCajasDet
                         ' code.
                         Dim row = tabla.Rows(0)
                         Dim Uc = ""
-                        If NNInt16(row(NameOf(COMPROBANTES.TIPOOPER_))) = 0 Then
+                        If NNInt16(row(NameOf(SylaVel.COMPROBANTES.TIPOOPER_))) = 0 Then
                             Uc = Sis.GetUseCase(eTablas.ComproCtaCte, , , , "NCO" & ComproREC)
                         Else
                             Uc = Sis.GetUseCase(eTablas.ComproCtaCte, , , , "NCO" & ComproREP)

@@ -6,7 +6,7 @@ Public Class FrmCambiarClave
     Dim Parametros As SylaVel.ParametrosHelper
 
     Protected Friend Sub FrmCambiarClave_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        ' UsuariosHelper is created here and the Guardar handler depends on it.
+        ' UsuariosHelper is created here and the Aceptar handler depends on it.
         Sis = New SylaVel.Sistema(Ent)
         UsuariosHelper = New SylaVel.BEUsuarios(Ent)
         Parametros = New SylaVel.ParametrosHelper(Ent)
@@ -30,11 +30,11 @@ Public Class FrmCambiarClave
     End Sub
 
     ''' <summary>
-    ''' Only Guardar and Cancelar are handled; any other button name does nothing.
+    ''' Only Aceptar and Cancelar are handled; any other button name does nothing.
     ''' </summary>
     Protected Friend Sub BT_HizoClick(d As BaseForms.DataItem) Handles BT.HizoClick
         Select Case d.Nombre
-            Case "Guardar"
+            Case "Aceptar"
                 Try
                     ' The current password is checked first, so a wrong one is reported alone and
                     ' the new-password checks never run. After it come the non-empty check and
@@ -45,7 +45,7 @@ Public Class FrmCambiarClave
                             'distinta de vacio
                             If DPUsuario.items("CLAVE_NUEVA_").ValString = DPUsuario.items("CONFIRMAR_CLAVE_").ValString Then
                                 'coincide
-                                Ent.Usuario.URL_ = Comunes.EncriptadorWS.EncriptarCadena(DPUsuario.items("CLAVE_NUEVA_").ValString)
+                                Ent.Usuario.CLAVE_ = Comunes.EncriptadorWS.EncriptarCadena(DPUsuario.items("CLAVE_NUEVA_").ValString)
                                 ' The form closes only when Modificar succeeds. On failure it
                                 ' stays open with the fields as entered, so the user can retry.
                                 If Ent.Usuario.Modificar = False Then

@@ -183,7 +183,7 @@ Public Class FrmCanjeCheques
         Worker.ReportProgress(0, CONSULTANDO)
 
         Select Case e.Argument.ToString
-            Case CONSULTAR
+            Case Proceso.CONSULTAR
                 dtEfectivo = TesoreriaHelper.ConsultarCtasCajas(0, nroTurnoDest, Ent.FechaServer)
                 dtCheques = TesoreriaHelper.ConsultarChequesTerceros(0, FuncionesComunes.EEstadosCheques.Cartera)
                 dtTransfe = TesoreriaHelper.ConsultarTransferencias(0)
@@ -203,7 +203,7 @@ Public Class FrmCanjeCheques
         Try
 
             Select Case CurrentAsyncProcess
-                Case CONSULTAR
+                Case Proceso.CONSULTAR
                     With DGEfectivo
                         .DSource = dtEfectivo
                         .SetearGrilla()
@@ -435,7 +435,7 @@ Public Class FrmCanjeCheques
         ' If the worker is busy, the query is dropped without notice, even though the grids were
         ' already cleared above.
         If Not BW1.IsBusy Then
-            BW1.RunWorkerAsync(CONSULTAR)
+            BW1.RunWorkerAsync(Proceso.CONSULTAR)
         End If
     End Sub
     Private Sub CalcularMonto()

@@ -89,7 +89,7 @@ Partial Class FrmConexion
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(447, 259)
-        Me.Estado_Info = Nothing
+        Me.Estado_Info = ""
         Me.Name = "FrmConexion"
         Me.Text = "Configurar Conexión"
         CType(Me.Panel1, System.ComponentModel.ISupportInitialize).EndInit()

@@ -20,7 +20,7 @@ Public Class FrmConexion
             .items.Add("user", "Usuario", TiposDeControl.Txt, 0, False, Nothing, Nothing, Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .items.Add("pass", "Contraseña", TiposDeControl.Password, 0, False, Nothing, Nothing, Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .items.Add("engine", "Motor", TiposDeControl.ComboStrings, 0, False, Nothing, Nothing, Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
-            .items.Add("ForzarDNS", "ForzarDNS", TiposDeControl.Combo, 0, False, Nothing, Type.GetType("System.Boolean"), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
+            .items.Add("ForzarDNS", "ForzarDNS", TiposDeControl.CheckBox, 0, False, Nothing, Type.GetType("System.Boolean"), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
 
             .ReCrearControles()
 
@@ -114,7 +114,7 @@ Public Class FrmConexion
                     BaseForms.FrmBase.MsgBox("Revise los datos.", MsgBoxStyle.Exclamation, "Atencion", "Conexion", "", 0, False)
                 End Try
 
-            Case "aceptar"
+            Case "Aceptar"
                 ' With field errors nothing is written and the form stays open.
                 If DP.HayErrores Then Exit Select
 
@@ -140,7 +140,7 @@ Public Class FrmConexion
                 Me.DialogResult = DialogResult.OK
                 Me.Close()
             ' Closes without writing anything.
-            Case "cancel"
+            Case "Cancelar"
                 Me.Close()
         End Select
 

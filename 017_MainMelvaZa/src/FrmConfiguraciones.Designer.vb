@@ -211,7 +211,7 @@ Partial Class FrmConfiguraciones
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1008, 689)
-        Me.Estado_Info = Nothing
+        Me.Estado_Info = ""
         Me.Name = "FrmConfiguraciones"
         Me.StateCommon.Header.Content.LongText.Font = New System.Drawing.Font("Verdana", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.StateCommon.Header.Content.ShortText.Font = New System.Drawing.Font("Verdana", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

@@ -10,7 +10,7 @@ Imports MailUtils
 Public Class FrmConsultaCAEA
     Inherits BaseForms.FrmBase
     Private Sis As SylaVel.Sistema
-    Private ARCA As Cae
+    Private ARCA As BE_Comprobantes.Cae
     Private CCon As BE_Comprobantes.BEComproCon
     Private filtros As Dictionary(Of String, Object)
 

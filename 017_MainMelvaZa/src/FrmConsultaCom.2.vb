@@ -73,7 +73,7 @@ Partial Public Class FrmConsultaCom
                 Case Generales.CUENTA
                     bh = Sis.GetBusHelperCuentas(FiltroCta)
                 Case Generales.TXTARTICULO
-                    bh = Sis.GetBusHelperArt()
+                    bh = Sis.GetBusHelperArt(False)
                 Case "Deposito"
                     bh = Sis.GetBuscadorHelperXTabla(BE_Stock.Tablas.DEPOSITOS, Generales.CODIGO, Nothing, Generales.GENERICO, 500)
                 Case Generales.COMBOPROVEEDORES

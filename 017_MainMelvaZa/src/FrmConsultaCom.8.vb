@@ -71,7 +71,7 @@ Partial Public Class FrmConsultaCom
        Ent.UH.TienePermiso(ucALTA) OrElse
        Ent.UH.TienePermiso(ucMODI) Then
 
-                Compro = New BE_Ventas.COMPROBANTES(Me.Ent)
+                Compro = New SylaVel.COMPROBANTES(Me.Ent)
                 Compro.CODIGO_ = NNString(Fila(e_tipo))
                 Compro.Validar()
 

@@ -70,7 +70,7 @@ Partial Public Class FrmConsultaCom
     Private tot_registros, tot_paginas As Int32
 	Dim Sis As SylaVel.Sistema
 	Dim ComproHelper As BE_Comprobantes.BEComprobantes
-	Dim Compro As BE_Comprobantes.COMPROBANTES
+	Dim Compro As SylaVel.COMPROBANTES
 	Dim Logs As LOGS
 	Dim CCon As BE_Comprobantes.BEComproCon
 	Dim CNoCon As BE_Comprobantes.BEComproNoCon

@@ -436,7 +436,7 @@ Public Class FrmConsultaMovimientosStock
             .Add(tD.CODIGO, cimARTICULO1, 9, "", Nothing)
 
             .Add(tC.COMPROBANTE, cCOMPROBANTE, 7, "", Nothing)
-            Dim cdetalle = .Add(tC.TIPODEARTICULO, cDETALLE, 0, "", Nothing)
+            Dim cdetalle = .Add(tC.TIPODEARTICULO, FrmConsultaMovimientosStock.cDETALLE, 0, "", Nothing)
             .Add(tC.TIPODECOMPROBANTES, cimTCOMPRO, 8, "", Nothing)
 
             Dim citconcepto = .Add(tC.DENOMINACION, tC.NRO, 0, "", Nothing)

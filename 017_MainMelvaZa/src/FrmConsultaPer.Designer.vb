@@ -1,6 +1,6 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FrmConsultaPer
-    Inherits MainMelvaZa.FrmBaseConsultas
+    Inherits BaseForms.FrmBaseConsultas
 
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> _

@@ -11,9 +11,9 @@ Public Class FrmConsultaRet
     Public Expor_Iva As Boolean
     Public NumExp As Integer
 
-    Private Cuenta As BE_Cuentas.CUENTAS
-    Private TipCom As BE_Ventas.TIPOCOM
-    Private Compro As BE_Comprobantes.COMPROBANTES
+    Private Cuenta As SylaVel.CUENTAS
+    Private TipCom As SylaVel.TIPOCOM
+    Private Compro As SylaVel.COMPROBANTES
     Private Sis As SylaVel.Sistema
     Private ContabilidadHelper As BE_Contabilidad.BEContabilidad
 
@@ -32,10 +32,10 @@ Public Class FrmConsultaRet
     Private Sub FrmConsultaRet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Sis = New Sistema(Ent)
-        ContabilidadHelper = New BEContabilidad(Ent)
-        Cuenta = New BE_Cuentas.CUENTAS(Ent)
-        TipCom = New BE_Ventas.TIPOCOM(Ent)
-        Compro = New BE_Comprobantes.COMPROBANTES(Ent)
+        ContabilidadHelper = New BE_Contabilidad.BEContabilidad(Ent)
+        Cuenta = New SylaVel.CUENTAS(Ent)
+        TipCom = New SylaVel.TIPOCOM(Ent)
+        Compro = New SylaVel.COMPROBANTES(Ent)
 
         ConfigurarControles()
     End Sub
@@ -51,7 +51,7 @@ Public Class FrmConsultaRet
         Try
             Select Case d.Nombre
                 Case NCta
-                    bh = Sis.GetBusHelperCuentas()
+                    bh = Sis.GetBusHelperCuentas(0)
             End Select
         Catch ex As Exception
             Excepciones.ProcesarExcepciones(ex, NUACO, NUACO, Nothing)
@@ -139,7 +139,7 @@ Public Class FrmConsultaRet
                                 If myIntegracion.SeImprime And myIntegracion.EsFiscal = False Then
                                     If Not myIntegracion.Reporte = NUACO Then
 
-                                        Dim rep As New IntelliReport()
+                                        Dim rep As New BaseForms.IntelliReport()
                                         ' For accounting vouchers, the file, mail recipients and
                                         ' number come from a second instance loaded by book
                                         ' number. Numero is set here so that NroComMostrar in the

@@ -14,7 +14,7 @@ Public Class FrmCorteHistorico
     Private EntOrigen As SylaVel.Entorno
     Private EntDestin_His As SylaVel.Entorno
     Private EntDestin_Prod As SylaVel.Entorno
-    Private MH As BE_Cuentas.MigracionHelper
+    Private MH As SylaVel.MigracionHelper
 
     Private ReadOnly dsDestin As DataSet
     Private HayOrigenValido As Boolean = False
@@ -27,7 +27,7 @@ Public Class FrmCorteHistorico
         MyBase.New()
         InitializeComponent()
 
-        MH = New BE_Cuentas.MigracionHelper
+        MH = New SylaVel.MigracionHelper
 
         CheckForIllegalCrossThreadCalls = False
 

@@ -252,7 +252,7 @@ Partial Class FrmCubos
         'FrmCubos
         '
         Me.ClientSize = New System.Drawing.Size(1008, 689)
-        Me.Estado_Info = Nothing
+        Me.Estado_Info = ""
         Me.Name = "FrmCubos"
         Me.StateCommon.Header.Content.LongText.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.StateCommon.Header.Content.ShortText.Font = New System.Drawing.Font("Microsoft Sans Serif", 11.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))

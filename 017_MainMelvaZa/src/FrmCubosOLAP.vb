@@ -584,7 +584,7 @@ Public Class FrmCubosOLAP
         'Modificamos mediante dialogo
         DetCub.NOMBRE_ = NombreDiseño
         DetCub.DISENO_ = ms.ToArray()
-        If Not DetCub.Modificar(, msg) _
+        If Not DetCub.Modificar("", msg) _
         Then
           MsgBox(Msg1_No_Modifico_Diseño & msg, MsgBoxStyle.Information, AT_Informacion)
           Return
@@ -633,10 +633,10 @@ Public Class FrmCubosOLAP
         uc.PARAME_ = OLAPV__ & DetCub.NUMERO_
         If Existe _
         Then
-          If Not uc.Modificar(, msg) _
+          If Not uc.Modificar("", msg) _
           Then MsgBox(Msg1_No_Modifico_UseCase & msg, MsgBoxStyle.Information, AT_Informacion)
         Else
-          If Not uc.Agregar(, msg) _
+          If Not uc.Agregar(False, msg) _
           Then MsgBox(Msg1_No_Modifico_UseCase & msg, MsgBoxStyle.Information, AT_Informacion)
         End If
       End If
@@ -680,7 +680,7 @@ Public Class FrmCubosOLAP
           }
           uc.Validar()
           uc.Eliminar()
-          If Not DetCub.Eliminar(, , msg) _
+          If Not DetCub.Eliminar("", False, msg) _
           Then MsgBox(Msg1_No_Elimino_Diseño & msg, MsgBoxStyle.Information, AT_Informacion)
           ' The form is closed even when deleting the view fails.
           BTSalir_HizoClick(BTSalir.Items(CL_btSalir))

@@ -682,7 +682,7 @@ Public Class FrmFacMasiva
 
                             If res = 6 And ComproHelper.Reporte <> Environment.Strings.Empty Then
 
-                                Dim IntelliReporte As New IntelliReport With {.PH = Ent.PH}
+                                Dim IntelliReporte As New BaseForms.IntelliReport With {.PH = Ent.PH}
 
                                 IntelliReporte.Rep.LoadFromString(ComproHelper.Reporte)
 
@@ -802,7 +802,7 @@ Public Class FrmFacMasiva
 
                             If res = 6 And ComproHelper.Reporte <> Environment.Strings.Empty Then
 
-                                Dim IntelliReporte As New IntelliReport With {.PH = Ent.PH}
+                                Dim IntelliReporte As New BaseForms.IntelliReport With {.PH = Ent.PH}
 
                                 IntelliReporte.Rep.LoadFromString(ComproHelper.Reporte)
 

@@ -61,7 +61,7 @@ Public Class FrmGuias
             .PH = Ent.PH
             .Items.Add(CamposGUIAS.NUMERO_, "Número", 15)
             .Items.Add(CamposGUIAS.DESCRI_, "Mercadería", 65)
-            .ReCrearControles()
+            .SetearGrilla()
         End With
 
         With DP

@@ -1339,10 +1339,10 @@ Public Class FrmImagen
     ''' </summary>
     Private Sub LimpiarControles()
         With Me.DP
-            .items(Chr(78) & Chr(85) & Chr(77) & Chr(69) & Chr(82) & Chr(79)).set_Valor(False, String.Empty)
-            .items(Chr(84) & Chr(97) & Chr(109) & Chr(97) & Chr(195) & Chr(177) & Chr(111)).set_Valor(False, String.Empty)
-            .items(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69)).set_Valor(False, String.Empty)
-            .items(Chr(80) & Chr(65) & Chr(84) & Chr(79) & Chr(82) & Chr(73)).set_Valor(False, String.Empty)
+            .items(Chr(78) & Chr(85) & Chr(77) & Chr(69) & Chr(82) & Chr(79)).Valor(False) = String.Empty
+            .items(Chr(84) & Chr(97) & Chr(109) & Chr(97) & Chr(195) & Chr(177) & Chr(111)).Valor(False) = String.Empty
+            .items(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69)).Valor(False) = String.Empty
+            .items(Chr(80) & Chr(65) & Chr(84) & Chr(79) & Chr(82) & Chr(73)).Valor(False) = String.Empty
 
         End With
 
@@ -1425,12 +1425,12 @@ Public Class FrmImagen
 
 
             With Me.DP
-                .items(Chr(78) & Chr(85) & Chr(77) & Chr(69) & Chr(82) & Chr(79)).set_Valor(False, num)
+                .items(Chr(78) & Chr(85) & Chr(77) & Chr(69) & Chr(82) & Chr(79)).Valor(False) = num
                 .items(Chr(67) & Chr(71) & Chr(73) & Chr(77) & Chr(80) & Chr(79)).Control.Enabled = False
-                .items(Chr(67) & Chr(71) & Chr(73) & Chr(77) & Chr(80) & Chr(79)).set_Valor(True, NNInt32(dr(Chr(84) & Chr(105) & Chr(112) & Chr(111))))
-                .items(Chr(80) & Chr(65) & Chr(84) & Chr(79) & Chr(82) & Chr(73)).set_Valor(False, NNString(dr(Chr(80) & Chr(65) & Chr(84) & Chr(79) & Chr(82) & Chr(73))))
+                .items(Chr(67) & Chr(71) & Chr(73) & Chr(77) & Chr(80) & Chr(79)).Valor(True) = NNInt32(dr(Chr(84) & Chr(105) & Chr(112) & Chr(111)))
+                .items(Chr(80) & Chr(65) & Chr(84) & Chr(79) & Chr(82) & Chr(73)).Valor(False) = NNString(dr(Chr(80) & Chr(65) & Chr(84) & Chr(79) & Chr(82) & Chr(73)))
 
-                .items(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69)).set_Valor(False, NNString(dr(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69))))
+                .items(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69)).Valor(False) = NNString(dr(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69)))
 
                 Me.img = New IMAGENES(Ent) With {.NUMERO_ = num}
 
@@ -1443,7 +1443,7 @@ Public Class FrmImagen
 
                         ' Size shown in KiB, rounded to even. 153,600 bytes shows 150, 1,536 bytes
                         ' (1.5) shows 2, and 2,560 bytes (2.5) shows 2.
-                        .items(Chr(84) & Chr(97) & Chr(109) & Chr(97) & Chr(195) & Chr(177) & Chr(111)).set_Valor(False, Math.Round(mStream.Length / 1024, 0))
+                        .items(Chr(84) & Chr(97) & Chr(109) & Chr(97) & Chr(195) & Chr(177) & Chr(111)).Valor(False) = Math.Round(mStream.Length / 1024, 0)
                         foto = Image.FromStream(mStream)
                         PB.Image = foto
 
@@ -1493,7 +1493,7 @@ Public Class FrmImagen
         ' item is never enabled for typing, so only code fills it.
         Dim esModificacion As Boolean = (DP.items(Chr(78) & Chr(85) & Chr(77) & Chr(69) & Chr(82) & Chr(79)).ValString <> String.Empty)
 
-        Me.img.NUMERO_ = NNInt32(DP.items(Chr(78) & Chr(85) & Chr(77) & Chr(69) & Chr(82) & Chr(79)).get_Valor(False))
+        Me.img.NUMERO_ = NNInt32(DP.items(Chr(78) & Chr(85) & Chr(77) & Chr(69) & Chr(82) & Chr(79)).Valor(False))
         Me.img.NOMBRE_ = DP.items(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69)).ValString
         Me.img.TIPO_ = DP.items(Chr(67) & Chr(71) & Chr(73) & Chr(77) & Chr(80) & Chr(79)).ValInt16
         Me.img.PATORI_ = DP.items(Chr(80) & Chr(65) & Chr(84) & Chr(79) & Chr(82) & Chr(73)).ValString
@@ -1698,10 +1698,10 @@ Public Class FrmImagen
                         .items(Chr(67) & Chr(71) & Chr(73) & Chr(77) & Chr(80) & Chr(79)).Control.Enabled = False
                         ' The type is always forced to 3 here, as in the bulk import. The combo is
                         ' disabled so the user cannot change it.
-                        .items(Chr(67) & Chr(71) & Chr(73) & Chr(77) & Chr(80) & Chr(79)).set_Valor(True, 3)
-                        .items(Chr(80) & Chr(65) & Chr(84) & Chr(79) & Chr(82) & Chr(73)).set_Valor(False, openFileDialog.FileName)
-                        .items(Chr(84) & Chr(97) & Chr(109) & Chr(97) & Chr(195) & Chr(177) & Chr(111)).set_Valor(False, Math.Round(mStream.Length / 1024, 0))
-                        .items(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69)).set_Valor(False, nombArtFoto)
+                        .items(Chr(67) & Chr(71) & Chr(73) & Chr(77) & Chr(80) & Chr(79)).Valor(True) = 3
+                        .items(Chr(80) & Chr(65) & Chr(84) & Chr(79) & Chr(82) & Chr(73)).Valor(False) = openFileDialog.FileName
+                        .items(Chr(84) & Chr(97) & Chr(109) & Chr(97) & Chr(195) & Chr(177) & Chr(111)).Valor(False) = Math.Round(mStream.Length / 1024, 0)
+                        .items(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69)).Valor(False) = nombArtFoto
 
                         ' An empty number means a new record (NUMERO_ 0). Otherwise the existing
                         ' number is kept, so re-picking during a modify updates the same record.
@@ -1709,7 +1709,7 @@ Public Class FrmImagen
                             Me.img.NUMERO_ = 0
 
                         Else
-                            Me.img.NUMERO_ = NNInt32(DP.items(Chr(78) & Chr(85) & Chr(77) & Chr(69) & Chr(82) & Chr(79)).get_Valor(False))
+                            Me.img.NUMERO_ = NNInt32(DP.items(Chr(78) & Chr(85) & Chr(77) & Chr(69) & Chr(82) & Chr(79)).Valor(False))
                         End If
 
                         Me.img.TIPO_ = 3

@@ -10,7 +10,7 @@ Partial Public Class FrmImportAsist
 #Region "Varicables y Propiedades"
 
     Private ImportHelper As BaseForms.BEImportaciones
-    Private imp As SylaVel.IMPORTACIONES
+    Private imp As IMPORTACIONES
     Private SoyMasivo As Boolean
     Dim dtImportaciones As DataTable
     Dim drDetalleSelec As DataRow
@@ -443,7 +443,7 @@ Partial Public Class FrmImportAsist
 
             Case MOSTRAR_DATOS
                 ConfigurarControles()
-                Dim impt As New SylaVel.IMPORTACIONES(Ent) With {.NUMERO_ = nroImportacion}
+                Dim impt As New IMPORTACIONES(Ent) With {.NUMERO_ = nroImportacion}
                 impt.Validar()
                 DPImportacion.items(NUMERO_IMP).Valor = impt.NUMERO_
                 DPImportacion.items(NOMBRE).Valor = impt.NOMBRE_

@@ -181,7 +181,7 @@ Public Class FrmIntelliChe
         Dim accion = e.Argument.ToString
         Select Case accion
             Case C_Leer
-                TipCheq.Consultar(dt, , , , False)
+                TipCheq.Consultar(dt, "", False, "", False, "")
             Case C_Modificar
                 dsReport = tesoHelper.GetReportDataCheqProp(TipCheq.NUMERO_, 1)
         End Select

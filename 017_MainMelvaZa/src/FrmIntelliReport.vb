@@ -12,7 +12,7 @@ Imports FastReport.Utils
 Public Class FrmIntelliReport
     Inherits FrmBase
 
-    Private IR As INTELLIREPORT
+    Private IR As SylaVel.INTELLIREPORT
     Private Exp As EXPORTACIONES
     Private det As DETEXPORTACIONES
     Private sal As SALIDAEXPORTACIONES
@@ -39,7 +39,7 @@ Public Class FrmIntelliReport
     ''' </summary>
     Private Sub FrmIntelliReport_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Sis = New Sistema(Ent)
-        IR = New INTELLIREPORT(Ent2)
+        IR = New SylaVel.INTELLIREPORT(Ent2)
         Exp = New EXPORTACIONES(Ent2)
         dt = New DataTable
         Try

@@ -426,14 +426,14 @@ Partial Public Class FrmMainSabio
                 .ReCrearControles()
                 .Estado = EstadosPanel.Arriba
                 ' Values are set only after ReCrearControles has built the controls.
-                .items(10).Valor = Ent.Usuario.LOGIN_
-                .items(20).Valor = Ent.Usuario.NOMBRE_
+                .items("10").Valor = Ent.Usuario.LOGIN_
+                .items("20").Valor = Ent.Usuario.NOMBRE_
                 ' Shows whether the user is root or normal, not the login type.
-                .items(30).Valor = IIf(Ent.Usuario.ESROOT_, Menu_Usuarios_Root, Menu_Usuarios_Normales).ToString
-                .items(40).Valor = Ent.Empresa.NOMBRE_
-                .items(50).Valor = Ent.Empresa.CUIT_
-                .items(60).Valor = Ent.Server
-                .items(70).Valor = Ent.Base
+                .items("30").Valor = IIf(Ent.Usuario.ESROOT_, Menu_Usuarios_Root, Menu_Usuarios_Normales).ToString
+                .items("40").Valor = Ent.Empresa.NOMBRE_
+                .items("50").Valor = Ent.Empresa.CUIT_
+                .items("60").Valor = Ent.Server
+                .items("70").Valor = Ent.Base
             End With
         Catch ex As Exception
             ' Errors are handed to ProcesarExcepciones and not rethrown, so the form keeps

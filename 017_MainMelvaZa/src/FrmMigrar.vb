@@ -9,7 +9,7 @@ Imports Krypton.Toolkit
 
 Imports Constantes = SylaVel.Constantes
 Imports BaseForms
-Imports BE_Cuentas.MigracionHelper
+Imports SylaVel.MigracionHelper
 
 Public Class FrmMigrar
     Inherits BaseForms.FrmBase
@@ -24,7 +24,7 @@ Public Class FrmMigrar
 
     Dim EntOrigen As Entorno
     Dim EntDestin As Entorno
-    Dim MH As BE_Cuentas.MigracionHelper
+    Dim MH As SylaVel.MigracionHelper
     Dim ReadOnly dsDestin As DataSet
     ''' <summary>
     ''' Read when Consultar runs, not when Ejecutar is pressed. Changing the checkbox afterwards has
@@ -36,7 +36,7 @@ Public Class FrmMigrar
         InitializeComponent()
 
         ' Agregue cualquier inicialización después de la llamada a InitializeComponent().
-        MH = New BE_Cuentas.MigracionHelper()
+        MH = New SylaVel.MigracionHelper()
         CheckForIllegalCrossThreadCalls = False
     End Sub
 

@@ -61,7 +61,7 @@ Public Class FrmNegociaciones1
         Try
             Select Case d.Nombre
                 Case Enumerados.FilterPanels.Negociaciones_Articulos
-                    bh = Sis.GetBusHelperArt
+                    bh = Sis.GetBusHelperArt(False)
             End Select
         Catch ex As Exception
             ProcesarExcepciones(ex, GNames_.nd, GNames_.nd, Nothing)

@@ -76,15 +76,15 @@ Partial Public Class FrmNoCon
                         If CabContraCom.EsVentas Or CabContraCom.EsCompras Then
                             Dim FAux As FrmVenCom = Nothing
                             Dim ComproNoConAux As BEComproCon
-                            Dim CaeAux As Cae
+                            Dim CaeAux As BE_Comprobantes.Cae
 
                             If ComproNoConHelper.ContraComproSilencioso = False Then
                                 FAux = New FrmVenCom
                                 ComproNoConAux = New BEComproCon(FAux.Ent)
-                                CaeAux = New Cae(FAux.Ent)
+                                CaeAux = New BE_Comprobantes.Cae(FAux.Ent)
                             Else
                                 ComproNoConAux = New BEComproCon(Ent2)
-                                CaeAux = New Cae(Ent2)
+                                CaeAux = New BE_Comprobantes.Cae(Ent2)
                             End If
 
                             ' The CAE helper and the voucher reference each other. This is set up

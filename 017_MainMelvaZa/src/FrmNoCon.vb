@@ -79,7 +79,7 @@ Partial Public Class FrmNoCon
     ' ya salio del control y ya se respondio el SIGO
     Dim plog As Dictionary(Of String, String)
     Dim strErr As String
-    Dim c As Integer
+    Dim c As CamposNoCon
     Dim cambiando_ As Boolean
 
     Dim NroAsi As Integer

@@ -81,9 +81,9 @@ Public Class FrmNovedades
                 Dim dt As New DataTable
                 Suc.Consultar(dt)
                 cbo.DataSource = dt
-                ' ValueMember makes ValInt16 on PTOVTA return the NUMERO of the chosen row.
-                cbo.ValueMember = "NUMERO"
-                cbo.DisplayMember = "DESCRI"
+                ' ValueMember makes ValInt16 on PTOVTA return the NUMERO_ of the chosen row.
+                cbo.ValueMember = "NUMERO_"
+                cbo.DisplayMember = "NOMBRE_"
         End Select
     End Sub
 
@@ -127,7 +127,7 @@ Public Class FrmNovedades
                             ' the values shown in the panel.
                             Log.OBSERV_ = "NOVEDAD ELIMINADA >> " & Nov.ACCION_ & " / " & Nov.DESCRI_ & " / " & Nov.PTOVTA_ & " / " & NNString(Nov.PARADO_)
 
-                            If Not Nov.Eliminar(, , M, Log) Then
+                            If Not Nov.Eliminar("", False, M, Log) Then
                                 MsgBox("No se pudo dar de Baja la Novedad de Personal. " & vbCrLf & M, MsgBoxStyle.Critical, NombreSistema)
                             Else
                                 MsgBox("Se ha Eliminado la Novedad de Personal de la base de datos.", MsgBoxStyle.Information, NombreSistema)
@@ -173,7 +173,7 @@ Public Class FrmNovedades
                     Log.CASOUS_ = "Agregando Novedad"
                     Log.OBSERV_ = "NOVEDAD AGREGADA >> " & Nov.ACCION_ & " / " & Nov.DESCRI_ & " / " & Nov.PTOVTA_ & " / " & NNString(Nov.PARADO_)
 
-                    If Not Nov.Agregar(, M, Log) Then
+                    If Not Nov.Agregar(False, M, Log) Then
                         MsgBox("No se pudo agregar la Novedad de Personal a la base de datos. " & vbCrLf & M, MsgBoxStyle.Critical, NombreSistema)
                         ' Returning here leaves the form in edit mode, so the entered values stay
                         ' available for another try.
@@ -186,7 +186,7 @@ Public Class FrmNovedades
                 ElseIf Estado = "Modificar" Then
                     Log.CASOUS_ = "Modificar Novedad"
                     Log.OBSERV_ = "NOVEDAD MODIFICADA >> " & Nov.ACCION_ & " / " & Nov.DESCRI_ & " / " & Nov.PTOVTA_ & " / " & NNString(Nov.PARADO_)
-                    If Not Nov.Modificar(, M, Log) Then
+                    If Not Nov.Modificar("", M, Log) Then
                         MsgBox("No se pudo modificar la Novedad de Personal a la base de datos.", MsgBoxStyle.Information, NombreSistema)
                     End If
                 End If

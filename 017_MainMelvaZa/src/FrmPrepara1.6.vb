@@ -302,7 +302,7 @@ Partial Public Class FrmPrepara1
                 Dim efectuadoNoContable As Boolean = False
                 ' Sending is switched off only when there are rules to apply. The callers switch
                 ' it back on with AlternarEnvios(True).
-                AlternarEnvios()
+                AlternarEnvios(False)
                 For Each item In lista
                     auxCom.Codigo = item
                     ' Only rules whose type matches the current voucher's Tipo are used. Rules

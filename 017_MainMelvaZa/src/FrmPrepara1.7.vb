@@ -164,7 +164,7 @@ Partial Public Class FrmPrepara1
             ComproConHelper = New BEComproCon(Ent3)
 
             ' The CAE helper must be attached before Grabar.
-            Dim cae As ICAE = New Cae(ComproConHelper.EN) With {.CCon = ComproConHelper}
+            Dim cae As ICAE = New BE_Comprobantes.Cae(ComproConHelper.EN) With {.CCon = ComproConHelper}
             ComproConHelper.CAEHelper = cae
 
 

@@ -32,7 +32,7 @@ Partial Public Class FrmPrepara1
         Dim dtReglas As DataTable
         Using Ent As Entorno = Entorno.GetInstance
             Sis = New Sistema(Ent)
-            dtReglas = Sis.GetReglas(ComproConHelper.Cta.NUMINT_, ComproConHelper.Codigo, ComproConHelper.EstadoPermitido, select_cabecera:=idCabecera, pasa_descuentos:=ComproConHelper.Com.DESCPR_, PasaSoloHijos:=ComproConHelper.PasaSoloHijos, TraerSoloNoVencidosPorRegla:=ComproConHelper.TraerSoloNoVencidosPorRegla)
+            dtReglas = Sis.GetReglas(ComproConHelper.Cta.NUMINT_, ComproConHelper.Codigo, ComproConHelper.EstadoPermitido, IDComproRegla:=idCabecera, Descompromete:=ComproConHelper.Com.DESCPR_, PasaSoloHijos:=ComproConHelper.PasaSoloHijos, SoloNoVencidos:=ComproConHelper.TraerSoloNoVencidosPorRegla)
         End Using
         If dtReglas Is Nothing OrElse dtReglas.Rows.Count = 0 Then Exit Sub
 
@@ -187,7 +187,7 @@ Partial Public Class FrmPrepara1
                 If Imprimir = MsgBoxResult.Yes And ComproNoConHelper.Reporte <> eo.BLANCO Then
                     'Si la impresión es uno por uno podría optimizar y hacerlo por SetReportData
                     IniciarPaso(String.Format(eo.ImprimiendoElComprobante, codi), True)
-                    Dim Report As IntelliReport
+                    Dim Report As BaseForms.IntelliReport
                     Report = ConstruirReporteNoContable()
                     If ComproNoConHelper.ConVistaPrevia Then
 
@@ -237,9 +237,9 @@ Partial Public Class FrmPrepara1
         End Try
     End Sub
 
-    Private Function ConstruirReporteContable() As IntelliReport
+    Private Function ConstruirReporteContable() As BaseForms.IntelliReport
 
-        Dim report = New IntelliReport
+        Dim report = New BaseForms.IntelliReport
         report.PH = Ent.PH
 
         ' The template is loaded from the stored string, and the data for the saved Asi is
@@ -250,8 +250,8 @@ Partial Public Class FrmPrepara1
         Return report
     End Function
 
-    Private Function ConstruirReporteNoContable() As IntelliReport
-        Dim report = New IntelliReport
+    Private Function ConstruirReporteNoContable() As BaseForms.IntelliReport
+        Dim report = New BaseForms.IntelliReport
         report.PH = Ent.PH
         report.Rep.LoadFromString(ComproNoConHelper.Reporte)
 
@@ -287,7 +287,7 @@ Partial Public Class FrmPrepara1
                     ' Fiscal vouchers are not reprinted here.
                     If ComproHelper.SeImprime And ComproHelper.EsFiscal = False Then
                         If ComproHelper.Reporte <> eo.BLANCO Then
-                            Dim report As New IntelliReport
+                            Dim report As New BaseForms.IntelliReport
                             With report
                                 .PH = Ent.PH
                                 .Ds = Sis.GetReportData(idCabecera, ComproHelper.Estilo, ComproHelper.Com.TABLA_, ComproHelper.Tipo, eo.BLANCO)

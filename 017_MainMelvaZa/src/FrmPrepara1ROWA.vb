@@ -68,7 +68,7 @@ Public Class FrmPrepara1ROWA
                 End If
             Case "BTActualizaAllstock"
                 txtInfo.Text = ""
-                Dim contador As Integer = RowaHelper.UpdateAllStock
+                Dim contador As Integer = Task.Run(Function() RowaHelper.UpdateAllStock()).Result
                 txtInfo.Text += "        " & contador.ToString & vbNewLine
 
             Case "BTPreparaClickAndReserve"

@@ -21,7 +21,7 @@ Partial Public Class FrmPtoVtaSuper
     Public MODOPTOVTA As String = "BUSQUEDA"
 
     'Declaro TARJETAS para levantar luego de este modulo.
-    Dim Datostar As Dictionary(Of Integer, BE_Comprobantes.BETarjetas)
+    Dim Datostar As Dictionary(Of Integer, TARJETAS)
 
     'Declaro EQUIPOS_POSNET para levantar luego de este modulo.
 

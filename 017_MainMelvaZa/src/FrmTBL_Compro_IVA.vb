@@ -59,9 +59,9 @@ Public Class FrmTBL_Compro_IVA
     End Sub
 
     Private Sub DG_CambioFilaSeleccionada(ByVal r As System.Windows.Forms.DataGridViewRow) Handles DG.CambioFilaSeleccionada
-        Me.DP.items("CODCOM_").set_Valor(False, r.Cells("CODCOM_").Value.ToString)
-        Me.DP.items("LETRA_").set_Valor(False, r.Cells("LETRA_").Value.ToString)
-        Me.DP.items("CODIGO_").set_Valor(False, r.Cells("CODIGO_").Value.ToString)
+        Me.DP.items("CODCOM_").Valor(False) = r.Cells("CODCOM_").Value.ToString
+        Me.DP.items("LETRA_").Valor(False) = r.Cells("LETRA_").Value.ToString
+        Me.DP.items("CODIGO_").Valor(False) = r.Cells("CODIGO_").Value.ToString
     End Sub
 
     Private Sub btABM_HizoClick(ByVal d As BaseForms.DataItem) Handles btABM.HizoClick

@@ -241,10 +241,10 @@ Partial Public Class FrmVenCom
                         ' In the second stage the current detail table is reused directly and its
                         ' VAT is cleared.
                         If ComproConHelper.Hace2daEtapa Then
-                            comProCon.DtDet(0) = ComproConHelper.DtDet
+                            comProCon.DtDet(0, ComproConHelper.DtDet)
                             comProCon.LimpiarIVAEnSilencioso()
                         Else
-                            comProCon.DtDet(NroAsi) = Nothing
+                            comProCon.DtDet(NroAsi)
                         End If
 
                         ' When the voucher types differ, each line's account is recalculated from

@@ -96,7 +96,7 @@ Partial Public Class FrmVenCom
                             End If
                         End If
                         If ComproConHelper.EnviarCopiaAlVendedor Then
-                            Dim oV As New MainMelvaZa.VENDEDORES(Ent) With {.NUMERO_ = ComproConHelper.Cta.VENDED_}
+                            Dim oV As New VENDEDORES(Ent) With {.NUMERO_ = ComproConHelper.Cta.VENDED_}
                             If oV.Validar Then
                                 If Not oV.MAIL_.Contains("@") AndAlso Not ComproConHelper.NoPreguntaSiEnviaMail Then
                                     oV.MAIL_ = InputBox("Ingresar mail para envíar:", "Falta mail", oV.MAIL_)

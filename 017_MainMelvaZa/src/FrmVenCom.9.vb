@@ -189,8 +189,8 @@ Partial Public Class FrmVenCom
     ''' <summary>
     ''' Uses NroAsi, so it only reflects a voucher after Grabar has set that value.
     ''' </summary>
-    Private Function ConstruirReporte() As IntelliReport
-        Dim Rpt As New IntelliReport With {.PH = Ent.PH}
+    Private Function ConstruirReporte() As BaseForms.IntelliReport
+        Dim Rpt As New BaseForms.IntelliReport With {.PH = Ent.PH}
         Rpt.Rep.LoadFromString(ComproConHelper.Reporte)
         Rpt.Ds = Sis.GetReportData(NroAsi, ComproConHelper.Estilo, VISUALIZACION_COMPROBANTES, CType(ComproConHelper.Tipo, Short), CERO_STR)
         Return Rpt
@@ -262,7 +262,7 @@ Partial Public Class FrmVenCom
             ' 400 and 150.
             Dim amasta = Math.Min(i+400, CompoIds.Count)
             Dim lista as List(Of String) = New List(Of String)
-            For a = i To amasta - 1
+            For a As Integer = i To amasta - 1
                 lista.Add(CompoIds(a).toString)
             Next
             ' Only integer ids converted with ToString go into the IN list.

@@ -1,4 +1,4 @@
-Imports a = Resources.AvisosSistema
+Imports av = Resources.AvisosSistema
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class frmChatIA

@@ -2,13 +2,13 @@ Imports System.Net.Http
 Imports System.Net.Http.Headers
 Imports System.Text.Json
 Imports System.Text.RegularExpressions
-Imports a = Resources.AvisosSistema
+Imports av = Resources.AvisosSistema
 
 Public Class frmChatIA
     Inherits BaseForms.FrmBase
 
     Private ReadOnly httpClient As New HttpClient()
-    Private apiBaseUrl As String = a.GeneralVacio
+    Private apiBaseUrl As String = av.GeneralVacio
     Private ReadOnly modelo As String
 
     Public Sub New()
@@ -31,7 +31,7 @@ Public Class frmChatIA
         httpClient.Timeout = TimeSpan.FromSeconds(SabioIAConfig.TimeoutSegundos)
 
         ' Mensaje de bienvenida
-        AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, a.Sistema_SabioIA_MensajeBienvenida)
+        AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, av.Sistema_SabioIA_MensajeBienvenida)
 
         txtMensaje.Focus()
     End Sub
@@ -50,14 +50,14 @@ Public Class frmChatIA
     End Sub
 
     Private Sub btnLimpiar_Click(sender As Object, e As EventArgs) Handles btnLimpiar.Click
-        Dim resultado = MessageBox.Show(a.Sistema_SabioIA_ConfirmarLimpiarHistorial,
-                                      a.Sugerir_ConfirmacionTitulo,
+        Dim resultado = MessageBox.Show(av.Sistema_SabioIA_ConfirmarLimpiarHistorial,
+                                      av.Sugerir_ConfirmacionTitulo,
                                       MessageBoxButtons.YesNo,
                                       MessageBoxIcon.Question)
         If resultado = DialogResult.Yes Then
             ' Only the visible text is cleared. No conversation state is kept on the client.
             lstHistorial.Clear()
-            AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, a.Sistema_SabioIA_MensajeLimpioCorrectamente)
+            AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, av.Sistema_SabioIA_MensajeLimpioCorrectamente)
         End If
     End Sub
 
@@ -66,14 +66,14 @@ Public Class frmChatIA
     ''' AppendText. This way the appended text takes that style.
     ''' </summary>
     Private Sub AgregarMensaje(remitente As String, mensaje As String)
-        Dim timestamp As String = DateTime.Now.ToString(a.GeneralHora)
+        Dim timestamp As String = DateTime.Now.ToString(av.GeneralHora)
 
         ' Posicionar cursor al final
         lstHistorial.SelectionStart = lstHistorial.TextLength
         lstHistorial.SelectionLength = 0
 
         ' Agregar timestamp y remitente en azul
-        Dim header As String = String.Format(a.Sistema_SabioIA_EncabezadoMensaje, timestamp, remitente)
+        Dim header As String = String.Format(av.Sistema_SabioIA_EncabezadoMensaje, timestamp, remitente)
 
         lstHistorial.SelectionFont = New Font(lstHistorial.Font, FontStyle.Bold)
         lstHistorial.SelectionColor = Color.DarkBlue
@@ -99,7 +99,7 @@ Public Class frmChatIA
 
     Private Sub AgregarTextoConFormato(texto As String)
         ' Regex para encontrar texto entre asteriscos dobles (**texto**)
-        Dim regex As New Regex(a.Sistema_SabioIA_PatronNegrita)
+        Dim regex As New Regex(av.Sistema_SabioIA_PatronNegrita)
         Dim matches As MatchCollection = regex.Matches(texto)
 
         Dim posicionActual As Integer = 0
@@ -136,16 +136,16 @@ Public Class frmChatIA
     ''' </summary>
     Private Function ProcesarTextoMarkdown(texto As String) As String
         ' Convertir markdown de encabezados a texto en negrita simple
-        Dim textoProcesado As String = Regex.Replace(texto, a.Sistema_SabioIA_PatronEncabezadoH3, a.Sistema_SabioIA_ReemplazoNegrita, RegexOptions.Multiline)
-        textoProcesado = Regex.Replace(textoProcesado, a.Sistema_SabioIA_PatronEncabezadoH2, a.Sistema_SabioIA_ReemplazoNegrita, RegexOptions.Multiline)
-        textoProcesado = Regex.Replace(textoProcesado, a.Sistema_SabioIA_PatronEncabezadoH1, a.Sistema_SabioIA_ReemplazoNegrita, RegexOptions.Multiline)
+        Dim textoProcesado As String = Regex.Replace(texto, av.Sistema_SabioIA_PatronEncabezadoH3, av.Sistema_SabioIA_ReemplazoNegrita, RegexOptions.Multiline)
+        textoProcesado = Regex.Replace(textoProcesado, av.Sistema_SabioIA_PatronEncabezadoH2, av.Sistema_SabioIA_ReemplazoNegrita, RegexOptions.Multiline)
+        textoProcesado = Regex.Replace(textoProcesado, av.Sistema_SabioIA_PatronEncabezadoH1, av.Sistema_SabioIA_ReemplazoNegrita, RegexOptions.Multiline)
 
         ' Convertir formato de bloques de código con indicador de lenguaje al inicio
-        Dim patronFormatoLenguaje As String = a.Sistema_SabioIA_PatronBloqueCodigoLenguaje
+        Dim patronFormatoLenguaje As String = av.Sistema_SabioIA_PatronBloqueCodigoLenguaje
 
         ' Singleline lets a code block span several lines. Each match has the marker text removed
         ' and is then trimmed.
-        Return Regex.Replace(textoProcesado, patronFormatoLenguaje, Function(match As Match) match.Value.Replace(a.Sistema_SabioIA_ReemplazoFormatoLenguaje, a.GeneralVacio).Trim(), RegexOptions.Singleline)
+        Return Regex.Replace(textoProcesado, patronFormatoLenguaje, Function(match As Match) match.Value.Replace(av.Sistema_SabioIA_ReemplazoFormatoLenguaje, av.GeneralVacio).Trim(), RegexOptions.Singleline)
     End Function
 
 #End Region
@@ -158,29 +158,29 @@ Public Class frmChatIA
         ' Input that is only spaces trims to empty and is ignored without a message.
         If String.IsNullOrEmpty(mensaje) Then Return
         If String.IsNullOrEmpty(apiBaseUrl) Then
-            MessageBox.Show(a.Sistema_SabioIA_SeleccioneUnModelo, a.Sistema_SabioIA_ModeloRequerido, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show(av.Sistema_SabioIA_SeleccioneUnModelo, av.Sistema_SabioIA_ModeloRequerido, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Return
         End If
 
         ' Limpiar campo de mensaje
-        txtMensaje.Text = a.GeneralVacio
+        txtMensaje.Text = av.GeneralVacio
         txtMensaje.Focus()
 
         ' Agregar mensaje del usuario al historial
-        AgregarMensaje(a.Sistema_SabioIA_RemitenteUsuario, mensaje)
+        AgregarMensaje(av.Sistema_SabioIA_RemitenteUsuario, mensaje)
 
         ' Enviar al modelo IA usando el chat HTTP
         btnEnviar.Enabled = False
-        lblEstado.Text = a.Sistema_SabioIA_EnviandoMensaje
+        lblEstado.Text = av.Sistema_SabioIA_EnviandoMensaje
 
         Try
             Await EnviarMensajeBasicoAsync(mensaje)
         Catch ex As Exception
-            AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_ErrorProcesarMensaje, ex.Message))
+            AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_ErrorProcesarMensaje, ex.Message))
         Finally
             ' Runs on every path, so a failed send never leaves the button disabled.
             btnEnviar.Enabled = True
-            lblEstado.Text = a.Sistema_SabioIA_EstadoListo
+            lblEstado.Text = av.Sistema_SabioIA_EstadoListo
         End Try
     End Sub
 
@@ -188,13 +188,13 @@ Public Class frmChatIA
         Dim urlApi As String = txtUrlApi.Text.Trim()
 
         If String.IsNullOrEmpty(urlApi) Then
-            MessageBox.Show(a.Sistema_SabioIA_UrlVacia, a.Sistema_SabioIA_ValidacionError, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBox.Show(av.Sistema_SabioIA_UrlVacia, av.Sistema_SabioIA_ValidacionError, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txtUrlApi.Focus()
             Return
         End If
 
-        If Not urlApi.StartsWith(a.Entorno_TipoHttps) AndAlso Not urlApi.StartsWith(a.Entorno_TipoHttp) Then
-            MessageBox.Show(a.Sistema_SabioIA_UrlInvalida, a.Sistema_SabioIA_ValidacionError, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        If Not urlApi.StartsWith(av.Entorno_TipoHttps) AndAlso Not urlApi.StartsWith(av.Entorno_TipoHttp) Then
+            MessageBox.Show(av.Sistema_SabioIA_UrlInvalida, av.Sistema_SabioIA_ValidacionError, MessageBoxButtons.OK, MessageBoxIcon.Warning)
             txtUrlApi.Focus()
             Return
         End If
@@ -206,34 +206,34 @@ Public Class frmChatIA
         ' disabled for the life of the form.
         btnConectar.Enabled = False
         btnEnviar.Enabled = False
-        lblEstado.Text = a.Sistema_SabioIA_ConectandoServidor
+        lblEstado.Text = av.Sistema_SabioIA_ConectandoServidor
 
         Try
-            Dim rutaModelo As String = String.Format(a.Sistema_SabioIA_RutaModeloApi, apiBaseUrl)
-            AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_MensajeProbandoConexion, rutaModelo))
+            Dim rutaModelo As String = String.Format(av.Sistema_SabioIA_RutaModeloApi, apiBaseUrl)
+            AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_MensajeProbandoConexion, rutaModelo))
             ' A non-success status code does not throw and is handled in the Else branch. Network
             ' errors and timeouts throw and land in the Catch.
             Dim response = Await httpClient.GetAsync(rutaModelo)
             If response.IsSuccessStatusCode Then
-                lblEstado.Text = a.Sistema_SabioIA_ServidorDisponible
+                lblEstado.Text = av.Sistema_SabioIA_ServidorDisponible
                 btnEnviar.Enabled = True
 
                 Dim resultado As String = Await response.Content.ReadAsStringAsync()
 
-                AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, a.Sistema_SabioIA_RespuestaRecibida)
-                AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_MensajeConectadoExitoso, resultado))
+                AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, av.Sistema_SabioIA_RespuestaRecibida)
+                AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_MensajeConectadoExitoso, resultado))
             Else
-                lblEstado.Text = a.Sistema_SabioIA_ServidorNoDisponible
+                lblEstado.Text = av.Sistema_SabioIA_ServidorNoDisponible
                 btnConectar.Enabled = True
                 Dim contenido As String = Await response.Content.ReadAsStringAsync()
-                AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_MensajeErrorConexion, response.StatusCode, response.ReasonPhrase))
-                AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_DetalleError, contenido))
+                AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_MensajeErrorConexion, response.StatusCode, response.ReasonPhrase))
+                AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_DetalleError, contenido))
             End If
         Catch ex As Exception
-            lblEstado.Text = a.Sistema_SabioIA_ServidorNoDisponible
+            lblEstado.Text = av.Sistema_SabioIA_ServidorNoDisponible
             btnConectar.Enabled = True
-            AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_MensajeError, ex.Message))
-            AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_TipoApi, ex.GetType().Name))
+            AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_MensajeError, ex.Message))
+            AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_TipoApi, ex.GetType().Name))
         End Try
     End Sub
 
@@ -252,14 +252,14 @@ Public Class frmChatIA
             Dim request = New With {.Consulta = mensaje}
 
             Dim json As String = JsonSerializer.Serialize(request)
-            Dim content As New StringContent(json, System.Text.Encoding.UTF8, a.Media_App_Json_Formato)
+            Dim content As New StringContent(json, System.Text.Encoding.UTF8, av.Media_App_Json_Formato)
 
             ' Definir encabezado
-            Dim httpRequestMessage As New HttpRequestMessage(HttpMethod.Post, String.Format(a.Sistema_SabioIA_RutaMensajeApi, apiBaseUrl))
+            Dim httpRequestMessage As New HttpRequestMessage(HttpMethod.Post, String.Format(av.Sistema_SabioIA_RutaMensajeApi, apiBaseUrl))
             httpRequestMessage.Content = content
             ' The header is added to this request message rather than to DefaultRequestHeaders.
             ' This way it is not added again on every send.
-            httpRequestMessage.Headers.Add(a.Media_App_ApiKeyAfip, a.Media_App_ApiKey)
+            httpRequestMessage.Headers.Add(av.Media_App_ApiKeyAfip, av.Media_App_ApiKey)
 
             ' Realizar consulta
             Dim response = Await httpClient.SendAsync(httpRequestMessage)
@@ -278,59 +278,59 @@ Public Class frmChatIA
                     Dim successElement As JsonElement
                     ' A missing success property counts as failure. GetBoolean throws if the value
                     ' is not true or false, and the inner Catch then reports it as a JSON error.
-                    If jsonResponse.TryGetProperty(a.Sistema_SabioIA_PropiedadSuccess, successElement) Then
+                    If jsonResponse.TryGetProperty(av.Sistema_SabioIA_PropiedadSuccess, successElement) Then
                         successValue = successElement.GetBoolean()
                     End If
 
                     If successValue Then
                         ' Respuesta exitosa
                         Dim respuestaElement As JsonElement
-                        If jsonResponse.TryGetProperty(a.Sistema_SabioIA_PropiedadRespuesta, respuestaElement) Then
+                        If jsonResponse.TryGetProperty(av.Sistema_SabioIA_PropiedadRespuesta, respuestaElement) Then
                             ' Extraer contenido del mensaje
                             Dim contenidoElement As JsonElement
-                            If respuestaElement.TryGetProperty(a.Sistema_SabioIA_PropiedadContenido, contenidoElement) Then
+                            If respuestaElement.TryGetProperty(av.Sistema_SabioIA_PropiedadContenido, contenidoElement) Then
                                 ' GetString returns Nothing for a JSON null and throws for any
                                 ' other non-string value.
                                 Dim contenidoRespuesta As String = contenidoElement.GetString()
 
                                 ' Mostrar respuesta formateada en el chat
-                                AgregarMensaje(a.Sistema_SabioIA_SistemaNombre, contenidoRespuesta)
+                                AgregarMensaje(av.Sistema_SabioIA_SistemaNombre, contenidoRespuesta)
                             Else
-                                AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, a.Sistema_SabioIA_RespuestaSinContenido)
+                                AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, av.Sistema_SabioIA_RespuestaSinContenido)
                             End If
                         Else
-                            AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, a.Sistema_SabioIA_RespuestaSinFormato)
+                            AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, av.Sistema_SabioIA_RespuestaSinFormato)
                         End If
                     Else
                         ' Respuesta con error
                         Dim errorElement As JsonElement
-                        If jsonResponse.TryGetProperty(a.Sistema_SabioIA_PropiedadError, errorElement) Then
+                        If jsonResponse.TryGetProperty(av.Sistema_SabioIA_PropiedadError, errorElement) Then
                             Dim errorMessage As String = errorElement.GetString()
-                            AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_ErrorRespuestaServidor, errorMessage))
+                            AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_ErrorRespuestaServidor, errorMessage))
                         Else
-                            AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, a.Sistema_SabioIA_ErrorProcesarMensajeDefault)
+                            AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, av.Sistema_SabioIA_ErrorProcesarMensajeDefault)
                         End If
                     End If
                 Catch jsonEx As Exception
                     ' Error al parsear JSON
-                    AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_ErrorJson, jsonEx.Message))
-                    AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_ErrorJsonDetalle, responseContent))
+                    AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_ErrorJson, jsonEx.Message))
+                    AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_ErrorJsonDetalle, responseContent))
                 End Try
 
             Else
                 Dim errorContent As String = Await response.Content.ReadAsStringAsync()
-                AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_ErrorHttp, response.StatusCode, response.ReasonPhrase))
-                AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_DetalleError, errorContent))
+                AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_ErrorHttp, response.StatusCode, response.ReasonPhrase))
+                AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_DetalleError, errorContent))
             End If
 
         Catch ex As Exception
             ' Error en comunicación
-            AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_MensajeError, ex.Message))
-            AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_TipoApi, ex.GetType().Name))
+            AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_MensajeError, ex.Message))
+            AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_TipoApi, ex.GetType().Name))
             ' The outer message of a network failure is often generic. The underlying cause is
             ' kept in InnerException.
             If ex.InnerException IsNot Nothing Then
-                AgregarMensaje(a.Sistema_SabioIA_SistemaRemitente, String.Format(a.Sistema_SabioIA_ErrorInterno, ex.InnerException.Message))
+                AgregarMensaje(av.Sistema_SabioIA_SistemaRemitente, String.Format(av.Sistema_SabioIA_ErrorInterno, ex.InnerException.Message))
             End If
         End Try
     End Function

@@ -129,9 +129,9 @@ Partial Public Class frmMedidorRed
 
 		boton.Tipo = TiposDeBotoneras.SoloTextoCentrado
 		boton.BorrarControles()
-		boton.Items.Add("IdaYVuelta", "Empezar/ Continuar").Grupo = "Cancelar"
-		boton.Items.Add("Cancelar", "Cancelar")
-		boton.Items.Add("Portapapeles", "Portapapeles").Grupo = "Portapapeles"
+		boton.Items.Add("IdaYVuelta", "Empezar/ Continuar", TiposDeControl.Boton).Grupo = "Cancelar"
+		boton.Items.Add("Cancelar", "Cancelar", TiposDeControl.Boton)
+		boton.Items.Add("Portapapeles", "Portapapeles", TiposDeControl.Boton).Grupo = "Portapapeles"
 		boton.ReCrearControles()
 		boton.AutoSize = True
 		boton.AutoSizeMode = AutoSizeMode.GrowAndShrink

@@ -8,7 +8,7 @@ namespace SylaVel
     /// One export entry field as a single-row table keyed by NUMERO_; NUMEXP_ holds the export
     /// number it belongs to.
     /// </summary>
-    public class ENTRADAEXPORTACIONES : Tabla
+    public partial class ENTRADAEXPORTACIONES : Tabla
     {
         public Int32 NUMERO_ { get; set; }
         public Int32 NUMEXP_ { get; set; }

@@ -17,13 +17,15 @@ namespace SylaVel
     {
         /// <summary>
         /// The branches, each after its parent: CODIGO, LABEL, PADRE, IMAGE1, IMAGE2, ORDEN,
-        /// OCULTA (1 = hidden) and EDICIO.
+        /// OCULTA (1 = hidden) and EDICIO; the desktop's menu reads PADRE, CODIGO and LABEL again
+        /// as NIVEL1, CODI and DESCR.
         /// </summary>
         public DataTable GetArbol()
         {
             DB.ClearAllParameters();
             DataTable dt = Query("SELECT CODIGO_ AS CODIGO, LABEL_ AS LABEL, PADRE_ AS PADRE, IMAGE1_ AS IMAGE1, IMAGE2_ AS IMAGE2, " +
-                "ORDEN_ AS ORDEN, CASE WHEN OCULTA_ THEN 1 ELSE 0 END AS OCULTA, EDICIO_ AS EDICIO FROM ARBOL ORDER BY ORDEN_, CODIGO_");
+                "ORDEN_ AS ORDEN, CASE WHEN OCULTA_ THEN 1 ELSE 0 END AS OCULTA, EDICIO_ AS EDICIO, " +
+                "PADRE_ AS NIVEL1, CODIGO_ AS CODI, LABEL_ AS DESCR FROM ARBOL ORDER BY ORDEN_, CODIGO_");
             // Parents first: a branch is placed once its parent (or no known parent) is in place.
             DataTable ordenado = dt.Clone();
             HashSet<string> puestos = new HashSet<string>();

@@ -71,6 +71,33 @@ namespace SylaVel
             }
         }
 
+        /// <summary>
+        /// Points this environment at the replication database with those settings: true when it
+        /// opens and holds the change log that the branches replicate (GRL_TRANSACCIONES).
+        /// </summary>
+        public bool ActivarReplicacion(string server, string sBase, string user, string pass, int port)
+        {
+            try
+            {
+                Server = server;
+                Base = sBase;
+                User = user;
+                Pass = pass;
+                Port = port;
+                EntornoUnico = true;
+                ConPool = false;
+                Conectar();
+                string err = "";
+                DB.ClearAllParameters();
+                return DB.Execute("SELECT COUNT(*) FROM GRL_TRANSACCIONES", true, ref err);
+            }
+            catch (Exception ex)
+            {
+                FuncionesComunes.WriteLog(ex, "ActivarReplicacion");
+                return false;
+            }
+        }
+
         /// <summary>Sends the body as JSON with that method and returns the JSON answer.</summary>
         public JObject PeticionHttp(string url, string metodo, object cuerpo)
         {
@@ -222,7 +249,8 @@ namespace SylaVel
                 EstructuraOutput?.Invoke(titulo + ": " + t.Key, total, avance);
                 if (!destino.ContainsKey(t.Key))
                 {
-                    EstructuraScript?.Invoke("CREATE TABLE " + t.Key + " (" + string.Join(", ", t.Value.Select(c => c.Key + " " + c.Value)) + ")");
+                    // The table's name stands alone on the script's second line, where the check reads it.
+                    EstructuraScript?.Invoke("/* " + t.Key + " */\r\nCREATE TABLE " + t.Key + "\r\n(" + string.Join(", ", t.Value.Select(c => c.Key + " " + c.Value)) + ")");
                     continue;
                 }
                 foreach (var c in t.Value.Where(c => !destino[t.Key].ContainsKey(c.Key)))

@@ -13,7 +13,7 @@ namespace SylaVel
     /// through the events below. Every step runs in a fixed order, because each one relies on
     /// objects that earlier steps created.
     /// </summary>
-    public class MigracionHelper
+    public partial class MigracionHelper
     {
         #region Eventos
         /// <summary>

@@ -1,4 +1,4 @@
-// Table names read through SylaVel.TABLAS outside the table classes (002 BEComproCON.8): written plainly.
+// Table names read through SylaVel.TABLAS outside the table classes (002 BEComproCON.8, 017 FrmABMExportacionesArchivos): written plainly.
 namespace SylaVel
 {
     public static class TABLAS
@@ -7,5 +7,11 @@ namespace SylaVel
         {
             public const string TABLA_ = "ASIENTOS";
         }
+
+        // The export files screen (017 FrmABMExportacionesArchivos) filters the files of an export
+        // and the outputs of a file with these.
+        public const string ENTRADAEXPORTACIONES = "DETEXPORTACIONES";
+        public const string SALIDASEXPORTACIONES = "SALIDAEXPORTACIONES";
+        public const string DETENTRADA_ENTRADA_NUMERO = "NUMEXP_";
     }
 }

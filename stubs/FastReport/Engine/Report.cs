@@ -245,8 +245,12 @@ namespace FastReport
             using (var r = new StreamReader(stream, Encoding.UTF8, true, 4096, true)) LoadFromString(r.ReadToEnd());
         }
 
-        /// <summary>The report's layout as saved.</summary>
-        public string ReportResourceString => SaveToString();
+        /// <summary>The report's layout as saved; setting it loads that layout.</summary>
+        public string ReportResourceString
+        {
+            get { return SaveToString(); }
+            set { LoadFromString(value); }
+        }
 
         /// <summary>Forgets pages, objects and data.</summary>
         public void Clear()

@@ -301,6 +301,7 @@ namespace Krypton.Toolkit
     {
         public PaletteMode PaletteMode { get; set; }
         public PaletteBackStyle BackStyle { get; set; }
+        public new PaletteBorderStyle BorderStyle { get; set; }
         public PaletteControlState StateTracking { get; } = new PaletteControlState();
         public PaletteControlState StateCommon { get; } = new PaletteControlState();
         public PaletteControlState StateNormal { get; } = new PaletteControlState();

@@ -1,0 +1,14 @@
+// Names of the columns under which the export inputs screen reads them: written plainly from the table class.
+namespace SylaVel
+{
+    public partial class ENTRADAEXPORTACIONES
+    {
+        public const string CTMENSAJEPROPIEDADE = "NUMERO_";
+        public const string NROENTRADA = "NUMEXP_";
+        public const string NOMBREPROPIEDADE = "NOMBRE_";
+        public const string DESCRIPCION = "KEY_";
+        public const string TIPOCONTROL = "TIPO_";
+        public const string NOMBRETABLA = "TABLAFO_";
+        public const string USAPK = "OPCION_";
+    }
+}

@@ -1,0 +1,72 @@
+Partial Public Class FrmConsultaCAEA
+
+    Private NotInheritable Class Publicos
+        Public NotInheritable Class Errores
+            Public Const Aceptar As Integer = 0
+        End Class
+        Public NotInheritable Class Imagenes16
+            Public Const KeyShare As String = "KeyShare"
+            Public Const FilterGridW As String = "FilterGridW"
+            Public Const UploadCloudW As String = "UploadCloudW"
+        End Class
+    End Class
+    Private NotInheritable Class Constantes
+        Public Const Avisos As String = "Avisos"
+        Public Const CAEAAñoSemana As String = "CAEAAñoSemana"
+        Public Const AñoSemana As String = "Año"
+        Public Const CAEAOrdenQuincena As String = "CAEAOrdenQuincena"
+        Public Const OrdenQuincena As String = "Quincena"
+        Public Const CAEAModalidad As String = "CAEAModalidad"
+        Public Const Modalidad As String = "Modalidad"
+        Public Const CAEAIncluirBajas As String = "CAEAIncluirBajas"
+        Public Const IncluirBajas As String = "Incluir bajas"
+        Public Const CAEAAño As String = "CAEAAño"
+        Public Const CAEASemana As String = "CAEASemana"
+        Public Const Semana As String = "Semana"
+        Public Const CAEAPtoVta2 As String = "CAEAPtoVta2"
+        Public Const CAEAFechaVigDesde As String = "CAEAFechaVigDesde"
+        Public Const VigenteDesde As String = "Vigente desde"
+        Public Const CAEAFechaVigHasta As String = "CAEAFechaVigHasta"
+        Public Const VigenteHasta As String = "Vigente hasta"
+        Public Const CAEAFechaTopeInf As String = "CAEAFechaTopeInf"
+        Public Const TopeInformativo As String = "Tope informativo"
+        Public Const CAEALote As String = "CAEALote"
+        Public Const Lote As String = "Lote"
+        Public Const CAEAFechaProceso As String = "CAEAFechaProceso"
+        Public Const FechaProceso As String = "Fecha de proceso"
+        Public Const Nro_CAE As String = "Nro_CAE"
+        Public Const Codigo_A_E As String = "CAEA"
+        Public Const Baja As String = "BAJA_"
+        Public Const Nro_Compro As String = "Nro_Compro"
+        Public Const CAEATipoComp As String = "CAEATipoComp"
+        Public Const CAEALetra As String = "CAEALetra"
+        Public Const Letra As String = "Letra"
+        Public Const CAEACodigoVendedor As String = "CAEACodigoVendedor"
+        Public Const CodigoVendedor As String = "Vendedor"
+        Public Const Fecha As String = "Fecha"
+        Public Const FechaComp As String = "Fecha"
+        Public Const FechaCierre As String = "FechaCierre"
+        Public Const FechaDeCierre As String = "Cierre"
+        Public Const CAEAComproFechaProceso As String = "CAEAComproFechaProceso"
+        Public Const FechaDeProceso As String = "FechaDeProceso"
+        Public Const CAEACodigo As String = "CAEACodigo"
+        Public Const FWSFE As String = "FWSFE"
+        Public Const CAEALotePermitir As String = "CAEALotePermitir"
+        Public Const CAEALoteInformar As String = "CAEALoteInformar"
+        Public Const Salir As String = "Salir"
+        Public Const CAEASolicitar As String = "CAEASolicitar"
+        Public Const CAEAInformarComprobantes As String = "CAEAInformarComprobantes"
+        Public Const CAEASinComprobantes As String = "CAEASinComprobantes"
+        Public Const CAEAConsultar As String = "CAEAConsultar"
+        Public Const ElectronicoAComision As String = "E"
+        Public Const ConCodigoDeBarras As String = "B"
+        Public Const CAEAPeriodo As String = "CAEAPeriodo"
+        Public Const CAEAOrden As String = "CAEAOrden"
+        Public Const CAEAComprobantesConsultar As String = "CAEAComprobantesConsultar"
+        Public Const Inicializando As String = "Inicializando..."
+        Public Const DigitosCAEASemana As String = "00"
+        Public Const NoExisteCAEA As String = "No existe el CAEA solicitado."
+        Public Const ObtenidosDe As String = " obtenidos de "
+    End Class
+
+End Class

@@ -1,0 +1,6 @@
+Partial Public Class FrmIntelliReport
+
+    ' Caption of the messages.
+    Private Const gNombreSistema As String = "Informes"
+
+End Class

@@ -1,0 +1,26 @@
+Partial Public Class FrmMercadoPagoService
+
+    Private Const ACCEPT As String = "ACCEPT"
+    Private Const ACEPTAR As String = "ACEPTAR"
+    Private Const ADD As String = "ADD"
+    Private Const ATENCION As String = "Atencion"
+    Private Const C_ADVERTENCIA As String = "Advertencia"
+    Private Const C_CADENAVACIA As String = ""
+    Private Const C_INICIANDO As String = "Iniciando"
+    Private Const C_TOTAL_FILAS As String = "C_TOTAL_FILAS"
+    Private Const CANCEL As String = "CANCEL"
+    Private Const CANCELAR As String = "CANCELAR"
+    Private Const EDIT As String = "EDIT"
+    Private Const ELIMINAR As String = "ELIMINAR"
+    Private Const [EXIT] As String = "EXIT"
+    Private Const INFORMACION_INVALIDA As String = "Informacion invalida"
+    Private Const MODIFICAR As String = "MODIFICAR"
+    Private Const NUEVO As String = "Nuevo"
+    Private Const NUEVO_REGISTRO As String = "Nuevo registro"
+    Private Const REPORT As String = "REPORT"
+    Private Const SALIR As String = "SALIR"
+    Private Const SE_DETECTO_UN_ERROR_EN_LA_BASE_DE_DATOS As String = "Se detecto un error en la base de datos"
+    Private Const USTED_DESEA_ELIMINAR As String = "Usted desea eliminar"
+    Private Const USTED_NO_PUEDE_MODIFICAR_UN_LUGAR_INEXISTENTE As String = "Usted no puede modificar un lugar inexistente"
+
+End Class

@@ -200,9 +200,27 @@ INSERT INTO IMG_ART (CODART_, IMAGEN_) VALUES ('ART001', 1);
 
 -- Stock and logistics jobs: a second warehouse to transfer to, the picking states, and one pending
 -- order (PED, the code of PEDPICKING) of two articles, issued today, whose picking is prepared.
+-- The vehicle and driver forms that FrmTransportes opens have their own entries (their class
+-- names are longer than a use-case code, so FrmTransportes' AbreForm(NameOf(...)) finds no row).
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('STK16', 'Vehiculos', FALSE, 'STOCK', 'Vehiculos', TRUE, 'STK16', 'FrmVehiculos', FALSE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('STK17', 'Choferes', FALSE, 'STOCK', 'Choferes', TRUE, 'STK17', 'FrmChoferes', FALSE);
+-- The hidden use cases whose permission the stock and logistics forms ask for (TienePermiso needs the row).
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('TRANSPALTA', 'Agregar transportes', FALSE, 'STOCK', 'Agregar transportes', FALSE, 'TRANSPALTA', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('TRANSPMODI', 'Modificar transportes', FALSE, 'STOCK', 'Modificar transportes', FALSE, 'TRANSPMODI', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('TRANSPBAJA', 'Borrar transportes', FALSE, 'STOCK', 'Borrar transportes', FALSE, 'TRANSPBAJA', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('TRANSPCONS', 'Listar transportes', FALSE, 'STOCK', 'Listar transportes', FALSE, 'TRANSPCONS', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('GUIASALTA', 'Agregar guias', FALSE, 'STOCK', 'Agregar guias', FALSE, 'GUIASALTA', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('GUIASMODI', 'Modificar guias', FALSE, 'STOCK', 'Modificar guias', FALSE, 'GUIASMODI', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('GUIASBAJA', 'Borrar guias', FALSE, 'STOCK', 'Borrar guias', FALSE, 'GUIASBAJA', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('GUIASLIST', 'Listar guias', FALSE, 'STOCK', 'Listar guias', FALSE, 'GUIASLIST', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('STKDETALLE', 'Detalle de movimientos de stock', FALSE, 'STOCK', 'Detalle de movimientos de stock', FALSE, 'STKDETALLE', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('NOMODPRE', 'Solapa de precios de articulos', FALSE, 'STOCK', 'Solapa de precios de articulos', FALSE, 'NOMODPRE', '', TRUE);
 INSERT INTO DEPOSITOS (NUMERO_, NOMBRE_, BOCA_, BOCFAC_, CASCEN_, MONEDA_, NUMSUC_) VALUES (2, 'Deposito norte', '0002', '0002', FALSE, 1, 1);
 INSERT INTO PICKING_ESTADOS (NUMERO_, NOMBRE_) VALUES (1, 'Pendiente');
 INSERT INTO PICKING_ESTADOS (NUMERO_, NOMBRE_) VALUES (2, 'Cerrado');
 INSERT INTO MOVNOCONTABLES (NUMINT_, COMPRO_, NROCOM_, FECHA_, CTACTE_, MONEDA_, UNINEG_, DEPOSI_, ESTADO_, TOTAL_, RESPON_) VALUES (801, 'PED', '0001-00000801', CURRENT_DATE, 1, 1, 1, 1, 1, 950, 1);
 INSERT INTO DETMOVNOCONART (NUMINT_, NUMERO_, ORDEN_, CANTID_, CODART_, DESCRI_, PREUNI_, IVA_, PREPAR_, DEPOSI_) VALUES (801, 801, 1, 2, 'ART001', 'Articulo de prueba uno', 100, 21, 0, 1);
 INSERT INTO DETMOVNOCONART (NUMINT_, NUMERO_, ORDEN_, CANTID_, CODART_, DESCRI_, PREUNI_, IVA_, PREPAR_, DEPOSI_) VALUES (802, 801, 2, 3, 'ART002', 'Articulo de prueba dos', 250, 21, 0, 1);
+-- Menu entries of the voucher behaviours and staff news screens, which no other form opens.
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('SIS07', 'Comportamientos', FALSE, 'SISTEMA', 'Comportamientos', TRUE, 'SIS07', 'FrmComportamientos', FALSE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('SIS08', 'Novedades', FALSE, 'SISTEMA', 'Novedades', TRUE, 'SIS08', 'FrmNovedades', FALSE);

@@ -542,7 +542,7 @@ namespace BE_Stock
             if (valuar)
             {
                 sql += ", COALESCE((SELECT FIRST 1 P.PRECIO_ FROM PRECIOS_X_LISTAPRE P WHERE P.LISTA_ = " + p + "lista"
-                    + " AND P.CODART_ = D.ARTICU_ AND COALESCE(P.FECVIG_, '1900-01-01') <= " + p + "fecval ORDER BY P.FECVIG_ DESC), 0) AS PRECIOVENTAPOND";
+                    + " AND P.CODART_ = D.ARTICU_ AND (P.FECVIG_ IS NULL OR P.FECVIG_ < " + p + "fecval) ORDER BY P.FECVIG_ DESC), 0) AS PRECIOVENTAPOND";
                 Context.DB.AddParameter("lista", FuncionesComunes.NNInt32(Filtro(filtros, "LISTAPRECIOS")));
                 bool alHasta = FuncionesComunes.NNBoolean(Filtro(filtros, "VERDETALLADO")) && Filtro(filtros, "FECHAHASTA") != null;
                 Context.DB.AddParameter("fecval", alHasta ? FuncionesComunes.NNDate(filtros["FECHAHASTA"]).Date.AddDays(1) : DateTime.Today.AddDays(1));

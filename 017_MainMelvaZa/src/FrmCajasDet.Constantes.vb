@@ -7,8 +7,8 @@ Partial Public Class FrmCajasDet
         Public Const NROCAJ_ As String = "NROCAJ_"
     End Class
     Private Const BASEAPP_Title As String = "Baseapp title"
-    Private Const BTB As String = "BTB"
-    Private Const CHKBOX As String = "CHKBOX"
+    Private Const BTB As BaseForms.TiposDeControl = BaseForms.TiposDeControl.eBoton
+    Private Const CHKBOX As BaseForms.TiposDeControl = BaseForms.TiposDeControl.eCheckBox
     Private Const ciAGREGAR As String = "Ci agregar"
     Private Const ciENCABEZADO As String = "Ci encabezado"
     Private Const ciVENTAS As String = "Ci ventas"
@@ -25,8 +25,9 @@ Partial Public Class FrmCajasDet
     Private NotInheritable Class COMPROAPLIC
         Public Const IMPORTE_ As String = "IMPORTE_"
     End Class
-    Private Const DC As String = "DC"
-    Private Const DDV As String = "DDV"
+    ''' <summary>Kinds of the filter panel's items: numbers, finders, check boxes and buttons.</summary>
+    Private Const DC As BaseForms.TiposDeControl = BaseForms.TiposDeControl.eNumerico
+    Private Const DDV As BaseForms.TiposDeControl = BaseForms.TiposDeControl.eBuscador
     Private NotInheritable Class DETALLECC
         Public Const DetalleDeCaja_IMPDF As String = "DetalleDeCaja_IMPDF"
         Public Const DetalleDeCaja_FECHA As String = "DetalleDeCaja_FECHA"

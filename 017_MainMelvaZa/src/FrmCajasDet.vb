@@ -36,7 +36,7 @@ Public Class FrmCajasDet
     ''' This must be assigned before the form loads, because Load reads its Rows. Empty selects the
     ''' per-shift listing and any rows select the collected-payments view.
     ''' </summary>
-    Public dtDetalle As DataTable
+    Public dtDetalle As New DataTable
     Public reales As Integer
     Public presup As Integer
     Public orientacionImpresion As String

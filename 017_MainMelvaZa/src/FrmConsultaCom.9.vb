@@ -14,8 +14,10 @@ Partial Public Class FrmConsultaCom
         Public Const GENERICO As String = Comunes.Constantes.GENERICO
         Public Const COMA As String = Comunes.Constantes.COMA
         Public Const PUNTO_COMA As String = Comunes.Constantes.PUNTO_COMA
-        Public Const COMILLA_SIMPLE As String = "'"
-        Public Const SIGNO_PESO As String = "$"
+        ' Pieces of the quoted lists of tables and states (each element closes with a comma,
+        ' which the list builders cut off at the end).
+        Public Const COMILLA_SIMPLE As String = "',"
+        Public Const SIGNO_PESO As String = "'"
         Public Const CODIGO As String = "CODIGO_"
         Public Const CONSULTA_COMPROBANTES As String = "Consulta de comprobantes "
         Public Const CONTINUA_WHERE_Y As String = " AND "
@@ -61,7 +63,7 @@ Partial Public Class FrmConsultaCom
         Public Const SINPENDIENTES As String = "Sin pendientes"
         Public Const SINATENCOMP As String = "Sin atención"
         Public Const SINCLAVE As String = "Sin clave"
-        Public Const SOLO_TABLA As String = "Solo la tabla"
+        Public Const SOLO_TABLA As String = "'"
         Public Const SOLO_CLIENTES As String = "Solo clientes"
         Public Const SOLO_PROVEEDORES As String = "Solo proveedores"
         Public Const SOLO_BANCOS As String = "Solo bancos"

@@ -89,7 +89,7 @@ Partial Public Class FrmImportAsist
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1000, 680)
-        Me.Controls.Add(Me.tbl)
+        Me.Panel1.Controls.Add(Me.tbl)
         Me.Name = "FrmImportAsist"
         Me.Text = "Asistente de importaciones"
         Me.tbl.ResumeLayout(False)

@@ -439,9 +439,14 @@ Partial Public Class FrmPrepara1
         Public Const Código As String = "{Código}"
     End Class
 
+    ''' <summary>
+    ''' The worker's jobs that Consultar and ConsultarSeriales start: the order list (RunAsyncProcess
+    ''' CONSULTAR fills dtMovNoCon, which EndAsyncProcess binds to DGPedidos) and the serials of the
+    ''' selected line (CONSULTARSERIALESVENTA fills dtSeriales).
+    ''' </summary>
     Private NotInheritable Class Worker1Args
-        Public Const GridMaestro As String = "GridMaestro"
-        Public Const GridDetalle As String = "GridDetalle"
+        Public Const GridMaestro As String = "CONSULTAR"
+        Public Const GridDetalle As String = "CONSULTARSERIALESVENTA"
     End Class
 
     Private NotInheritable Class FuncionesGlobales

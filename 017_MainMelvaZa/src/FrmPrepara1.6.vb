@@ -24,7 +24,7 @@ Partial Public Class FrmPrepara1
             ' progress.
             FinPaso()
             Select Case CurrentAsyncProcess
-                Case "MontarControles"
+                Case "MontarControles", "CONSULTAR"
 
                     With DGPedidos
                         .PH = Ent.PH
@@ -62,7 +62,7 @@ Partial Public Class FrmPrepara1
                         ' so several orders can be prepared together.
                         DGPedidos.DG.MultiSelect = UnificaBultos = 1 AndAlso Modo = 1
                     End With
-                Case "MontarDetalleDeComprobantes"
+                Case "MontarDetalleDeComprobantes", "CONSULTARDETALLE"
                     With DGDetallePedidos
                         .PH = Ent.PH
                         .DSource = ComproStockHelper.StockHelper.DetPed

@@ -53,9 +53,9 @@ Partial Public Class FrmPrepara1
         With BTGeneral
             .PH = Ent.PH
             .Items.Clear()
-            .Items.Add("BTConsultar", "C&onsultar", 70, 0)
-            .Items.Add("BTImprimir", "&Imprimir", 70, 0)
-            .Items.Add("BTConsultarSeriales", "&Buscar Seriales", 70, 0)
+            .Items.Add("BTConsultar", "C&onsultar", TiposDeControl.Boton, 0)
+            .Items.Add("BTImprimir", "&Imprimir", TiposDeControl.Boton, 0)
+            .Items.Add("BTConsultarSeriales", "&Buscar Seriales", TiposDeControl.Boton, 0)
             .ReCrearControles()
         End With
         '-----------------------------------------------------------------------------------------------
@@ -66,54 +66,54 @@ Partial Public Class FrmPrepara1
             .Items.Clear()
             If Modo = 0 Then
 
-                .Items.Add("BTComprarTodo", "Reservar Todo", 70, 0).Grupo = "Reserva"
-                .Items.Add("BTComprarParcial", "&Reservar", 70, 0)
+                .Items.Add("BTComprarTodo", "Reservar Todo", TiposDeControl.Boton, 0).Grupo = "Reserva"
+                .Items.Add("BTComprarParcial", "&Reservar", TiposDeControl.Boton, 0)
 
                 If AceptaModificacion = 1 Then
-                    .Items.Add("BTModificarReserva", "Modificar Reserva", 70, 0).Grupo = GrupoReservas
+                    .Items.Add("BTModificarReserva", "Modificar Reserva", TiposDeControl.Boton, 0).Grupo = GrupoReservas
                 End If
 
                 If PickeaSeriales Then
-                    .Items.Add("BTAsignarPicker", "Asignación", 70, 0)
+                    .Items.Add("BTAsignarPicker", "Asignación", TiposDeControl.Boton, 0)
                 End If
-                .Items.Add("BTCambiarEstado", "Cambiar Estado", 70, 0).Grupo = "Valores"
-                .Items.Add("BTPreEntrega", "Pre-Entrega", 70, 0).Grupo = GrupoReservas
+                .Items.Add("BTCambiarEstado", "Cambiar Estado", TiposDeControl.Boton, 0).Grupo = "Valores"
+                .Items.Add("BTPreEntrega", "Pre-Entrega", TiposDeControl.Boton, 0).Grupo = GrupoReservas
 
                 If MuestraBotonesTiempo = 1 Then
-                    .Items.Add("BTIniciarPick", "Iniciar PickeoX", 70, 0).Grupo = GRupoIniciarFin
-                    .Items.Add("BTFinalizarPick", "Finalizar PickeoX", 70, 0).Grupo = "Valores"
-                    .Items.Add("BTIniciarPreEntrega", "Iniciar Pre-ent.", 70, 0).Grupo = GRupoIniciarFin
-                    .Items.Add("BTFinalizarPreEntrega", "Finalizar Pre-ent.", 70, 0).Grupo = "Valores"
+                    .Items.Add("BTIniciarPick", "Iniciar PickeoX", TiposDeControl.Boton, 0).Grupo = GRupoIniciarFin
+                    .Items.Add("BTFinalizarPick", "Finalizar PickeoX", TiposDeControl.Boton, 0).Grupo = "Valores"
+                    .Items.Add("BTIniciarPreEntrega", "Iniciar Pre-ent.", TiposDeControl.Boton, 0).Grupo = GRupoIniciarFin
+                    .Items.Add("BTFinalizarPreEntrega", "Finalizar Pre-ent.", TiposDeControl.Boton, 0).Grupo = "Valores"
                 End If
 
                 ' The button is added in every case but hidden whenever EstadoCancelado is 0.
-                .Items.Add("BTAnularOrden", "Anular Orden", 70, 0, True, Nothing, Nothing, Nothing, "AA").Oculto = EstadoCancelado = 0
+                .Items.Add("BTAnularOrden", "Anular Orden", TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, "AA").Oculto = EstadoCancelado = 0
             Else
-                .Items.Add("BTAsignarPicker", "&Modifica Picker", 70, 0, True, Nothing, Nothing, Nothing, esoculto)
-                .Items.Add("BTModificarReserva", "Modificar Reserva", 70, 0).Grupo = "Valores"
-                .Items.Add("BTCambiarEstado", "Cambiar Estado", 70, 0).Grupo = "Valores"
+                .Items.Add("BTAsignarPicker", "&Modifica Picker", TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, esoculto)
+                .Items.Add("BTModificarReserva", "Modificar Reserva", TiposDeControl.Boton, 0).Grupo = "Valores"
+                .Items.Add("BTCambiarEstado", "Cambiar Estado", TiposDeControl.Boton, 0).Grupo = "Valores"
                 If ConSeriales Then
-                    .Items.Add("BTModificarSeriales", "Modifica Seriales", 70, 0).Grupo = "A"
-                    .Items.Add("BTIrAPedidosCli", "Ir a Pedidos de Cliente", 70, 0).Grupo = "Reserva"
+                    .Items.Add("BTModificarSeriales", "Modifica Seriales", TiposDeControl.Boton, 0).Grupo = "A"
+                    .Items.Add("BTIrAPedidosCli", "Ir a Pedidos de Cliente", TiposDeControl.Boton, 0).Grupo = "Reserva"
                 End If
 
                 ' These items are added hidden and never shown in this mode.
-                .Items.Add("BTAnular", "Anular", 70, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
-                .Items.Add("BTInfoPer", "Anular", 70, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
-                .Items.Add("BTPickearSeriales", "Anular", 70, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
-                .Items.Add("BTPreEntregar", "Anular", 70, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
-                .Items.Add("BTDespachar", "Anular", 70, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
-                .Items.Add("BTEntregar", "Anular", 70, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
-                .Items.Add("BTValidarCuentaCorriente", "Anular", 70, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
-                .Items.Add("BTValidarIngresoCliente", "Anular", 70, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
-                .Items.Add("BTValidarPedidoPago", "Anular", 70, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
+                .Items.Add("BTAnular", "Anular", TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
+                .Items.Add("BTInfoPer", "Anular", TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
+                .Items.Add("BTPickearSeriales", "Anular", TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
+                .Items.Add("BTPreEntregar", "Anular", TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
+                .Items.Add("BTDespachar", "Anular", TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
+                .Items.Add("BTEntregar", "Anular", TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
+                .Items.Add("BTValidarCuentaCorriente", "Anular", TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
+                .Items.Add("BTValidarIngresoCliente", "Anular", TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
+                .Items.Add("BTValidarPedidoPago", "Anular", TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, GrupoReservas).Oculto = True
             End If
-            .Items.Add("BTImprimir", "Ver Doc", 70, 0, True)
+            .Items.Add("BTImprimir", "Ver Doc", TiposDeControl.Boton, 0, True)
             If RowaHelper.HayRobotROWA AndAlso Modo = 0 Then
-                .Items.Add("BTPasajeRowa", "Exportar a Rowa", 70, 0).Grupo = GrupoExportaRobots
+                .Items.Add("BTPasajeRowa", "Exportar a Rowa", TiposDeControl.Boton, 0).Grupo = GrupoExportaRobots
             End If
             If NeoHelper.HayRobotNEO AndAlso Modo = 0 Then
-                .Items.Add("BTPasajeNeo", "Exportar a Neobox", 70, 0).Grupo = GrupoExportaRobots
+                .Items.Add("BTPasajeNeo", "Exportar a Neobox", TiposDeControl.Boton, 0).Grupo = GrupoExportaRobots
             End If
             ' The Enabled calls below go through each item's Control, so they must run after
             ' ReCrearControles builds the controls.

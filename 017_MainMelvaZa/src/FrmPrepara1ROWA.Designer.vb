@@ -192,7 +192,7 @@ Partial Class FrmPrepara1ROWA
         ' FrmPrepara1ROWA
         ' 
         ClientSize = New Size(984, 520)
-        Estado_Info = Nothing
+        Estado_Info = ""
         Name = "FrmPrepara1ROWA"
         StateCommon.Header.Content.LongText.Font = New Font("Segoe UI", 11.25F, FontStyle.Bold, GraphicsUnit.Point, CByte(0))
         StateCommon.Header.Content.ShortText.Font = New Font("Segoe UI", 11.25F, FontStyle.Bold, GraphicsUnit.Point, CByte(0))

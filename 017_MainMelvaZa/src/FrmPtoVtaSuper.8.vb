@@ -256,8 +256,16 @@ Partial Public Class FrmPtoVtaSuper
         txtCodigoArt.Font = fontMediano
         If dtVenta Is Nothing Then CrearTablaVenta()
 
-        busArticulos = New BuscadorTextBox With {.BH = sis.GetBusHelperArt(False)}
-        busCuentas = New BuscadorTextBox With {.BH = sis.GetBusHelperCuentas(1)}
+        timer.Start()
+        timer_Tick(timer, EventArgs.Empty)
+
+        ' The article and account finders (F1, F2).
+        Try
+            busArticulos = New BuscadorTextBox With {.BH = sis.GetBusHelperArt(False)}
+            busCuentas = New BuscadorTextBox With {.BH = sis.GetBusHelperCuentas(1)}
+        Catch ex As Exception
+            Excepciones.ProcesarExcepciones(New Exception("No se pudieron preparar los buscadores de artículos y cuentas.", ex))
+        End Try
 
         ' The card terminal: its port, speed and wait come from the POSNETnn parameter.
         lblEstadoPosNet.Text = "SIN POSNET"
@@ -274,8 +282,6 @@ Partial Public Class FrmPtoVtaSuper
             lblEstadoPosNet.ForeColor = Color.Red
         End Try
 
-        timer.Start()
-        timer_Tick(timer, EventArgs.Empty)
         txtCodigoArt.Select()
     End Sub
 

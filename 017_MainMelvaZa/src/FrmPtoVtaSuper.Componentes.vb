@@ -218,7 +218,7 @@ Partial Public Class FrmPtoVtaSuper
 
         Me.AutoScaleMode = AutoScaleMode.Font
         Me.ClientSize = New Size(1280, 760)
-        Me.Controls.Add(Me.tlpPrincipal)
+        Me.Panel1.Controls.Add(Me.tlpPrincipal)
         Me.KeyPreview = True
         Me.Name = "FrmPtoVtaSuper"
         Me.Text = "Punto de venta"

@@ -388,17 +388,17 @@ Public Class FrmSeguridad : Inherits FrmBase
 
         With BTOpciones
             .Items.Clear()
-            .Items.Add("Cambiar", "CAMBIAR PERMISOS").Grupo = "0.COMUN"
-            .Items.Add("Agregar", "AGREGAR GRUPO").Grupo = "1.GRUPOS"
-            .Items.Add("Modificar", "MODIF. USUARIOS DE GRUPO").Grupo = "2.USUARIOS"
+            .Items.Add("Cambiar", "CAMBIAR PERMISOS", TiposDeControl.eBoton).Grupo = "0.COMUN"
+            .Items.Add("Agregar", "AGREGAR GRUPO", TiposDeControl.eBoton).Grupo = "1.GRUPOS"
+            .Items.Add("Modificar", "MODIF. USUARIOS DE GRUPO", TiposDeControl.eBoton).Grupo = "2.USUARIOS"
             .ReCrearControles()
             .Items("Modificar").Control.Visible = False
         End With
 
         With BTGeneral
             .Items.Clear()
-            .Items.Add("Grabar", "GRABAR")
-            .Items.Add("Salir", "SALIR")
+            .Items.Add("Grabar", "GRABAR", TiposDeControl.eBoton)
+            .Items.Add("Salir", "SALIR", TiposDeControl.eBoton)
             .ReCrearControles()
             .Items("Grabar").Control.Enabled = False
         End With

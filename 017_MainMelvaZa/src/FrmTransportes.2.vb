@@ -1,5 +1,17 @@
 Partial Public Class FrmTransportes
 
+    ''' <summary>
+    ''' Opens the form named nombre through the main window: AbreForm takes a use-case code, and a
+    ''' form's class name may be longer than a code (USECASE.CODIGO_ holds 10 characters), so the
+    ''' code is the menu entry whose FORMUL_ names the form; the name itself when none does.
+    ''' </summary>
+    Private Sub AbrirFormulario(nombre As String)
+        Ent.DB.ClearAllParameters()
+        Ent.DB.AddParameter("formul", nombre.ToUpper())
+        Dim codigo As String = NNString(Ent.DB.GetString("SELECT MIN(CODIGO_) FROM USECASE WHERE UPPER(FORMUL_) = " & Ent.DB.GP() & "formul"))
+        frmMain.AbreForm(If(codigo = "", nombre, codigo))
+    End Sub
+
 #Region "Constantes"
 
     ''' <summary>The modes of the form (Estado).</summary>

@@ -240,7 +240,7 @@ Partial Class FrmTransportes
         ' FrmTransportes
         ' 
         ClientSize = New Size(944, 681)
-        Estado_Info = Nothing
+        Estado_Info = ""
         Name = "FrmTransportes"
         Text = "Transportes"
         CType(Panel1, ComponentModel.ISupportInitialize).EndInit()

@@ -232,9 +232,9 @@ Public Class FrmTransportes
                 ' Aceptar opens the vehicle form or the driver form, depending on the page
                 ' selected in nav.
                 If nav.SelectedPage.Name = pagVehiculos.Name Then
-                    frmMain.AbreForm(NameOf(FrmVehiculos))
+                    AbrirFormulario(NameOf(FrmVehiculos))
                 Else
-                    frmMain.AbreForm(NameOf(FrmChoferes))
+                    AbrirFormulario(NameOf(FrmChoferes))
                 End If
             Case NameOf(BTGeneral.Cambiar)
                 ' AcceptChanges drops rows deleted in the grid and commits the rest, so the counts
@@ -415,18 +415,18 @@ Public Class FrmTransportes
 
         With BTOpciones
             .Items.Clear()
-            .Items.Add(NameOf(BTOpciones.Editar), BTOPCIONES_MODIFICAR)
-            .Items.Add(NameOf(BTOpciones.Borrar), BTOPCIONES_BORRAR)
-            .Items.Add(NameOf(BTOpciones.Eliminar), BTOPCIONES_ELIMINAR)
-            .Items.Add(NameOf(BTOpciones.Preview), BTOPCIONES_PREVIEW)
+            .Items.Add(NameOf(BTOpciones.Editar), BTOPCIONES_MODIFICAR, TiposDeControl.Boton)
+            .Items.Add(NameOf(BTOpciones.Borrar), BTOPCIONES_BORRAR, TiposDeControl.Boton)
+            .Items.Add(NameOf(BTOpciones.Eliminar), BTOPCIONES_ELIMINAR, TiposDeControl.Boton)
+            .Items.Add(NameOf(BTOpciones.Preview), BTOPCIONES_PREVIEW, TiposDeControl.Boton)
             .ReCrearControles()
         End With
 
         With BTGeneral
             .Items.Clear()
-            .Items.Add(NameOf(BTGeneral.Aceptar), "Aceptar").Grupo = 2
-            .Items.Add(NameOf(BTGeneral.Cambiar), BTGENERAL_GRABAR)
-            .Items.Add(NameOf(BTGeneral.Cancelar), BTGENERAL_CANCELAR)
+            .Items.Add(NameOf(BTGeneral.Aceptar), "Aceptar", TiposDeControl.Boton).Grupo = 2
+            .Items.Add(NameOf(BTGeneral.Cambiar), BTGENERAL_GRABAR, TiposDeControl.Boton)
+            .Items.Add(NameOf(BTGeneral.Cancelar), BTGENERAL_CANCELAR, TiposDeControl.Boton)
             .ReCrearControles()
             ' Save stays disabled until AlternarEdicion enters add or modify mode.
             .Items(NameOf(BTGeneral.Cambiar)).Control.Enabled = False

@@ -28,7 +28,8 @@ if [ -s "$PIDF" ] && kill -0 "$(cat "$PIDF")" 2>/dev/null; then
   echo "AFIP stand-in already running (pid $(cat "$PIDF"))"; exit 0
 fi
 
-[ -s "$CERTS/server.pfx" ] || AFIP_CERT_DIR="$CERTS" bash scripts/afip-cert.sh
+# Also has the stores trust this CA again (another CA may have been trusted since).
+AFIP_CERT_DIR="$CERTS" bash scripts/afip-cert.sh 2>/dev/null
 dotnet build stubs/AfipServer/AfipServer.csproj -c Release -o "$RUN/bin" -v q -nologo -clp:ErrorsOnly >/dev/null
 
 AFIP_CERT_DIR="$CERTS" AFIP_DATA="$RUN/afip-data.json" AFIP_HTTP_PORT="$HTTP" \

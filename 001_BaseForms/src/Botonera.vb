@@ -190,7 +190,7 @@ Public Class Botonera
                                 ' An unknown name falls back to the item's Grupo used as an image
                                 ' resource name. The placeholder check skips that lookup, and
                                 ' settings32 is used when no such resource exists.
-                                If d.Grupo <> My.Resources.ElementoSinNombre AndAlso My.Resources.ResourceManager.GetObject(d.Grupo) IsNot Nothing Then
+                                If d.Grupo <> My.Resources.ElementoSinNombre AndAlso TypeOf My.Resources.ResourceManager.GetObject(d.Grupo) Is Image Then
                                     .Values.Image = My.Resources.ResourceManager.GetObject(d.Grupo)
                                 Else
                                     .Values.Image = My.Resources.settings32

@@ -51,5 +51,15 @@ Public Enum EstadosPanel
     SoloLectura = eConsulta
     modoAgregar = eAgregando
     modoEditar = eEditable
+    ' Names the accounting, report and import forms use.
+    None = eConsulta
+    Maximizado = eConsulta
+    Maximizar = eConsulta
+    SoloConsulta = eConsulta
+    Browse = eConsulta
+    Bloqueado = eConsulta
+    EnCreacion = eAgregando
+    EnModificacion = eEditable
+    CRUD = eEditable
 End Enum
 End Namespace

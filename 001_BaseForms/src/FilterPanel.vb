@@ -689,7 +689,7 @@ Public Class FilterPanel
         Dim Title As DataItem
         chk = CType(sender, Krypton.Toolkit.KryptonCheckBox)
         If NNString(chk.Tag) = "Check" Then
-            Title = Items(chk.Name.Substring(3))
+            Title = Items(chk.Name.Substring(4))
         Else
             Title = Items(chk.Name)
         End If

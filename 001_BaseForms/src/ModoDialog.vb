@@ -11,5 +11,10 @@ Public Enum ModoDialog
     Normal = Form
     ShowDialog = Dialogo
     Totales_10 = Dialogo
+    ' Names the accounting, report and import forms use.
+    OK = Dialogo
+    DialogoSimple = Dialogo
+    Seleccion = Dialogo
+    Nuevo = Dialogo
 End Enum
 End Namespace

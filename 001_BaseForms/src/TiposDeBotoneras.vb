@@ -55,5 +55,33 @@ Public Enum TiposDeBotoneras
     Salir = eSalir
     SoloAcciones = eManual
     V1 = eManual
+    ' Names the accounting, report and import forms use.
+    OPCIONES3 = eManual
+    btnFLS = eManual
+    Persona = eManual
+    ParaGrillaSinItems = eManual
+    Nuevo = eManual
+    NORMAL_30N25 = eManual
+    NORMAL_01 = eManual
+    Guardar = eManual
+    Custom = eManual
+    ComprasV = eManual
+    CerrarConsultar = eManual
+    Cancelar = eManual
+    CRUD = eManual
+    BotonSinAyudaAlSalir = eManual
+    BotonSinAyuda = eManual
+    BT_ImpExpRe = eManual
+    AgregarModificarEli = eManual
+    ABM_Aceptar = eManual
+    Aceptar_Cancelar = eManual
+    OkCancel = eManual
+    GuardarCancelar = eManual
+    GrabarCancelarSalir = eManual
+    ConfirmarCancelar = eManual
+    AceptarCancelar = eManual
+    VolverSalir = eSalir
+    Retornar = eSalir
+    BT_Salir = eSalir
 End Enum
 End Namespace

@@ -26,5 +26,18 @@ Public Enum TiposDeDialogos
     ManipulacionDeDatos = DataPanel
     ModalSimple = DataPanel
     Reportes = GrillaSimple
+    ' Names the accounting, report and import forms use.
+    OK = GrillaSimple
+    Standard = GrillaSimple
+    SoloAceptar = GrillaSimple
+    Seleccion_Normal = GrillaSimple
+    FiltroYGrilla = DataPanelyGrilla
+    Informe = GrillaSimple
+    Mantenimiento = GrillasMultiples
+    General = DataPanel
+    Dialogo_Panel_420_280 = DataPanel
+    StandardConBoton = DataPanel
+    Otros = DataPanel
+    Formulario = DataPanel
 End Enum
 End Namespace

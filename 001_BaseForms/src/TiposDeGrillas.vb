@@ -39,6 +39,26 @@ Public Enum TiposDeGrillas
     V1 = eConsulta
     Vertical = eConsulta
     tNormal = eConsulta
+    ' Names the accounting, report and import forms use.
+    Entidades_Ennumeradadb = eConsulta
+    ListadoAvanzado = eConsulta
+    Consulta_Y_ABM = eConsulta
+    Tipo1 = eConsulta
+    Comprobantes = eConsulta
+    Tipo2 = eConsulta
+    SinSeleccion = eConsulta
+    Especifica = eConsulta
+    StandardSinEdicion = eConsulta
+    NoEditable = eConsulta
+    NORMAL = eConsulta
+    MultiCol = eConsulta
+    FACTURASVTASPOS = eConsulta
+    Elegir = eConsulta
+    Del0al9 = eConsulta
+    ConsultaPerfiles = eConsulta
+    Acciones = eConsulta
+    Avanzado = eEditable
+    EditableNuevaEspecifica = eEditable
 End Enum
 
 End Namespace

@@ -18,5 +18,8 @@ Public Enum TiposDeReportes
     NUMERO = eClasico
     ReporteDirecto = eClasico
     V1 = eClasico
+    ' Names the accounting, report and import forms use.
+    ListadoVertical_m = eClasico
+    Libre = eClasico
 End Enum
 End Namespace

@@ -10,6 +10,8 @@ public class FORPAGOS : Tabla
 {
     public Int16 NUMERO_ { get; set; }
     public string NOMBRE_ { get; set; }
+    /// <summary>Explanation of the payment method, as the cash-register detail lists it.</summary>
+    public string EXPLICA_ { get; set; }
 
     /// <summary>
     /// Single row of NUMERO_ and NOMBRE_; the name is cut to 40 characters.

@@ -215,6 +215,11 @@ public class PESAJES : Tabla
         }
     }
 
+    /// <summary>Work (obra) the weighing belongs to, its remarks and the voucher it was made for (scale form).</summary>
+    public int NUMOBR_ { get; set; }
+    public string OBSERV_ { get; set; } = "";
+    public string COMPRO_ { get; set; } = "";
+
     /// <summary>
     /// Rebuilds the table as a single row from all fifteen properties. Clearing first means
     /// repeated calls replace the row instead of adding a duplicate key.

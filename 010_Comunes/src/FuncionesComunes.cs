@@ -401,7 +401,9 @@ namespace Comunes
             ,
             // Spellings the callers use.
             Ventas = 1, Etvcliente = 1, Compras = 2, Stock = 3, Cobros = 4, Pagos = 5, Egreso = 5,
-            Modulo = 6, Varios = 6, RetPago = 7, RetCobro = 8
+            Modulo = 6, Varios = 6, RetPago = 7, RetCobro = 8,
+            // Kinds of sale the sales form asks about (no module type has these values).
+            Factura = 101, NotaCredito = 102, Credito = 103
         }
 
         public enum ETipoAsientos
@@ -411,7 +413,7 @@ namespace Comunes
             taInicioEjercicio = 3,
             taCierreEjercicio = 4
             ,
-            Auxiliar = 1, Manual = 2, Cierre_de_cuentas_de_resultados = 4, Presupuestario = 5
+            Auxiliar = 1, Manual = 2, Cierre_de_cuentas_de_resultados = 4, Presupuestario = 5, AJUSTE = 6
         }
 
         public enum ETipoRespuesta

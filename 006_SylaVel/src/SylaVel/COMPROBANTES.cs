@@ -44,6 +44,8 @@ using System.Data;
 		public bool AFEREA_ { get; set; }
 		public string SIGREA_ { get; set; }
 		public bool DESCPR_ { get; set; }
+		/// <summary>Kind of operation of the voucher in the cash-register detail (0 none).</summary>
+		public short TIPOOPER_ { get; set; }
 			
 		public override void SetTable()
 		{

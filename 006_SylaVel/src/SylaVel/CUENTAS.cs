@@ -268,6 +268,8 @@ namespace SylaVel
             get;
             set;
         }
+        /// <summary>Usual delivery locality of the account (sales form, when the voucher asks for it).</summary>
+        public int LOCENT_ { get; set; }
 
         #endregion
 

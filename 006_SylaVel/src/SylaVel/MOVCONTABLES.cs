@@ -78,6 +78,8 @@ namespace SylaVel
         public string TEXTO2_ { get; set; }
         public decimal CANTI1_ { get; set; }
         public decimal CANTI2_ { get; set; }
+        /// <summary>Locality where the goods are delivered (sales form, when the voucher asks for it).</summary>
+        public int LOCENT_ { get; set; }
 
         /// <summary>
         /// Rebuilds the table as exactly one row from the current property values, so calling it

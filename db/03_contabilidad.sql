@@ -1,0 +1,64 @@
+SET TERM ^ ;
+-- The ledger of the accounts whose code matches CUENTA (a code, or a prefix ending in %; NULL for
+-- all): one row per entry line in the period with its debit, credit, the balance within the period
+-- (SALDO_) and the balance counting everything before it (ACUMULADO_). The dates come as text
+-- (yyyy-mm-ddThh:mm:ss); UNINEGS and SUCUR 0 mean all; PRESUP 1 takes only budget entries and
+-- anything else only the others; CENCOS 0 means all cost centres. BEContabilidad.ConsultarMayoresContables
+-- selects from it.
+CREATE OR ALTER PROCEDURE MAYORES (CUENTA VARCHAR(20), DESDE VARCHAR(30), HASTA VARCHAR(30),
+    UNINEGS VARCHAR(100), SUCUR VARCHAR(20), PRESUP INTEGER, CENCOS INTEGER)
+RETURNS (ASIENT_ INTEGER, FECASI_ TIMESTAMP, FECHA_ TIMESTAMP, CUENTA_ VARCHAR(12), NOMCUE_ VARCHAR(40),
+    CODSUBT_ SMALLINT, NOMSUB_ VARCHAR(250), DEBE_ DECIMAL(18,4), HABER_ DECIMAL(18,4), SALDO_ DECIMAL(18,4),
+    ACUMULADO_ DECIMAL(18,4), DETALLE_ VARCHAR(100), PRIVADO_ SMALLINT, SUCUR_ SMALLINT)
+AS
+DECLARE FDESDE TIMESTAMP;
+DECLARE FHASTA TIMESTAMP;
+BEGIN
+    FDESDE = CAST(REPLACE(COALESCE(:DESDE, '1900-01-01'), 'T', ' ') AS TIMESTAMP);
+    FHASTA = DATEADD(1 DAY TO CAST(CAST(REPLACE(COALESCE(:HASTA, '3000-01-01'), 'T', ' ') AS TIMESTAMP) AS DATE));
+    SELECT COALESCE(SUM(IIF(D.TIPO_ = 'D', D.MONTO_, -D.MONTO_)), 0)
+      FROM DETASIENTOS D JOIN ASIENTOS A ON A.NUMERO_ = D.NUMERO_
+     WHERE (:CUENTA IS NULL OR D.CUENTA_ LIKE :CUENTA) AND A.FECHA_ < :FDESDE
+       AND (:SUCUR IS NULL OR :SUCUR = '0' OR A.DEPOSI_ = CAST(:SUCUR AS INTEGER))
+       AND (:UNINEGS IS NULL OR :UNINEGS = '0' OR POSITION(',' || A.UNINEG_ || ',' IN ',' || :UNINEGS || ',') > 0)
+       AND (COALESCE(A.PRESUP_, FALSE) = (COALESCE(:PRESUP, 0) = 1))
+       AND (COALESCE(:CENCOS, 0) = 0 OR D.CENCOS_ = :CENCOS)
+      INTO :ACUMULADO_;
+    SALDO_ = 0;
+    PRIVADO_ = 0;
+    FOR SELECT D.NUMERO_, A.FECHA_, D.CUENTA_, P.DESCRI_, A.SUBTIP_, A.CONCEP_,
+               IIF(D.TIPO_ = 'D', D.MONTO_, 0), IIF(D.TIPO_ = 'H', D.MONTO_, 0),
+               TRIM(COALESCE(M.COMPRO_, '') || ' ' || COALESCE(M.NROCOM_, '')), A.DEPOSI_
+          FROM DETASIENTOS D
+          JOIN ASIENTOS A ON A.NUMERO_ = D.NUMERO_
+          LEFT JOIN PLANCUENTAS P ON P.CUENTA_ = D.CUENTA_
+          LEFT JOIN MOVCONTABLES M ON M.ASIENT_ = D.NUMERO_
+         WHERE (:CUENTA IS NULL OR D.CUENTA_ LIKE :CUENTA) AND A.FECHA_ >= :FDESDE AND A.FECHA_ < :FHASTA
+           AND (:SUCUR IS NULL OR :SUCUR = '0' OR A.DEPOSI_ = CAST(:SUCUR AS INTEGER))
+           AND (:UNINEGS IS NULL OR :UNINEGS = '0' OR POSITION(',' || A.UNINEG_ || ',' IN ',' || :UNINEGS || ',') > 0)
+           AND (COALESCE(A.PRESUP_, FALSE) = (COALESCE(:PRESUP, 0) = 1))
+           AND (COALESCE(:CENCOS, 0) = 0 OR D.CENCOS_ = :CENCOS)
+         ORDER BY A.FECHA_, D.NUMERO_, D.REGLON_
+          INTO :ASIENT_, :FECASI_, :CUENTA_, :NOMCUE_, :CODSUBT_, :NOMSUB_, :DEBE_, :HABER_, :DETALLE_, :SUCUR_
+    DO
+    BEGIN
+        FECHA_ = FECASI_;
+        SALDO_ = SALDO_ + DEBE_ - HABER_;
+        ACUMULADO_ = ACUMULADO_ + DEBE_ - HABER_;
+        SUSPEND;
+    END
+END^
+SET TERM ; ^
+COMMIT;
+-- Read-only names that BEContabilidad.ConsultarDetAsientoModelo reads: the company of an account and
+-- of a model line (one company), the cost centre of a line under CODIGO_, its amount on its side
+-- (DEBE_ or HABER_, the other NULL) and as TOTAL_, and the cost centres as CENCOS.
+ALTER TABLE PLANCUENTAS ADD EMPRESA_ COMPUTED BY (1);
+ALTER TABLE DETASIENTOSMODELOS ADD EMPRESA_ COMPUTED BY (1), ADD CODIGO_ COMPUTED BY (CENCOS_),
+    ADD DEBE_ COMPUTED BY (IIF(TIPO_ = 'D', MONTO_, NULL)), ADD HABER_ COMPUTED BY (IIF(TIPO_ = 'H', MONTO_, NULL)),
+    ADD TOTAL_ COMPUTED BY (MONTO_);
+CREATE VIEW CENCOS (EMPRESA_, CODIGO_, DESCRI_) AS SELECT 1, NUMERO_, NOMBRE_ FROM CENTROS_COSTO;
+COMMIT;
+-- The name of a model line's account, which the model entries screen (017 FrmAsientoModelo) checks under NOMBRE_.
+ALTER TABLE DETASIENTOSMODELOS ADD NOMBRE_ COMPUTED BY ((SELECT P.DESCRI_ FROM PLANCUENTAS P WHERE P.CUENTA_ = DETASIENTOSMODELOS.CUENTA_));
+COMMIT;

@@ -61,5 +61,21 @@ Public Enum EstadosPanel
     EnCreacion = eAgregando
     EnModificacion = eEditable
     CRUD = eEditable
+    Consultado = eConsulta
+    SOLO_LECTURA = eConsulta
+    Abierto_ConsultaConFiltro = eConsulta
+    Bloqueado_Agregar_Modificar = eConsulta
+    Responsive = eConsulta
+    PanelSinTitulo = eConsulta
+    NavigatorStack = eConsulta
+    Imagen = eConsulta
+    Oportunidad = eConsulta
+    UPDATE = eEditable
+    Edicion_Alta = eAgregando
+End Enum
+
+' States of a CRUD as its designer sets them: Limpio is the starting state, nothing chosen.
+Public Enum EstadosABM
+    Limpio = EstadosPanel.eConsulta
 End Enum
 End Namespace

@@ -83,5 +83,21 @@ Public Enum TiposDeBotoneras
     VolverSalir = eSalir
     Retornar = eSalir
     BT_Salir = eSalir
+    ABMConDuplicar = eABMFull
+    ABMConsulta = eABMSimple
+    Movimientos = eABMFull
+    Aceptar = eAceptarCancelar
+    AgregarCancelar = eAceptarCancelar
+    BOTONERA_SALIR_ACEPTAR = eAceptarCancelarSalir
+    PreguntasSiNo = eAceptarCancelar
+    Botones_Accion_Edicion = eAceptarCancelar
+    BOTONERA_GRILLA = eManual
+    DEFAULTS = eManual
+    Filtro_o_reporte = eManual
+    General = eAceptarCancelar
+    Proceso = eManual
+    Secundaria = eManual
+    Transparentes = eManual
+    Vistas = eManual
 End Enum
 End Namespace

@@ -39,5 +39,11 @@ Public Enum TiposDeDialogos
     StandardConBoton = DataPanel
     Otros = DataPanel
     Formulario = DataPanel
+    Consulta = GrillaSimple
+    Simple = GrillaSimple
+    MantenimientoTablasSimples = GrillaSimple
+    DialogoConDatos = DataPanel
+    SinGrilla = DataPanel
+    SinGrillaSinConsulta = DataPanel
 End Enum
 End Namespace

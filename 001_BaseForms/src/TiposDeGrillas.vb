@@ -59,6 +59,27 @@ Public Enum TiposDeGrillas
     Acciones = eConsulta
     Avanzado = eEditable
     EditableNuevaEspecifica = eEditable
+    Small = eConsulta
+    GrillaGeneral = eConsulta
+    GRILLA_SIN_EDICION = eConsulta
+    Grilla_ConPaginado = eConsulta
+    Grilla_SinPaginado = eConsulta
+    SinPaginado = eConsulta
+    Basica = eConsulta
+    DataGridView_Estatica_Cabecera_Fecha_Importe = eConsulta
+    DetalleConSeleccion = eConsulta
+    Detalle = eConsulta
+    DocumentosPorConcepto = eConsulta
+    JustificarDescripcion = eConsulta
+    MantenimientoSinAgregarEliminar = eEditable
+    Agregar = eEditable
+    VarianteLibre = eEditable
+    Libre_Con_Filas_Fijas = eEditable
+    GRILLA_CON_EDICION = eEditable
+    FacturaVenta = eEditable
+    Consulta_con_modificaciones = eEditable
+    Baja = eConsulta
+    Alta = eEditable
 End Enum
 
 End Namespace

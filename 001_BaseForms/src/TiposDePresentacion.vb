@@ -21,5 +21,8 @@ Public Enum TiposDePresentacion
     Resaltado = eResaltado
     Solo = eNormal
     replicable = eNormal
+    Moneda = eNormal
+    Caja_Numerica = eNormal
+    NumeroProgresivoLocal = eNormal
 End Enum
 End Namespace

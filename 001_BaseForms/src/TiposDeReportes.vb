@@ -21,5 +21,17 @@ Public Enum TiposDeReportes
     ' Names the accounting, report and import forms use.
     ListadoVertical_m = eClasico
     Libre = eClasico
+    GrillaSimple = eClasico
+    Listado = eClasico
+    Listados = eClasico
+    Normal = eClasico
+    Simple = eClasico
+    SinAgrupar = eClasico
+    Ninguno = eClasico
+    CUSTOM = eClasico
+    Por_Comando = eClasico
+    Etiquetas = eClasico
+    Agrupados = eMasterDetail
+    AgrupadoConTotales = eMasterDetail
 End Enum
 End Namespace

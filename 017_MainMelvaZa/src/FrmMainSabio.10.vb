@@ -191,7 +191,7 @@ Partial Public Class FrmMainSabio
     End Sub
 
     ''' <summary>The base name of the picture of a menu entry, after the form it opens.</summary>
-    Private Function NombreImagen(sKey As String, sName As String, frm As String, tipcom As Integer, presup As Integer, signo As String) As String
+    Friend Function NombreImagen(sKey As String, sName As String, frm As String, tipcom As Integer, presup As Integer, signo As String) As String
         Select Case frm.ToUpper.Trim
             Case "FRMABMOBJ", "FRMCONFIGURACIONES"
                 Return "settings"
@@ -215,7 +215,7 @@ Partial Public Class FrmMainSabio
     End Function
 
     ''' <summary>The picture of that name at 32 or 16 pixels; the form picture when there is none.</summary>
-    Private Function PoneImagen(nom As String, tipo As Tipo_Icono) As Image
+    Friend Function PoneImagen(nom As String, tipo As Tipo_Icono) As Image
         Dim tam As String = If(tipo = Tipo_Icono.Chico16, "16", "32")
         Const flags As BindingFlags = BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.IgnoreCase
         Dim p As PropertyInfo = Nothing

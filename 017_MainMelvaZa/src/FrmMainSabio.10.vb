@@ -51,6 +51,16 @@ Partial Public Class FrmMainSabio
         PreparoTabEmpresas()
         ActivaEmpresas()
         LeerTheme()
+
+        ' The utilities menu: one entry for each tool that Menu_Click opens by its "Y" tag.
+        For Each u As String() In {({t12, "Verificar estructura"}), ({t13, "Comparar bases"}), ({t14, "Asistente"}),
+                                   ({t15, "Migrar"}), ({t19, "Corte histórico"}), ({t11, "Migrar a PostgreSQL"}),
+                                   ({t18, "Pruebas"}), ({t9, "Chat IA"}), ({t1, "Monitor de conexiones"}),
+                                   ({t2, "Medidor de red"}), ({t20, "Generar clases"})}
+            Dim item As New KryptonContextMenuItem With {.Text = u(1), .Tag = "Y" & u(0)}
+            AddHandler item.Click, AddressOf Menu_Click
+            KryptonContextMenuItems8.Items.Add(item)
+        Next
     End Sub
 
     Private Sub BtnUpdate_Click(sender As Object, e As EventArgs) Handles btnUpdate.Click

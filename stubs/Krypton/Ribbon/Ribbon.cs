@@ -339,7 +339,7 @@ namespace Krypton.Ribbon
                 {
                     if (g == null || !g.Visible) continue;
                     var box = new GroupBox { Text = (g.TextLine1 + " " + g.TextLine2).Trim(), AutoSize = true, AutoSizeMode = AutoSizeMode.GrowAndShrink, Margin = new Padding(2), Tag = g };
-                    var flow = new FlowLayoutPanel { Dock = DockStyle.Fill, AutoSize = true, AutoSizeMode = AutoSizeMode.GrowAndShrink, WrapContents = false };
+                    var flow = new FlowLayoutPanel { Location = new Point(3, 16), AutoSize = true, AutoSizeMode = AutoSizeMode.GrowAndShrink, WrapContents = false };
                     foreach (var c in g.Items)
                     {
                         if (c != null && c.Visible) c.AddTo(flow.Controls);

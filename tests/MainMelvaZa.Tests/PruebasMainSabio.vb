@@ -16,10 +16,17 @@ Public Class PruebasMainSabio
 
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
 
+    ''' <summary>A property or field of the object's class or of one of its bases.</summary>
     Private Shared Function Miembro(obj As Object, nombre As String) As Object
-        Dim p As PropertyInfo = obj.GetType().GetProperty(nombre, Flags)
-        If p IsNot Nothing Then Return p.GetValue(obj, Nothing)
-        Return obj.GetType().GetField(nombre, Flags).GetValue(obj)
+        Dim t As Type = obj.GetType()
+        While t IsNot Nothing
+            Dim p As PropertyInfo = t.GetProperty(nombre, Flags Or BindingFlags.DeclaredOnly)
+            If p IsNot Nothing Then Return p.GetValue(obj, Nothing)
+            Dim f As FieldInfo = t.GetField(nombre, Flags Or BindingFlags.DeclaredOnly)
+            If f IsNot Nothing Then Return f.GetValue(obj)
+            t = t.BaseType
+        End While
+        Return Nothing
     End Function
 
     Private Shared Sub Poner(frm As FrmMainSabio, campo As String, valor As Object)

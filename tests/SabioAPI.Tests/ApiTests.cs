@@ -133,6 +133,19 @@ namespace SabioAPI.Tests
         }
 
         [Fact]
+        public async Task Vistas_de_reparto_dan_el_cliente_y_los_bultos_del_reparto_sembrado()
+        {
+            string cliente = await (await api.Enviar(HttpMethod.Get, "/selectsql/1")).Content.ReadAsStringAsync();
+            Assert.Contains("\"razonsocial\":\"Cliente Demo\"", cliente);
+            Assert.Contains("\"Code\":404", await (await api.Enviar(HttpMethod.Get, "/selectsql/990001")).Content.ReadAsStringAsync());
+            Assert.Contains("{\"idcliente\":1,\"bultos\":2}", await (await api.Enviar(HttpMethod.Get, "/selectsql1")).Content.ReadAsStringAsync());
+            Assert.Contains("{\"numero\":1,\"bultos\":2}", await (await api.Enviar(HttpMethod.Get, "/selectsql2")).Content.ReadAsStringAsync());
+            string salida = await (await api.Enviar(HttpMethod.Get, "/selectsql3")).Content.ReadAsStringAsync();
+            Assert.Contains("\"nrocomprobante\":\"PED 0001-00000801\"", salida);
+            Assert.Contains("\"repartidor\":\"Chofer Demo\"", salida);
+        }
+
+        [Fact]
         public async Task Imagen_guardada_por_alias_y_numero()
         {
             byte[] jpg = { 0xFF, 0xD8, 0xFF, 0xE0, 1, 2, 3, 0xFF, 0xD9 };

@@ -204,6 +204,10 @@ INSERT INTO IMG_ART (CODART_, IMAGEN_) VALUES ('ART001', 1);
 -- names are longer than a use-case code, so FrmTransportes' AbreForm(NameOf(...)) finds no row).
 INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('STK16', 'Vehiculos', FALSE, 'STOCK', 'Vehiculos', TRUE, 'STK16', 'FrmVehiculos', FALSE);
 INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('STK17', 'Choferes', FALSE, 'STOCK', 'Choferes', TRUE, 'STK17', 'FrmChoferes', FALSE);
+-- The hidden use cases whose permission the drivers form (a FrmABMobj) asks for to add, edit and delete.
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('US50717', 'Agregar Choferes', FALSE, 'STOCK', 'Agregar Choferes', FALSE, 'US50717', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('US10117', 'Modificar Choferes', FALSE, 'STOCK', 'Modificar Choferes', FALSE, 'US10117', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('US20117', 'Borrar Choferes', FALSE, 'STOCK', 'Borrar Choferes', FALSE, 'US20117', '', TRUE);
 -- The hidden use cases whose permission the stock and logistics forms ask for (TienePermiso needs the row).
 INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('TRANSPALTA', 'Agregar transportes', FALSE, 'STOCK', 'Agregar transportes', FALSE, 'TRANSPALTA', '', TRUE);
 INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('TRANSPMODI', 'Modificar transportes', FALSE, 'STOCK', 'Modificar transportes', FALSE, 'TRANSPMODI', '', TRUE);

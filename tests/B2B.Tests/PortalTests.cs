@@ -84,6 +84,19 @@ namespace B2B.Tests
         }
 
         [Fact]
+        public void CuentaCorriente_Arma_Sus_Filtros_Con_Los_Tipos_De_Cuenta()
+        {
+            SignIn("cliente@demo.local", "cliente123");
+            var state = Send("select", "id=navBarMain", "text=Cuenta corriente");
+            // The account lookup is built from hidden strings (Sistema.GetBusHelperCuentas): the panel shows its error and goes on.
+            while (Message(state) != null)
+                state = Send("click", "id=OK");
+            string page = Send("tree", "all=1").GetProperty("page").ToString();
+            Assert.Contains("* Todos los deudores *", page);
+            Assert.Contains("\"SALTOT\"", page);
+        }
+
+        [Fact]
         public void ValidarPage_Envia_Y_Verifica_El_Codigo()
         {
             SignIn("cliente@demo.local", "cliente123");

@@ -80,4 +80,58 @@ Partial Public Class PruebasMainSabio
         t.Stop()
     End Sub
 
+    ''' <summary>
+    ''' The drivers (STK17) open on the table class CHOFERES. A new driver is added, listed and deleted;
+    ''' the form locks its number and saves it as 0 (Tabla.Agregar numbers only Int32 keys and the key
+    ''' NUMERO_ is Int16), so a second new driver is refused with the base's duplicate-key error.
+    ''' </summary>
+    <Fact>
+    Public Sub ChoferesAgregaListaYBorraUnChofer()
+        Dim avisos As New List(Of String)
+        Dim t As Timer = ResponderAvisos(avisos)
+        Using frm As FrmMainSabio = Sesion(avisos)
+            Dim dni As String = "9" & Guid.NewGuid().ToString("N").Substring(0, 7).ToUpper
+            Try
+                Dim abm As FrmChoferes = AbrirComoElMenu(Of FrmChoferes)(frm, "STK17")
+                Dim dg As BaseForms.Grilla = CType(Miembro(abm, "DG"), BaseForms.Grilla)
+                Dim dp As BaseForms.DataPanel = CType(Miembro(abm, "DP"), BaseForms.DataPanel)
+                Dim opciones As BaseForms.Botonera = CType(Miembro(abm, "BTOpciones"), BaseForms.Botonera)
+                Dim general As BaseForms.Botonera = CType(Miembro(abm, "BTGeneral"), BaseForms.Botonera)
+                Dim filas As Func(Of IEnumerable(Of DataRow)) = Function() If(dg.GetDataTable(), New DataTable).Rows.Cast(Of DataRow)()
+                Esperar(Function() Not abm.BW1.IsBusy AndAlso filas().Any())
+                Assert.Contains(filas(), Function(r) r("NOMBRE_").ToString = "Chofer Demo")
+                Dim antes As Integer = filas().Count()
+
+                Dim alta As Action(Of String) = Sub(d)
+                                                    Pulsar(opciones, "Nuevo")
+                                                    dp.items("NOMBRE_").Valor = "Chofer de prueba"
+                                                    dp.items("DNI_").Valor = d
+                                                    dp.items("LEGAJO_").Valor = 99
+                                                    avisos.Clear()
+                                                    Pulsar(general, "Aceptar")
+                                                End Sub
+                alta(dni)
+                Esperar(Function() filas().Count() = antes + 1)
+                Assert.Contains(filas(), Function(r) r("DNI_").ToString = dni)
+
+                alta(dni & "X")
+                Esperar(Function() avisos.Count > 0)
+                Assert.Contains("PK_CHOFERES", avisos.Single())
+                Pulsar(general, "Cancelar")
+
+                dg.Buscar(dni, "DNI_")
+                Pulsar(opciones, "Borrar")
+                Pulsar(general, "Aceptar")
+                Esperar(Function() filas().Count() = antes)
+                Assert.DoesNotContain(filas(), Function(r) r("DNI_").ToString = dni)
+                abm.Close()
+            Finally
+                frm.Ent.DB.ClearAllParameters()
+                frm.Ent.DB.AddParameter("dni", dni & "%")
+                frm.Ent.Execute("DELETE FROM CHOFERES WHERE DNI_ LIKE " & frm.Ent.DB.GP() & "dni")
+            End Try
+        End Using
+        t.Stop()
+    End Sub
+
 End Class

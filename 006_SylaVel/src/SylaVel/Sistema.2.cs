@@ -28,7 +28,7 @@ namespace SylaVel
         {
             try
             {
-                Type t = Type.GetType(tn, true);
+                Type t = Type.GetType(tn) ?? Type.GetType("SylaVel." + tn, true);
                 object uu = Activator.CreateInstance(t, ENr);
                 Tabla tbl = (Tabla)uu;
 

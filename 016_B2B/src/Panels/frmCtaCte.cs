@@ -137,20 +137,18 @@ namespace B2B.Panels
             TipoCuenta.Consultar();
 
             DataRow row = TipoCuenta.dt.NewRow();
-            row["numero"] = -2;
-            row["nombre"] = "* Todos los deudores *";
+            row["NUMERO_"] = -2;
+            row["NOMBRE_"] = "* Todos los deudores *";
             TipoCuenta.dt.Rows.Add(row);
             row = TipoCuenta.dt.NewRow();
-            row["numero"] = -3;
-            row["nombre"] = "* Todos los acreedores *";
+            row["NUMERO_"] = -3;
+            row["NOMBRE_"] = "* Todos los acreedores *";
             TipoCuenta.dt.Rows.Add(row);
 
             cbo.DataSource = TipoCuenta.dt;
-            // DisplayMember and ValueMember are given in upper case, while the rows are written
-            // with lower-case column names; DataTable column lookup ignores case, so both refer to
-            // the same columns.
-            cbo.DisplayMember = "NOMBRE";
-            cbo.ValueMember = "NUMERO";
+            // DisplayMember and ValueMember name TIPOCUENTA's own columns, NOMBRE_ and NUMERO_.
+            cbo.DisplayMember = "NOMBRE_";
+            cbo.ValueMember = "NUMERO_";
         }
 
         /// <summary>

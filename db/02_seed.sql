@@ -204,7 +204,10 @@ INSERT INTO IMG_ART (CODART_, IMAGEN_) VALUES ('ART001', 1);
 -- names are longer than a use-case code, so FrmTransportes' AbreForm(NameOf(...)) finds no row).
 INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('STK16', 'Vehiculos', FALSE, 'STOCK', 'Vehiculos', TRUE, 'STK16', 'FrmVehiculos', FALSE);
 INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('STK17', 'Choferes', FALSE, 'STOCK', 'Choferes', TRUE, 'STK17', 'FrmChoferes', FALSE);
--- The hidden use cases whose permission the drivers form (a FrmABMobj) asks for to add, edit and delete.
+-- The hidden use cases whose permission the vehicles and drivers forms (FrmABMobj) ask for to add, edit and delete.
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('US50716', 'Agregar Vehiculos', FALSE, 'STOCK', 'Agregar Vehiculos', FALSE, 'US50716', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('US10116', 'Modificar Vehiculos', FALSE, 'STOCK', 'Modificar Vehiculos', FALSE, 'US10116', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('US20116', 'Borrar Vehiculos', FALSE, 'STOCK', 'Borrar Vehiculos', FALSE, 'US20116', '', TRUE);
 INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('US50717', 'Agregar Choferes', FALSE, 'STOCK', 'Agregar Choferes', FALSE, 'US50717', '', TRUE);
 INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('US10117', 'Modificar Choferes', FALSE, 'STOCK', 'Modificar Choferes', FALSE, 'US10117', '', TRUE);
 INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('US20117', 'Borrar Choferes', FALSE, 'STOCK', 'Borrar Choferes', FALSE, 'US20117', '', TRUE);

@@ -8,7 +8,8 @@ Imports Xunit
 ''' <summary>
 ''' The stock and logistics forms (issue 8) against the seed, each opened as its menu entry opens it
 ''' (AbrirComoElMenu) after a real sign-in. The articles, the stock movements and the transfers stop
-''' at hidden strings (006 Sistema.2.cs GetUseCase, COMPROBANTES.cs), so what runs is the picking list.
+''' at hidden strings (006 Sistema.2.cs GetUseCase, COMPROBANTES.cs), so what runs is the picking list
+''' and the drivers' and vehicles' forms.
 ''' </summary>
 Partial Public Class PruebasMainSabio
 
@@ -129,6 +130,49 @@ Partial Public Class PruebasMainSabio
                 frm.Ent.DB.ClearAllParameters()
                 frm.Ent.DB.AddParameter("dni", dni & "%")
                 frm.Ent.Execute("DELETE FROM CHOFERES WHERE DNI_ LIKE " & frm.Ent.DB.GP() & "dni")
+            End Try
+        End Using
+        t.Stop()
+    End Sub
+
+    ''' <summary>
+    ''' The vehicles (STK16) open on the table class VEHICULOS, with the permission rows of their
+    ''' form's use case: a new vehicle is added, listed and deleted.
+    ''' </summary>
+    <Fact>
+    Public Sub VehiculosAgregaListaYBorraUnVehiculo()
+        Dim avisos As New List(Of String)
+        Dim t As Timer = ResponderAvisos(avisos)
+        Using frm As FrmMainSabio = Sesion(avisos)
+            Dim patente As String = "AB" & Guid.NewGuid().ToString("N").Substring(0, 5).ToUpper
+            Try
+                Dim abm As FrmVehiculos = AbrirComoElMenu(Of FrmVehiculos)(frm, "STK16")
+                Dim dg As BaseForms.Grilla = CType(Miembro(abm, "DG"), BaseForms.Grilla)
+                Dim dp As BaseForms.DataPanel = CType(Miembro(abm, "DP"), BaseForms.DataPanel)
+                Dim opciones As BaseForms.Botonera = CType(Miembro(abm, "BTOpciones"), BaseForms.Botonera)
+                Dim general As BaseForms.Botonera = CType(Miembro(abm, "BTGeneral"), BaseForms.Botonera)
+                Dim filas As Func(Of IEnumerable(Of DataRow)) = Function() If(dg.GetDataTable(), New DataTable).Rows.Cast(Of DataRow)()
+                Esperar(Function() Not abm.BW1.IsBusy AndAlso dg.GetDataTable() IsNot Nothing)
+
+                Pulsar(opciones, "Nuevo")
+                dp.items("PATCHA_").Valor = patente
+                dp.items("DESCRI_").Valor = "Camion demo"
+                avisos.Clear()
+                Pulsar(general, "Aceptar")
+                Esperar(Function() filas().Any(Function(r) r("PATCHA_").ToString = patente) OrElse avisos.Any())
+                Assert.Empty(avisos)
+                Assert.Contains(filas(), Function(r) r("DESCRI_").ToString = "Camion demo" AndAlso r("PATCHA_").ToString = patente)
+
+                dg.Buscar(patente, "PATCHA_")
+                Pulsar(opciones, "Borrar")
+                Pulsar(general, "Aceptar")
+                Esperar(Function() Not filas().Any(Function(r) r("PATCHA_").ToString = patente))
+                Assert.DoesNotContain(filas(), Function(r) r("PATCHA_").ToString = patente)
+                abm.Close()
+            Finally
+                frm.Ent.DB.ClearAllParameters()
+                frm.Ent.DB.AddParameter("patente", patente)
+                frm.Ent.Execute("DELETE FROM VEHICULOS WHERE PATCHA_ = " & frm.Ent.DB.GP() & "patente")
             End Try
         End Using
         t.Stop()

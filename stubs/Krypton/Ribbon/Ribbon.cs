@@ -234,8 +234,10 @@ namespace Krypton.Ribbon
         public KryptonRibbon()
         {
             Dock = DockStyle.Top;
-            Height = 112;
-            groupRow = new FlowLayoutPanel { Dock = DockStyle.Fill, WrapContents = false };
+            // The groups past the window's width are reached by scrolling the group row sideways.
+            Height = 132 + SystemInformation.HorizontalScrollBarHeight;
+            MinimumSize = new Size(0, Height);
+            groupRow = new FlowLayoutPanel { Dock = DockStyle.Fill, WrapContents = false, AutoScroll = true };
             tabRow = new FlowLayoutPanel { Dock = DockStyle.Top, AutoSize = true, AutoSizeMode = AutoSizeMode.GrowAndShrink, WrapContents = false };
             appButton = new Button { AutoSize = true, Margin = new Padding(1) };
             appButton.Click += (s, e) => ShowAppMenu();

@@ -1,7 +1,7 @@
 -- Seed of the demo database: one company, one staff user, one customer, one seller, two articles
 -- with price and stock, the menu (ARBOL/USECASE) and the parameter rows the jobs read.
 -- Passwords are stored as Comunes.EncriptadorWS.EncriptarCadena gives them:
---   staff ADMIN / admin123, customer cliente@demo.local / cliente123, seller vendedor@demo.local / vendedor123.
+--   staff ADMIN / admin123 (and ADMINX, the same), customer cliente@demo.local / cliente123, seller vendedor@demo.local / vendedor123.
 
 INSERT INTO EMPRESAS (NUMERO_, NOMBRE_, DENOMI_, DOMICI_, CODPOS_, TELEFO_, MAIL_, IDENTI_, CUIT_, REGIVA_, INGBRU_, FECALT_, HABILI_) VALUES (1, 'Empresa Demo', 'Empresa Demo S.A.', 'Av. Siempre Viva 742', '1000', '011-4000-0000', 'empresa@demo.local', 80, '30-71234567-1', 1, '901-123456-1', '2024-01-01', TRUE);
 INSERT INTO UNIDADNEGOCIO (NUMERO_, NOMBRE_, EMPRES_) VALUES (1, 'Casa central', 1);
@@ -12,8 +12,14 @@ INSERT INTO GRUPOS (NUMERO_, NOMBRE_) VALUES (1, 'Administracion');
 INSERT INTO GRUPOS (NUMERO_, NOMBRE_) VALUES (2, 'Portal B2B');
 INSERT INTO USUARIOS (NUMERO_, LOGIN_, NOMBRE_, CLAVE_, AREA_, HABILI_, UNINEG_, ESROOT_, DEPOSI_, EMAIL_, PTOVTA_, ACTIVO_) VALUES (1, 'ADMIN', 'Administrador', 'i6AmC5BFsPA=', 0, TRUE, 1, TRUE, 1, 'admin@demo.local', 1, '2024-01-01');
 INSERT INTO USUXGRU (USUARI_, GRUPO_) VALUES (1, 1);
+-- A second root user whose login holds an X: the utilities menu opens its developer tools (class
+-- generator, AI chat, tests screen) only for such a user (017 FrmMainSabio.5.vb). Same password as ADMIN.
+INSERT INTO USUARIOS (NUMERO_, LOGIN_, NOMBRE_, CLAVE_, AREA_, HABILI_, UNINEG_, ESROOT_, DEPOSI_, EMAIL_, PTOVTA_, ACTIVO_) VALUES (2, 'ADMINX', 'Administrador de sistemas', 'i6AmC5BFsPA=', 0, TRUE, 1, TRUE, 1, 'adminx@demo.local', 1, '2024-01-01');
+INSERT INTO USUXGRU (USUARI_, GRUPO_) VALUES (2, 1);
 INSERT INTO VENDEDORES (NUMERO_, NOMBRE_, DESHAB_, USUARI_, MAIL_, PERMISO_, PASSWD_, ACTIVO_) VALUES (1, 'Vendedor Demo', FALSE, 1, 'vendedor@demo.local', 2, 'nKElBpsQ7bF8KWw=', '2024-01-01');
 INSERT INTO CUENTAS (NUMINT_, TIPO_, NUMERO_, NOMBRE_, DENOMI_, DOMICI_, CODPOS_, TELEFO_, MAIL_, IDENTI_, CUIT_, REGIVA_, FECALT_, HABILI_, VENDED_, LIMCTA_, MONEDA_, PERMISO_, PASSWD_, ACTIVO_) VALUES (1, 1, 1, 'Cliente Demo', 'Cliente Demo S.R.L.', 'Calle Falsa 123', '1000', '011-4111-1111', 'cliente@demo.local', 80, '30-70000000-7', 1, '2024-01-01', TRUE, 1, 100000, 1, 2, 'iagiB5AA5/J/KA==', '2024-01-01');
+-- The customer that the network meter (017 frmMedidorRed) reports as the one observed.
+INSERT INTO VISOR (CLIEN) VALUES ('Cliente Demo');
 INSERT INTO RUBROS (NUMERO_, NOMBRE_) VALUES (1, 'General');
 INSERT INTO ARTICULOS (CODIGO_, CODBAR_, SUBRUB_, DESCRI_, MUESTK_, UNIDAD_, FECALT_, TIPMOV_, COSREP_, PRELIS_, PORUTI_, IVA_, MONEDA_, PRESEN_, CANTID_, MUELIS_, VTAWEB_, MODELO_, TIPPRO_) VALUES ('ART001', '7790000000011', 1, 'Articulo de prueba uno', TRUE, 1, '2024-01-01', 1, 80, 100, 25, 21, 1, 1, 1, TRUE, TRUE, 1, 1);
 INSERT INTO ARTICULOS (CODIGO_, CODBAR_, SUBRUB_, DESCRI_, MUESTK_, UNIDAD_, FECALT_, TIPMOV_, COSREP_, PRELIS_, PORUTI_, IVA_, MONEDA_, PRESEN_, CANTID_, MUELIS_, VTAWEB_, MODELO_, TIPPRO_) VALUES ('ART002', '7790000000028', 1, 'Articulo de prueba dos', TRUE, 1, '2024-01-01', 1, 200, 250, 25, 21, 1, 1, 1, TRUE, TRUE, 2, 1);
@@ -238,6 +244,10 @@ INSERT INTO DETBULTOS (NUMBUL_, NUMDET_, CANTID_) VALUES (2, 802, 3);
 INSERT INTO LOGREPARTOS (NUMERO_, FECHA_, USUARI_, ESTADO_, CHOFER_) VALUES (1, CURRENT_DATE, 1, 1, 1);
 INSERT INTO DET_LOGREPARTOS (NUMRTO_, BULTO_, ORDEN_) VALUES (1, 1, 1);
 INSERT INTO DET_LOGREPARTOS (NUMRTO_, BULTO_, ORDEN_) VALUES (1, 2, 2);
--- Menu entries of the voucher behaviours and staff news screens, which no other form opens.
+-- Menu entries of the voucher behaviours and staff news screens, which no other form opens, and the
+-- news form's permission codes, hidden use cases that FrmNovedades asks for by these names.
 INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('SIS07', 'Comportamientos', FALSE, 'SISTEMA', 'Comportamientos', TRUE, 'SIS07', 'FrmComportamientos', FALSE);
 INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('SIS08', 'Novedades', FALSE, 'SISTEMA', 'Novedades', TRUE, 'SIS08', 'FrmNovedades', FALSE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('Agregar Novedad', 'Agregar Novedad', FALSE, 'SISTEMA', 'Agregar Novedad', FALSE, 'Agregar Novedad', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('Modificar Novedad', 'Modificar Novedad', FALSE, 'SISTEMA', 'Modificar Novedad', FALSE, 'Modificar Novedad', '', TRUE);
+INSERT INTO USECASE (CODIGO_, DESCRI_, BLOQUE_, RAMA_, LABEL_, ESNODO_, NODO_, FORMUL_, OCULTA_) VALUES ('Eliminar Novedad', 'Eliminar Novedad', FALSE, 'SISTEMA', 'Eliminar Novedad', FALSE, 'Eliminar Novedad', '', TRUE);

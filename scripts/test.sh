@@ -8,6 +8,10 @@ bash scripts/setup.sh
 for s in scripts/postgres.sh scripts/afip-server.sh scripts/jaldavan-dbs.sh scripts/jaldavan-sftp.sh; do [ -f "$s" ] && bash "$s"; done
 
 dotnet build Sabio.sln -v q -clp:ErrorsOnly -nologo
+# The AI chat stand-in that the desktop's chat test talks to (http://127.0.0.1:5090).
+dotnet stubs/ChatIAServer/bin/Debug/net10.0/ChatIAServer.dll > /tmp/chatia-server.log 2>&1 &
+chat=$!
+trap 'kill $chat 2>/dev/null' EXIT
 
 fail=0
 # Every test project that the solution lists.

@@ -12,6 +12,7 @@ Public Class FrmDBCheck
         ' Agregue cualquier inicialización después de la llamada a InitializeComponent().
 
         PEnt = SylaVel.Entorno.GetInstance(True)
+        PEnt.Conectar()
         Me.Text = "Reparación de Eestructura de Base de Sabio [" & Mid(PEnt.Seccion, 4) & "] " & PEnt.Server & "." & PEnt.Base
 
         AddHandler PEnt.EstructuraOutput, AddressOf EventosOutput

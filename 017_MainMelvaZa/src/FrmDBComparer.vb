@@ -70,6 +70,7 @@ Public Class FrmDBComparer
 
         EntDestino = New Entorno(FuncionesComunes.EMotores.Firebird)
         EntDestino.EntornoUnico = True
+        EntDestino.CopiarSesion(MEnt)
 
         AddHandler EntDestino.EstructuraOutput, AddressOf EventosOutput
         AddHandler EntDestino.EstructuraScript, AddressOf EventosScript
@@ -77,25 +78,25 @@ Public Class FrmDBComparer
         Dim Destino As String = cp.Item("Destino").ToString()
 
         ' This must match the synthetic row added to the Destino combo. With that choice,
-        ' EntDestino keeps the connection it was constructed with instead of reading a section.
+        ' EntDestino keeps the current session's connection instead of reading a section.
         Dim esMaestro As Boolean = Destino = "Entorno Actual"
         If Not esMaestro Then
-            EntDestino.Server = FuncionesComunes.LeerValor(EntDestino.ArchXML, Destino, "Server", "localhost")
-            EntDestino.Base = FuncionesComunes.LeerValor(EntDestino.ArchXML, Destino, "Base", "Sabio")
-            EntDestino.User = FuncionesComunes.LeerValor(EntDestino.ArchXML, Destino, "User", "SYSDBA")
+            EntDestino.Server = FuncionesComunes.LeerValor(EntDestino.ArchXML, Destino, "ip", "localhost")
+            EntDestino.Base = FuncionesComunes.LeerValor(EntDestino.ArchXML, Destino, "db", "Sabio")
+            EntDestino.User = FuncionesComunes.LeerValor(EntDestino.ArchXML, Destino, "user", "SYSDBA")
             ' The default password is encrypted first so that it goes through the same decryption
             ' as a stored value.
-            EntDestino.Pass = EncriptadorWS.DesEncriptarCadena(FuncionesComunes.LeerValor(EntDestino.ArchXML, Destino, "Pass", EncriptadorWS.EncriptarCadena("masterkey")))
-            EntDestino.Port = FuncionesComunes.NNInt32(FuncionesComunes.LeerValor(EntDestino.ArchXML, Destino, "Port", "5432"))
+            EntDestino.Pass = EncriptadorWS.DesEncriptarCadena(FuncionesComunes.LeerValor(EntDestino.ArchXML, Destino, "pass", EncriptadorWS.EncriptarCadena("masterkey")))
+            EntDestino.Port = FuncionesComunes.NNInt32(FuncionesComunes.LeerValor(EntDestino.ArchXML, Destino, "port", "5432"))
         End If
 
         Dim OrigenMaestro As String = cp.Item("Origen_Maestro").ToString()
 
-        Dim ServMaestro As String = FuncionesComunes.LeerValor(EntDestino.ArchXML, OrigenMaestro, "Server", "localhost")
-        Dim BaseMaestro As String = FuncionesComunes.LeerValor(EntDestino.ArchXML, OrigenMaestro, "Base", "Sabio")
-        Dim UserMaestro As String = FuncionesComunes.LeerValor(EntDestino.ArchXML, OrigenMaestro, "User", "SYSDBA")
-        Dim PassMaestro As String = EncriptadorWS.DesEncriptarCadena(FuncionesComunes.LeerValor(EntDestino.ArchXML, OrigenMaestro, "Pass", EncriptadorWS.EncriptarCadena("masterkey")))
-        Dim PortMaestro As Integer = FuncionesComunes.NNInt32(FuncionesComunes.LeerValor(EntDestino.ArchXML, OrigenMaestro, "Port", "5432"))
+        Dim ServMaestro As String = FuncionesComunes.LeerValor(EntDestino.ArchXML, OrigenMaestro, "ip", "localhost")
+        Dim BaseMaestro As String = FuncionesComunes.LeerValor(EntDestino.ArchXML, OrigenMaestro, "db", "Sabio")
+        Dim UserMaestro As String = FuncionesComunes.LeerValor(EntDestino.ArchXML, OrigenMaestro, "user", "SYSDBA")
+        Dim PassMaestro As String = EncriptadorWS.DesEncriptarCadena(FuncionesComunes.LeerValor(EntDestino.ArchXML, OrigenMaestro, "pass", EncriptadorWS.EncriptarCadena("masterkey")))
+        Dim PortMaestro As Integer = FuncionesComunes.NNInt32(FuncionesComunes.LeerValor(EntDestino.ArchXML, OrigenMaestro, "port", "5432"))
 
         ' Clear the previous run's results so that queued DDL and output from two comparisons
         ' never mix.
@@ -104,6 +105,7 @@ Public Class FrmDBComparer
         txt.Text = ""
         lst.Items.Clear()
 
+        EntDestino.Conectar()
         EntDestino.VerEstructura(ServMaestro, BaseMaestro, UserMaestro, PassMaestro, "Maestro", PortMaestro, esMaestro)
 
         ' Reparar is enabled only when the comparison queued at least one statement.

@@ -151,6 +151,10 @@ Partial Public Class FrmMainSabio
                     Estado_Server = Ent.Server
                     Estado_Base = Ent.Base
                     Estado_Empresa = Ent.Empresa.NOMBRE_
+                    FuncionesComunes.BaseDeDatosActiva = Ent.Server & ":" & Ent.Base
+                    FuncionesComunes.EmpresaActiva = Ent.Empresa.NOMBRE_ & "(" & Ent.Empresa.CUIT_ & ")"
+                    FuncionesComunes.UsuarioActivo = Ent.Usuario.LOGIN_ & "(Interno)"
+                    FuncionesComunes.Version = Application.ProductVersion
                     mnuConfig.Visible = True
                     BW1.RunWorkerAsync(C_ProcesoCarga)
                 Case "DUPLICADOS"

@@ -397,6 +397,7 @@ Partial Public Class FrmMainSabio
             Ent.Pass = DesEncriptarCadena(LeerValor(Ent.ArchXML, Ent.Seccion, E_Ini.Pass_Encriptada, EncriptarCadena(ConstBase)))
             ' The Firebird default port applies to every engine when no port is stored.
             Ent.Port = NNInt32(LeerValor(Ent.ArchXML, Ent.Seccion, E_Ini.Port, E_Puertos.Port_Firebird_Default))
+            Ent.Conectar()
 
             ' When a check is required, FrmDBCheck opens without asking. Otherwise the user
             ' confirms unless Automatico is set.

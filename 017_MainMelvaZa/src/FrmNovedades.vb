@@ -50,7 +50,7 @@ Public Class FrmNovedades
             If r IsNot Nothing Then
                 ' Nov is reloaded on every row change. Later Modificar, Eliminar and their log
                 ' text rely on this state.
-                Nov.NUMERO_ = NNInt16(r.Cells("NUMERO").Value)
+                Nov.NUMERO_ = NNInt16(r.Cells("NUMERO_").Value)
                 ' If Validar fails, the panel keeps the previous row's values.
                 If Nov.Validar() Then
                     With DP
@@ -226,7 +226,7 @@ Public Class FrmNovedades
 
         Select Case e.Argument.ToString
             Case "FullConsulta"
-                Nov.Consultar(dtNovedades, "NUMERO")
+                Nov.Consultar(dtNovedades, "", "NUMERO_")
         End Select
     End Sub
     Protected Overrides Sub EndAsyncProcess(ByVal Cancelado As Boolean)
@@ -254,14 +254,14 @@ Public Class FrmNovedades
         With DG
             .PH = Ent.PH
 
-            ' This column is hidden, but row selection reads the NUMERO cell, so it must stay in
+            ' This column is hidden, but row selection reads the NUMERO_ cell, so it must stay in
             ' the grid.
-            .Items.Add("NUMERO", "Numero", 00, "", Nothing).Oculto = True
-            .Items.Add("ACCION", "Acción", 30, "", Nothing)
-            .Items.Add("DESCRI", "Descripción", 40, "", Nothing)
-            .Items.Add("PTOVTA", "Punto de Venta", 20, "", Nothing)
-            .Items.Add("PARADO", "Activo", TiposDeControl.CheckBox, 10, True)
-            .Items.Add("OBSERV", "", 00, "", Nothing).Oculto = True
+            .Items.Add("NUMERO_", "Numero", 00, "", Nothing).Oculto = True
+            .Items.Add("ACCION_", "Acción", 30, "", Nothing)
+            .Items.Add("DESCRI_", "Descripción", 40, "", Nothing)
+            .Items.Add("PTOVTA_", "Punto de Venta", 20, "", Nothing)
+            .Items.Add("PARADO_", "Activo", TiposDeControl.CheckBox, 10, True)
+            .Items.Add("OBSERV_", "", 00, "", Nothing).Oculto = True
         End With
 
         With DP

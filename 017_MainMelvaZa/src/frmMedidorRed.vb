@@ -431,7 +431,7 @@ Partial Public Class frmMedidorRed
 		If Not tablaImagenes Then Return
 
 		' Pages through the table 5 images per batch, continuing after the last NUMERO read.
-		Using cmd As New FbCommand("SELECT FIRST 5 NUMERO, IMAGEN FROM IMAGENES WHERE NUMERO > @ultima", cn, tx)
+		Using cmd As New FbCommand("SELECT FIRST 5 NUMERO_, IMAGEN_ FROM IMAGENES WHERE NUMERO_ > @ultima", cn, tx)
 
 			cmd.Parameters.AddWithValue("@ultima", ultimaImagen)
 

@@ -116,11 +116,11 @@ Public Class PruebasMainSabio
         Return f
     End Function
 
-    Private Shared Function Sesion(avisos As List(Of String)) As FrmMainSabio
+    Private Shared Function Sesion(avisos As List(Of String), Optional usuario As String = "ADMIN") As FrmMainSabio
         Dim frm As FrmMainSabio = Principal()
         frm.Ent.ArchXML = ArchivoDeConexiones()
         frm.Show()
-        Poner(frm, "UserDef", "ADMIN")
+        Poner(frm, "UserDef", usuario)
         Poner(frm, "PassDef", "admin123")
         Llamar(frm, "InicioSesion", "CONDEMO")
         Assert.True(frm.Ent.Logueado)
@@ -232,18 +232,27 @@ Public Class PruebasMainSabio
     End Sub
 
     ''' <summary>
-    ''' The utilities menu of the main window opens the network meter only in a session; without one
-    ''' it says so.
+    ''' The utilities menu of the main window opens the network meter only in a session, where a
+    ''' short run, cancelled, measures the round trips to the server with no error and reports the
+    ''' session; without one it says so.
     ''' </summary>
     <Fact>
     Public Sub UtilidadesAbrenSusHerramientasSoloEnSesion()
         Dim avisos As New List(Of String)
         Dim t As Timer = ResponderAvisos(avisos)
         Using frm As FrmMainSabio = Sesion(avisos)
-            Dim grupo As Krypton.Toolkit.KryptonContextMenuItems = CType(Miembro(frm, "KryptonContextMenuItems8"), Krypton.Toolkit.KryptonContextMenuItems)
-            Dim medidor As Krypton.Toolkit.KryptonContextMenuItem = grupo.Items.OfType(Of Krypton.Toolkit.KryptonContextMenuItem)().Single(Function(i) i.Text = "Medidor de red")
+            Dim medidor As Krypton.Toolkit.KryptonContextMenuItem = Utilidad(frm, "Medidor de red")
             medidor.PerformClick()
-            Dim abierto As Form = Application.OpenForms.OfType(Of frmMedidorRed)().Single()
+            Dim abierto As frmMedidorRed = Application.OpenForms.OfType(Of frmMedidorRed)().Single()
+            Dim boton As BaseForms.Botonera = CType(Miembro(abierto, "boton"), BaseForms.Botonera)
+            Pulsar(boton, "IdaYVuelta")
+            Esperar(Function() CType(Miembro(abierto, "idasYVueltas"), List(Of Double)).Count > 0)
+            Pulsar(boton, "Cancelar")
+            Esperar(Function() Not CBool(Miembro(abierto, "medicionActiva")))
+            Assert.Equal(0, CInt(Miembro(abierto, "errores")))
+            Dim informe As String = CType(Miembro(abierto, "txtInforme"), Control).Text
+            Assert.Contains("Usuario: ADMIN(Interno)", informe)
+            Assert.Contains("Cliente que se observa: Cliente Demo", informe)
             abierto.Close()
 
             frm.LogOut()

@@ -318,8 +318,7 @@ Public Class PruebasMainSabio
         Dim avisos As New List(Of String)
         Dim t As Timer = ResponderAvisos(avisos)
         Using frm As FrmMainSabio = Sesion(avisos)
-            Dim existe As Func(Of Boolean) = Function() frm.Ent.GetNumber("SELECT COUNT(*) FROM RDB$RELATIONS WHERE RDB$RELATION_NAME = 'ORIENTACIONES'") = 1
-            If existe() Then Assert.True(frm.Ent.Execute("DROP TABLE ORIENTACIONES"))
+            BorrarOrientaciones(frm.Ent)
             Dim chk As FrmDBCheck = AbrirComoElMenu(Of FrmDBCheck)(frm, "SIS06")
             Dim bar As BaseForms.Botonera = CType(Miembro(chk, "BT"), BaseForms.Botonera)
 
@@ -328,8 +327,8 @@ Public Class PruebasMainSabio
             Assert.Single(crear)
 
             Pulsar(bar, "Reparar")
-            Esperar(Function() existe())
-            Assert.True(existe())
+            Esperar(Function() ExisteTabla(frm.Ent, "ORIENTACIONES"))
+            Assert.True(ExisteTabla(frm.Ent, "ORIENTACIONES"))
             Pulsar(bar, "Salir")
         End Using
         t.Stop()

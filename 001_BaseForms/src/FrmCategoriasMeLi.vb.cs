@@ -53,14 +53,21 @@ namespace BaseForms
 
             var nodo = tvCategorias.SelectedNode;
 
-            // Children are fetched on every double-click, so clicking an expanded node again adds
-            // its children a second time.
+            // Children are fetched on every double-click; the node's existing children are
+            // replaced by the fetched ones.
             var lsNodos = this.ObtenerSubCategorias(nodo.Name);
+
+            if (lsNodos == null)
+            {
+                this.Cursor = Cursors.Default;
+                return;
+            }
 
             // No children marks a leaf: that node becomes the selection and the dialog closes with
             // OK.
             if (lsNodos.Count > 0)
             {
+                nodo.Nodes.Clear();
                 foreach (MeLiCategory r in lsNodos)
                 {
                     nodo.Nodes.Add(r.Id, r.Name);
@@ -84,27 +91,36 @@ namespace BaseForms
         {
             this.Cursor = Cursors.WaitCursor;
 
-            var nodo = e.Node;
-            // Runs for every selection change, including the first node selected when the tree is
-            // filled, so each one costs a service call.
-            var cat = MeLiHelper.ObtenerDetalleCategoria(nodo.Name);
-
-            if (cat.Img is object)
+            try
             {
-                var memStreamImg = new MemoryStream(cat.Img);
-                this.imgCategoria.Image = Image.FromStream(memStreamImg);
+                var nodo = e.Node;
+                // Runs for every selection change, including the first node selected when the tree is
+                // filled, so each one costs a service call.
+                var cat = MeLiHelper.ObtenerDetalleCategoria(nodo.Name);
+
+                if (cat.Img is object)
+                {
+                    var memStreamImg = new MemoryStream(cat.Img);
+                    this.imgCategoria.Image = Image.FromStream(memStreamImg);
+                }
+                else
+                {
+                    this.imgCategoria.Image = Resources.sin_imagen;
+                }
+
+                var Item = DP.items;
+                // The CATML field receives the id and NCATML the name.
+                Item[D.CATML][false] = cat.Id;
+                Item[D.NCATML][false] = cat.Name;
             }
-            else
+            catch (Exception ex)
             {
-                this.imgCategoria.Image = Resources.sin_imagen;
+                MsgBox(ex.Message, MsgBoxStyle.Critical, My.MyProject.Application.Info.ProductName, null, D.SELECT_);
             }
-
-            var Item = DP.items;
-            // The CATML field receives the name and NCATML the permalink.
-            Item[D.CATML][false] = cat.Name;
-            Item[D.NCATML][false] = cat.Permalink;
-
-            this.Cursor = Cursors.Default;
+            finally
+            {
+                this.Cursor = Cursors.Default;
+            }
         }
 
         private void ObtenerCategoriasBase()
@@ -142,8 +158,8 @@ namespace BaseForms
 
         private List<MeLiCategory> ObtenerSubCategorias(string id)
         {
-            // An empty list is returned when the call fails, which the double-click handler treats
-            // as a leaf.
+            // Null is returned when the call fails, so the double-click handler does not treat
+            // the node as a leaf.
             var lsCategorias = new List<MeLiCategory>();
 
             try
@@ -153,6 +169,7 @@ namespace BaseForms
             catch (Exception ex)
             {
                 MsgBox(ex.Message, MsgBoxStyle.Critical, My.MyProject.Application.Info.ProductName, null, D.SELECT_);
+                return null;
             }
             return lsCategorias;
         }

@@ -510,7 +510,7 @@ namespace BE_Comprobantes
           this.EN.AddParameter(this.EN.CHARLARGO((object) "el1764"), (object) FuncionesComunes.NNString(c[this.EN.CHARLARGO((object) "el1181")]));
           int number = this.EN.DB.GetNumber(this.EN.CHARLARGO((object) "el1765"));
           elem.Cab.MONEDA_ = FuncionesComunes.NNInt16((object) number);
-          elem.Cab.TASA_ = (Decimal) FuncionesComunes.NNInt16(c[this.EN.CHARLARGO((object) "el1176")]);
+          elem.Cab.TASA_ = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO((object) "el1176")]);
           if (!this.EN.PH.Setear(this.EN.CHARLARGO((object) "el1766")))
             throw new Exception(this.EN.CHARLARGO((object) "el1767"));
           // The text parameter must hold at least two comma-separated codes; with fewer, indexing

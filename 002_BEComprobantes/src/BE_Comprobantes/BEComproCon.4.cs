@@ -435,17 +435,21 @@ namespace BE_Comprobantes
             // rows wins.
             if (dtEtapasInfo.Rows.Count == 0)
             {
+                EN.DB.AddParameter("@PSTR", refer);
                 dtEtapasInfo = EN.Query("SELECT CODIGO_ as Codigo,isnull(DESCRI_,'') +' / '+ isnull(DESCRIA,'') as Detalle,cast(isnull(dbo.BuscarSpPrecioArt(CODIGO_),0) as decimal(18,2)) as Precio, dbo.BuscarArticuloStock2(CODIGO_,0,NULL," + EN.DM.fechaS + EN.DM.fechaE + ") as Stock ,dbo.BucarArticuloInhabilitado(CODIGO_) as Bloqueado FROM articulos WHERE CODIGO_ = @PSTR");
 
                 if (dtEtapasInfo.Rows.Count == 0)
                 {
+                    EN.DB.AddParameter("@PSTR", refer);
                     dtEtapasInfo = EN.Query("SELECT CODIGO_ as Codigo,isnull(DESCRI_,'') +' / '+ isnull(DESCRIA,'') as Detalle,cast(isnull(dbo.BuscarSpPrecioArt(CODIGO_),0) as decimal(18,2)) as Precio, dbo.BuscarArticuloStock2(CODIGO_,0,NULL,NULL) as Stock ,dbo.BucarArticuloInhabilitado(CODIGO_) as Bloqueado FROM articulos WHERE OBSERV_ = @PSTR");
 
                     if (dtEtapasInfo.Rows.Count == 0)
                     {
+                        EN.DB.AddParameter("@PSTR", refer);
                         dtEtapasInfo = EN.Query("SELECT CODIGO_ as Codigo,isnull(DESCRI_,'') +' / '+ isnull(DESCRIA,'') as Detalle,cast(isnull(dbo.BuscarSpPrecioArt(CODIGO_),0) as decimal(18,2)) as Precio, dbo.BuscarArticuloStock2(CODIGO_,0,NULL,NULL) as Stock ,dbo.BucarArticuloInhabilitado(CODIGO_) as Bloqueado FROM articulos WHERE NUMERO_ = @PSTR");
                         if (dtEtapasInfo.Rows.Count == 0)
                         {
+                            EN.DB.AddParameter("@PSTR", refer);
                             dtEtapasInfo = EN.Query("SELECT CODIGO_ as Codigo,isnull(DESCRI_,'') +' / '+ isnull(DESCRIA,'') as Detalle,cast(isnull(dbo.BuscarSpPrecioArt(CODIGO_),0) as decimal(18,2)) as Precio, dbo.BuscarArticuloStock2(CODIGO_,0,NULL,NULL) as Stock ,dbo.BucarArticuloInhabilitado(CODIGO_) as Bloqueado FROM articulos WHERE DESCRI_ = @PSTR OR DESCRIA = @PSTR");
                         }
                     }

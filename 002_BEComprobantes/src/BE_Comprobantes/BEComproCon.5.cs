@@ -388,6 +388,7 @@ namespace BE_Comprobantes
         public List<string> ObtenerLineasDeTextoNoFiscal(int nAsi)
         {
             var query = SqlWrapper.SELECT(_COL.TXTNOFISCA).FROM(_T.MSALDOS1).WHERE("(MSALDOS1.ASIM1=@asientop)").ORDER_BY(_COL.NUMERO);
+            EN.DB.AddParameter("@asientop", nAsi);
             List<string> lisSalida = new List<string>();
             var dt = EN.Query(query);
             foreach (System.Data.DataRow rConsulta in dt.Rows)

@@ -47,8 +47,8 @@ namespace BE_Comprobantes
                         // Parameters are cleared per row so names from the previous insert are not
                         // added twice.
                         this.EN.DB.ClearAllParameters();
-                        this.EN.DB.AddParameter("DETREM", FC.NNInt32(dr["ATIDEU"]));
-                        this.EN.DB.AddParameter("ASIENT", FC.NNInt32(dr["ATIREG"]));
+                        this.EN.DB.AddParameter("DETREM", FC.NNInt32(dr["ATIREM"]));
+                        this.EN.DB.AddParameter("ASIENT", FC.NNInt32(dr["ATIDEU"]));
                         this.EN.DB.AddParameter("COMLIQ", Asi.NUMERO_);
                         if (!this.EN.DB.Execute(sSQL, false, ref sError))
                             throw new Exception("Se produjo un error al agregar el detalle por monto de descuento " + FC.NNInt32(dr["ATIDEU"]).ToString() + " del comprobante " + Asi.NUMERO_.ToString() + ". --> " + sError);

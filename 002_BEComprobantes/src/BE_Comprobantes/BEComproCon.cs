@@ -882,11 +882,11 @@ namespace BE_Comprobantes
                             drl[b.dd.뀨끛()] = Math.Round(import.NNDecimal(drl[b.dd.뀨끱()]) * (1 + import.NNDecimal(drl[b.dd.꿿끂()])/100),4);
                         }
                         // For a foreign currency with a non-zero rate, both prices are divided by
-                        // the rate. This overwrites the VAT-inclusive price set just above. For
+                        // the rate. The VAT-inclusive price set just above is the one divided. For
                         // example, 1000 at a rate of 200 gives 5.
                         if (Cab.MONEDA_ != 1 && Cab.TASA_ != 0)
                         {
-                            drl[b.dd.뀨끛()] = import.NNDecimal(drl[b.dd.뀨끱()]) / Cab.TASA_;
+                            drl[b.dd.뀨끛()] = (descuentoAlTotal ? import.NNDecimal(drl[b.dd.뀨끛()]) : import.NNDecimal(drl[b.dd.뀨끱()])) / Cab.TASA_;
                             drl[b.dd.뀨끖()]  = import.NNDecimal(drl[b.dd.뀨뀩()]) / Cab.TASA_;
                         }
                         CalcSubTot(drl);

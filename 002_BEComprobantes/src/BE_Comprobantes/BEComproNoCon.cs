@@ -1987,6 +1987,7 @@ namespace BE_Comprobantes
                 }
                 else
                 {
+                    compro.Cab.Validar();
                     compro.Cab.FECANU_ = FecAnu;
                     if (!compro.Cab.Modificar()) throw new Exception(Textos.MsgErrAnular());
                 }

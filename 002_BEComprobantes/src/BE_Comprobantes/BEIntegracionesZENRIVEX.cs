@@ -231,19 +231,20 @@ namespace BE_Comprobantes
                 EN.AddParameter("@FECHA", comp.Cab.FECHA_);
 
                 // A voucher counts as a duplicate when it has the same NRODES, account and date.
-                // The check records an error but does not skip the save.
+                // The check records an error and skips the save.
                 int existe = EN.DB.GetNumber("SELECT COUNT(*) FROM CABE_VTA WHERE NRODES = @NRODES AND NROCUENTA = @NROCUENTA AND FECHA = @FECHA");
 
                 if (existe != 0)
                 {
                     stError = "El comprobante " + comp.Cab.NRODES_ + " ya existe";
+                    return;
                 }
 
                 comp.DtDet(0, false).Rows.Clear(); //borro los articulos si hay
 
-                // The leading // searches the whole document, not just the current Cabecera node,
-                // so every Transfer_Line in the file is added to this voucher.
-                foreach (XmlNode node in nod.SelectNodes("//Transfer_Line"))
+                // The search starts at the Xml node that holds this Cabecera, so only the
+                // Transfer_Line elements of this transfer are added to this voucher.
+                foreach (XmlNode node in nod.ParentNode.SelectNodes(".//Transfer_Line"))
                 {
                     EN.AddParameter("@ARTIDCLIENTE", FuncionesComunes.NNString(node.SelectSingleNode("Part_Code").InnerText));
                     string codigoArticulo = EN.DB.GetString("SELECT CODIGO FROM ARTICULO WHERE ARTIDCLIENTE = @ARTIDCLIENTE");
@@ -398,7 +399,7 @@ namespace BE_Comprobantes
                                 DateTime archivoFecha;
 
                                 // Intentar convertir la cadena en un objeto DateTime utilizando un formato específico
-                                if (DateTime.TryParseExact(datePart, "yyyyMMddHHmmss", CultureInfo.InvariantCulture, DateTimeStyles.None, out archivoFecha))
+                                if (DateTime.TryParseExact(datePart, new[] { "yyyyMMddHHmmss", "yyyyMMdd" }, CultureInfo.InvariantCulture, DateTimeStyles.None, out archivoFecha))
                                 {
                                     // La conversión fue exitosa
                                     dt.Rows.Add(fileNameWithExtension, archivoFecha);

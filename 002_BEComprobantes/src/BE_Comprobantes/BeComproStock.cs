@@ -757,6 +757,8 @@ namespace BE_Comprobantes
         {
             try
             {
+                if (!DtDetalles().Columns.Contains("CODIGO_")) DtDetalles().Columns.Add("CODIGO_", typeof(string));
+                if (!DtDetalles().Columns.Contains("NUMERO_")) DtDetalles().Columns.Add("NUMERO_", typeof(int));
                 DataRow row = DtDetalles().NewRow();
                 row["CODIGO_"] = productId;
                 bool ret = false;
@@ -813,6 +815,8 @@ namespace BE_Comprobantes
 
         public void AddArt(string articu, string descri, decimal cantid, int numero, int ctrcom, int nroser, int conser, string serial, int ubicar)
         {
+            if (!DtDetalles().Columns.Contains("CODIGO_")) DtDetalles().Columns.Add("CODIGO_", typeof(string));
+            if (!DtDetalles().Columns.Contains("NUMERO_")) DtDetalles().Columns.Add("NUMERO_", typeof(int));
             DataRow row = DtDetalles().NewRow();
             row["CODIGO_"] = articu;
             row["DESCRI_"] = descri;
@@ -893,10 +897,9 @@ namespace BE_Comprobantes
                                 return false;
                             }
 
-                            // Only the quantity of the first detail row is used, not the current
-                            // row. With one serial per voucher, for example stock 0 plus quantity
-                            // 1 gives 1, which is inside [0,1].
-                            decimal STKGENERAL = FuncionesComunes.NNDecimal(Serial.dt.Rows[0]["STOCK_"]) + FuncionesComunes.NNDecimal(DtDetalles().Rows[0]["CANTID_"]);
+                            // The quantity of the current detail row is used. For example stock
+                            // 0 plus quantity 1 gives 1, which is inside [0,1].
+                            decimal STKGENERAL = FuncionesComunes.NNDecimal(Serial.dt.Rows[0]["STOCK_"]) + FuncionesComunes.NNDecimal(row["CANTID_"]);
                             if(Com.SIGSTK_ == "+" && !FuncionesComunes.ValEntre(FuncionesComunes.NNDouble(STKGENERAL), 0, 1))
                             {
                                 strErr = "El stock general del serial " + Articulo.CODIGO_ + " con stock " + STKGENERAL.ToString() + " -> no puede ser ingresado o dado de baja en el deposito " + Deposi.NOMBRE_ + ".";
@@ -904,11 +907,11 @@ namespace BE_Comprobantes
                                 return false;
                             }
 
-                            // The same first-row quantity is subtracted for outgoing vouchers, for
+                            // The same row quantity is subtracted for outgoing vouchers, for
                             // example stock 1 minus 1 gives 0, which passes. Incoming vouchers are
                             // checked against the sum above and outgoing ones against this
                             // difference.
-                            STKGENERAL = FuncionesComunes.NNDecimal(Serial.dt.Rows[0]["STOCK_"]) - FuncionesComunes.NNDecimal(DtDetalles().Rows[0]["CANTID_"]);
+                            STKGENERAL = FuncionesComunes.NNDecimal(Serial.dt.Rows[0]["STOCK_"]) - FuncionesComunes.NNDecimal(row["CANTID_"]);
                             if(Com.SIGSTK_ == "-" && !FuncionesComunes.ValEntre(FuncionesComunes.NNDouble(STKGENERAL), 0, 1))
                             {
                                 strErr = "El stock general del serial " + Articulo.CODIGO_ + " con stock " + STKGENERAL.ToString() + " -> no puede ser ingresado o dado de baja en el deposito " + Deposi.NOMBRE_ + ".";
@@ -1001,7 +1004,7 @@ namespace BE_Comprobantes
                                 strErr = "Error al restar stock del NroSDespacho " + strErr;
                                 return false;
                             }
-                            nroDes = new NROSDESPACHOS(EN) { DEPOSI_ = FuncionesComunes.NNInt16(depDestino), CANTID_ = CANTID_DEL_DESPACHO };
+                            nroDes = new NROSDESPACHOS(EN) { CODART_ = codArt, DEPOSI_ = FuncionesComunes.NNInt16(depDestino), CANTID_ = CANTID_DEL_DESPACHO };
                             // A failed insert in the destination only sets the message, without
                             // returning false. The loop goes on and the method still reports
                             // success.

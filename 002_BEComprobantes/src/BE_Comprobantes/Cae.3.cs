@@ -91,7 +91,7 @@ namespace BE_Comprobantes
 							Deta.CbteFch = _CMCon.FECHA_.ToString("yyyyMMdd");
 							Deta.Concepto = (int) new Sistema(EN).GetPrimerTipoProducto(_CMCon.ASIENT_);
 							Deta.CAEA = _CMCon.NROCAE_;
-							Deta.CbteFchHsGen = _CMCon.FECHA_.ToString("yyyyMMdd") + _Asientos.HORA_.ToString("HH:mm:ss");
+							Deta.CbteFchHsGen = _CMCon.FECHA_.ToString("yyyyMMdd") + _Asientos.HORA_.ToString("HHmmss");
 							// A zero product type is sent as 1, and only types above 1 carry
 							// payment-due and service dates below.
 							if (Deta.Concepto == 0) Deta.Concepto = 1;
@@ -133,7 +133,7 @@ namespace BE_Comprobantes
 								case 208:
 								case 212:
 								case 213:
-									var dt = CCon.ObtenerContablesAplicadosAfip(CCon.Cab.ASIENT_);
+									var dt = CCon.ObtenerContablesAplicadosAfip(_CMCon.ASIENT_);
 									//CbtesAsoc
 									if (dt != null && dt.Rows.Count > 0)
 									{

@@ -414,10 +414,8 @@ namespace BE_Comprobantes
                     merc.orden = i;
                     merc.codTipoProd = codTipoProd;
                     var codCarne = FuncionesComunes.NNInt32(codTipoProd.Split('.')[0]);
-                    // This is a substring test on the list text, not a match of whole items: code
-                    // 5 matches because "52" and "45" contain it, and code 4 matches "45" and
-                    // "41".
-                    if (StrProdTropa.Contains(codCarne.ToString()))
+                    // Each item of the list is compared whole with the code.
+                    if (Array.Exists(StrProdTropa.Split(','), s => s.Trim() == codCarne.ToString()))
                     {
                         // By-weight goods send tropa 1 and BULTOS as kilos; all others send BULTOS
                         // as units.

@@ -137,7 +137,7 @@ namespace BE_Comprobantes
 
         public static string ReturnSerializedObject(WSLSP.Auth auth, WSLSP.GenerarLiquidacionAvicolaSolicitud solicitud) {
             object[] objs = new object[] { auth, solicitud };
-            XmlSerializer ser = new XmlSerializer(objs.GetType());
+            XmlSerializer ser = new XmlSerializer(objs.GetType(), new Type[] { typeof(WSLSP.Auth), typeof(WSLSP.GenerarLiquidacionAvicolaSolicitud) });
             StringBuilder sb = new StringBuilder();
             using (StringWriter writer = new StringWriter(sb)) {
                 ser.Serialize(writer, objs);

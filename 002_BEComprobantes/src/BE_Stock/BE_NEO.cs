@@ -121,9 +121,10 @@ namespace BE_Stock
             }
             catch (Exception e)
             {
-                // Any failure is only logged, and whatever lines were gathered up to that point
-                // are still returned, so a partial list can come back.
+                // Any failure is logged and the lines gathered up to that point are discarded,
+                // so an empty list comes back instead of a partial one.
                 MyLogger.logger.Error(e, Robot.ConsultarEstadoDeStockEnNeo);
+                ListaArticulosAjustar.Clear();
             }
             return ListaArticulosAjustar;
         }
@@ -434,8 +435,7 @@ namespace BE_Stock
                 {
                     try
                     {
-                        // This transaction is never committed or rolled back in the shown code, on
-                        // success or on failure.
+                        // This transaction is committed on success and rolled back on failure.
                         EN.InicioTransaccion();
                         StateChange?.Invoke(Robot.CreandoCSVParaNEO);
 
@@ -477,10 +477,12 @@ namespace BE_Stock
                             idAjuste,
                             String.Empty);
 
+                        EN.FinTransaccion();
                         Envio = true;
                     }
                     catch (Exception e)
                     {
+                        EN.RollbackTransaccion();
                         EN.GrabarLog(
                             Robot.TablaLog,
                             Robot.ErrorEnvioAjuste + Mov.COMPRO_ + Mov.NROCOM_ + Ped.PUNTOYCOMA,

@@ -111,7 +111,7 @@ namespace BE_Stock
                         en.DB.AddParameter("@CODABR", p.ScanCode);
                         // A scan code matches either the article barcode or one of its remote
                         // codes.
-                        Art.CODIGO_ = en.DB.GetString("SELECT ARTICU_ FROM ARTICULOS WHERE CODBAR_ = @CODABR OR @CODABR IN (SELECT CODIGO_ REMOTO_ART_VIEW WHERE ARTICU_ = ARTICULOS.CODIGO_)");
+                        Art.CODIGO_ = en.DB.GetString("SELECT ARTICU_ FROM ARTICULOS WHERE CODBAR_ = @CODABR OR @CODABR IN (SELECT CODIGO_ FROM REMOTO_ART_VIEW WHERE ARTICU_ = ARTICULOS.CODIGO_)");
                         if (!Art.Validar())
                         {
                             p.SetHandling(InputHandling.Rejected);
@@ -312,8 +312,8 @@ namespace BE_Stock
                 var groupedReglas = dtReglas.AsEnumerable()
                     .Where(row => FuncionesComunes.NNInt32(row["UBICACION"]) == Ubicacion)  // Filtrar por posición
                     .GroupBy(row => row.Field<string>("COMPRO_"));  // Agrupar por ID
-                // Connects only when there is something to check; errors are logged and the list
-                // built so far is returned.
+                // Connects only when there is something to check; errors are logged and the lines
+                // built so far are discarded, so an empty list is returned.
                 if (groupedReglas.Count() > 0 && Conectar())
                 {
                     foreach (var group in groupedReglas)
@@ -335,6 +335,7 @@ namespace BE_Stock
             catch (Exception ex)
             {
                 MyLogger.logger.Error(ex, "Falló Diferencias");
+                res.Clear();
             }
             return res;
         }
@@ -567,7 +568,7 @@ namespace BE_Stock
 
                     // Runs whatever state was reached, so the order can move on once all lines are
                     // finished.
-                    StockHelper.VerificaSiPasaAYaPreparado(ref mov, ref detNoConAlm);
+                    new BEStock(en).VerificaSiPasaAYaPreparado(ref mov, ref detNoConAlm);
                     en.GrabarLog("SALIDA ROWA", Ret, mov.NUMINT_);
                     en.FinTransaccion();
                     MyLogger.logger.Information("Salida ROWA", "Robot", Ret);

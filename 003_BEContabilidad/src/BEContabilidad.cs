@@ -294,18 +294,26 @@ namespace BE_Contabilidad
                 if (!Environment.DB.Execute("UPDATE \"PRODUCTOS\" SET \"CUECOS_\"=@p2 WHERE \"CUECOS_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta de costo en los productos");
                 if (!Environment.DB.Execute("UPDATE \"PRODUCTOS\" SET \"CUEMER_\"=@p2 WHERE \"CUEMER_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta de mercaderías en los productos");
                 if (!Environment.DB.Execute("UPDATE \"DETCOMPRO\" SET \"CUENTA_\"=@p2 WHERE \"CUENTA_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta en los detalle de comprobantes de clientes");
+                if (!Environment.DB.Execute("UPDATE \"DETCOMPRO\" SET \"CUECOS_\"=@p2 WHERE \"CUECOS_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta de costo en los detalle de comprobantes de clientes");
                 // Cash links move only when the target account does not end in Lit.CEROS.
                 if (CtaDes.Substring(CtaDes.Length - 4) != Lit.CEROS)
                 {
                     if (!Environment.DB.Execute("UPDATE \"CTACAJA\" SET \"CTACAJ_\"=@p2 WHERE \"CTACAJ_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta de caja en la fila de la caja");
                 }
                 if (!Environment.DB.Execute("UPDATE \"DETCOMPROPROVEEDORES\" SET \"CUENTA_\"=@p2 WHERE \"CUENTA_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta en los detalle de comprobantes de proveedores");
+                if (!Environment.DB.Execute("UPDATE \"DETCOMPROPROVEEDORES\" SET \"CUECOS_\"=@p2 WHERE \"CUECOS_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta de costo en los detalle de comprobantes de proveedores");
                 if (!Environment.DB.Execute("UPDATE \"DETGASTOS\" SET \"CUENTA_\"=@p2 WHERE \"CUENTA_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta en los detalle de gastos");
+                if (!Environment.DB.Execute("UPDATE \"DETGASTOS\" SET \"CUECOS_\"=@p2 WHERE \"CUECOS_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta de costo en los detalle de gastos");
                 if (!Environment.DB.Execute("UPDATE \"DETREMI\" SET \"CUENTA_\"=@p2 WHERE \"CUENTA_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta en los detalle de remitos de proveedores");
+                if (!Environment.DB.Execute("UPDATE \"DETREMI\" SET \"CUECOS_\"=@p2 WHERE \"CUECOS_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta de costo en los detalle de remitos de proveedores");
                 if (!Environment.DB.Execute("UPDATE \"MOVIM\" SET \"CUENTA_\"=@p2 WHERE \"CUENTA_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta en los detalle de movimientos de stock");
                 if (!Environment.DB.Execute("UPDATE \"MOVBAN\" SET \"CUENTA_\"=@p2 WHERE \"CUENTA_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta en los bancos");
                 if (!Environment.DB.Execute("UPDATE \"TARJCRE\" SET \"CUENTA_\"=@p2 WHERE \"CUENTA_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta en las tarjetas de credito");
                 if (!Environment.DB.Execute("UPDATE \"TARJDEB\" SET \"CUENTA_\"=@p2 WHERE \"CUENTA_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta en las tarjetas de debito");
+                if (!Environment.DB.Execute("UPDATE \"CHEQUES3\" SET \"CUENTA_\"=@p2 WHERE \"CUENTA_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta en los cheques de terceros");
+                if (!Environment.DB.Execute("UPDATE \"CUPONES\" SET \"CUENTA_\"=@p2 WHERE \"CUENTA_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta en los cupones");
+                if (!Environment.DB.Execute("UPDATE \"IMPORTES\" SET \"CUENTA_\"=@p2 WHERE \"CUENTA_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta en los métodos de pagos");
+                if (!Environment.DB.Execute("UPDATE \"CAJAMOV\" SET \"CUENTA_\"=@p2 WHERE \"CUENTA_\"=@p1")) throw new Exception("No se pudo cambiar la cuenta en los cierres de cajas");
 
                 if (!Cuenta.Eliminar("", false, ref Err)) throw new Exception("No se pudo Eliminar la cuenta");
 
@@ -353,9 +361,10 @@ namespace BE_Contabilidad
         public long GrabarAsiento(DataTable dtDet, ref string strErr)
         {
             long result = 0;
+            bool inTrans = Environment.DB.HayTransaccionActiva();
             try
             {
-                if (!Environment.DB.HayTransaccionActiva())
+                if (!inTrans)
                     Environment.DB.InicioTransaccion();
 
                 // The number comes from the ASIENTOS generator. It is also used as ASINUM_ when
@@ -503,9 +512,9 @@ namespace BE_Contabilidad
                     Environment.GraboTran("PRESUP", "A", Journal.ASIDEP_, Journal.NUMERO_, "", NNInt32((IIf(Journal.PRESUP_ == false, 0, 1))), Trim(Journal.CONCEP_), 0, 0);
                 }
 
-                // The commit is guarded because the transaction may belong to the caller. Any open
-                // transaction is committed here, including one started outside.
-                if (Environment.DB.HayTransaccionActiva())
+                // The commit is guarded because the transaction may belong to the caller. A
+                // transaction started outside is left for the caller to commit.
+                if (!inTrans)
                     Environment.DB.FinTransaccion();
 
                 result = VueltaMovimiento;
@@ -513,7 +522,7 @@ namespace BE_Contabilidad
             catch (Exception)
             {
                 // Errors are swallowed, and a result of 0 is the only failure signal to callers.
-                if (Environment.DB.HayTransaccionActiva())
+                if (!inTrans && Environment.DB.HayTransaccionActiva())
                     Environment.DB.RollbackTransaccion();
                 result = 0;
             }
@@ -776,15 +785,17 @@ namespace BE_Contabilidad
             return GrabarAsientoWOWO(Asient, podtDet, ref strErr);
         }
         /// <summary>
-        /// Same as GrabarAsiento but works on the given header instead of Journal. The commit
-        /// happens only inside the budget-type branch below.
+        /// Same as GrabarAsiento but works on the given header instead of Journal. The budget-type
+        /// branch below commits any open transaction; other entries commit only the transaction
+        /// opened here.
         /// </summary>
         public long GrabarAsientoWOWO(ASIENTOS Asient, DataTable podtDet, ref string strErr)
         {
             long result = 0;
+            bool inTrans = Environment.DB.HayTransaccionActiva();
             try
             {
-                if (!Environment.DB.HayTransaccionActiva())
+                if (!inTrans)
                     Environment.DB.InicioTransaccion();
 
                 int VueltaMovimiento = Environment.DB.Gen_ID("ASIENTOS", 1);
@@ -911,6 +922,10 @@ namespace BE_Contabilidad
                     Environment.GraboTran("PRESUP", "A", Asient.ASIDEP_, Asient.NUMERO_, "", NNInt32((IIf(Asient.PRESUP_ == false, 0, 1))), Trim(Asient.CONCEP_), 0, 0);
                     if (Environment.DB.HayTransaccionActiva())
                         Environment.DB.FinTransaccion();
+                }
+                else if (!inTrans)
+                {
+                    Environment.DB.FinTransaccion();
                 }
 
                 result = VueltaMovimiento;
@@ -1703,6 +1718,8 @@ namespace BE_Contabilidad
                         NNString(IIf(!String.IsNullOrEmpty(Cuenta_), " AND (M.\"CUENTA_\"='" + cuentaSegura + "'" + NNString(IIf(Subcuentas, " OR M.\"CUENTA_\" LIKE '" + cuentaSegura + "%')", ")")), "")) +
                         NNString(IIf(Anulado & Editado, "", NNString(IIf(Anulado, " AND M.\"CONCEP_\" LIKE '(Anulado)%'", NNString(IIf(Editado, " AND M.\"CONCEP_\" LIKE '(Editado)%'", "")))))) +
                         NNString(IIf(Tipo_ != 0, " AND M.\"TIPO_\"=" + Tipo_.ToString(), "")) +
+                        NNString(IIf(cp.ContainsKey("FECHA_DESDE"), " AND M.\"FECHA_\">=@FECHA_DESDE", "")) +
+                        NNString(IIf(cp.ContainsKey("FECHA_HASTA"), " AND M.\"FECHA_\"<=@FECHA_HASTA", "")) +
                         NNString(IIf(!String.IsNullOrEmpty(Trim(Exclu_Sucu)), listusu, "")) +
                         NNString(IIf(ContaPresu & TConta, "", " AND M.\"PRESUP_\"=0")) +
                         " ORDER BY M.\"FECHA_\" DESC";
@@ -2135,11 +2152,11 @@ namespace BE_Contabilidad
                  NNString(IIf(Environment.Usuario.ESROOT_, "", " AND UN.PRIVADA_ = 0")) +
                  NNString(IIf(cp.ContainsKey("FECHA_DESDE"), " AND M.FECHA_ >= @p1", "")) +
                  NNString(IIf(cp.ContainsKey("FECHA_HASTA"), " AND M.FECHA_ <= @p2", "")) +
-                 NNString(IIf(!string.IsNullOrEmpty(Uninegs), " AND M.ASIDEP_ IN (@p3)", "")) +
-                 NNString(IIf(!string.IsNullOrEmpty(Empresas), " AND M.EMPRESA_ IN (@EMPRESA_)", "")) +
-                 NNString(IIf(!string.IsNullOrEmpty(TIPO_BAL), " AND M.TIPO_ IN (@TIPO_BAL)", "")) +
+                 NNString(IIf(!string.IsNullOrEmpty(Uninegs), " AND M.ASIDEP_ IN (" + ParametrosLista("LUNI", Uninegs) + ")", "")) +
+                 NNString(IIf(!string.IsNullOrEmpty(Empresas), " AND M.EMPRESA_ IN (" + ParametrosLista("LEMP", Empresas) + ")", "")) +
+                 NNString(IIf(!string.IsNullOrEmpty(TIPO_BAL), " AND M.TIPO_ IN (" + ParametrosLista("LTIP", TIPO_BAL) + ")", "")) +
                  NNString(IIf(DetCentC, " AND CC.CENCOS_ <> 0", "")) +
-                 NNString(IIf(!string.IsNullOrEmpty(CentrosCostos), " AND CC.NUMCEN_ IN (@SUCUR_)", "")) +
+                 NNString(IIf(!string.IsNullOrEmpty(CentrosCostos), " AND CC.NUMCEN_ IN (" + ParametrosLista("LSUC", CentrosCostos) + ")", "")) +
                  NNString(IIf(tipoPresup != -2, " AND UN.PRESUP_ = @PARAM_CENTRODECOSTO", "")) +
                  " GROUP BY M.CUENTA_, M.TIPO_ ORDER BY M.CUENTA_, M.TIPO_";
 
@@ -2183,6 +2200,19 @@ namespace BE_Contabilidad
             {
                 return null;
             }
+        }
+        private string ParametrosLista(string prefijo, string lista)
+        {
+            string resto = NNString(lista);
+            string marcas = "";
+            int n = 0;
+            while (!string.IsNullOrEmpty(resto))
+            {
+                Environment.DB.AddParameter(prefijo + n.ToString(), Trim(ExtractValor(ref resto, ",")));
+                marcas = marcas + NNString(IIf(n == 0, "", ",")) + "@" + prefijo + n.ToString();
+                n = n + 1;
+            }
+            return marcas;
         }
         public DataTable ConsultarLibroDiario(Dictionary<string, object> cp)
         {
@@ -2266,7 +2296,7 @@ namespace BE_Contabilidad
                 string SQL = "SELECT " + NNString(IIf(HandB, "DISTINCT ", "")) + "*, " + NNString(copias) + " AS COPIAS_ FROM " +
                         NNString(IIf(Operaciones_, "LIBRODIARIO_OPERACIONES", "LIBRODIARIO")) + "(" + Fecha_Desde_ + "," + Fecha_Hasta_ + "," +
                         NNString(IIf(!Gastos_, "0", "1")) + "," + Empresa_.ToString() + "," + Sucur_.ToString() + "," + Caja_.ToString() + "," +
-                        NNString(IIf(SoloSinProyecto & Presup, "NULL", PRESUP_ + "," + Uninegs_ + "," + NNString(IIf(Excluidos, "1", "0")))) + ")";
+                        NNString(IIf(SoloSinProyecto & Presup, "NULL", PRESUP_)) + "," + Uninegs_ + "," + NNString(IIf(Excluidos, "1", "0")) + ")";
                 if (!HandB)
                 {
                     SQL = SQL + " WHERE 1=1" + NNString(IIf(Environment.Usuario.ESROOT_, "", " AND \"PRIVADO_\"=0"));
@@ -2406,9 +2436,8 @@ namespace BE_Contabilidad
                         enc = NNBoolean(kvp.Value);
                         break;
                     case "CenCos_":
-                        // Only the first 3 characters of the cost-center list are used. A shorter
-                        // value throws.
-                        lstCenCos_ = NNString(kvp.Value).Substring(0, 3);
+                        // The cost-center list is taken as given.
+                        lstCenCos_ = NNString(kvp.Value);
                         break;
                     case "Fecha_Desde_":
                         Fecha_Desde_ = NNDateTime(kvp.Value).Date.ToString("s");
@@ -2460,15 +2489,15 @@ namespace BE_Contabilidad
                 for (int x = 1; x <= i; x++)
                 {
                     string Prefijo = NNString(IIf(sumarizado, "", NNString(IIf(x == 1, "Cuentas no comerciales - ", "Cuentas comerciales - "))));
+                    Environment.DB.ClearAllParameters();
                     string sql = "SELECT " + NNString(IIf(ver_detalle, "DISTINCT ", "")) +
                         "RI.\"ALIINS_\", TC.\"TIPO_\", SUM(RI.\"BASIMP_\") AS NETO_, SUM(RI.\"IMPIVA_\") AS IVA_, SUM(RI.\"PERCEP_\") AS PERCEP_, SUM(RI.\"RETENI_\") AS RETENI_, SUM(RI.\"BRUTO_\") AS TOTAL_ " +
                         "FROM (\"REGIVA\" RI INNER JOIN \"TIPOCOM\" TC ON RI.\"EMPRESA_\" = TC.\"EMPRESA_\" AND RI.\"COMPRO_\" = TC.\"NUMERO_\") " +
                         "INNER JOIN \"PLANCUENTAS\" PC ON PC.\"EMPRESA_\" = TC.\"EMPRESA_\" AND PC.\"CUENTA_\" = RI.\"CTA_\" " +
                         "WHERE TC.\"EMPRESA_\" = @EMPRESA_ AND TC.\"CLASE_\" = @TipoCom_ AND RI.\"UNINEG_\" = @p3 AND RI.\"FECHA_\" BETWEEN @p1 AND @p2 " +
-                        "AND (@ENC = 0 OR RI.\"ALIINS_\" <> 0) AND (@CENCOS = '' OR RI.\"CENCOS_\" IN (@CENCOS))" +
+                        "AND (@ENC = 0 OR RI.\"ALIINS_\" <> 0)" + NNString(IIf(string.IsNullOrEmpty(lstCenCos_), "", " AND RI.\"CENCOS_\" IN (" + ParametrosLista("LCEN", lstCenCos_) + ")")) +
                         NNString(IIf(!sumarizado, " AND " + NNString(IIf(x == 1, "PC.\"CUECOM_\" = 0", "PC.\"CUECOM_\" = 1")), "")) +
                         " GROUP BY RI.\"ALIINS_\", TC.\"TIPO_\" ORDER BY RI.\"ALIINS_\"";
-                    Environment.DB.ClearAllParameters();
                     Environment.DB.AddParameter("TipoCom_", TipoCom_);
                     Environment.DB.AddParameter("p1", Fecha_Desde_);
                     Environment.DB.AddParameter("p2", Fecha_Hasta_);
@@ -3037,8 +3066,8 @@ namespace BE_Contabilidad
         }
         public DataTable ObtenerIndicadoresAProcesar()
         {
-            // Only the first matching indicator by NUMERO_ is returned per run.
-            string sql = "SELECT TOP 1 * FROM \"INDICADORES\" WHERE \"ACTIVO_\"=1 AND \"BORRAD_\"=0 AND \"CONSOL_\"=1 AND \"UNINEG_\"=@UNINEG_ AND \"EMPRESA_\"=@EMPRESA_ AND \"CONSQUERY_\" IS NOT NULL  ORDER BY \"NUMERO_\" ASC";
+            // Every matching indicator is returned, ordered by NUMERO_.
+            string sql = "SELECT * FROM \"INDICADORES\" WHERE \"ACTIVO_\"=1 AND \"BORRAD_\"=0 AND \"CONSOL_\"=1 AND \"UNINEG_\"=@UNINEG_ AND \"EMPRESA_\"=@EMPRESA_ AND \"CONSQUERY_\" IS NOT NULL  ORDER BY \"NUMERO_\" ASC";
             return Environment.Query(sql); ;
         }
         public int ObtenerUltimoProcesoExitoso(int ID)
@@ -3254,6 +3283,7 @@ namespace BE_Contabilidad
                                         else
                                         {
                                             int i = 0;
+                                            bool serieOk = true;
                                             foreach (DataRow drSerie in resul.Rows)
                                             {
                                                 i++;
@@ -3273,10 +3303,15 @@ namespace BE_Contabilidad
                                                     warnMsg = "No se pudo agregar el resultado de la serie " + ser.NOMBRE_ + " para el indicador " + ind.NOMBRE_ + " " + KPIs.FECHA_.ToShortDateString() + " a las " + KPIs.HORA_.ToString();
                                                     WriteServiceLog(pathArchivoLog, tarea + " - " + warnMsg + " - " + strErr, true);
                                                     Environment.RollbackTransaccion();
+                                                    serieOk = false;
+                                                    break;
                                                 }
                                             }
-                                            Environment.FinTransaccion();
-                                            result++;
+                                            if (serieOk)
+                                            {
+                                                Environment.FinTransaccion();
+                                                result++;
+                                            }
                                         }
                                     }
                                     break;

@@ -370,7 +370,7 @@ namespace BE_Queries
             sql_articulos.Join("TIPOMOV as t", "a.tipmov", "t.numero");
             sql_articulos.Join("TIPO_PRODUCTO as tp", "a.tippro", "tp.numero");
             sql_articulos.Join("UNIDADES as u", "a.unidad", "u.numero");
-            sql_articulos.Join("UBICACIONES_ART as ua", "a.unidad", "ua.numero");
+            sql_articulos.LeftJoin("UBICACIONES_ART as ua", "a.unidad", "ua.numero");
             // These inner joins with attribute 3 keep only products that have an option for that
             // attribute, so products lacking it never appear.
             sql_articulos.Join("ATRIBUTOS_ARTICULOS as aa", "a.codart", "aa.codart").Where("aa.atributo", "=", 3);

@@ -1734,7 +1734,7 @@ namespace JaldaVan
                         throw new Exception("Error con la fecha de anulación del cupón");
                     }
                     EN.DB.AddParameter(EN.DB.ParamPrefix()+"ASIENTO", MOVCONTABLESCls.ASIENT_);
-                    Sentencia = "ASICONTABLES";
+                    Sentencia = "CAJAASI";
                     EN.DB.Query(Sentencia, dtTmp);
                     if (dtTmp.Rows.Count > 0)
                     {

@@ -424,13 +424,17 @@ namespace JaldaVan
                             }
 
                             ftpHelper.DownloadFTP(appPathImport_ + nombreArchivo, config.DatosFtp, ref archTransacLog);
-                            if (!string.IsNullOrEmpty(archTransacLog) && !archTransacHelper.CrearLogArchivo(archTransacNumreg, Comunes.FuncionesComunes.EEstadosArchivoTransac.Pend, archTransacLog, ref archTransacLog))
+                            if (!string.IsNullOrEmpty(archTransacLog))
                             {
-                                Comunes.FuncionesComunes.WriteServiceLog(archLogImport_, archTransacLog + "\r\n", false);
+                                if (!archTransacHelper.CrearLogArchivo(archTransacNumreg, Comunes.FuncionesComunes.EEstadosArchivoTransac.Pend, archTransacLog, ref archTransacLog))
+                                {
+                                    Comunes.FuncionesComunes.WriteServiceLog(archLogImport_, archTransacLog + "\r\n", false);
+                                }
+                                continue;
                             }
 
-                            // The remote file is deleted before it is read locally, so a failed
-                            // download here loses the reply.
+                            // The remote file is deleted only after a successful download, before
+                            // it is read locally.
                             ftpHelper.DeleteFTP(config.DatosFtp);
                             string xmlText = File.ReadAllText(appPathImport_ + nombreArchivo);
                             if (!archTransacHelper.ModificarContenidoArchivo(archTransacNumreg, xmlText, ref archTransacLog))
@@ -814,6 +818,7 @@ namespace JaldaVan
                         // again on the next run.
                         File.Delete(appPathImport_ + archivoImportado);
                         results += FuncionesComunes.Now() + "," + updateRemitos + ",,Updates," + noActualiz + ",,Inserts," + errorInserts + ",,Errores\r\n";
+                        ent.DB.FinTransaccion();
 
                         config.DatosFtp.Url = config.DatosFtp.UrlInicial + archivoImportado;
                         // A file is renamed to .PRO only when no row failed. Any insert or update
@@ -849,10 +854,6 @@ namespace JaldaVan
                             datosMail.Cuerpo = results + "\r\nEmpresa: " + ent.Empresa.NOMBRE_ + "\r\nTarea " + tareaActual_ + " Servidor " + ent.Server + " Base " + ent.Base + "\r\n";
                             bwHelper.EnviarMail(datosMail);
                         }
-                        // The commit comes after the rename, the log entry and the mail. A failure
-                        // in any of those rolls back the database rows even though the FTP file
-                        // may already have been renamed.
-                        ent.DB.FinTransaccion();
                     }
                     catch (Exception Exception)
                     {
@@ -918,7 +919,7 @@ namespace JaldaVan
                             if (FuncionesComunes.Val(remNro) > 0)
                             {
                                 ent.DB.ClearAllParameters();
-                                ent.DB.AddParameter<string>("@1", arcAfip + remNro, null);
+                                ent.DB.AddParameter<string>("@1", arcAfip + remNro + "C", null);
                                 ent.DB.AddParameter<string>("@2", config.Compro, null);
                                 ent.DB.AddParameter<string>("@3", config.ComproCredito, null);
                                 // A note that already exists under either the normal or the credit
@@ -1010,9 +1011,8 @@ namespace JaldaVan
                                             movStock.NETO1_ = 0;
                                             movStock.NETO2_ = 0;
                                             movStock.NOGRAB_ = 0;
-                                            // The "C" suffix makes the stored NROCOM one character
-                                            // longer than the key tested in the duplicate check
-                                            // above.
+                                            // The "C" suffix is part of the stored NROCOM and of
+                                            // the key tested in the duplicate check above.
                                             movStock.NROCOM_ = arcAfip + remNro + "C";
                                             if (productosList.ChildNodes[0].SelectSingleNode("NRODES") != null)
                                                 movStock.NRODES_ = productosList.ChildNodes[0].SelectSingleNode("NRODES").InnerText;
@@ -1028,7 +1028,7 @@ namespace JaldaVan
                                             movStock.VENDED_ = cuenta.VENDED_;
                                             if (!movStock.Agregar())
                                             {
-                                                Comunes.FuncionesComunes.WriteServiceLog(archLogImport_, "Error Agregar MOVCONTABLE " + movStock.COMPRO_ + ":" + movStock.NROCOM_ + "\r\n", false);
+                                                throw new Exception("Error Agregar MOVCONTABLE " + movStock.COMPRO_ + ":" + movStock.NROCOM_);
                                             }
                                             else
                                             {
@@ -1138,14 +1138,13 @@ namespace JaldaVan
                                                     }
                                                     // anc counts taxed rows only. The first taxed row
                                                     // fills rate slot 1 and every later taxed row
-                                                    // overwrites slot 2. Untaxed rows overwrite NOGRAB
-                                                    // rather than adding to it.
+                                                    // adds to slot 2. Untaxed rows add to NOGRAB.
                                                     int anc = 1;
                                                     foreach (DataRow dr in movStock.dt.Rows)
                                                     {
                                                         if (FuncionesComunes.NNDecimal(dr["IVA"]) == 0)
                                                         {
-                                                            movStock.NOGRAB_ = FuncionesComunes.NNDecimal(dr["NETO"]);
+                                                            movStock.NOGRAB_ += FuncionesComunes.NNDecimal(dr["NETO"]);
                                                         }
                                                         else
                                                         {
@@ -1158,8 +1157,8 @@ namespace JaldaVan
                                                             if (anc > 1 && FuncionesComunes.NNDecimal(dr["IVA"]) != 0)
                                                             {
                                                                 movStock.ALICU2_ = FuncionesComunes.NNDecimal(dr["IVA"]);
-                                                                movStock.IVA2_ = FuncionesComunes.NNDecimal(dr["ALICUI"]);
-                                                                movStock.NETO2_ = FuncionesComunes.NNDecimal(dr["NETO"]);
+                                                                movStock.IVA2_ += FuncionesComunes.NNDecimal(dr["ALICUI"]);
+                                                                movStock.NETO2_ += FuncionesComunes.NNDecimal(dr["NETO"]);
                                                             }
                                                             movStock.DESCUE_ += FuncionesComunes.NNDecimal(dr["DESCUE"]);
                                                             anc += 1;
@@ -1425,9 +1424,9 @@ namespace JaldaVan
                     if (pIni > 0)
                     {
                         string archivoImportado = fileName.Substring(pIni);
-                        // Reply files produced by this method contain "_RESP_" and are excluded
-                        // here, so they are not imported back in.
-                        if (archivoImportado.ToUpper().EndsWith(".XML") && !archivoImportado.ToUpper().Contains("_RESP_"))
+                        // Reply files produced by this method contain "_RESP_" or end in
+                        // ".RESP.XML" and are excluded here, so they are not imported back in.
+                        if (archivoImportado.ToUpper().EndsWith(".XML") && !archivoImportado.ToUpper().Contains("_RESP_") && !archivoImportado.ToUpper().EndsWith(".RESP.XML"))
                         {
                             if (config.Debug == 1)
                             {

@@ -261,7 +261,7 @@ namespace JaldaVan
                             {
                                 if (Comunes.FuncionesComunes.NNString(dr3["NOMBRE_"]).ToUpper() == ocCuentas.NOMBRE_.ToUpper())
                                 {
-                                    ocCuentas.NUMINT_ = Comunes.FuncionesComunes.NNInt32(dr3["NROPRO_"]);
+                                    ocCuentas.NUMINT_ = Comunes.FuncionesComunes.NNInt32(dr3["NUMINT_"]);
                                 }
                             }
                         }
@@ -304,9 +304,9 @@ namespace JaldaVan
 
                 VENDEDORES regVendedores = new VENDEDORES(ENr);
                 regVendedores.NUMERO_ = ocCuentas.VENDED_;
-                if (!regVendedores.Validar())
+                if (!regVendedores.Validar() && ds.Tables.Contains("VENDEDORES2"))
                 {
-                    regVendedores.SetProperty(ds.Tables["VENDEDORES"].Rows[0]);
+                    regVendedores.SetProperty(ds.Tables["VENDEDORES2"].Rows[0]);
                     if (!regVendedores.Agregar()) { throw new Exception("No se han podido agregar el Vendedor: " + regVendedores.NOMBRE_); }
                 }
 
@@ -512,12 +512,15 @@ namespace JaldaVan
                 VENDEDORES regVenta = new VENDEDORES(ENr);
                 // The account's salesperson is checked by number and added from VENDEDORES2 when
                 // missing.
-                regVenta.NUMERO_ = Comunes.FuncionesComunes.NNInt16(ds.Tables["VENDEDORES2"].Rows[0]["NUMINT_"]);
-
-                if (!regVenta.Validar())
+                if (ds.Tables.Contains("VENDEDORES2"))
                 {
-                    regVenta.SetProperty(ds.Tables["VENDEDORES2"].Rows[0]);
-                    if (!regVenta.Agregar()) { throw new Exception("No se han podido agregar el Vendedor: " + regVenta.NOMBRE_); }
+                    regVenta.NUMERO_ = Comunes.FuncionesComunes.NNInt16(ds.Tables["VENDEDORES2"].Rows[0]["NUMINT_"]);
+
+                    if (!regVenta.Validar())
+                    {
+                        regVenta.SetProperty(ds.Tables["VENDEDORES2"].Rows[0]);
+                        if (!regVenta.Agregar()) { throw new Exception("No se han podido agregar el Vendedor: " + regVenta.NOMBRE_); }
+                    }
                 }
 
                 if (ds.Tables["MOVTRANSPORTES"].Rows.Count > 0)

@@ -66,9 +66,14 @@ namespace JaldaVan
                     {
                         for (int i = 0; i < dtFactura.Columns.Count; i++)
                         {
-                            // Values are written unquoted, so a value containing ';' or a line
-                            // break shifts columns when read back. DBNull is written as empty.
-                            sw.Write(row[i].ToString());
+                            // Values containing ';', '"' or a line break are quoted, with inner
+                            // quotes doubled. DBNull is written as empty.
+                            string valor = row[i].ToString();
+                            if (valor.IndexOfAny(new[] { ';', '"', '\r', '\n' }) >= 0)
+                            {
+                                valor = "\"" + valor.Replace("\"", "\"\"") + "\"";
+                            }
+                            sw.Write(valor);
                             if (i < dtFactura.Columns.Count - 1)
                             {
                                 sw.Write(";");

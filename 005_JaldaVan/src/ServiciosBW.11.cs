@@ -339,10 +339,8 @@ namespace JaldaVan
             {
                 if (Ent.SetearParametro("ML_ACCESS_CODE"))
                 {
-                    if (Ent.SetearParametro("ML_APP_ID"))
-                    {
-                        MeLi_AuthCode = FuncionesComunes.NNString(Ent.Parametro.TEXTO1_);
-                    }
+                    MeLi_AuthCode = FuncionesComunes.NNString(Ent.Parametro.TEXTO1_);
+                    Ent.SetearParametro("ML_APP_ID");
 
                     if (string.IsNullOrEmpty(MeLi_AuthCode))
                     {
@@ -461,7 +459,8 @@ namespace JaldaVan
         {
             FuncionesComunes.WriteServiceLog(ArchLogBackup, "Inicio de proceso... Tarea " + Tarea + "\r\n", false);
 
-            int VARIABLE_TEST = int.Parse(LeerValor2(sPath, Tarea, "SMTP_VALIDACERT", "SMTP_VALIDACERT"));
+            int VARIABLE_TEST;
+            int.TryParse(LeerValor2(sPath, Tarea, "SMTP_VALIDACERT", "SMTP_VALIDACERT"), out VARIABLE_TEST);
 
             SylaVel.Entorno empresa = new SylaVel.Entorno(FuncionesComunes.EMotores.PostgreSql);
             empresa.EntornoUnico = true;
@@ -556,7 +555,7 @@ namespace JaldaVan
 
                             string sqlSentence = empresa.DB.GetConnectionString(empresa.Server, empresa.Base, empresa.User, empresa.Pass, empresa.Port, "UTF8", false);
 
-                            empresa.DB.BackUp(BackupLocalFile, sqlSentence, empresa.DB.GetConnectionString(empresa.Server, empresa.Base + "TEMP" + (bInvierteHoraVerano == "SI" ? FuncionesComunes.Now().ToString("dd/MM/yyyy HH:mm:ss") : string.Empty), empresa.User, empresa.Pass, empresa.Port, "UTF8", false), bInvierteHoraVerano == "SI");
+                            empresa.DB.BackUp(BackupLocalFile, sqlSentence, empresa.DB.GetConnectionString(empresa.Server, empresa.Base + "TEMP" + (bInvierteHoraVerano == "SI" ? FuncionesComunes.Now().ToString("yyyyMMddHHmmss") : string.Empty), empresa.User, empresa.Pass, empresa.Port, "UTF8", false), bInvierteHoraVerano == "SI");
                         }
                         else
                         {
@@ -566,7 +565,7 @@ namespace JaldaVan
                             }
 
                             empresa.DB.BackWithGBAK(sTipo, false, empresa.Server + "/" + empresa.Port.ToString() + ":" + empresa.Base, BackupLocalFile, empresa.User, empresa.Pass);
-                            string sqlSentence = empresa.Server + "/" + empresa.Port.ToString() + ":" + empresa.Base + "TEMP" + (bInvierteHoraVerano == "SI" ? FuncionesComunes.Now().ToString("dd/MM/yyyy HH:mm:ss") : string.Empty);
+                            string sqlSentence = empresa.Server + "/" + empresa.Port.ToString() + ":" + empresa.Base + "TEMP" + (bInvierteHoraVerano == "SI" ? FuncionesComunes.Now().ToString("yyyyMMddHHmmss") : string.Empty);
                            
                             if (VARIABLE_TEST == 1)
                             {

@@ -117,12 +117,13 @@ namespace JaldaVan
         public object SincronizarConfiguraciones(string sPath, string Tarea)
         {
             //Motor.AccessODBC, Motor.MSSQL, Motor.Oracle, and Motor.MySQL.
+            Entorno ENr = null;
             try
             {
                 // The default password is encrypted before it is passed as a fallback, so
                 // DesEncriptarCadena always gets an encrypted value whether or not PASS is
                 // configured. Pooling is off, so each run opens its own connection.
-                Entorno ENr = new Entorno(0) { EntornoUnico = true, Server = LeerValor2(sPath, Tarea, _ServiceNov.SERVER, "."), Base = LeerValor2(sPath, Tarea, _ServiceNov.BASE, _ServiceNov.BASE_DEFAULT), Port = Int32.Parse(LeerValor2(sPath, Tarea, _ServiceNov.PORT, _ServiceNov.PORT_DEFAULT)), User = LeerValor2(sPath, Tarea, _ServiceNov.USER, _ServiceNov.USER_DEFAULT), Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, _ServiceNov.PASS, EncriptarCadena(_ServiceNov.PASS_DEFAULT))), ConPool = false };
+                ENr = new Entorno(0) { EntornoUnico = true, Server = LeerValor2(sPath, Tarea, _ServiceNov.SERVER, "."), Base = LeerValor2(sPath, Tarea, _ServiceNov.BASE, _ServiceNov.BASE_DEFAULT), Port = Int32.Parse(LeerValor2(sPath, Tarea, _ServiceNov.PORT, _ServiceNov.PORT_DEFAULT)), User = LeerValor2(sPath, Tarea, _ServiceNov.USER, _ServiceNov.USER_DEFAULT), Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, _ServiceNov.PASS, EncriptarCadena(_ServiceNov.PASS_DEFAULT))), ConPool = false };
 
                 string strSP = _General.VACIO;
                 string strRes = _General.VACIO;
@@ -238,6 +239,11 @@ namespace JaldaVan
             catch (Exception ex)
             {
                 FuncionesComunes.WriteServiceLog(ArchLogExport, _ServiceNov.ERROR_GENERAL + Tarea + _General.DOSPUNTOS2 + ex.Message + _General.PUNTO);
+            }
+            finally
+            {
+                if (ENr != null)
+                    ENr.DesConectar();
             }
             return null;
         }

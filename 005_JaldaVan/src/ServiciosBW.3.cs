@@ -97,9 +97,9 @@ namespace JaldaVan
             };
 
 
-            // These request objects are created once and reused for every row, so a field set for
-            // one voucher (service dates, PeriodoAsoc, CbtesAsoc, Opcionales, Iva) stays on the
-            // next voucher unless that voucher sets it again.
+            // The request and header objects are created once and reused for every row; the detail
+            // is created again for each voucher sent, so no field set for one voucher (service
+            // dates, PeriodoAsoc, CbtesAsoc, Opcionales, Iva) stays on the next voucher.
             objFEC = new WSFEv1.FECAERequest();
             regHeader = new WSFEv1.FECAECabRequest();
             regDetail = new WSFEv1.FECAEDetRequest();
@@ -157,6 +157,8 @@ namespace JaldaVan
                         if (!YaTieneCAE_wsfev1(mov, strUrlWsdlWsfe, strToken, strSign, strCuit, FuncionesComunes.NNInt32(FuncionesComunes.Mid(mov.NROCOM_, 5, 8)), civa.CODIGO_, regHeader.PtoVta))
                         {
                             if (blnVerboseMode) { FuncionesComunes.WriteServiceLog(ArchLogCAE, "Enviar CAE " + mov.COMPRO_ + "-" + mov.NROCOM_ + " ", false); }
+
+                            regDetail = new WSFEv1.FECAEDetRequest();
 
                             // comprobante
                             regDetail.CbteDesde = FuncionesComunes.NNInt64(FuncionesComunes.Mid(mov.NROCOM_, 5, 8));
@@ -229,7 +231,7 @@ namespace JaldaVan
                                     // Se agregan los comprobantes asociados
                                     dtaux = cons.ObtenerContablesAplicadosAfip(cons.Cab.ASIENT_);
                                     // The array is grown by one for each row; when no rows come
-                                    // back, CbtesAsoc keeps any value set earlier.
+                                    // back, CbtesAsoc is left unset.
                                     if (dtaux != null && dtaux.Rows.Count > 0)
                                     {
                                         WSFEv1.CbteAsoc[] arrCbtes = null;

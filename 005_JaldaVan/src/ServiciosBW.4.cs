@@ -378,6 +378,7 @@ namespace JaldaVan
                                 }
 
                                 // Los importes se ajustan para reflejar 2 decimales
+                                det = new JaldaVan.WSFEv1.FECAEDetRequest();
                                 det.CbteDesde = in_Numero_Comprobante;  // Numero de comprobante o numero del primer comprobante en el lote
                                 det.CbteHasta = in_Numero_Comprobante;  // Numero de comprobante o numero del ultimo comprobante en el lote
                                 det.CbteFch = in_Fecha_comprobante; // (Opcional) Fecha del comprobante (yyyymmdd) o fecha actual si es nulo

@@ -181,8 +181,8 @@ namespace JaldaVan
                         }
 
                         EN.DB.ClearAllParameters();
-                        EN.DB.AddParameter("ASIENT_", Mov.ASIENT_);
-                        lclfex.Tipo_expo = FuncionesComunes.NNInt16(EN.DB.GetNumber("SELECT CODAFI FROM CLIENTES L INNER JOIN PAISES P ON L.PAIS_ = P.NUMERO_ WHERE NUMINT_ = @ASIENT_"));
+                        EN.DB.AddParameter("NUMTIT_", Mov.NUMTIT_);
+                        lclfex.Tipo_expo = FuncionesComunes.NNInt16(EN.DB.GetNumber("SELECT CODAFI FROM CLIENTES L INNER JOIN PAISES P ON L.PAIS_ = P.NUMERO_ WHERE NUMINT_ = @NUMTIT_"));
                         Loc.NUMERO_ = Cta.LOCALI_;
                         Loc.Validar();
                         Pai.NUMERO_ = Loc.PAIS_;
@@ -190,6 +190,7 @@ namespace JaldaVan
                         // Types 20 and 21, and type 19 when Tipo_expo is 2, send an empty permit
                         // flag. Any other row sends "S" with one permit when TEXTO2_ is longer
                         // than one character, and "N" otherwise.
+                        lclfex.Permisos = null;
                         if (lclfex.Cbte_Tipo == 20 | lclfex.Cbte_Tipo == 21 | (lclfex.Tipo_expo == 2 & lclfex.Cbte_Tipo == 19))
                         {
                             lclfex.Permiso_existente = "";
@@ -474,6 +475,7 @@ namespace JaldaVan
                         // Concept 1 is always sent.
                         comprobanteEmitido.codigoConcepto = 1;
 
+                        comprobanteEmitido.arraySubtotalesIVA = null;
                         if (Mov.IVA1_ != 0 | Mov.IVA2_ != 0)
                         {
                             SubtotalIVAType[] iva = null;

@@ -217,9 +217,9 @@ namespace JaldaVan
                   new System.Net.Security.RemoteCertificateValidationCallback(ValidarCertificado);
  
              
-                // This client is created without setting Url, so the dummy call goes to the
-                // client's built-in address, not to UrlServicio.
-                WSMTXCA.MTXCAService mtxcaService = new WSMTXCA.MTXCAService();
+                // This client points at the configured UrlServicio, so the dummy call checks the
+                // same server as the other operations.
+                WSMTXCA.MTXCAService mtxcaService = new WSMTXCA.MTXCAService() { Url = UrlServicio };
                 WSMTXCA.DummyResponseType dummyResponse = new WSMTXCA.DummyResponseType();
                 // The inner catch keeps a dummy failure separate from connection failures, which
                 // the outer catch reports as ErrorGeneral.

@@ -52,7 +52,7 @@ namespace JaldaVan
                 {
                     oText = oText + FuncionesComunes.Now().ToString() + " >> Certificado: " + sCertificado + FuncionesComunes.sVbCrLf();
                     oText = oText + FuncionesComunes.Now().ToString() + " >> Private Key: " + sPresentacion + FuncionesComunes.sVbCrLf();
-                    oText = oText + FuncionesComunes.Now().ToString() + " >> URL: " + sClave + FuncionesComunes.sVbCrLf();
+                    oText = oText + FuncionesComunes.Now().ToString() + " >> URL: " + sUrl + FuncionesComunes.sVbCrLf();
 
                     LoginTicket = new JaldaVan.ServiciosEncriptados.LoginTicket();
 
@@ -268,7 +268,7 @@ namespace JaldaVan
 
                     // Only rows with a non-zero, non-null service code are listed. Presentacion is
                     // trimmed for display.
-                    string sSql = "Select Cod_CbteAFIP, Pto_venta, ltrim(rtrim(Presentacion)) Presentacion " +
+                    string sSql = "Select Cod_CbteAFIP Cod_AFIP, Pto_venta, ltrim(rtrim(Presentacion)) Presentacion, '' Descripcion, Cod_CbteAFIP Cod_Afip2 " +
                                     "From Ventas.dbo.Comprobantes " +
                                     "Where Nombre_Fiscal = 'A' And IsNull(Cod_CbteAFIP, 0) <> 0;";
 
@@ -343,7 +343,7 @@ namespace JaldaVan
                     {
                         oText = oText + FuncionesComunes.Now().ToString() + " >> Certificado: " + sCertificado + FuncionesComunes.sVbCrLf();
                         oText = oText + FuncionesComunes.Now().ToString() + " >> Private Key: " + sPresentacion + FuncionesComunes.sVbCrLf();
-                        oText = oText + FuncionesComunes.Now().ToString() + " >> URL: " + sClave + FuncionesComunes.sVbCrLf();
+                        oText = oText + FuncionesComunes.Now().ToString() + " >> URL: " + sUrl + FuncionesComunes.sVbCrLf();
 
                         LoginTicket = new JaldaVan.ServiciosEncriptados.LoginTicket();
 
@@ -517,7 +517,7 @@ namespace JaldaVan
 
                 obdEntornoLocal.Conectar();
 
-                var sSql = "Select Cod_CbteAFIP, Pto_venta, ltrim(rtrim(Presentacion)) Presentacion " +
+                var sSql = "Select Cod_CbteAFIP, Pto_venta, ltrim(rtrim(Presentacion)) Presentacion, '' Descripcion, Cod_CbteAFIP Cod_Afip2 " +
                                 "From Ventas.dbo.Comprobantes " +
                                 "Where Nombre_Fiscal = 'E' And IsNull(Cod_CbteAFIP, 0) <> 0;";
 
@@ -531,7 +531,7 @@ namespace JaldaVan
                     {
                         sText = sText + FuncionesComunes.Now().ToString() + " >> Certificado: " + sCertificado + FuncionesComunes.sVbCrLf();
                         sText = sText + FuncionesComunes.Now().ToString() + " >> Private Key: " + sPresentacion + FuncionesComunes.sVbCrLf();
-                        sText = sText + FuncionesComunes.Now().ToString() + " >> URL: " + sClave + FuncionesComunes.sVbCrLf();
+                        sText = sText + FuncionesComunes.Now().ToString() + " >> URL: " + sUrl + FuncionesComunes.sVbCrLf();
 
                         LoginTicket = new JaldaVan.ServiciosEncriptados.LoginTicket();
 
@@ -564,9 +564,13 @@ namespace JaldaVan
                         {
                             // The points of sale registered for export are listed first, before
                             // any numbers are requested.
-                            foreach (var RegistroPtoVenta in _fexv1.FEXGetPARAM_PtoVenta(oFEXAuthRequest).FEXResultGet)
+                            var oPtoVentas = _fexv1.FEXGetPARAM_PtoVenta(oFEXAuthRequest).FEXResultGet;
+                            if (oPtoVentas != null)
                             {
-                                sText = sText + FuncionesComunes.Now().ToString() + " >> Puntos de venta: " + RegistroPtoVenta.Pve_Bloqueado + " >>" + RegistroPtoVenta.Pve_FchBaja + "--" + RegistroPtoVenta.Pve_Nro.ToString() + FuncionesComunes.sVbCrLf();
+                                foreach (var RegistroPtoVenta in oPtoVentas)
+                                {
+                                    sText = sText + FuncionesComunes.Now().ToString() + " >> Puntos de venta: " + RegistroPtoVenta.Pve_Bloqueado + " >>" + RegistroPtoVenta.Pve_FchBaja + "--" + RegistroPtoVenta.Pve_Nro.ToString() + FuncionesComunes.sVbCrLf();
+                                }
                             }
 
                             // One request object is reused for every row. All fields are

@@ -100,7 +100,7 @@ namespace JaldaVan
 				USUARIOS user = new USUARIOS(ENr);
 				user.SetProperty(ds.Tables["ST_USUARIOS"].Rows[0]);
 				ENr.DB.AddParameter("LOGIN", user.LOGIN_);
-				user.NUMERO_ = (short)ENr.DB.GetNumber("select MAX(NUMERO) from USUARIOS");
+				user.NUMERO_ = (short)ENr.DB.GetNumber("select NUMERO from USUARIOS where LOGIN = @LOGIN");
 				// A user is added only when the lookup returned 0.
 				if (user.NUMERO_ == 0 && !user.Agregar())
 					throw new Exception("No se pudo Agregar el USUARIO al Stock." + user.NOMBRE_);
@@ -141,13 +141,13 @@ namespace JaldaVan
 					// Missing articles are created from the sent tables only when the set carries
 					// them. Parents (rubro, marca) are added before the children that refer to
 					// them.
-					if (ds.Tables.Contains("ARTÍCULOS"))
+					if (ds.Tables.Contains("ARTICULOS"))
 					{
 						ARTICULOS articulo = new ARTICULOS(ENr);
 						// The code is quoted straight into the filter text. The first matching row
 						// is used, and an empty match throws on [0].
-						ds.Tables["ARTÍCULOS"].DefaultView.RowFilter = "CODIGO = '" + det.ARTICU_ + "'";
-						articulo.SetProperty(ds.Tables["ARTÍCULOS"].DefaultView[0].Row);
+						ds.Tables["ARTICULOS"].DefaultView.RowFilter = "CODIGO = '" + det.ARTICU_ + "'";
+						articulo.SetProperty(ds.Tables["ARTICULOS"].DefaultView[0].Row);
 						if (!articulo.Validar())
 						{
 							#region Agregar Rubros Etc.
@@ -201,9 +201,9 @@ namespace JaldaVan
 						}
 					}
 					#endregion
-					// Filters the line view by the remote line number before it is replaced. The
+					// Filters the serial movements by the remote line number before it is replaced. The
 					// serial loop below walks this filtered view.
-					ds.Tables["DET_STOCK"].DefaultView.RowFilter = "NUMERO = " + det.NUMERO_;
+					ds.Tables["MOVSERIALESART"].DefaultView.RowFilter = "MOVART = " + det.NUMERO_;
 					// TRANID keeps the remote line number once NUMERO becomes local.
 					det.TRANID_ = det.NUMERO_;
 					det.NUMERO_ = (int)ENr.DB.Gen_ID("DET_MOV_ARTICULOS", 1);
@@ -220,7 +220,7 @@ namespace JaldaVan
 					if (!det.Agregar())
 						throw new Exception("No se pudo Agregar el detalle del STOCK." + det.ARTICU_);
 
-					foreach (DataRowView dv in ds.Tables["DET_STOCK"].DefaultView)
+					foreach (DataRowView dv in ds.Tables["MOVSERIALESART"].DefaultView)
 					{
 						MS.SetProperty(dv.Row);
 						// Each serial is matched by its text in the local table. An existing
@@ -298,14 +298,14 @@ namespace JaldaVan
 					// Single quotes are doubled so each type stays one SQL string literal.
 					sTiposQ += ",'" + FuncionesComunes.ExtractValor(ref sTipos, ";").Replace("'", "''") + "'";
 				}
-				sTiposQ = FuncionesComunes.Left(sTiposQ, FuncionesComunes.Len(sTiposQ) - 3);
+				sTiposQ = sTiposQ.Substring(1);
 			}
 
-			// DATEDIFF by day above 0 keeps rows whose FECMOD falls on an earlier day than fDesde.
-			// For example, day 9 against day 10 gives 1 and is included, while the same day gives
-			// 0 and is left out.
+			// DATEDIFF by day at 0 or below keeps rows whose FECMOD falls on the same day as fDesde
+			// or later. For example, day 11 against day 10 gives -1 and is included, while day 9
+			// gives 1 and is left out.
 			string q = "Select * from PROVART join PROVEEDORES on [COD_PRO] = CUENTA " +
-						"where DATEDIFF(D,[FECMOD],@FECMOD) > 0 " + 
+						"where DATEDIFF(D,[FECMOD],@FECMOD) <= 0 " + 
 						((String.IsNullOrEmpty(sCod)) ? "" : "And [CODIGO]=@CODIGO ") + 
 						((!String.IsNullOrEmpty(sTiposQ)) ? " And [TIPO] in ("+ sTiposQ + ") " : "") +
 						"order by [CODIGO]";
@@ -557,7 +557,7 @@ namespace JaldaVan
 				{
 					sTiposQ += ",'" + FuncionesComunes.ExtractValor(ref sTipos, ";").Replace("'", "''") + "'";
 				}
-				sTiposQ = FuncionesComunes.Left(sTiposQ, FuncionesComunes.Len(sTiposQ) - 3);
+				sTiposQ = sTiposQ.Substring(1);
 			}
 
 			// PRECIO is (IMP + IMPI) divided by the sale coefficient, as text with 2 decimals. For

@@ -76,9 +76,9 @@ public class MAXIMOS_X_DEPOSITOS : Tabla
         c.Caption = "Mínimo";
 
         c = Columns.Add(nameof(REPOSI_), Type.GetType("System.Decimal"));
-        // REPOSI_ shows the same caption as MINIMO_, so the two columns cannot be told apart by
+        // REPOSI_ shows its own caption, so it can be told apart from MINIMO_ by
         // caption alone.
-        c.Caption = "Mínimo";
+        c.Caption = "Reposición";
 
         c = Columns.Add(nameof(MAXIMO_), Type.GetType("System.Decimal"));
         c.Caption = "Máximo";

@@ -146,10 +146,10 @@ namespace SylaVel
                     // Enum.Parse throws.
                     ETiposConfigERP tipo = (ETiposConfigERP)Enum.Parse(typeof(ETiposConfigERP), Comunes.FuncionesComunes.NNString(row["nombre"]));
                     DataTable dt = ConsultarConfigSistema(tipo);
-                    // This overwrites the "<int>-<name>" name set by the single-type overload with
-                    // "<nombre>-<nombreGrupo>". ObtenerJsonGrupoConfig then reads the part before
+                    // This sets the name to "<int>-<nombre>", the same form as the single-type
+                    // overload. ObtenerJsonGrupoConfig then reads the part before
                     // the first '-' as the type.
-                    dt.TableName = Comunes.FuncionesComunes.NNString(row["nombre"]) + "-" + Comunes.FuncionesComunes.NNString(row["nombreGrupo"]);
+                    dt.TableName = ((int)tipo).ToString() + "-" + Comunes.FuncionesComunes.NNString(row["nombre"]);
                     dtGrupo.Tables.Add(dt);
                 }
 
@@ -511,6 +511,7 @@ namespace SylaVel
                             if (compr.Validar())
                             {
                                 DataRow registro = compr.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 // Only the columns present in the incoming payload are compared.
                                 // Local columns absent from the JSON are neither compared nor
@@ -524,9 +525,9 @@ namespace SylaVel
                                     if (!registro[col.ColumnName].Equals(row[col.ColumnName]))
                                     {
                                         diferencias = true;
-                                        // registroAnterior and valorNuevo are declared once for
-                                        // the whole call, so this text keeps growing from row to
-                                        // row.
+                                        // registroAnterior and valorNuevo are reset for each
+                                        // row, so this text holds only the current row's
+                                        // differences.
                                         registroAnterior = registroAnterior + col.ColumnName + ": " + NNString(registro[col.ColumnName]) + "; ";
                                         valorNuevo = valorNuevo + col.ColumnName + ": " + NNString(row[col.ColumnName]) + "; ";
                                     }
@@ -622,6 +623,7 @@ namespace SylaVel
                             if (autoa.Validar())
                             {
                                 DataRow registro = autoa.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -703,6 +705,7 @@ namespace SylaVel
                             if (talon.Validar())
                             {
                                 DataRow registro = talon.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -780,6 +783,7 @@ namespace SylaVel
                             if (compext.Validar())
                             {
                                 DataRow registro = compext.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -860,6 +864,7 @@ namespace SylaVel
                             if (imp.Validar())
                             {
                                 DataRow registro = imp.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -940,6 +945,7 @@ namespace SylaVel
                             if (iva.Validar())
                             {
                                 DataRow registro = iva.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -1016,6 +1022,7 @@ namespace SylaVel
                             if (arb.Validar())
                             {
                                 DataRow registro = arb.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -1097,6 +1104,7 @@ namespace SylaVel
                             if (usecase.Validar())
                             {
                                 DataRow registro = usecase.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -1176,6 +1184,7 @@ namespace SylaVel
                             if (param.Validar())
                             {
                                 DataRow registro = param.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -1256,6 +1265,7 @@ namespace SylaVel
                             if (expo.Validar())
                             {
                                 DataRow registro = expo.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -1332,6 +1342,7 @@ namespace SylaVel
                             if (detexpo.Validar())
                             {
                                 DataRow registro = detexpo.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -1408,6 +1419,7 @@ namespace SylaVel
                             if (entradaexpo.Validar())
                             {
                                 DataRow registro = entradaexpo.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -1484,6 +1496,7 @@ namespace SylaVel
                             if (estilos.Validar())
                             {
                                 DataRow registro = estilos.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -1561,6 +1574,7 @@ namespace SylaVel
                             if (detcubo.Validar())
                             {
                                 DataRow registro = detcubo.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -1637,6 +1651,7 @@ namespace SylaVel
                             if (destrans.Validar())
                             {
                                 DataRow registro = destrans.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -1713,6 +1728,7 @@ namespace SylaVel
                             if (plantran.Validar())
                             {
                                 DataRow registro = plantran.dt.Rows[0];
+                                registroAnterior = ""; valorNuevo = "";
                                 bool diferencias = false;
                                 foreach (DataColumn col in dt.Columns)
                                 {
@@ -2083,8 +2099,8 @@ namespace SylaVel
                     {
                         //La tabla viene nombrada de esta forma por lo que hay que recotarla.
                         int tipo = Comunes.FuncionesComunes.NNInt32(dt.TableName.Split('-')[0]);
-                        // Split takes the second segment only. For "Comprobantes-Ventas" the type
-                        // is read from "Comprobantes" via NNInt32, and the name becomes "Ventas".
+                        // Split takes the second segment only. For "1-Comprobantes" the type
+                        // is read from "1" via NNInt32, and the name becomes "Comprobantes".
                         string tipoNombre = Comunes.FuncionesComunes.NNString(dt.TableName.Split('-')[1]);
 
                         config.Add(new

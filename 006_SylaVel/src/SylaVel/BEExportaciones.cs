@@ -304,6 +304,7 @@ namespace SylaVel
                 }
                 else
                 {
+                    EN.DB.RollbackTransaccion();
                     return false;
                 }
 
@@ -354,7 +355,10 @@ namespace SylaVel
                                             entradaLoc.SetProperty(entradaExt);
                                             entradaLoc.NUMERO_ = 0;
                                             entradaLoc.NUMEXP_ = exporLoc.NUMERO_;
-                                            entradaLoc.Agregar();
+                                            if (!entradaLoc.Agregar())
+                                            {
+                                                throw new Exception("Error al agregar la entrada.");
+                                            }
                                         }
 
                                     }
@@ -374,7 +378,10 @@ namespace SylaVel
                                             int iDetCode = detexpoLoc.NUMERO_;
                                             detexpoLoc.NUMERO_ = 0;
                                             detexpoLoc.NUMEXP_ = exporLoc.NUMERO_;
-                                            detexpoLoc.Agregar();
+                                            if (!detexpoLoc.Agregar())
+                                            {
+                                                throw new Exception("Error al agregar el archivo.");
+                                            }
 
                                             if (poDs.Tables.Contains("SALIDAEXPORTACIONES"))
                                             {
@@ -386,13 +393,20 @@ namespace SylaVel
                                                         salidaLoc.SetProperty(salidaExt);
                                                         salidaLoc.NUMERO_ = 0;
                                                         salidaLoc.NUMDET_ = detexpoLoc.NUMERO_;
-                                                        salidaLoc.Agregar();
+                                                        if (!salidaLoc.Agregar())
+                                                        {
+                                                            throw new Exception("Error al agregar la salida.");
+                                                        }
                                                     }
                                                 }
                                             }
                                         }
                                     }
                                 }
+                            }
+                            else
+                            {
+                                throw new Exception("Error al agregar la exportación.");
                             }
                         }
                     }
@@ -533,6 +547,7 @@ namespace SylaVel
                 }
                 else
                 {
+                    EN.DB.RollbackTransaccion();
                     return false;
                 }
 
@@ -645,7 +660,7 @@ namespace SylaVel
                     dtSalidas.Columns.Add("ORDEN", Type.GetType("System.Int32"));
                     dtSalidas.Columns.Add("NOMBRE");
                     dtSalidas.Columns.Add("TIPO");
-                    dtSalidas.Columns.Add("DESDE");
+                    dtSalidas.Columns.Add("DESDE", Type.GetType("System.Int32"));
                     dtSalidas.Columns.Add("HASTA");
                     dtSalidas.Columns.Add("FORMAT");
                     DataColumn[] PrimaryCols = new DataColumn[1];

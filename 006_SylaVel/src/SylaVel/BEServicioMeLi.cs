@@ -81,8 +81,8 @@ namespace SylaVel
 					jArt.Add("price", ART.PRELIS_);
 					jArt.Add("available_quantity", ART.CANTID_);
 					jArt.Add("buying_mode", ART.OBSERV_);
-					// A null placeholder takes the pictures key here, so the later Add of the same
-					// key throws a duplicate-key error and the catch wraps it.
+					// A null placeholder takes the pictures key here, and the picture array set
+					// below replaces it.
 					jArt.Add("pictures", null);
 					jObject = jArt;
 
@@ -104,7 +104,7 @@ namespace SylaVel
 							}
 						}
 					}
-					jObject.Add("pictures", jFotos);
+					jObject["pictures"] = jFotos;
 
 					jsArticulos.Add(jObject);
 				}

@@ -84,9 +84,9 @@ namespace SylaVel
 
         public DataTable RetrieveData(String tex)
         {
-            // With no fixed filter the bare keyword WHERE is appended, so the check further down
-            // finds "where" and joins the term filter with AND.
-            String sql = SQLSelect + " " + FuncionesComunes.IIf(String.IsNullOrEmpty(SQLWhereFijo), "WHERE", SQLWhereFijo).ToString();
+            // With no fixed filter nothing is appended, so the searches below open their own WHERE;
+            // a fixed filter holding "where" makes the term filter join it with AND.
+            String sql = SQLSelect + " " + FuncionesComunes.IIf(String.IsNullOrEmpty(SQLWhereFijo), "", SQLWhereFijo).ToString();
             String Where = "";
             // Any text containing this marker is treated as empty, so the query returns every row
             // with no term filter.
@@ -149,7 +149,7 @@ namespace SylaVel
                         String t1 = FuncionesComunes.ExtractValor(ref tex, ",");
                         i++;
                         EN.DB.AddParameter("P"+i.ToString(), FuncionesComunes.Ucase(t1));
-                        Where = Where + " OR ";
+                        Where = Where + "(";
 
                         // Virtual columns are skipped. Integer columns are cast to text so that
                         // they compare against the same string parameter.
@@ -163,22 +163,22 @@ namespace SylaVel
                                 case "System.Int16":
                                 case "System.Int32":
                                 case "System.Int64":
-                                    Where = Where + "Upper(CAST(" + Nc(c) + " as NVARCHAR(20)))" + " = @" + "P" + i.ToString() + ")";
+                                    Where = Where + "Upper(CAST(" + Nc(c) + " as NVARCHAR(20)))" + " = @" + "P" + i.ToString() + " OR ";
                                     break;
                                 case "System.String":
-                                    Where = Where + "Upper("+Nc(c)+")=" + "@" + "P" + i.ToString() + ")";
+                                    Where = Where + "Upper("+Nc(c)+")=" + "@" + "P" + i.ToString() + " OR ";
                                     break;
                             }
                         }
 
-                        if (FuncionesComunes.Len(Where) > 3)
+                        if (Where.EndsWith(" OR "))
                         {
-                            Where = FuncionesComunes.Left(Where, FuncionesComunes.Len(Where) - 3);
-                            Where = Where + "<>''";
+                            Where = FuncionesComunes.Left(Where, FuncionesComunes.Len(Where) - 4);
+                            Where = Where + ") OR ";
                         }
                         else
                         {
-                            Where = "<>''";
+                            Where = Where + "1=0) OR ";
                         }
                     }
                     if (sql.ToLower().Contains("where"))
@@ -187,12 +187,12 @@ namespace SylaVel
                     } else {
                         Where = " WHERE (" + FuncionesComunes.Left(Where, FuncionesComunes.Len(Where) - 4);
                     }
-                    sql = sql + Where + ") " + FuncionesComunes.IIf(String.IsNullOrEmpty(SQLOrden), "ORDER BY ", SQLOrden).ToString();
+                    sql = sql + Where + ") " + FuncionesComunes.IIf(String.IsNullOrEmpty(SQLOrden), "", SQLOrden).ToString();
 
                     Dt = EN.Query(sql);
                 }
             } else {
-                sql = sql + " " + FuncionesComunes.IIf(String.IsNullOrEmpty(SQLOrden), "ORDER BY ", SQLOrden).ToString();
+                sql = sql + " " + FuncionesComunes.IIf(String.IsNullOrEmpty(SQLOrden), "", SQLOrden).ToString();
                 Dt = EN.Query(sql);
             }
             return Dt;

@@ -439,6 +439,7 @@ namespace SylaVel
             }
             catch (Exception ex)
             {
+                throw;
             }
         }
         #endregion

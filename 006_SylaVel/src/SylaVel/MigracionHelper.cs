@@ -386,13 +386,22 @@ namespace SylaVel
                                     if (contieneCampoConVarcharyMasde1000)
                                     {
                                         // Non-parallel tables are copied synchronously on the
-                                        // shared connections. In this method their result is not
-                                        // checked here.
+                                        // shared connections. Their result is checked right after
+                                        // the copy.
                                         res = PasaTablaAFB4(tname_Ori, ENOri, ENDes);
                                     }
                                     else
                                     {
                                         res = PasaTablaAFB4PorBloque(tname_Ori, ENOri, ENDes);
+                                    }
+
+                                    if (res.Contains(Str.Fallo + Str.Space10))
+                                    {
+                                        if (EstructuraOutput != null)
+                                        {
+                                            EstructuraOutput(FuncionesComunes.Now().ToShortTimeString() + Str.PRESMA + res, 0, 0);
+                                        }
+                                        throw new Exception(Str.ErrordeDatos);
                                     }
                                 }
                                 break;
@@ -871,12 +880,14 @@ namespace SylaVel
                 rows = dsOri.Tables[Str.I5_INDX].Select(Str.ESINDEX);
 
                 // A failure whose message contains Str.UNIQUE marks the pass for another round.
-                // The full list is then sent again, so indexes that failed because of an ordering
-                // issue can be tried again after the others exist. Any other error aborts.
+                // Only the indexes that failed are then sent again, so indexes that failed because
+                // of an ordering issue can be tried again after the others exist. A pass that
+                // creates none of them aborts, as does any other error.
                 do
                 {
                     SaveCa = false;
                     Avance = 0;
+                    List<DataRow> pendientes = new List<DataRow>();
                     foreach (DataRow r in rows)
                     {
                         Avance++;
@@ -920,6 +931,7 @@ namespace SylaVel
                         else if (res.Contains(Str.UNIQUE))
                         {
                             SaveCa = true;
+                            pendientes.Add(r);
                         }
                         else
                         {
@@ -941,6 +953,12 @@ namespace SylaVel
                             throw new Exception(Str.QUERYFF + querycreate);
                         }
                     }
+                    if (SaveCa && pendientes.Count == rows.Length)
+                    {
+                        throw new Exception(Str.QUERYFF + querycreate);
+                    }
+
+                    rows = pendientes.ToArray();
                 } while (SaveCa);
 
                 if (EstructuraOutput != null)
@@ -2111,6 +2129,7 @@ namespace SylaVel
                 {
                     SaveCa = false;
                     Avance = 0;
+                    List<DataRow> pendientes = new List<DataRow>();
                     foreach (DataRow r in rows)
                     {
                         Avance++;
@@ -2152,6 +2171,7 @@ namespace SylaVel
                         else if (res.Contains(Str.UNIQUE))
                         {
                             SaveCa = true;
+                            pendientes.Add(r);
                         }
                         else
                         {
@@ -2173,6 +2193,12 @@ namespace SylaVel
                             throw new Exception(Str.QUERYFF + querycreate);
                         }
                     }
+                    if (SaveCa && pendientes.Count == rows.Length)
+                    {
+                        throw new Exception(Str.QUERYFF + querycreate);
+                    }
+
+                    rows = pendientes.ToArray();
                 } while (SaveCa);
 
                 if (EstructuraOutput != null)
@@ -2585,7 +2611,7 @@ namespace SylaVel
                     // Each trimming step removes the last separator character added in the loop
                     // above.
                     valORI = valORI.Substring(0, valORI.Length - 1);
-                    valORI = valORI + Str.FROM + Tabla + Str.PCOMILLA;
+                    valORI = valORI + Str.FROM + Tabla;
                     columns = columns.Substring(0, columns.Length - 1);
                     parametros = parametros.Substring(0, parametros.Length - 1);
 
@@ -2593,6 +2619,7 @@ namespace SylaVel
                     {
                         valORI = PreparoSelectDeCorte(Tabla, valORI, esHistorico, FechaCorte);
                     }
+                    valORI = valORI + Str.PCOMILLA;
 
                     // The block returns the number of rows it inserted. GetNumber reads that value
                     // as the copied count.
@@ -2681,7 +2708,7 @@ namespace SylaVel
                 case Str.T_ASIENTOS:
                 case Str.T_MOVCONTABLES:
                 case Str.T_MOVNOCONTABLES:
-                    resultado = resultado + Str.WHERE_FECHA + comparacion + Str.PCOMILLA + FechaCorte.ToString(Str.MES_DIA_ANIO24) + Str.PCOMILLA;
+                    resultado = resultado + Str.WHERE_FECHA + comparacion + Str.QUOTE_ESCAPE + FechaCorte.ToString(Str.MES_DIA_ANIO24) + Str.QUOTE_ESCAPE;
                     break;
             }
 

@@ -2,6 +2,7 @@ using System;
 using System.Linq;
 using System.Data;
 using System.Collections.Generic;
+using System.Globalization;
 using System.Threading.Tasks;
 using Comunes;
 
@@ -317,11 +318,16 @@ namespace SylaVel
                                 break;
                             default:
                                 // Other tables are copied inline on the shared connections. Their
-                                // result is kept in rta but not checked here.
+                                // result is checked right after the copy.
                                 if (bPasaDominios)
                                     rta = PasaTablaAFB4(tname_Ori, ENOri, ENDes);
                                 else
                                     rta = PasaTablaAFB4PorBloque(tname_Ori, ENOri, ENDes);
+                                if (rta.Contains("Error:"))
+                                {
+                                    EstructuraOutput?.Invoke(FuncionesComunes.Now().ToShortTimeString() + " - " + rta, 0, 0);
+                                    throw new Exception("ERROR CREANDO COLUMNAS:");
+                                }
                                 break;
                         }
                     }
@@ -568,24 +574,27 @@ namespace SylaVel
                 //  ------------------------------------------------------
                 drArray = dsOri.Tables["VIEWS"].Select("");
                 bool bReintentar = false;
+                bool bAvance = false;
+                HashSet<string> creados = new HashSet<string>();
 
                 // Views that fail with "unknown" (usually an object not yet created) are retried
-                // in another full pass. Later passes let a view that depends on one created
-                // afterwards succeed. The loop ends only when a pass has no such failure, so a
-                // view that always fails this way keeps the loop running.
+                // in another pass. Later passes let a view that depends on one created
+                // afterwards succeed. The loop ends when a pass has no such failure; a pass that
+                // creates nothing more raises an error.
                 do
                 {
                     // The flag is reset for each pass. Any "unknown" failure in the pass sets it
                     // again.
                     bReintentar = false;
+                    bAvance = false;
                     i = 0;
-                    // Every pass walks all views again, including those already created. On later
-                    // passes those hit "already exists" errors, which go through the branches
-                    // below.
+                    // Every pass walks all views again, skipping those already created.
                     foreach (DataRow drView in drArray)
                     {
                         i = i + 1;
                         string vname = drView["VIEW_NAME"].ToString();
+                        if (creados.Contains(vname))
+                            continue;
                         string vSource = FuncionesComunes.NNString(drView["VIEW_SOURCE"]);
 
                         EstructuraOutput?.Invoke(FuncionesComunes.Now().ToShortTimeString() + " - Write VIEW " + vname + " Table", drArray.Length, i);
@@ -615,6 +624,8 @@ namespace SylaVel
                         if (ENDes.EjecutarQuery(SQL, true, ref rta))
                         {
                             EstructuraOutput?.Invoke(FuncionesComunes.Now().ToShortTimeString() + " - VIEW " + vname + " Created", 0, 0);
+                            creados.Add(vname);
+                            bAvance = true;
                         }
                         else if (rta.Contains("unknown"))
                         {
@@ -628,7 +639,10 @@ namespace SylaVel
                             throw new Exception("ERROR EJECUTANDO: " + SQL);
                         }
                     }
-                } while (bReintentar);
+                } while (bReintentar && bAvance);
+
+                if (bReintentar)
+                    throw new Exception("ERROR EJECUTANDO: " + rta);
 
                 EstructuraOutput?.Invoke(FuncionesComunes.Now().ToShortTimeString() + " - Write VIEWS", 0, 0);
 
@@ -636,17 +650,21 @@ namespace SylaVel
                 //  Ahora sigo con los PROCEDIMIENTOS
                 //  ------------------------------------------------------
                 drArray = dsOri.Tables["PROCEDURES"].Select("");
+                creados.Clear();
 
                 // Procedures are retried like views. "is not defined" or "unknown" usually means
                 // another procedure they call does not exist yet, so another pass is made.
                 do
                 {
                     bReintentar = false;
+                    bAvance = false;
                     i = 0;
                     foreach (DataRow drProc in drArray)
                     {
                         i = i + 1;
                         string pname = drProc["PROCEDURE_NAME"].ToString();
+                        if (creados.Contains(pname))
+                            continue;
                         string pSource = FuncionesComunes.NNString(drProc["SOURCE"]);
 
                         // The trailing ";" is removed here because one is appended after the body.
@@ -721,6 +739,8 @@ namespace SylaVel
                         if (ENDes.EjecutarQuery(SQL, true, ref rta))
                         {
                             EstructuraOutput?.Invoke(FuncionesComunes.Now().ToShortTimeString() + " - PROCEDURE " + pname + " Created", 0, 0);
+                            creados.Add(pname);
+                            bAvance = true;
                         }
                         else if (rta.Contains("is not defined") || rta.Contains("unknown"))
                         {
@@ -734,7 +754,10 @@ namespace SylaVel
                             throw new Exception("ERROR EJECUTANDO: " + SQL);
                         }
                     }
-                } while (bReintentar);
+                } while (bReintentar && bAvance);
+
+                if (bReintentar)
+                    throw new Exception("ERROR EJECUTANDO: " + rta);
 
                 EstructuraOutput?.Invoke(FuncionesComunes.Now().ToShortTimeString() + " - Write PROCEDURES", 0, 0);
 
@@ -1372,6 +1395,7 @@ namespace SylaVel
         private string PasaTablaAPostgreSQL(DataSet dsOri, string Tabla, Entorno EntOrigen, Entorno EntNuevo)
         {
             string hr = string.Empty;
+            IDataReader dr = null;
 
             try
             {
@@ -1424,7 +1448,7 @@ namespace SylaVel
                     // starts with only its own names.
                     EntNuevo.DB.ClearAllParameters();
 
-                    var dr = EntOrigen.DB.GetReader("SELECT * FROM " + Tabla);
+                    dr = EntOrigen.DB.GetReader("SELECT * FROM " + Tabla);
                     while (dr.Read())
                     {
                         nRegHilo = nRegHilo + 1;
@@ -1528,9 +1552,13 @@ namespace SylaVel
                 // An exception is returned as text, not thrown, so the caller sees it only in the
                 // returned string. The caller looks for "Error:" in that string.
                 hr = hr + FuncionesComunes.Space(80).Replace(" ", "-") + "-";
-                hr = hr + ex.Message + "-";
+                hr = hr + "Error: " + ex.Message + "-";
                 hr = hr + FuncionesComunes.Space(80).Replace(" ", "-") + "-";
                 return hr;
+            }
+            finally
+            {
+                dr?.Close();
             }
         }
         
@@ -1701,7 +1729,7 @@ namespace SylaVel
             catch (Exception ex)
             {
                 hr = hr + FuncionesComunes.Space(80).Replace(" ", "-") + "-";
-                hr = hr + ex.Message + "-";
+                hr = hr + "Error: " + ex.Message + "-";
                 hr = hr + FuncionesComunes.Space(80).Replace(" ", "-") + "-";
                 return hr;
             }
@@ -1753,7 +1781,7 @@ namespace SylaVel
 
                         string sVal = null;
 
-                        // Las fechas van en formato YYYY-MM-DD
+                        // Las fechas van en formato YYYY-MM-DD, con HH:MM:SS si tienen hora
                         DateTime dtVal = default;
                         TimeSpan tsVal = default;
 
@@ -1792,17 +1820,18 @@ namespace SylaVel
                                 else
                                 if (c.DataType == Type.GetType("System.DateTime"))
                                 {
-                                    dtVal = FuncionesComunes.NNDate(obVal);
+                                    dtVal = FuncionesComunes.NNDateTime(obVal);
                                     // DateTime.MinValue is read as "no value" and written as NULL.
-                                    // Only the date part is kept, so a value of 2020-05-04 13:45
-                                    // is written as '2020-05-04'.
+                                    // The time part is kept, so a value of 2020-05-04 13:45
+                                    // is written as '2020-05-04 13:45:00'. A value at midnight is
+                                    // written as '2020-05-04', which a DATE column also takes.
                                     if (dtVal == DateTime.MinValue)
                                     {
                                         PAR_Lote = PAR_Lote + @"NULL, ";
                                     }
                                     else
                                     {
-                                        PAR_Lote = PAR_Lote + @"'" + dtVal.ToString(@"yyyy-MM-dd") + @"', ";
+                                        PAR_Lote = PAR_Lote + @"'" + dtVal.ToString(dtVal.TimeOfDay == TimeSpan.Zero ? @"yyyy-MM-dd" : @"yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) + @"', ";
                                     }
                                 }
                                 else
@@ -1842,8 +1871,8 @@ namespace SylaVel
                                 {
                                     // Any other type (decimals, booleans, etc.) is written as its
                                     // quoted string form. This relies on the target casting the
-                                    // text, and on the current culture's number format.
-                                    sVal = FuncionesComunes.NNString(obVal);
+                                    // text; numbers are written in the invariant format.
+                                    sVal = obVal is IFormattable fVal ? fVal.ToString(null, CultureInfo.InvariantCulture) : FuncionesComunes.NNString(obVal);
 
                                     if (string.IsNullOrEmpty(sVal))
                                     {
@@ -1966,7 +1995,7 @@ namespace SylaVel
             catch (Exception ex)
             {
                 hr = hr + FuncionesComunes.Space(80).Replace(" ", "-") + "-";
-                hr = hr + ex.Message + "-";
+                hr = hr + "Error: " + ex.Message + "-";
                 hr = hr + FuncionesComunes.Space(80).Replace(" ", "-") + "-";
                 return hr;
             }

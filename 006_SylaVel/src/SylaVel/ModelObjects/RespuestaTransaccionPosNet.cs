@@ -199,10 +199,11 @@ namespace SylaVel.ModelObjects
                     retorno = "ERROR DE HOST";
                     break;
                 case (Int32)CodigoRespuestaHostPosNet.ERROR_EN_TERMINAL:
-                // An approved offline operation is shown to the operator as a terminal error. Only
-                // the descriptive text reports it as approved.
-                case (Int32)CodigoRespuestaHostPosNet.OPERACION_OFFLINE_APROBADA:
                     retorno = "ERROR EN TERMINAL";
+                    break;
+                // An approved offline operation is shown to the operator as a success.
+                case (Int32)CodigoRespuestaHostPosNet.OPERACION_OFFLINE_APROBADA:
+                    retorno = "OPERACIÓN EXITOSA.";
                     break;
                 case 76:
                     retorno = "OPERACIÓN EXITOSA.";

@@ -274,7 +274,7 @@ namespace SylaVel
                 {
                     foreach (string key in Filtros.Keys)
                     {
-                        Ayuda.SQLWhereFijo = key + a.ai.뀧뀉() + FuncionesComunes.NNString(Filtros[key]);
+                        Ayuda.SQLWhereFijo += a.ai.뀾끭() + key + a.ai.뀧뀉() + FuncionesComunes.NNString(Filtros[key]);
                     }
                 }
                 return Ayuda;
@@ -307,7 +307,7 @@ namespace SylaVel
                 {
                     foreach (string key in Filtros.Keys)
                     {
-                        Ayuda.SQLWhereFijo = key + a.ai.뀧뀉() + FuncionesComunes.NNString(Filtros[key]);
+                        Ayuda.SQLWhereFijo += a.ai.뀾끭() + key + a.ai.뀧뀉() + FuncionesComunes.NNString(Filtros[key]);
                     }
                 }
                 return Ayuda;
@@ -346,7 +346,7 @@ namespace SylaVel
                 {
                     foreach (string key in Filtros.Keys)
                     {
-                        Ayuda.SQLWhereFijo = key + a.ai.뀧뀉() + FuncionesComunes.NNString(Filtros[key]);
+                        Ayuda.SQLWhereFijo += a.ai.뀾끭() + key + a.ai.뀧뀉() + FuncionesComunes.NNString(Filtros[key]);
                     }
                 }
                 return Ayuda;
@@ -379,7 +379,7 @@ namespace SylaVel
                 {
                     foreach (string key in Filtros.Keys)
                     {
-                        Ayuda.SQLWhereFijo = key + a.ai.뀧뀉() + FuncionesComunes.NNString(Filtros[key]);
+                        Ayuda.SQLWhereFijo += a.ai.뀾끭() + key + a.ai.뀧뀉() + FuncionesComunes.NNString(Filtros[key]);
                     }
                 }
                 return Ayuda;
@@ -591,7 +591,7 @@ namespace SylaVel
                 {
                     foreach (string key in Filtros.Keys)
                     {
-                        Ayuda.SQLWhereFijo = key + a.ai.뀧뀉() + FuncionesComunes.NNString(Filtros[key]);
+                        Ayuda.SQLWhereFijo += a.ai.뀾끭() + key + a.ai.뀧뀉() + FuncionesComunes.NNString(Filtros[key]);
                     }
                 }
                 return Ayuda;
@@ -2162,6 +2162,7 @@ namespace SylaVel
                     }
                 }
                 EN.DB.FinTransaccion();
+                res = true;
             }
             catch (Exception ex)
             {
@@ -2212,6 +2213,7 @@ namespace SylaVel
                     }
                 }
                 EN.DB.FinTransaccion();
+                res = true;
             }
             catch (Exception ex)
             {

@@ -172,9 +172,10 @@ namespace SylaVel
 
                     if (c.MaxLength != -1 && c.MaxLength != 0)
                     {
-                        if (value.Length > c.MaxLength)
+                        string raw = Comunes.FuncionesComunes.NNString(Rows[0][c.ColumnName]);
+                        if (raw.Length > c.MaxLength)
                         {
-                            value = value.Substring(0, c.MaxLength - 1);
+                            value = this.ObtenerValor(raw.Substring(0, c.MaxLength), c);
                         }
                     }
                     str = str + c.ColumnName + Cadenas.Valores.Igual + value + Cadenas.Valores.ComaEspacio;

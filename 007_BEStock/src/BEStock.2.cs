@@ -611,9 +611,12 @@ namespace BE_Stock
                     grup.PADRE_ = CodArt;
                     grup.HIJO_ = FuncionesComunes.NNString(dr["HIJO"]);
                     string msj = clsArchivos.cDel;
-                    // The results of Eliminar and Agregar are ignored, so a row that fails does
-                    // not roll back or return false.
-                    grup.Eliminar(clsArchivos.cDel, false, ref msj);
+                    // A row where Eliminar or Agregar fails throws, so the whole change rolls back
+                    // and false is returned.
+                    if (!grup.Eliminar(clsArchivos.cDel, false, ref msj))
+                    {
+                        throw new Exception("Error eliminando la composicion. Err: " + msj);
+                    }
                 }
                 if (dtComp != null)
                 {
@@ -625,7 +628,10 @@ namespace BE_Stock
                         grupo.CANTID_ = FuncionesComunes.NNDecimal(dr["CANTID"]);
 
                         string msj = clsArchivos.cDel;
-                        grupo.Agregar(false, ref msj);
+                        if (!grupo.Agregar(false, ref msj))
+                        {
+                            throw new Exception("Error agregando la composicion. Err: " + msj);
+                        }
                     }
                 }
                 Context.DB.FinTransaccion();
@@ -723,7 +729,7 @@ namespace BE_Stock
                         {
                             // Margin is the list price over the net cost. A cost of 0 throws and
                             // the line is reported as an error.
-                            Articles.PORUTI_ = Math.Round(((Articles.PRELIS_ / Articles.COSREP_ * (1 - Articles.BONIFI_ / 100)) - 1) * 100, 2);
+                            Articles.PORUTI_ = Math.Round(((Articles.PRELIS_ / (Articles.COSREP_ * (1 - Articles.BONIFI_ / 100))) - 1) * 100, 2);
                             Articles.STRUTI_ = FuncionesComunes.NNString(Articles.PORUTI_);
                         }
                         else

@@ -204,8 +204,9 @@ namespace BE_Stock
                             + " AND (EQUIVALENCIAS.CODEQV LIKE {5} OR {5} IS NULL)"
                             + " AND (marca.cod_mar = '{6}' OR '{6}'= 'null')"
                             + " AND (STKBUS.IDESTKBUS = '{7}' OR '{7}'= 'null')"
-                            + " AND (PRODUCTO.cod_pro IN({8}) OR '{8}'= 'null')",
-                            new object[] { referencia, codubi.Replace("'", "''"), rubro.Replace("'", "''"), cbSTOCK, txCODART, txCODALT, marca.Replace("'", "''"), IdeStkBus.Replace("'", "''"), txITEMS })
+                            + " AND (PRODUCTO.cod_pro IN({9}) OR '{8}'= 'null')",
+                            new object[] { referencia, codubi.Replace("'", "''"), rubro.Replace("'", "''"), cbSTOCK, txCODART, txCODALT, marca.Replace("'", "''"), IdeStkBus.Replace("'", "''"), txITEMS.Replace("'", "''"),
+                                txITEMS == "null" ? "null" : string.Join(",", txITEMS.Split(',').Select(s => "'" + s.Trim().Replace("'", "''") + "'")) })
                         + " GROUP BY stkart.invitado, stkart.estkart, stkart.codintexterno, producto.cod_art, marca.nom_mar, producto.detalle1, producto.detalle2, producto.detalle3, producto.estkart, producto.cod_pro, producto.diamet, producto.nrocam, producto.idecod_alt, rubro.nom_rub, MED_INT.NOM_MED, MEDIDAS.DES_MED, MED_INT.PRECIO,equivalencias.codeqv, STKBUS.QACTUAL, STKBUS.QRESERVA, STKBUS.QACTREAL"
                         + txCATWEB.ToUpper();
 
@@ -358,7 +359,7 @@ namespace BE_Stock
                 txORDEN = txORDEN + " FROM ((((((producto INNER JOIN marca ON marca.cod_mar=producto.cod_mar) LEFT JOIN rubro ON producto.cod_rub=rubro.cod_rub)" +
                     "                  LEFT JOIN ubicacion ON ubicacion.CLAUBI = producto.refubi) " +
                     "                  LEFT JOIN equivalencias ON producto.cod_art=equivalencias.cod_art) LEFT JOIN moneda ON producto.cod_mon=moneda.cod_mon)  " +
-                    "                  LEFT JOIN stkart ON producto.idecod_art=stkart.idecod_art) LEFT JOIN STKBUS ON stkart.idecod_art=STKBUS.COD_ART) " +
+                    "                  LEFT JOIN stkart ON producto.idecod_art=stkart.idecod_art) LEFT JOIN STKBUS ON producto.cod_art=STKBUS.COD_ART) " +
                     " WHERE producto.mtrpar = 'N' and nvl(producto.mtrcta,'')<>'S'" + txORDENSQL;
                 if (!SoloCantidadTotal)
                     txORDEN += "  ORDER BY PRODUCTO.COD_ART";

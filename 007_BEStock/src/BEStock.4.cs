@@ -49,15 +49,15 @@ namespace BE_Stock
                             string where1 = System.Linq.Enumerable.Aggregate(
                                 (FuncionesComunes.NNString(cp[s])).Split(new char[] { '+' }),
                                 "",
-                                (current, c) => current + "	AND Upper(TRIM(" + (cp.Keys.Contains("CodigoBarra") && FuncionesComunes.NNBoolean(cp["CodigoBarra"]) ? "a.CODBARRA" : "Cast(a.codigo_ AS BigInt)") + ") STARTING '" + c.ToUpper().Replace("'", "''") + "')");
+                                (current, c) => current + "(Upper(TRIM(" + (cp.Keys.Contains("CodigoBarra") && FuncionesComunes.NNBoolean(cp["CodigoBarra"]) ? "a.CODBARRA" : "Cast(a.codigo_ AS BigInt)") + ")) STARTING '" + c.ToUpper().Replace("'", "''") + "') AND");
                             where += " and " + where1.Substring(0, where1.Length - 3) + " " ;
                             break;
                         case "Desc":
                             string sqlDesc = System.Linq.Enumerable.Aggregate(
                                 (FuncionesComunes.NNString(cp[s])).Split(new char[] { '+' }),
                                 "",
-                                (current, c) => current + "	OR Upper(TRIM(" + (cp.Keys.Contains("CodigoBarra") && FuncionesComunes.NNBoolean(cp["CodigoBarra"]) ? "a.CODBARRA" : "Cast(a.codigo_ AS BigInt)") + ") STARTING '" + c.ToUpper().Replace("'", "''") + "')");
-                            where += " and " + sqlDesc.Substring(0, sqlDesc.Length - 3) + " ";
+                                (current, c) => current + "(Upper(TRIM(a.DESCRI_)) STARTING '" + c.ToUpper().Replace("'", "''") + "') OR");
+                            where += " and (" + sqlDesc.Substring(0, sqlDesc.Length - 3) + ") ";
                             break;
                         case "SoloConStock":
                             where += " and a.STOCK_ > 0 ";
@@ -717,7 +717,9 @@ namespace BE_Stock
         {
             try
             {
+                Context.DB.ClearAllParameters();
                 Context.DB.AddParameter("codArt", codart);
+                Context.DB.AddParameter("LisPre", 0);
 
                 string Consulta = @"SELECT C.CODART,C.CODINS,Trim(A.DESCRI_) AS DESINS,C.CANTID_ as Cantidad,A.PESO_,(select precio from GetPrecioLA(C.CODINS,:LisPre) LIMIT 1) as PrecioINS,(C.CANTID_ * (select precio from GetPrecioLA(C.CODINS,:LisPre) LIMIT 1)) as PrecioTotal, (select LIMIT 1 Cast(FA.PRECIO_ + (FA.PRECIO_ * FO.ALICUOTA_/100) AS NUMERIC(18,2)) from ARTICULOS AA INNER JOIN FAMILIAS AS FO ON (FO.CODIGO_ = atrib7) INNER JOIN FACTORES FA ON (FA.CODIGO_ = FO.INDICA_) WHERE AA.CODIGO_ = C.CODINS) AS COSTOFINALINSUMO"
                                     + @" FROM COMPOSICION_ART AS C LEFT JOIN ARTICULOS AS A ON (A.CODIGO_ = C.CODINS)"

@@ -64,13 +64,13 @@ namespace BE_Stock
                             // Modificar la utilidad del Articulo
                             oArt.STRUTI_ = row[StringTable.뀽()].NNString() + FuncionesComunes.IIf(!string.IsNullOrEmpty(row[StringTable.뀧끄()].NNString()), StringTable.뀻뀚() + row[StringTable.뀧끄()].NNString(), StringTable.뀭()).NNString();
 
-                            oArt.Modificar(StringTable.뀭(), ref mensajeErrorComplemento);
+                            if (!oArt.Modificar(StringTable.뀭(), ref mensajeErrorComplemento)) { throw new Exception(StringTable.뀧뀪() + mensajeErrorComplemento); }
                         }
                     }
                     else
                     {
                         string errMsj2 = StringTable.뀭();
-                        oArt.Agregar(false, ref errMsj2);
+                        if (!oArt.Agregar(false, ref errMsj2)) { throw new Exception(errMsj2); }
                     }
 
                     if (row[StringTable.뀧끞()].NNInt16() == 1) //Si debe actualizar el precio
@@ -232,7 +232,7 @@ namespace BE_Stock
                         };
 
                         string errMsj = StringTable.뀭();
-                        oTabla.Agregar(false, ref errMsj);
+                        if (!oTabla.Agregar(false, ref errMsj)) { throw new Exception(errMsj); }
                     }
                 }
                 Context.DB.FinTransaccion();
@@ -251,7 +251,7 @@ namespace BE_Stock
             {
                 Context.DB.InicioTransaccion();
                 string errMsj = StringTable.뀭();
-                Articulo.Modificar(StringTable.뀭(), ref errMsj);
+                if (!Articulo.Modificar(StringTable.뀭(), ref errMsj)) { throw new Exception(errMsj); }
 
                 //borro todo lo que tenga el codigo de articulo
                 ARTICULOS_X_PROVEEDOR oArtProveedor = new ARTICULOS_X_PROVEEDOR(Context);
@@ -271,7 +271,7 @@ namespace BE_Stock
                             PROCES_ = row[StringTable.뀧끉()].NNInt16()
                         };
 
-                        oCostoProv.Agregar(false, ref errMsj, null);
+                        if (!oCostoProv.Agregar(false, ref errMsj, null)) { throw new Exception(errMsj); }
                     }
                 }
                 Context.DB.FinTransaccion();

@@ -144,7 +144,7 @@ namespace BE_Stock
                                 sLisCatDet = sLisCatDet + " or p.numero_ = " + iImput.ToString() + "}";
                             }
 
-                            iPie = iPie + 1;
+                            iPie = iPos + 1;
                         }
                         else
                         {
@@ -209,7 +209,7 @@ namespace BE_Stock
                     string sqlCatego = null;
                     if (FilMarArt != 0)
                     {
-                        sCatDet = SufijoColumnaCategoria(Comunes.FuncionesComunes.ExtractValor(ref FilNomArt, "{"));
+                        sCatDet = SufijoColumnaCategoria(Comunes.FuncionesComunes.ExtractValor(ref FilCatArt, "{"));
                         sValCtg = Comunes.FuncionesComunes.ExtractValor(ref FilCatArt, "{");
                         sqlCatego = " having s.tipo_ = " + FilSubArt.ToString() + " and " + FilMarArt.ToString() + " and pk_.ctg_" + sCatDet + " = @ValCtg)";
                         sCON = sCON + " and p.id_ in (select p.id_ " + sqlCatego;
@@ -319,7 +319,7 @@ namespace BE_Stock
             string sQuery = "CALL SP_ConsultarListaPrecioArticulo ";
             if (!(string.IsNullOrEmpty(sCodArt)))
             {
-                sQuery = " where p.id_= " + sQuery + ";";
+                sQuery = sQuery + ";";
                 Context.DB.AddParameter<string>("@NumNgc", sCodArt);
             }
             else
@@ -339,7 +339,7 @@ namespace BE_Stock
             {
                 Context.DB.ClearAllParameters();
                 Context.DB.AddParameter<string>("@Cod_Art", codArt);
-                string sQuery = "SELECT * FROM vB_ListaPreciosArticulos WHERE id_ = @Cod_Art" + " AND vig_ = " + moneda.ToString() + "AND vcn_ <= " + currentDate + " " + FilCategoDet;
+                string sQuery = "SELECT * FROM vB_ListaPreciosArticulos WHERE id_ = @Cod_Art" + " AND vig_ = " + moneda.ToString() + " AND vcn_ <= '" + currentDate + "' " + FilCategoDet;
  
                 // Ejecutar la consulta y obtener los resultados
                 dtPreciosArticulo = Context.Query(sQuery);
@@ -354,10 +354,10 @@ namespace BE_Stock
         
         public DataTable ConsultarCostosProveedor(string pszCodArt)
         {
-        string Fil = "CALL SP_ConsultarCostosProveedor;";
+        string Fil = "CALL SP_ConsultarCostosProveedor";
             if (!(string.IsNullOrEmpty(pszCodArt)))
             {
-                Fil = Fil + " where id_ = @Cod_Art" + ";";
+                Fil = Fil + ";";
                 Context.DB.AddParameter<string>("@Cod_Art", pszCodArt);
             }
             else
@@ -485,6 +485,7 @@ namespace BE_Stock
         {
             if (!string.IsNullOrEmpty(StrBon))
             {
+                ValBon = 0;
                 string[] _ArrBon = StrBon.Split('+');
                 foreach (var _StrBon in _ArrBon)
                 {
@@ -494,7 +495,10 @@ namespace BE_Stock
                     ValBon = ValBon + _ImpBon;
                 }
 
-                PorBon = Math.Round((ValBon * 100m / CosRep), 4);
+                if (CosRep != 0)
+                {
+                    PorBon = Math.Round((ValBon * 100m / CosRep), 4);
+                }
             }
         }
 

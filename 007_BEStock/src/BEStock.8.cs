@@ -180,14 +180,14 @@ namespace BE_Stock
                 {
                     CODART = row["CODART"]?.ToString(),
                     DESCRI = row["DESCRI"]?.ToString(),
-                    STOCKS = Convert.ToDecimal(row["STOCKS"] ?? 0),
-                    PVP = Convert.ToDecimal(row["PVP"] ?? 0),
+                    STOCKS = row.IsNull("STOCKS") ? 0 : Convert.ToDecimal(row["STOCKS"]),
+                    PVP = row.IsNull("PVP") ? 0 : Convert.ToDecimal(row["PVP"]),
                     STRDES = row["STRDES"]?.ToString(),
-                    DESCUE = Convert.ToDecimal(row["DESCUE"] ?? 0),
-                    PREIVA = Convert.ToDecimal(row["PREIVA"] ?? 0),
-                    IVA = Convert.ToDecimal(row["IVA"] ?? 0),
+                    DESCUE = row.IsNull("DESCUE") ? 0 : Convert.ToDecimal(row["DESCUE"]),
+                    PREIVA = row.IsNull("PREIVA") ? 0 : Convert.ToDecimal(row["PREIVA"]),
+                    IVA = row.IsNull("IVA") ? 0 : Convert.ToDecimal(row["IVA"]),
                     NOMDES = row["NOMDES"]?.ToString(),
-                    PRECIO = Convert.ToDecimal(row["PRECIO"] ?? 0),
+                    PRECIO = row.IsNull("PRECIO") ? 0 : Convert.ToDecimal(row["PRECIO"]),
                     MINIMOS = row["MINIMOS"].ToString(),
                 };
                 lista.Add(producto);
@@ -290,7 +290,7 @@ namespace BE_Stock
                                 s3 = s3 + " S.NROSER = " + nroSerie + " OR ";
                             }
                         }
-                        s3 = s3.Substring(0, s3.Length-1) + " ) ";
+                        s3 = s3.Substring(0, s3.Length-4) + " ) ";
                         sFiltro = sFiltro + " " + s3;
                         break;
                 }
@@ -788,6 +788,7 @@ namespace BE_Stock
                 if (!PED.Validar())
                 {
                     MyLogger.logger.Error("Error al leer linea en DETMOVNOCONART con numInt de linea" );
+                    Context.RollbackTransaccion();
                     return false;
                 }
                 if (estado == 4 || cantidadPreparada != 0)
@@ -801,6 +802,7 @@ namespace BE_Stock
                 if (!PED.Modificar())
                 {
                     MyLogger.logger.Error("Error al MODIFICAR la tabla DETMOVNOCONART con el cambio de estado" );
+                    Context.RollbackTransaccion();
                     return false;
                 }
 
@@ -822,6 +824,7 @@ namespace BE_Stock
                             if (!PrBUSERIAL.Agregar())
                             {
                                 MyLogger.logger.Error("Error al MODIFICAR la tabla DETMOVNOCONART con el cambio de estado");
+                                Context.RollbackTransaccion();
                                 return false;
                             }
                         }

@@ -298,7 +298,7 @@ namespace BE_Stock
             {
                 where = " WHERE " + where;
             }
-            string sql = "SELECT * FROM MARCAS" + where;
+            string sql = "SELECT * FROM MARCAS " + where;
 
             var result = await Context.DB.connection.QueryAsync<Marca>(sql);
             return result.FirstOrDefault();
@@ -324,7 +324,7 @@ namespace BE_Stock
             {
                 where = " WHERE " + where;
             }
-            string sql = "SELECT * FROM SUBRUBSR" + where;
+            string sql = "SELECT * FROM SUBRUBSR " + where;
 
             var result = await Context.DB.connection.QueryAsync<Subrubro>(sql);
             return result.FirstOrDefault();
@@ -337,7 +337,7 @@ namespace BE_Stock
             {
                 where = " WHERE " + where;
             }
-            string sql = "SELECT * FROM RUBROS" + where;
+            string sql = "SELECT * FROM RUBROS " + where;
 
             var result = await Context.DB.connection.QueryAsync<Rubro>(sql);
             return result.FirstOrDefault();
@@ -359,7 +359,7 @@ namespace BE_Stock
             {
                 where = " WHERE " + where;
             }
-            string sql = "SELECT * FROM TIPPRODU" + where;
+            string sql = "SELECT * FROM TIPPRODU " + where;
 
             var result = await Context.DB.connection.QueryAsync<TipoProducto>(sql);
             return result.FirstOrDefault();

@@ -500,8 +500,10 @@ namespace BE_Stock
 
 
 
+                            string descri = FamiliasXArt.DESCRI_;
                             if (FamiliasXArt.Validar())
                             {
+                                FamiliasXArt.DESCRI_ = descri;
                                 if (!FamiliasXArt.Modificar(StringTable.뀭(), ref Mens))
                                     throw new Exception(StringTable.끏() + Mens);
                             }

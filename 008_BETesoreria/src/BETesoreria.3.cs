@@ -77,10 +77,12 @@ namespace BE_Tesoreria
                         foreach (DataRow r in dtChequesCanje.DefaultView.ToTable().Rows)
                         {
                             // When a cheque's shift differs from anterior, two matching debe and
-                            // haber lines for it go into dtAsiento, and GrabarTraspaso moves it to
-                            // the destination shift before it is added to dtCanje.
+                            // haber lines for it alone go into dtAsiento, and GrabarTraspaso moves
+                            // it from its own shift to the destination shift. It is not added to
+                            // dtCanje, so it is not transferred again below.
                             if (anterior != FuncionesComunes.NNInt64(r["Nrotur"]))
                             {
+                                dtAsiento.Rows.Clear();
                                 dr = dtAsiento.NewRow();
                                 dr["Cuenta"] = FuncionesComunes.NNString(r["Cuenta"]);
                                 // The description is built as bank-number-holder and cut to 250
@@ -111,17 +113,18 @@ namespace BE_Tesoreria
                                 dr["Monloc"] = 0;
                                 dtAsiento.Rows.Add(dr);
 
-                                // No transfer is written when the source shift already is the
+                                // No transfer is written when the cheque's shift already is the
                                 // destination shift. With nroTurnoDest left at 0, any nonzero
-                                // anterior takes this branch.
-                                if (anterior != nroTurnoDest)
+                                // shift takes this branch.
+                                if (FuncionesComunes.NNInt64(r["Nrotur"]) != nroTurnoDest)
                                 {
                                     // A return of 0 from GrabarTraspaso means it failed. Throwing
                                     // here rolls back everything written so far in the
                                     // transaction.
-                                    if (GrabarTraspaso(dtAsiento, anterior, 0, presup, "", (int)nroTurnoDest, 0) == 0)
+                                    if (GrabarTraspaso(dtAsiento, FuncionesComunes.NNInt32(r["Nrotur"]), 0, presup, "", (int)nroTurnoDest, 0) == 0)
                                         throw new Exception("Error en grabar traspaso");
                                 }
+                                continue;
                             }
                             dr = dtCanje.NewRow();
                             dr["Cuenta"] = FuncionesComunes.NNString(r["Cuenta"]);
@@ -134,6 +137,7 @@ namespace BE_Tesoreria
                         }
                         if (dtCanje.Rows.Count > 0)
                         {
+                            dtAsiento.Rows.Clear();
                             foreach (DataRow r in dtCanje.Rows)
                             {
                                 dr = dtAsiento.NewRow();
@@ -165,8 +169,8 @@ namespace BE_Tesoreria
                                 dtAsiento.Rows.Add(dr);
                             }
 
-                            // After every cheque line has been added to dtAsiento, it is passed to
-                            // GrabarTraspaso once more under the same shift test.
+                            // The cheques of anterior's shift, held in dtCanje, are passed to
+                            // GrabarTraspaso together under the same shift test.
                             if (anterior != nroTurnoDest)
                             {
                                 if (GrabarTraspaso(dtAsiento, anterior, 0, presup, "", (int)nroTurnoDest, 0) == 0)
@@ -510,7 +514,7 @@ namespace BE_Tesoreria
                             // Moves past both the transfer line and its difference line when one
                             // was reserved, and past one line otherwise, so line numbers within
                             // the entry stay unique.
-                            if (FuncionesComunes.NNInt32(rTr["Monloc"]) != 1 && FuncionesComunes.NNInt32(rTr["Tasa"]) != 1)
+                            if (FuncionesComunes.NNInt32(rTr["Monloc"]) != 1 && FuncionesComunes.NNDecimal(rTr["Tasa"]) != 1)
                                 reglon = reglon + 2;
                             else
                                 reglon++;
@@ -523,7 +527,7 @@ namespace BE_Tesoreria
                         {
                             foreach (DataRow rch in dtChequesCanje.Rows)
                             {
-                                dtUMov = UltimoMov(FuncionesComunes.NNInt32(dtChequesCanje.Rows[0]["Codigo"]), Comunes.FuncionesComunes.EEstadosCheques.EnCartera);
+                                dtUMov = UltimoMov(FuncionesComunes.NNInt32(rch["Codigo"]), Comunes.FuncionesComunes.EEstadosCheques.EnCartera);
                                 if (dtUMov != null)
                                     if (dtUMov.Rows.Count > 0)
                                     {

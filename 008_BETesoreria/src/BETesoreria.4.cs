@@ -156,7 +156,7 @@ namespace BE_Tesoreria
                         NNString(IIf(ContaPresu, IIf(vMostrarEcheqs == vMostrarYaCanjeados, "NULL", IIf(vMostrarEcheqs, 1, 0)), 0)) + ", " +
                         sCtaNro + ", " +
                         sYaAnulados + ", " +
-                        NNString(IIf(vMostrarOtrasSociedades, vFechaH, "NULL")) + ") AS Cheques";
+                        NNString(IIf(vMostrarOtrasSociedades && !string.IsNullOrEmpty(vFechaH), vFechaH, "NULL")) + ") AS Cheques";
 
                 // "WHERE 1 = 1" lets every optional filter be appended uniformly as " AND ...", so
                 // any subset of filters, including none, yields valid SQL.

@@ -78,7 +78,8 @@ namespace BE_Tesoreria
         // ----------------------------------------------------------------
         public bool EfectuarPagoPayU()
         {
-            // The method stays false unless the gateway answers with "SUCCESS".
+            // The method stays false unless the gateway answers with "SUCCESS" and an approved
+            // transaction.
             bool pagoExitoso = false;
 
             object consulta = new
@@ -166,8 +167,9 @@ namespace BE_Tesoreria
             {
                 JObject respuestaJSON = Environment.PeticionHttp(PayUTestURL, "POST", consulta);
 
-                // Only the top-level response code is checked to decide success.
-                if (FuncionesComunes.NNString(respuestaJSON["code"]) == "SUCCESS")
+                // Both the top-level response code and the transaction state are checked to decide success.
+                if (FuncionesComunes.NNString(respuestaJSON["code"]) == "SUCCESS"
+                    && FuncionesComunes.NNString(respuestaJSON.SelectToken("transactionResponse.state")) == "APPROVED")
                 {
                     pagoExitoso = true;
                 }
@@ -187,8 +189,8 @@ namespace BE_Tesoreria
         // ----------------------------------------------------------------
         public bool EfectuarPagoTodoPago()
         {
-            // The method stays false unless the authorization request returns the accepted status
-            // code.
+            // The method stays false unless the authorization request and its answer both return
+            // the accepted status code.
             bool pagoExitoso = false;
 
             var ambiente = "test";
@@ -279,7 +281,7 @@ namespace BE_Tesoreria
                 {
                     case -1:
                         // The result is set to true before the answer is fetched. The answer's
-                        // status code is read afterwards but never changes the value this method
+                        // status code is read afterwards and decides the value this method
                         // returns.
                         pagoExitoso = true;
 
@@ -298,6 +300,7 @@ namespace BE_Tesoreria
                         // Reading a key that is absent throws KeyNotFoundException here, and that
                         // exception propagates past this method's catch blocks.
                         var statusCode = respuestaGAA["StatusCode"].ToString();
+                        pagoExitoso = statusCode == "-1";
                         break;
 
                     default:

@@ -63,7 +63,7 @@ namespace Comunes
 
         public DateTime TODAY()
         {
-            return DateTime.Now;
+            return DateTime.Today;
         }
 
         public double RND()

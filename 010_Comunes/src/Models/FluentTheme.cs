@@ -6,6 +6,6 @@ namespace Comunes.Models
     public class FluentTheme
     {
         public string mode { get; set; } = "light";
-        public string? primarycolor { get; set; } = "#ff adc73f";
+        public string? primarycolor { get; set; } = "#adc73f";
     }
 }

@@ -220,10 +220,9 @@ namespace Comunes
             }
             finally
             {
-                // This finally block also runs after the return above, so every line is kept in
-                // sAppendStr whether or not the write worked. The string only grows while the
-                // process lives.
-                sAppendStr += sLine;
+                // This finally block also runs after the return above, so the latest line is kept in
+                // sAppendStr whether or not the write worked. Earlier lines are not kept.
+                sAppendStr = sLine;
             }
         }
 
@@ -584,11 +583,11 @@ namespace Comunes
                 centenas[9] = "novecientos";
 
                 nImporte = Math.Abs(nImporte);
-                // The pattern pads to nine integer digits plus a point and two decimals, 12
+                // The pattern pads to ten integer digits plus a point and two decimals, 13
                 // characters in all, so every Substring index below points at a fixed digit
-                // position. For example, 1234.5 becomes "000001234.50". Amounts of a billion or
-                // more give a longer string and move every position.
-                num = nImporte.ToString("000000000.00");
+                // position; index 0 is only padding. For example, 1234.5 becomes
+                // "0000001234.50". Amounts of a billion or more are not written out correctly.
+                num = nImporte.ToString("0000000000.00");
                 functionReturnValue = "";
 
                 bool flagMillones = false;
@@ -658,7 +657,7 @@ namespace Comunes
                     if (u < 1 | u > 2)
                         functionReturnValue = functionReturnValue + unidades[d];
                     if (d == 1 & u == 0)
-                        functionReturnValue = functionReturnValue.Substring(1, functionReturnValue.Length - 1);
+                        functionReturnValue = functionReturnValue.Substring(0, functionReturnValue.Length - 1);
                     if (u < 1 | u > 2)
                         functionReturnValue = functionReturnValue + " ";
                 }
@@ -723,7 +722,7 @@ namespace Comunes
                     if (u < 1 | u > 2)
                         functionReturnValue = functionReturnValue + unidades[d];
                     if (d == 1 & u == 0)
-                        functionReturnValue = functionReturnValue.Substring(1, functionReturnValue.Length - 1);
+                        functionReturnValue = functionReturnValue.Substring(0, functionReturnValue.Length - 1);
                     if (u < 1 | u > 2)
                         functionReturnValue = functionReturnValue + " ";
                 }
@@ -792,7 +791,7 @@ namespace Comunes
 
                 // The cents are appended as two digits over 100, taken from the end of the
                 // formatted text.
-                functionReturnValue = functionReturnValue + "con " + Convert.ToInt16(num.Substring(num.Length - 1)).ToString("00") + "/100.-";
+                functionReturnValue = functionReturnValue + "con " + Convert.ToInt16(num.Substring(num.Length - 2)).ToString("00") + "/100.-";
             }
             catch (Exception)
             {
@@ -1066,7 +1065,7 @@ namespace Comunes
             // DateTime.MinValue becomes NULL; otherwise only the time part is written.
             if (Hora != DateTime.MinValue)
             {
-                functionReturnValue = "'" + Hora.ToString("hh:mm:ss").Trim() + "'";
+                functionReturnValue = "'" + Hora.ToString("HH:mm:ss").Trim() + "'";
             }
             else
             {
@@ -1112,7 +1111,7 @@ namespace Comunes
                 if (f.Exists)
                     f.Delete();
                 poDs.WriteXmlSchema(pszRuta);
-                poDs.WriteXml(pszRuta);
+                poDs.WriteXml(pszRuta, XmlWriteMode.WriteSchema);
             }
             catch (Exception ex)
             {
@@ -1132,7 +1131,7 @@ namespace Comunes
             {
                 DataSet poDs = new DataSet();
                 poDs.ReadXmlSchema(pszRuta);
-                poDs.ReadXml(pszRuta);
+                poDs.ReadXml(pszRuta, XmlReadMode.IgnoreSchema);
                 return poDs;
             }
             catch (Exception ex)
@@ -1182,18 +1181,18 @@ namespace Comunes
                 string s = sText;
                 string sItem = s;
                 int nItem = 1;
-                while (nItem > 0)
+                while (nItem >= 0)
                 {
-                    nItem = s.LastIndexOf(sSeparator);
-                    if (nItem != 0)
-                        sItem = s.Substring(1, nItem - 1).Trim();
+                    nItem = s.IndexOf(sSeparator);
+                    if (nItem >= 0)
+                        sItem = s.Substring(0, nItem).Trim();
                     else
-                        sItem = s.Substring(1).Trim();
-                    if (sItem.ToUpper().IndexOf(sClave.ToUpper(), 1) != 0)
+                        sItem = s.Trim();
+                    if (sItem.ToUpper().IndexOf(sClave.ToUpper()) >= 0)
                     {
-                        int ni = sItem.IndexOf(sIgual, 1);
-                        if (ni > 0)
-                            sRes = sItem.Substring(ni + 1).Trim();
+                        int ni = sItem.IndexOf(sIgual);
+                        if (ni >= 0)
+                            sRes = sItem.Substring(ni + sIgual.Length).Trim();
                         else
                             sRes = "SI";
                         break;

@@ -187,7 +187,7 @@ namespace Comunes
                     foreach (var key in @params.Keys)
                     {
                         //Agregando parametros a la variable
-                        urlParameters += key + "=" + FuncionesComunes.NNString(@params[key]) + "&";
+                        urlParameters += key + "=" + Uri.EscapeDataString(FuncionesComunes.NNString(@params[key])) + "&";
                     }
                     //Eliminar el ultimo ampersan
                     urlParameters = urlParameters.Substring(0, urlParameters.LastIndexOf("&"));

@@ -35,7 +35,7 @@ namespace Wisej.Hybrid {
 					string itemText = (string)e.Data;
 
 					// find the item corresponding to the item text
-					var item = Array.Find(Items, i => i.Text == itemText);
+					var item = Array.Find(Items ?? new ToolbarItem[0], i => i.Text == itemText);
 
 					// fire the ItemClicked event.
 					if (item != null && e.Type == "click") {

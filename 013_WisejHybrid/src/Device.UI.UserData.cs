@@ -38,6 +38,7 @@ namespace Wisej.Hybrid {
 				// The whole dictionary is replaced, not merged, and an empty or missing payload
 				// leaves the previous Data unchanged.
 				Data = JsonConvert.DeserializeObject<Dictionary<string, string>>(info.userData);
+				UserDataChanged?.Invoke(this, EventArgs.Empty);
 			}
 		}
 

@@ -187,11 +187,9 @@ namespace Wisej.Hybrid
                 throw new DeviceException(SR.Get("HybridClientNotFound"));
             }
 
-            // A built-in helper is found by matching the short type name of T to a property name
-            // on Device. For example, Use<DeviceMap>() returns nothing from this lookup because
-            // the property is named "Map" and not "DeviceMap". Such a type falls through to the
-            // extension list instead.
-            var me = typeof(Device).GetProperty(typeof(T).Name);
+            // A built-in helper is found by matching T to the type of a property on Device.
+            // For example, Use<DeviceMap>() returns the same object as the Map property.
+            var me = typeof(Device).GetProperties().FirstOrDefault(p => p.PropertyType == typeof(T));
             if (me != null)
             {
                 return (T)me.GetValue(Instance);
@@ -236,7 +234,11 @@ namespace Wisej.Hybrid
             var request = new DeviceRequest(ServiceType.Async, handler, action, args);
             var task = new TaskCompletionSource<object>();
             // Dictionary.Add throws if the request id is already pending.
-            _tasks.Add(request.Id, task);
+            lock (_tasks)
+            {
+                _tasks.Add(request.Id, task);
+            }
+            Instance.Call("postMessage", request);
             // The returned task only completes when an "async" reply with the same id arrives
             // through CompleteAsync.
             return task.Task;
@@ -341,12 +343,15 @@ namespace Wisej.Hybrid
             var id = result.Id;
             // Replies with an unknown id are ignored, so a duplicate reply for a task that has
             // already finished does nothing.
-            if (_tasks.ContainsKey(id))
+            lock (_tasks)
             {
-                // SetResult runs before Remove. The task can only be completed once, and removing
-                // it afterwards lets a repeated reply fall into the ignored path above.
-                _tasks[id].SetResult((object)result.Data);
-                _tasks.Remove(id);
+                if (_tasks.ContainsKey(id))
+                {
+                    // SetResult runs before Remove. The task can only be completed once, and removing
+                    // it afterwards lets a repeated reply fall into the ignored path above.
+                    _tasks[id].SetResult((object)result.Data);
+                    _tasks.Remove(id);
+                }
             }
         }
 
@@ -499,9 +504,9 @@ namespace Wisej.Hybrid
             // returns a string, etc.
             config.className = "wisej.hybrid";
             config.wiredEvents = new WiredEvents();
-            // These are the client events wired to the server. Only "event" and "modal" have cases
+            // These are the client events wired to the server. Only "event", "modal" and "async" have cases
             // in OnWebEvent; any other type reaches only the base handler.
-            config.wiredEvents.Add("event(Data)", "modal(Data)", "exception(Data)");
+            config.wiredEvents.Add("event(Data)", "modal(Data)", "async(Data)", "exception(Data)");
         }
 
         /// <summary>

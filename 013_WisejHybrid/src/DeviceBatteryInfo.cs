@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using Wisej.Core;
 using Wisej.Web;
 using Wisej.Hybrid.Core;
@@ -36,9 +37,9 @@ namespace Wisej.Hybrid
 			// throws here, leaving the earlier properties already updated and the event not
 			// raised.
 			State = (BatteryState)int.Parse(info.State);
-			// Parsed with the current culture, so a decimal separator that differs from the
-			// sender's misreads or rejects the level.
-			ChargeLevel = double.Parse(info.ChargeLevel);
+			// Parsed with the invariant culture, so the sender's dot decimal separator is read
+			// the same under any server culture.
+			ChargeLevel = double.Parse((string)info.ChargeLevel, CultureInfo.InvariantCulture);
 			PowerSource = (BatteryPowerSource)int.Parse(info.PowerSource);
 			// The event fires only after all four properties are set, so handlers see a complete
 			// snapshot.

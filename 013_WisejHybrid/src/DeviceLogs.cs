@@ -31,10 +31,10 @@ namespace Wisej.Hybrid
 
         public event EventHandler<DeviceException> Exception
         {
-            // Each add posts "start" and each remove posts "stop", regardless of how many handlers
+            // Each add posts "start"; a remove posts "stop" only when no handlers
             // remain subscribed.
             add { _exception += value; Device.PostMessage("logs", "start"); }
-            remove { _exception -= value; Device.PostMessage("logs", "stop"); }
+            remove { _exception -= value; if (_exception == null) Device.PostMessage("logs", "stop"); }
         }
         private event EventHandler<DeviceException> _exception;
     }

@@ -47,7 +47,7 @@ namespace Wisej.Hybrid
         public void ShareFiles(string title, Dictionary<string, System.IO.Stream> files)
         {
             // The base64 content is the dictionary key and the extension is the value, so two
-            // files with identical bytes collide and Add throws on the second.
+            // files with identical bytes collide and the later one replaces the earlier.
             var data = new Dictionary<string, string>();
             foreach (var kvp in files)
             {
@@ -59,7 +59,7 @@ namespace Wisej.Hybrid
                     // CopyTo reads from the stream's current position, so a stream that was
                     // already read returns nothing; the caller's streams are not disposed here.
                     kvp.Value.CopyTo(memoryStream);
-                    data.Add(Convert.ToBase64String(memoryStream.ToArray()), extension);
+                    data[Convert.ToBase64String(memoryStream.ToArray())] = extension;
                 }
             }
             // The file map is sent as a JSON string inside the argument array rather than as a

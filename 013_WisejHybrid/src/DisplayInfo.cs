@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using Wisej.Hybrid.Core;
 using Wisej.Hybrid.Shared.Display;
 
@@ -31,9 +32,9 @@ namespace Wisej.Hybrid {
 
             // Each field arrives as a string and is parsed, so a missing or non-numeric value
             // throws before the event is raised and leaves earlier fields already updated.
-            this.Width = (double)Double.Parse(info.width);
-            this.Height = (double)Double.Parse(info.height);
-            this.RefreshRate = (float)float.Parse(info.refreshRate);
+            this.Width = (double)Double.Parse(info.width, CultureInfo.InvariantCulture);
+            this.Height = (double)Double.Parse(info.height, CultureInfo.InvariantCulture);
+            this.RefreshRate = (float)float.Parse(info.refreshRate, CultureInfo.InvariantCulture);
             // Rotation and orientation come as integer codes cast straight to the enums; unknown
             // codes are kept as undefined enum values.
             this.Rotation = (DisplayRotation)int.Parse(info.rotation);

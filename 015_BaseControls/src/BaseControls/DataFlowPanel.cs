@@ -710,14 +710,14 @@ namespace BaseControls
                 {
                     // Only visible, nullable, writable items are cleared, so required and
                     // read-only filters keep their values.
-                    if (i.TipoControl != TiposDeControl.eEspacioBlanco && i.Oculto == false && i.AceptaNulos == true && i.SoloLectura != true)
+                    if (i.Control != null && i.TipoControl != TiposDeControl.eEspacioBlanco && i.Oculto == false && i.AceptaNulos == true && i.SoloLectura != true)
                     {
                         // A finder is cleared through its text and its helper selection rather
                         // than through Valor, so the helper's selected record is also reset.
                         if (i.TipoControl == TiposDeControl.eBuscador)
                         {
                             ((TextBoxFinder)i.Control).Text = string.Empty;
-                            ((TextBoxFinder)i.Control).BH.Selecciona(null);
+                            ((TextBoxFinder)i.Control).BH?.Selecciona(null);
                         }
                         else
                         {
@@ -857,14 +857,14 @@ namespace BaseControls
                             cp.Add(d.Nombre, d.ValInt32);
                         }
                     }
-                    else if (d.Valor.IsNumeric())
+                    else if (d.Valor != null && d.Valor.IsNumeric())
                     {
                         if (d.Valor != null)
                         {
                             cp.Add(d.Nombre, d.Valor);
                         }
                     }
-                    else if (!string.IsNullOrEmpty(d.Valor.ToString()))
+                    else if (!string.IsNullOrEmpty(d.Valor?.ToString()))
                     {
                         cp.Add(d.Nombre, d.Valor);
                     }
@@ -976,11 +976,10 @@ namespace BaseControls
                 if (chklbl != null)
                 {
                     chklbl.Checked = IsChecked;
-                }
 
-                // Marcar is called even when no checkbox was found; in that case the cast of null
-                // succeeds, but reading chk.Tag then throws.
-                Marcar(chklbl, new EventArgs());
+                    // Marcar is called only when a checkbox was found.
+                    Marcar(chklbl, new EventArgs());
+                }
             }
         }
 

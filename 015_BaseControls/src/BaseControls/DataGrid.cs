@@ -226,7 +226,6 @@ namespace BaseControls
         public void SeleccionarFila(int pIndex)
         {
             this.ClearSelection();
-            pIndex = 0;
             Rows[pIndex].Selected = true;
             if (CambioFilaSeleccionada != null)
                 CambioFilaSeleccionada(Rows[pIndex]);
@@ -627,8 +626,9 @@ namespace BaseControls
                     return;
                 }
                 IBuscadorHelper bh = null;
-                // A handler must supply the helper. The pop-up is built with whatever comes back.
+                // A handler must supply the helper; without one no pop-up is shown.
                 NecesitoBuscadorHelper?.Invoke(di, ref bh);
+                if (bh == null) return;
 
                 PopUpFinder pop = new PopUpFinder(bh);
                 pop.XML_NOMBRE = "frmPopUpFinder.xml";
@@ -965,9 +965,9 @@ namespace BaseControls
         private void AddHeaderCheckBox(string nombre, int p, string etiqueta)
         {
             var chk = new CheckBoxModel { Size = new System.Drawing.Size(15, 15), Name = "hchk" + nombre, Text = etiqueta };
-            // Dictionary.Add throws if the index is already present. A control with the same name
+            // An entry already present at the index is replaced. A control with the same name
             // is removed first, so the new checkbox replaces it among the grid's controls.
-            molstHeaderCheckBox.Add(p, chk);
+            molstHeaderCheckBox[p] = chk;
             if (Controls.ContainsKey(chk.Name))
             {
                 Controls.RemoveByKey(chk.Name);

@@ -372,8 +372,8 @@ namespace BaseControls
         }
 
         /// <summary>
-        /// The incoming value is recorded as the previous value before the control is written, so
-        /// HaCambiado compares later edits against it. For control types other than eBuscador,
+        /// The incoming value is recorded as the previous value, or the formatted text when a text
+        /// box has a Formato, so HaCambiado compares later edits against it. For control types other than eBuscador,
         /// eTextBox and eTextBoxClave, only the previous value is recorded and the control is left
         /// untouched.
         /// </summary>
@@ -426,6 +426,7 @@ namespace BaseControls
                                     }
                                     break;
                             }
+                            valorAnterior_ = ((TextBoxModel)control_).Text;
                         }
                         else
                         {

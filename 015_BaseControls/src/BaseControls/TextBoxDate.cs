@@ -83,7 +83,7 @@ namespace BaseControls
         {
             this.Parent.Resize -= TextBox_Resize;
             this.Parent.Resize += TextBox_Resize;
-            OnResize(EventArgs.Empty);
+            TextBox_Resize(this.Parent, EventArgs.Empty);
         }
         /// <summary>
         /// Parents 400 px wide or less switch to the mobile layout, whatever the device type.

@@ -18,7 +18,7 @@ namespace BaseControls
         #region "Propiedades"
         public string Valor { get { return this.Text; } set { this.Text = value; } }
         public bool EsValido { get; internal set; }
-        public bool SoloLectura { get; internal set; }
+        public bool SoloLectura { get { return this.ReadOnly; } internal set { this.ReadOnly = value; } }
         public Action<Object, EventArgs> Validar { get; internal set; }
         #endregion
     }

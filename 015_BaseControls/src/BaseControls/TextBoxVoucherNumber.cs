@@ -19,7 +19,7 @@ namespace BaseControls
         /// <summary>
         /// La propiedad que retorna si es de solo lectura
         /// </summary>
-        public bool SoloLectura { get; internal set; }
+        public bool SoloLectura { get { return this.ReadOnly; } internal set { this.ReadOnly = value; } }
         #endregion
 
 

@@ -109,7 +109,7 @@ namespace Daltaza.TrialSignup.UI
             }
             else
             {//No es necesario recrear los puntos navegadores
-                if (flowLayoutPanel1.Controls.Count > 0 && mSelectedIndex > -1)
+                if (flowLayoutPanel1.Controls.Count > mSelectedIndex && mSelectedIndex > -1)
                 {
                     // Dot i is found by position, which works because the dots are added in index
                     // order.

@@ -138,8 +138,8 @@ public class DataItems : ObservableCollection<DataItem>
     }
 
     /// <summary>
-    /// Unlike GetRow, this includes blank-space items as columns and assigns ValorPK as is, with no
-    /// null-to-DBNull step. The result always holds exactly one row, already added to the table.
+    /// Unlike GetRow, this includes blank-space items as columns. A null ValorPK is written as
+    /// DBNull.Value. The result always holds exactly one row, already added to the table.
     /// </summary>
     public System.Data.DataTable GetTable(string name = "")
     {
@@ -154,7 +154,7 @@ public class DataItems : ObservableCollection<DataItem>
         System.Data.DataRow row = dt.NewRow();
         foreach (DataItem d in this)
         {
-            row[d.Nombre] = d.ValorPK;
+            row[d.Nombre] = d.ValorPK ?? System.DBNull.Value;
         }
         dt.Rows.Add(row);
         return dt;
@@ -341,7 +341,7 @@ public class DataItems : ObservableCollection<DataItem>
 		        DATOS_COMPORT_.Add("FCOLOR", "Color del comprobante", TiposDeControl.eColorCombo, 0, true, null, System.Type.GetType("System.Integer"), null, null).Grupo = "Generales";
 		        DATOS_COMPORT_.Add("HACECONTRACOM", "Hacer Contracomprobante. Lo abre.", TiposDeControl.eCheckBox, 0, false, null, System.Type.GetType("System.Boolean"), null, null).Grupo = "Generales";
 		        DATOS_COMPORT_.Add("CCSILENCIO", "Hace el contracompro de manera Silenciosa.", TiposDeControl.eCheckBox, 0, false, null, System.Type.GetType("System.Boolean"), null, null).Grupo = "Generales";
-		        DATOS_COMPORT_.Add("LIMLINEAS", "Limitar el nro. de líneas a:", TiposDeControl.eNumerico, 0, true, null, System.Type.GetType("System.Boolean"), null, null).Grupo = "Generales";
+		        DATOS_COMPORT_.Add("LIMLINEAS", "Limitar el nro. de líneas a:", TiposDeControl.eNumerico, 0, true, null, System.Type.GetType("System.Int32"), null, null).Grupo = "Generales";
 		        DATOS_COMPORT_.Add("BLOQUEARFFUT", "Bloquear fecha mayor a la del día.", TiposDeControl.eCheckBox, 0, false, null, System.Type.GetType("System.Boolean"), null, null).Grupo = "Generales";
 		        DATOS_COMPORT_.Add("BLOQUEARFPAS", "Bloquear fecha menor a la del día.", TiposDeControl.eCheckBox, 0, false, null, System.Type.GetType("System.Boolean"), null, null).Grupo = "Generales";
 		        DATOS_COMPORT_.Add("PRIMEROART", "Primero cargar artículo y despues cantidad.", TiposDeControl.eCheckBox, 0, false, null, System.Type.GetType("System.Boolean"), null, null).Grupo = "Generales";
@@ -366,7 +366,7 @@ public class DataItems : ObservableCollection<DataItem>
 		        
 		        DATOS_COMPORT_.Add("PVTAHOTKEY", "HotKey Punto de Venta para grabar.", TiposDeControl.eTextBox, 0, true, null,  System.Type.GetType("System.String"), null, null) .Grupo = "Ventas";
 		        
-		        DATOS_COMPORT_.Add("CTACTEXDEF", "Cta.Cte. por defecto: Es para que vuelva a C.Final cuando elije otra.", TiposDeControl.eTextBox, 0, true, null,  System.Type.GetType("System.Boolean"), null, null) .Grupo = "Ventas";
+		        DATOS_COMPORT_.Add("CTACTEXDEF", "Cta.Cte. por defecto: Es para que vuelva a C.Final cuando elije otra.", TiposDeControl.eTextBox, 0, true, null,  System.Type.GetType("System.String"), null, null) .Grupo = "Ventas";
 		        DATOS_COMPORT_.Add("ABRECAJON", "Abre Cajón de dinero.", TiposDeControl.eCheckBox, 0, false, null,  System.Type.GetType("System.Boolean"), null,  null) .Grupo = "Ventas";
 		        DATOS_COMPORT_.Add("PREGUCOBRO", "Pregunta si cobra vta. con:", TiposDeControl.eTextBox, 0, true, null,  System.Type.GetType("System.String"), null, null) .Grupo = "Ventas";
 		        DATOS_COMPORT_.Add("BLOQCAEPEND", "Bloquear si hay CAE pendiente.", TiposDeControl.eCheckBox, 0, false, null, System.Type.GetType("System.Boolean"), null, null) .Grupo = "Ventas";

@@ -62,6 +62,7 @@ public class FastReportes
         Tipo = TiposDeReportes.eClasico;
     }
     private System.Data.DataTable DataTable_;
+    private FastReport.Report mrCustom_;
     public TiposDeReportes Tipo
     {
         get
@@ -106,6 +107,7 @@ public class FastReportes
                 {
                     case TiposDeReportes.eDatosYNumeros:
                         {
+                            mrReporte = ObtenerReporteClasico();
                             break;
                         }
                     case TiposDeReportes.eClasico:
@@ -127,6 +129,7 @@ public class FastReportes
             else
             {               
                 PreviewCustom();                        
+                mrReporte = mrCustom_;
             }
             // Any failure while preparing or exporting is wrapped with a general message here. The
             // outer catch then shows that message and the inner error text.
@@ -1212,9 +1215,8 @@ public class FastReportes
 
                     }
                 }
-                // For grouped items oWColumna still holds the last detail width, so oWTotal also
-                // advances by that amount.
-                oWTotal = oWTotal + oWColumna;
+                // Only detail items advance oWTotal; grouped items take no detail width.
+                oWTotal = oWTotal + (string.IsNullOrEmpty(mrDr.Grupo) ? oWColumna : 0m);
             }
         }
 
@@ -1262,7 +1264,7 @@ public class FastReportes
 
     /// <summary>
     /// Loads the stored layout with DSource and applies the filter text and footer link. The result
-    /// is not returned, so PreView still goes on to the shared preparation step with mrReporte.
+    /// is kept in a field, from which PreView takes mrReporte for the shared preparation step.
     /// </summary>
     private void PreviewCustom()
     {
@@ -1272,6 +1274,7 @@ public class FastReportes
         Rep.LoadFromString(xml);
         SetFiltrosAplicados(Rep);
         CrearLinkSabio(Rep);
+        mrCustom_ = Rep;
         var oVista = new BaseControls.PreviewPanel();
         oVista.PH = PH;
         oVista.Titulo = Titulo;

@@ -31,6 +31,7 @@ namespace B2B.Panels
 			InitializeComponent();
             this.Sis = new Sistema(EnvironmentHelper.Ent);
             this.ComproNoConHelper = new BEComproNoCon(EnvironmentHelper.Ent);
+            this.DPFiltros.btnClicked -= this.DPFiltros_HizoClick;
             this.DPFiltros.btnClicked += this.DPFiltros_HizoClick;
             this.DPFiltros.NecesitoComboBox += this.DPFiltros_NecesitoComboBox;
             this.DPFiltros.ToolClick += this.DPFiltros_ToolClick;

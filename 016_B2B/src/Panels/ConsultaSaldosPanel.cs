@@ -597,12 +597,12 @@ namespace B2B.Panels
 
                                         if (!String.IsNullOrEmpty(formatoCampo))
                                         {
-                                            if (quitarComa && s.Contains(".") && formatoCampo.Contains("."))
+                                            if (quitarComa && formatoCampo.Contains("."))
                                             {
                                                 longitud +=1;
                                             }
 
-                                            strValueDecimalValue = PadL(String.Format(CultureInfo.InvariantCulture, formatoCampo.Replace(",", "."), s), longitud, "0");
+                                            strValueDecimalValue = PadL(String.Format(CultureInfo.InvariantCulture, formatoCampo.Replace(",", "."), val), longitud, "0");
 
                                             if (quitarComa)
                                             {

@@ -1108,7 +1108,7 @@ namespace B2B.Panels
             this.ComproNoConHelper.CalcTot();
             // Available credit is the account limit minus the current balance minus pending
             // cheques. Example: limit 100 000, debt 60 000 and cheques 15 000 leave 25 000.
-            decimal dispo = EnvironmentHelper.Ent.CuentaB2B.LIMCTA_ -
+            decimal dispo = this.ComproNoConHelper.Cuenta.LIMCTA_ -
                             this.ComproNoConHelper.Saldo(DateTime.MinValue, -2) -
                             this.ComproNoConHelper.ChequesPendientes(2, 0, -2, -2);
             var textoSaldo = "Disp.: " + dispo.ToString("C2") + " Deuda: " + this.ComproNoConHelper.Saldo(DateTime.MinValue, -2).ToString("C2") +

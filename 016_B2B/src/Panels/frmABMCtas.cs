@@ -29,7 +29,7 @@ namespace B2B.Panels
         public string Numer1, Numer2, Boole1, Boole2, Texto1, Texto2, Asiste1, Asiste1_Label, Asiste1_Object, Asiste1_Campo, Asiste2;
         private bool EstaCargado = false;
         public string ErrAFIP;
-        private LOGS Log;
+        private LOGS Log = new(EnvironmentHelper.Ent);
         private CUENTAS CtaAFIP;
 
         private CRUD Crud1 = new();

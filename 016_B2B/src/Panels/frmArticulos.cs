@@ -163,11 +163,13 @@ namespace B2B.Panels
                     // Changing the category or brand rebuilds the dependent finder so its list
                     // follows the new parent value.
                     DPFiltros_NecesitoBuscadorHelper(DPFiltros.Items["SUBRUB"], ref bhrubrs);
+                    IBUsrubrs.BH = bhrubrs;
                     break;
                 case "MARCA":
                     var IBUSMods = DPFiltros.Items["MODELO"].Control as TextBoxFinder;
                     var bhMods = IBUSMods.BH;
                     DPFiltros_NecesitoBuscadorHelper(DPFiltros.Items["MODELO"], ref bhMods);
+                    IBUSMods.BH = bhMods;
                     break;
             }
         }
@@ -253,10 +255,9 @@ namespace B2B.Panels
                     }
                     Log.USUARI_ = EnvironmentHelper.Ent.Usuario.NUMERO_;
                     Log.PKTEXT_ = NewCod;
-                    // The new code must parse as a number here: PKNUME_ is its numeric value, so a
-                    // code such as "00123" logs 123 and a code with letters throws FormatException
-                    // before the clone starts.
-                    Log.PKNUME_ = Convert.ToInt32(Convert.ToDouble(Log.PKTEXT_));
+                    // PKNUME_ is the numeric value of the new code, so a code such as "00123" logs
+                    // 123; Val is used so a code with letters does not throw.
+                    Log.PKNUME_ = NNInt32(Val(Log.PKTEXT_));
                     Log.CASOUS_ = "ALTAARTICU";
                     Log.OBSERV_ = "Se agregó: " + NewCod + " copia desde " + OldCod;
                     if (!EsComp)

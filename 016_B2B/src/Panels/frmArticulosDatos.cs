@@ -196,13 +196,13 @@ namespace B2B.Panels
 
         void DGListas_CambioCelda(DataGridViewRow row, string Campo, ref DataGridViewCellEventArgs e)
         {
+            if (CambiandoCampos == true) return;
             try
             {
 
                 // CambiandoCampos guards against re-entry. Writing PORCEN, PRECIO or PREIVA below
                 // fires this handler again, and without the guard each write would recompute the
                 // others in a loop. The finally block clears the flag on every exit path.
-                if (CambiandoCampos == true) return;
                 CambiandoCampos = true;
 
                 decimal coss = 0;
@@ -230,6 +230,7 @@ namespace B2B.Panels
                         // the category does not validate, CATEGO keeps its previous value.
                         this.StockHelper.ListaPre.NUMERO_ = Comunes.FuncionesComunes.NNInt16(
                             row.Cells["NUMLIS"].Value);
+                        this.StockHelper.ListaPre.Validar();
                         CATEGORIAS cat = new CATEGORIAS(EnvironmentHelper.Ent);
                         cat.NUMERO_ = StockHelper.ListaPre.CATEGO_;
                         if (!cat.Validar())
@@ -354,7 +355,7 @@ namespace B2B.Panels
         {
             if (Campo == "DESTINO")
             {
-                string s = row.DataGridView.Parent.Text;
+                string s = row.DataGridView.Text;
                 if (s != null)
                     row.Cells["TIPO"].Value = s;
             }

@@ -64,7 +64,7 @@ namespace B2B.Panels
             DPFiltros.SetearValoresPorDefecto();
 
             // ComboChange is attached only after the defaults are applied, so setting the default
-            // account type does not run SetTipoCuenta and reload the account lookup a second time.
+            // account type does not reload the account lookup a second time.
             DPFiltros.ComboChange += new DataFlowPanel.ComboChangeEventHandler(this.DPFiltros_ComboChange);
         }
 
@@ -163,10 +163,10 @@ namespace B2B.Panels
                 switch (d.Nombre)
                 {
                     case "TIPCTA":
-                        DPFiltros.RecargarBuscadorHelper(DPFiltros.Items["CUENTA"]);
                         if (EnvironmentHelper.SoyCliente)
                         {
                             d.ValorPK = 2;
+                            SetTipoCuenta(2);
                             d.SoloLectura = true;
                             d.Control.Visible = false;
                             DPFiltros.SetLabel(DPFiltros.Items["CUENTA"], "Proveedor:");
@@ -174,10 +174,12 @@ namespace B2B.Panels
                         if (EnvironmentHelper.SoyVendedor)
                         {
                             d.ValorPK = 1;
+                            SetTipoCuenta(1);
                             d.SoloLectura = true;
                             d.Control.Enabled = false;
                             DPFiltros.SetLabel(DPFiltros.Items["CUENTA"], "Cliente:");
                         }
+                        DPFiltros.RecargarBuscadorHelper(DPFiltros.Items["CUENTA"]);
                         break;
                     default:
                         break;

@@ -25,6 +25,8 @@ namespace B2B
             if (!string.IsNullOrEmpty(Wisej.Web.Application.Hash))
             {
                 ProcesarHash(Wisej.Web.Application.Hash);
+                if (Wisej.Web.Application.MainPage == null)
+                    Wisej.Web.Application.MainPage = GetPage("LoginPage");
             }
             else // Si no hay hash, cargar la página de inicio de sesión normal
             {

@@ -35,8 +35,8 @@ public class SubMenu : ComponentBase
     List<MenuItem> MenuItems = new();
 
     /// <summary>
-    /// Must equal the Codigo of an entry in MenuItems. Every First lookup in BuildRenderTree throws
-    /// when no entry matches.
+    /// Must equal the Codigo of an entry in MenuItems. When no entry matches, BuildRenderTree
+    /// renders nothing.
     /// </summary>
     [Parameter]
     public string RamaActiva { get; set; }  
@@ -48,8 +48,8 @@ public class SubMenu : ComponentBase
 
     protected override void BuildRenderTree(RenderTreeBuilder builder)
     {
-        // Nothing renders until both the route code and the menu are present.
-        if (RamaActiva != null && MenuItems != null)
+        // Nothing renders until the route code matches an entry of the loaded menu.
+        if (RamaActiva != null && MenuItems != null && MenuItems.Any(m => m.Codigo == RamaActiva))
         {
             builder.OpenComponent<FluentGrid>(0);
             // This grid uses spacing 1, tighter than the spacing of 2 on the home page.

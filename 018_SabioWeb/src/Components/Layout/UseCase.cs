@@ -58,6 +58,7 @@ namespace SabioWeb.Components.Layout
 
         protected override void OnParametersSet()
         {
+            componentToRender = null;
             if (!string.IsNullOrEmpty(Codigo))
             {
                 var nodo = Nodos.FirstOrDefault(n => n.Codigo == Codigo);

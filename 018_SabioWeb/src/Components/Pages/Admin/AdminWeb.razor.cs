@@ -62,10 +62,9 @@ namespace SabioWeb.Components.Pages.Admin
                 // Removing first also saves settings, so settings are written twice per update.
                 RemoveEmpresa(key);
 
-                // The entry is re-added under its Nombre rather than the old key, so a card's key
-                // changes after update; if another entry already uses that name it is overwritten.
-                // Nombre must not be null or the indexer throws.
-                empresas[updatedEmpresa.Nombre] = updatedEmpresa;
+                // The entry is re-added under the same key, so a card's key stays the same after
+                // update and other entries are left untouched.
+                empresas[key] = updatedEmpresa;
 
                 SaveAppSettings();
             }

@@ -219,13 +219,14 @@ public class Services : ComponentBase
     /// The dictionary key wins over any edited name: Nombre is reset to the key before the entry is
     /// stored again. Unknown keys are ignored and nothing is saved.
     /// </summary>
-    private void UpdateService(string key, Servicio updatedService)
+    private async Task UpdateService(string key, Servicio updatedService)
     {
         if (servicios.ContainsKey(key))
         {
             servicios.Remove(key);
             updatedService.Nombre = key;
             servicios[key] = updatedService;
+            await JobSchedulerService.AddOrUpdateJobAsync(key, updatedService.CRON);
             SaveAppSettings();
         }
     }

@@ -156,13 +156,14 @@ namespace SabioWeb.Components.Pages.B2B
         }
         private void VaciarCarrito()
         {
-            // An empty code is passed to mean the whole cart. TextoAdicional is not reset here, so
-            // the previous total remains on screen after emptying.
+            // An empty code is passed to mean the whole cart. TextoAdicional is recomputed here, so
+            // the total shown matches the emptied cart.
             ProductoService.EliminarDeCarrito("");
             ProductosFiltrados.Clear();
             // A new empty list is assigned so the grid gets a new reference. Clearing alone would
             // change the same list the grid already holds.
             ProductosFiltrados= [];
+            TextoAdicional = $"Total (costo): {ProductosFiltrados.Sum(x => x.Subtotal):N2}";
             ToastService.ShowInfo("Carrito vaciado", 2000);
             StateHasChanged();
         }

@@ -162,8 +162,8 @@ namespace SabioWeb.Components.Pages.B2B
                     filtros.Add("DESCRI", SearchValue);
                 }
 
-                // nroPagina and nRegistros keep whatever ChangePageClicked last set. A new filter
-                // or search therefore queries the same page number, not page 1.
+                // nroPagina and nRegistros keep whatever ChangePageClicked last set. The search
+                // button and the search box set nroPagina back to 1 before calling here.
                 ProductosFiltrados = await ProductoService.ObtenerProductosAsync(filtros, nroPagina, nRegistros);
 
             }
@@ -372,9 +372,13 @@ namespace SabioWeb.Components.Pages.B2B
                             item.AddComponentParameter(57, "ChildContent", (RenderFragment)(stack =>
                             {
                                 stack.OpenComponent<FluentButton>(58);
-                                // The search button reuses the current page and page size; it does
-                                // not reset them.
-                                stack.AddComponentParameter(59, "OnClick", EventCallback.Factory.Create<MouseEventArgs>(this, EjecutarBusqueda));
+                                // The search button goes back to page 1 and keeps the current page
+                                // size.
+                                stack.AddComponentParameter(59, "OnClick", EventCallback.Factory.Create<MouseEventArgs>(this, (Func<Task>)(async () =>
+                                {
+                                    nroPagina = 1;
+                                    await EjecutarBusqueda();
+                                })));
                                 stack.AddComponentParameter(60, "IconStart", (Icon)new Size24.Search());
                                 stack.AddComponentParameter(61, "Appearance", (Appearance?)Appearance.Accent);
                                 stack.AddComponentParameter(62, "ChildContent", (RenderFragment)(button => button.AddContent(63, "Buscar")));
@@ -473,6 +477,7 @@ namespace SabioWeb.Components.Pages.B2B
                         stack.AddComponentParameter(22, "ValueChanged", EventCallback.Factory.Create<string>(this, async (string value) =>
                         {
                             SearchValue = value;
+                            nroPagina = 1;
                             await EjecutarBusqueda();
                         }));
                         // ValueExpression is supplied alongside Value and ValueChanged, as the

@@ -342,7 +342,10 @@ public class CtaCte : ComponentBase
             usuario.EN.QueTipoSoy == ETiposDeUsuarios.AGENTE)
         {
             // The preset account is stored as text, the same form SetCliente uses.
-            ModelFilter.Cuenta = nroCuenta.ToString();
+            if (nroCuenta != -1)
+            {
+                ModelFilter.Cuenta = nroCuenta.ToString();
+            }
         }
 
         // Notificamos a la interfaz que se actualice

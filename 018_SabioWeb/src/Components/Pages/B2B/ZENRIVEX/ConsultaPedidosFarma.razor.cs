@@ -170,6 +170,7 @@ namespace SabioWeb.Components.Pages.B2B.ZENRIVEX
         public async Task LimpiarFiltros()
         {
             filtros?.Clear();
+            filter = new();
         }
 
         /// <summary>

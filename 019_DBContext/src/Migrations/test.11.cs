@@ -31,7 +31,7 @@ namespace DBContext.Migrations
             migrationBuilder.AlterColumn<long>(
                 name: "ID",
                 table: "USUXGRU",
-                type: "SIGNED INTEGER",
+                type: "BIGINT",
                 nullable: false,
                 oldClrType: typeof(int),
                 oldType: "INTEGER")
@@ -41,7 +41,7 @@ namespace DBContext.Migrations
             migrationBuilder.AlterColumn<long>(
                 name: "ID",
                 table: "PERUSUARIOS",
-                type: "SIGNED INTEGER",
+                type: "BIGINT",
                 nullable: false,
                 oldClrType: typeof(int),
                 oldType: "INTEGER")

@@ -37,7 +37,7 @@ namespace DBContext.Migrations
                     CODIGO = table.Column<int>(type: "INTEGER", nullable: false),
                     CNTPTO = table.Column<string>(type: "VARCHAR(1)", nullable: true),
                     LPTPCP = table.Column<string>(type: "VARCHAR(3)", nullable: true),
-                    LPTPGR = table.Column<string>(type: "VARCHAR(0)", nullable: true),
+                    LPTPGR = table.Column<string>(type: "VARCHAR(1)", nullable: true),
                     MONNCN = table.Column<short>(type: "SMALLINT", nullable: true),
                     MONVTA = table.Column<short>(type: "SMALLINT", nullable: true),
                     MONALQ = table.Column<short>(type: "SMALLINT", nullable: true),

@@ -90,11 +90,12 @@ namespace SabioWeb.Shared.Components
                             else
                             if (property.GetCustomAttribute<ComboBoxAttribute>() != null)
                             {
-                                // Unlike the dropdown, the combo box receives no current value, so
-                                // an existing selection is not shown when it first renders.
+                                // Like the dropdown, the combo box receives the current value, so
+                                // an existing selection is shown when it first renders.
                                 var dataSource = GetDataSource(property.Name);
 
                                 __builder3.OpenComponent<FluentCombobox<string>>(19);
+                                __builder3.AddComponentParameter(69, "Value", GetPropertyValue(property)?.ToString());
                                 __builder3.AddComponentParameter(20, "ValueChanged", EventCallback.Factory.Create<string>(this, e => SetProperty(property, e)));
                                 __builder3.AddComponentParameter(21, "Style", "width: 100%;min-width: 250px;");
                                 __builder3.AddComponentParameter(22, "Placeholder", "Seleccione una opción");
@@ -142,9 +143,9 @@ namespace SabioWeb.Shared.Components
                                 // The selection list is written back as the first pair's key; an
                                 // empty list gives a default pair whose key is null.
                                 __builder3.AddComponentParameter(40, "SelectedOptionsChanged", EventCallback.Factory.Create<IEnumerable<KeyValuePair<string,string>>>(this, e => SetProperty(property, (IEnumerable<KeyValuePair<string,string>>)e)));
-                                // Typed text is also written straight to the property, so free
-                                // text that is not a key can land in the record.
-                                __builder3.AddComponentParameter(41, "ValueTextChanged", EventCallback.Factory.Create<string>(this, e => SetProperty(property, e)));
+                                // Typed text is written to the property only when it matches an
+                                // entry's display text, and then as that entry's key.
+                                __builder3.AddComponentParameter(41, "ValueTextChanged", EventCallback.Factory.Create<string>(this, e => { var match = GetDataSource(property.Name).FirstOrDefault(kvp => kvp.Value == e); if (match.Key != null) SetProperty(property, match.Key); }));
                                 // Shows the display text for the stored key, or the key itself
                                 // when the data source has no such entry.
                                 __builder3.AddComponentParameter(42, "ValueText", GetPropertyValueFromDict(property)?.ToString());
@@ -290,13 +291,14 @@ namespace SabioWeb.Shared.Components
                 {
                     var keyValuePair = kvpEnumerable.FirstOrDefault();
 
-                    // Only short and int keys are parsed; nullable short or int gets the raw
-                    // string key, which SetValue rejects.
-                    if (property.PropertyType == typeof(short))
+                    // Short and int keys, nullable or not, are parsed; other types, and a null
+                    // key (nothing picked), are set as they are, so a nullable number goes back
+                    // to null.
+                    if (convertToType == typeof(short) && keyValuePair.Key != null)
                     {
                         property.SetValue(Model, Convert.ToInt16(keyValuePair.Key));
                     }
-                    else if (property.PropertyType == typeof(int))
+                    else if (convertToType == typeof(int) && keyValuePair.Key != null)
                     {
                         property.SetValue(Model, Convert.ToInt32(keyValuePair.Key));
                     }

@@ -32,9 +32,8 @@ public class MaestroProductos2MinimalController
             {
                 // Only the message of the outer exception is logged, not the stack trace.
                 Comunes.MyLogger.logger.Error("Error en /maestroproductos2/get: " + ex.Message);
-                // The exception text and inner message are appended to the 500 response body the
-                // client receives.
-                return Results.Problem("Se produjo un error al procesar la solicitud." + ex.Message + ex.InnerException?.Message, statusCode: 500);
+                // The 500 response body the client receives carries only a generic message.
+                return Results.Problem("Se produjo un error al procesar la solicitud.", statusCode: 500);
             }
         });
     }

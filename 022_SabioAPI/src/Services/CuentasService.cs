@@ -349,6 +349,10 @@ namespace SabioAPI.Services
 
             //Actualizar la cuenta 
             becuentas.Cuenta.NOMBRE_ = cuenta.NOMBRE;
+            becuentas.Cuenta.ZONA_ = FuncionesComunes.NNInt16(cuenta.ZONA);
+            becuentas.Cuenta.LOCALI_ = int.TryParse(cuenta.LOCALI, out int localiValue) ? localiValue : 0;
+            becuentas.Cuenta.ACTIVI_ = FuncionesComunes.NNInt16(cuenta.ACTIVI);
+            becuentas.Cuenta.REGIVA_ = FuncionesComunes.NNInt16(cuenta.REGIVA);
             becuentas.Cuenta.IDENTI_ = 1;
             becuentas.Cuenta.REGIBR_ = 1;
             becuentas.Cuenta.REGGAN_ = 1;

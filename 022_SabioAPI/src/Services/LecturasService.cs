@@ -122,8 +122,7 @@ namespace SabioAPI.Services
                 : bj.Usuario.PTOVTA_;
                 cs.Letra = _entorno.PH.MEMO1_;
                 cs.GetProximoNro();
-                // A zero number is recorded as an error, but execution continues. Grabar still
-                // runs, and its outcome can overwrite r.Errors.
+                // A zero number is recorded as an error and the method returns without saving.
                 if (cs.Numero == 0)
                 {
                     r.Success = false;
@@ -143,7 +142,7 @@ namespace SabioAPI.Services
                         }
                     };
                     MyLogger.logger.Error("No se pudo setear el talonario.");
-                    
+                    return r;
                 }
                 // This is read only after GetProximoNro, so it picks up the number just obtained.
                 cs.MovArticulos.NROCOM_ = cs.NroComGrabacion;
@@ -243,11 +242,9 @@ namespace SabioAPI.Services
                 cs.Cab.DEPOSI_ = _entorno.Usuario.DEPOSI_;
                 cs.NroCuenta = _entorno.CuentaB2B.NUMINT_;
 
-                // This value is assigned before GetProximoNro runs, unlike the stock path, which
-                // reads it afterwards.
-                cs.Cab.NROCOM_ = cs.NroComGrabacion;
-
                 cs.GetProximoNro();
+                // As in the stock path, this value is read after GetProximoNro runs.
+                cs.Cab.NROCOM_ = cs.NroComGrabacion;
                 if (cs.Numero == 0)
                 {
                     r.Success = false;
@@ -267,6 +264,7 @@ namespace SabioAPI.Services
                         }
                     };
                     MyLogger.logger.Error("No se pudo setear el talonario.");
+                    return r;
                 }
 
                 // Agregar detalle

@@ -97,7 +97,7 @@ namespace SabioAPI.Services
                     Code = 0,
                     Type = "https://httpstatuses.com/400",
                     Detail = "Se produjo una excepcion al intentar consumir el service de codigos de barra.",
-                    Errors = new List<ErrorModel> { new ErrorModel { Code = 0, Detail = exception.Message } }
+                    Errors = new List<ErrorModel> { new ErrorModel { Code = 0, Detail = "Se produjo un error al procesar la solicitud." } }
                 };
                 MyLogger.logger.Error("Error al intentar obtener el maestro de productos" + exception.Message);
                 return response;
@@ -114,7 +114,7 @@ namespace SabioAPI.Services
                 // ARTXPAGINA exists. Otherwise the whole table is returned.
                 if (conPaginacion)
                 {
-                    var query = _context.ARTICULOs.Select(p => new MaestroProductosDTO
+                    var query = _context.ARTICULOs.OrderBy(p => p.CODIGO).Select(p => new MaestroProductosDTO
                     {
                         CODIGO = p.CODIGO,
                         DESCRI = p.DESCRI,
@@ -137,8 +137,8 @@ namespace SabioAPI.Services
                         // gives a negative Skip, which throws and is caught below as a 500.
                         var limitPerPage = (int)_entorno.PH.NUMER1_;
                         var nPage = page;
-                        // There is no OrderBy, so the order of rows from one page to the next is
-                        // up to the database.
+                        // Rows are ordered by CODIGO, so the order from one page to the next is
+                        // stable.
                         List<MaestroProductosDTO> mapping = await query.Skip((nPage - 1) * limitPerPage).Take(limitPerPage).ToListAsync();
                         response.MaestroProductos = mapping;
                         response.Success = true;

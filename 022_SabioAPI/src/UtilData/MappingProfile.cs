@@ -286,20 +286,23 @@ namespace SabioAPI.UtilData
         /// </summary>
         private DataRow ConvertDetalleLecturaToDataRow(DetalleLecturaDTO dto)
         {
-            // Crear un nuevo DataRow basado en el DataTable inicializado
-            DataRow newRow = table.NewRow();
-            // Each assignment must match the column type declared in the constructor; a value that
-            // cannot be converted to that type throws when it is assigned. A null DTO argument
-            // throws on the first property access.
-            newRow["SERIALID"] = dto.SERIALID;
-            newRow["QUANTITY"] = dto.QUANTITY;
-            newRow["CODABR"] = dto.CODABR;
-            newRow["CODBAR"] = dto.CODBAR;
-            newRow["WEIGHT"] = dto.WEIGHT;
-            newRow["PRODUCTID"] = dto.PRODUCTID;
+            lock (table)
+            {
+                // Crear un nuevo DataRow basado en el DataTable inicializado
+                DataRow newRow = table.NewRow();
+                // Each assignment must match the column type declared in the constructor; a value that
+                // cannot be converted to that type throws when it is assigned. A null DTO argument
+                // throws on the first property access.
+                newRow["SERIALID"] = dto.SERIALID;
+                newRow["QUANTITY"] = dto.QUANTITY;
+                newRow["CODABR"] = dto.CODABR;
+                newRow["CODBAR"] = dto.CODBAR;
+                newRow["WEIGHT"] = dto.WEIGHT;
+                newRow["PRODUCTID"] = dto.PRODUCTID;
 
-            // Retornar el DataRow lleno
-            return newRow;
+                // Retornar el DataRow lleno
+                return newRow;
+            }
         }
 
         // Método auxiliar para convertir un DataTable a una lista de MaestroProductosDTO

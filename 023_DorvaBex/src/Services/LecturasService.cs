@@ -20,7 +20,7 @@ namespace DorvaBex.Services
     {
         /// <summary>
         /// Keeps the Entorno received at construction, because _entorno can be replaced by
-        /// ReestablecerConexion. The sales point fallback below reads from this one.
+        /// ReestablecerConexion. The sales point fallback below reads from _entorno.
         /// </summary>
         Entorno _entornoInicial;
         private readonly dbContext _context;
@@ -115,7 +115,7 @@ namespace DorvaBex.Services
 
                 // A user sales point of 0 means none is assigned, so the parameter's NUMER1_ is
                 // used instead, narrowed to short.
-                ajuste.PtoVta = _entornoInicial.Usuario.PTOVTA_ == 0 ? (short)_entornoInicial.PH.NUMER1_ : _entornoInicial.Usuario.PTOVTA_;
+                ajuste.PtoVta = _entorno.Usuario.PTOVTA_ == 0 ? (short)_entorno.PH.NUMER1_ : _entorno.Usuario.PTOVTA_;
                 ajuste.Letra = _entorno.PH.MEMO1_;
 
                 // Assigns the next number of the sequence. NroComGrabacion is read after this call
@@ -143,6 +143,7 @@ namespace DorvaBex.Services
                             }
                     };
                     logger.Error("No se pudo setear el talonario.");
+                    return response;
                 }
 
                 ajuste.MovArticulos.NROCOM_ = ajuste.NroComGrabacion;
@@ -256,9 +257,9 @@ namespace DorvaBex.Services
                 notaDePedido.Cab.COMPRO_ = notaDePedido.Codigo;
                 notaDePedido.Cab.DEPOSI_ = _entorno.Usuario.DEPOSI_;
                 notaDePedido.NroCuenta = _entorno.CuentaB2B.NUMINT_;
-                notaDePedido.Cab.NROCOM_ = notaDePedido.NroComGrabacion;
 
                 notaDePedido.GetProximoNro();
+                notaDePedido.Cab.NROCOM_ = notaDePedido.NroComGrabacion;
                 if (notaDePedido.Numero == 0)
                 {
                     response.Success = false;
@@ -280,6 +281,7 @@ namespace DorvaBex.Services
                             }
                     };
                     logger.Error("No se pudo setear el talonario.");
+                    return response;
                 }
 
                 if (dto.DetalleLectura.Any())

@@ -69,7 +69,10 @@ namespace DorvaBex.Services
 
                 // Si no hubo errores, avanzo.
                 if (result.Errors != null)
+                {
+                    result.Success = false;
                     return result;
+                }
 
                 // Habilitar el uso de la capa de acceso a datos. (BE_Stock)
                 StockHelper = new BEStock(_entorno);

@@ -86,15 +86,40 @@ namespace DorvaBex.UtilData
                 // CUENTAs; anything else is a staff login looked up in USUARIOs.
                 if (!username.Contains('@'))
                 {
-                    // FirstOrDefault returns null when no login matches, so reading NUMERO then
-                    // throws instead of returning an error report.
-                    _entorno.Usuario.NUMERO_ = _context.USUARIOs.Where(x => x.LOGIN == username).FirstOrDefault().NUMERO;
+                    // FirstOrDefault returns null when no login matches; an error report is then
+                    // returned.
+                    var usuario = _context.USUARIOs.Where(x => x.LOGIN == username).FirstOrDefault();
+                    if (usuario == null)
+                    {
+                        errorModel.State = "Error";
+                        errorModel.Code = 500;
+                        errorModel.Type = "https://httpstatuses.com/500";
+                        errorModel.Detail = "No se encontro el usuario.";
+                        errorModel.Errors.Add(new ErrorModel { Code = 500, Detail = "No se encontro el usuario. No se pudo reestablecer la conexion." });
+
+                        Serilog.Log.Error("No se encontro el usuario.");
+
+                        return errorModel;
+                    }
+                    _entorno.Usuario.NUMERO_ = usuario.NUMERO;
                 }
                 else
                 {
-                    // Same case for e-mail: an unknown address leaves cuenta null and the next
-                    // line throws.
+                    // Same case for e-mail: an unknown address leaves cuenta null and an error
+                    // report is returned.
                     CUENTA cuenta = _context.CUENTAs.Where(x => x.MAIL == username).FirstOrDefault();
+                    if (cuenta == null)
+                    {
+                        errorModel.State = "Error";
+                        errorModel.Code = 500;
+                        errorModel.Type = "https://httpstatuses.com/500";
+                        errorModel.Detail = "No se encontro la cuenta.";
+                        errorModel.Errors.Add(new ErrorModel { Code = 500, Detail = "No se encontro la cuenta. No se pudo reestablecer la conexion." });
+
+                        Serilog.Log.Error("No se encontro la cuenta.");
+
+                        return errorModel;
+                    }
                     _entorno.SetCliente(username, cuenta.PASSWD);
                 }
                 FuncionesComunes.SysInfo = "Api Server";

@@ -59,17 +59,16 @@ namespace Wisej.Hybrid
         }
 
         /// <summary>
-        /// Resolution order: a DeviceInfo property whose name equals the type's simple name wins,
-        /// then an existing extension of that type, and only then a new instance, so repeated calls
-        /// return the same object. T must have a public parameterless constructor for the last
-        /// step.
+        /// Resolution order: a DeviceInfo property of type T wins, then an existing extension of
+        /// that type, and only then a new instance, so repeated calls return the same object. T
+        /// must have a public parameterless constructor for the last step.
         /// </summary>
         public T Use<T>()
         {
             // check if a specific extension class is asked.
-            var p = typeof(DeviceInfo).GetProperty(typeof(T).Name);
-            // A property matched by name is cast to T, so an unrelated type that shares a
-            // property's name throws InvalidCastException here.
+            var p = Array.Find(typeof(DeviceInfo).GetProperties(), x => x.PropertyType == typeof(T));
+            // A built-in info type, such as DeviceBatteryInfo, returns the same object as its
+            // property (here Battery).
             if (p != null)
                 return (T)p.GetValue(this);
 

@@ -63,7 +63,7 @@ namespace BaseControls
         {
             this.Parent.Resize -= ComboBoxModel_Resize;
             this.Parent.Resize += ComboBoxModel_Resize;
-            this.OnResize(System.EventArgs.Empty);
+            ComboBoxModel_Resize(this.Parent, System.EventArgs.Empty);
 
 
         }

@@ -17,6 +17,6 @@ namespace BaseControls
 
         public string Valor { get { return this.Text; } set { this.Text = value; } }
         public bool EsValido { get; internal set; }
-        public new bool SoloLectura { get; internal set; }
+        public new bool SoloLectura { get { return this.ReadOnly; } internal set { this.ReadOnly = value; } }
     }
 }

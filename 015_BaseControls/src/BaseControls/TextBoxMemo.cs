@@ -16,7 +16,7 @@ namespace BaseControls
         /// <summary>
         /// Si es de solo lectura
         /// </summary>
-        public bool SoloLectura { get; internal set; }
+        public bool SoloLectura { get { return this.ReadOnly; } internal set { this.ReadOnly = value; } }
         public int LargoMaximo { get; internal set; }
         public bool MultiLine { get; internal set; }
         public Action<Object, EventArgs> Validar { get; internal set; }

@@ -76,7 +76,7 @@ namespace BaseControls
         {
             this.Parent.Resize -= TextBoxModel_Resize;
             this.Parent.Resize += TextBoxModel_Resize;
-            OnResize(EventArgs.Empty);
+            TextBoxModel_Resize(this.Parent, EventArgs.Empty);
         }
 
         /// <summary>

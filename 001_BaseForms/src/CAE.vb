@@ -495,7 +495,7 @@ Partial Public Class CAE
         Dim ser As XmlSerializer
         Dim sb As New System.Text.StringBuilder
 
-        ser = New XmlSerializer(obj.GetType)
+        ser = New XmlSerializer(obj.GetType, New Type() {GetType(WSLSP.Auth), GetType(WSLSP.GenerarLiquidacionAvicolaSolicitud)})
         Using writer As StringWriter = New StringWriter(sb)
             ser.Serialize(writer, obj)
         End Using

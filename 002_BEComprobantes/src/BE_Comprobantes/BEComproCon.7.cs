@@ -521,6 +521,7 @@ namespace BE_Comprobantes
                     throw new Exception("No se encontró ningún comprobante con el Nro. de Asiento " + nAsi.ToString());
                 }
                 // The date is set before the checks below. It is saved later by Modificar.
+                comproHelper.Cab.Validar();
                 comproHelper.Cab.FECANU_ = FecAnu;
                 string sSql = null;
                 string sResult = null;

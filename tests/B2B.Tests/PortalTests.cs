@@ -97,6 +97,40 @@ namespace B2B.Tests
         }
 
         [Fact]
+        public void Filtros_Con_Una_Fecha_Vacia_Conservan_Los_Demas_Valores()
+        {
+            var dp = new BaseControls.DataFlowPanel();
+            dp.Items.Add("NOMBRE", "Nombre", TiposDeControl.TC_Texto, 0, true, null, typeof(string));
+            dp.Items.Add("FECDSD", "Desde:", TiposDeControl.Fecha, 0, true, null, typeof(DateTime));
+            dp.ReCrearControles();
+            dp.Items["NOMBRE"].Valor = "ACME";
+
+            var valores = dp.ObtenerValores();
+            Assert.NotNull(valores);
+            Assert.Equal("ACME", valores["NOMBRE"]);
+            Assert.False(valores.ContainsKey("FECDSD"));
+        }
+
+        [Fact]
+        public void Grilla_Selecciona_La_Fila_Pedida()
+        {
+            var dt = new System.Data.DataTable();
+            dt.Columns.Add("CODIGO", typeof(string));
+            foreach (var codigo in new[] { "A1", "B2", "C3" })
+                dt.Rows.Add(codigo);
+            var dg = new BaseControls.DataGrid { DSource = dt };
+            dg.Items.Add("CODIGO", "Código", 20);
+            dg.SetearGrilla();
+            Wisej.Web.DataGridViewRow elegida = null;
+            dg.CambioFilaSeleccionada += r => elegida = r;
+
+            dg.SeleccionarFila(1);
+            Assert.Equal(1, elegida.Index);
+            Assert.True(dg.Rows[1].Selected);
+            Assert.False(dg.Rows[0].Selected);
+        }
+
+        [Fact]
         public void ValidarPage_Envia_Y_Verifica_El_Codigo()
         {
             SignIn("cliente@demo.local", "cliente123");

@@ -63,4 +63,23 @@ Public Class CAETests
         Assert.Contains("<service>wsfe</service>", Text.Encoding.UTF8.GetString(Convert.FromBase64String(cae.StrTokenAut)))
     End Sub
 
+    ' The poultry settlement keeps its request as XML: the access block and the request are written
+    ' together as one Object array.
+    <Fact>
+    Public Sub SerializaElAccesoYLaSolicitudAvicolaJuntos()
+        Dim xml = CAE.ReturnSerializedObject(New WSLSP.Auth With {.token = "TOKEN-LSP", .sign = "FIRMA-LSP", .cuit = 20111111112},
+                                             New WSLSP.GenerarLiquidacionAvicolaSolicitud With {.codOperacion = 7})
+        Assert.Contains("TOKEN-LSP", xml)
+        Assert.Contains("FIRMA-LSP", xml)
+    End Sub
+
+    ' The same pair through the C# class that the program's business helpers use.
+    <Fact>
+    Public Sub SerializaElAccesoYLaSolicitudAvicolaJuntosEnBEComprobantes()
+        Dim xml = BE_Comprobantes.Cae.ReturnSerializedObject(New Global.WSLSP.Auth With {.token = "TOKEN-LSP", .sign = "FIRMA-LSP", .cuit = 20111111112},
+                                                             New Global.WSLSP.GenerarLiquidacionAvicolaSolicitud With {.codOperacion = 7})
+        Assert.Contains("TOKEN-LSP", xml)
+        Assert.Contains("FIRMA-LSP", xml)
+    End Sub
+
 End Class

@@ -37,5 +37,42 @@ namespace Comunes.Tests
             Assert.Equal("", FuncionesComunes.Mid("0001", 5, 8));
             Assert.Equal("a, b", FuncionesComunes.Left("a, b, ", FuncionesComunes.Len("a, b, ") - 2));
         }
+
+        /// <summary>Cheques and invoices write the amount in words, with its two cents digits.</summary>
+        [Fact]
+        public void ImporteEnLetras_EscribeElImporteYSusCentavos()
+        {
+            Assert.Equal("doscientos cincuenta con 75/100.-", FuncionesComunes.ImporteEnLetras(250.75));
+        }
+
+        /// <summary>A key of a "key=value;key=value" setting gives its own value, wherever it stands.</summary>
+        [Fact]
+        public void ExtractTexto_DevuelveElValorDeLaClave()
+        {
+            string config = "tipo=2;label=Cantidad";
+            Assert.Equal("Cantidad", FuncionesComunes.ExtractTexto(ref config, "label", "Numero 1"));
+        }
+
+        /// <summary>A data set saved to a file comes back with its column types.</summary>
+        [Fact]
+        public void GrabarDataSet_ConservaLosTiposAlLeer()
+        {
+            string ruta = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") + ".json");
+            var ds = new System.Data.DataSet("Exportaciones");
+            var dt = ds.Tables.Add("EXPORTACIONES");
+            dt.Columns.Add("NUMERO", typeof(int));
+            dt.Rows.Add(7);
+            try
+            {
+                FuncionesComunes.GrabarDataSet(ruta, ds);
+                var leido = FuncionesComunes.ObtenerDataSet(ruta);
+                Assert.Equal(typeof(int), leido.Tables["EXPORTACIONES"].Columns["NUMERO"].DataType);
+                Assert.Equal(7, leido.Tables["EXPORTACIONES"].Rows[0]["NUMERO"]);
+            }
+            finally
+            {
+                System.IO.File.Delete(ruta);
+            }
+        }
     }
 }

@@ -97,6 +97,26 @@ namespace B2B.Tests
         }
 
         [Fact]
+        public void Saldos_Exporta_A_Texto_Un_Numero_Guardado_Como_Texto_Con_Su_Formato()
+        {
+            // The demo has no export rows, so the text export of the Saldos panel is run on its own rows:
+            // a text column holding 125, placed in columns 1-7 with "s|{0:0.00}" (two decimals, point removed).
+            var valores = new System.Data.DataTable();
+            valores.Columns.Add("IMPORTE", typeof(string));
+            valores.Rows.Add("125");
+            var salidas = new System.Data.DataTable();
+            foreach (var columna in new[] { "CAMPO", "DESDE", "HASTA", "FORMAT" })
+                salidas.Columns.Add(columna, typeof(string));
+            salidas.Rows.Add("IMPORTE", "1", "7", "s|{0:0.00}");
+
+            var panel = (B2B.Panels.ConsultaSaldosPanel)System.Runtime.CompilerServices.RuntimeHelpers.GetUninitializedObject(typeof(B2B.Panels.ConsultaSaldosPanel));
+            panel.archivos = new List<string>();
+            var getTxt = typeof(B2B.Panels.ConsultaSaldosPanel).GetMethod("GetTxt", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance);
+            Assert.True((bool)getTxt.Invoke(panel, new object[] { "", "saldos.txt", valores, salidas, new[] { "IMPORTE" } }));
+            Assert.Equal("0012500", panel.archivos.Single().TrimEnd('\r', '\n'));
+        }
+
+        [Fact]
         public void Filtros_Con_Una_Fecha_Vacia_Conservan_Los_Demas_Valores()
         {
             var dp = new BaseControls.DataFlowPanel();

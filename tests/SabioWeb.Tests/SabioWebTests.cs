@@ -53,6 +53,26 @@ namespace SabioWeb.Tests
         }
 
         [Fact]
+        public async Task ActualizarUnaEmpresa_LaDejaBajoSuMismoAlias()
+        {
+            var ajustes = new Ajustes();
+            var pagina = new SabioWeb.Components.Pages.Admin.Empresas();
+            var tipo = pagina.GetType();
+            const System.Reflection.BindingFlags privado = System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance;
+            tipo.GetProperty("AppSettingsService", privado).SetValue(pagina, ajustes);
+            await (Task)tipo.GetMethod("OnInitializedAsync", privado).Invoke(pagina, null);
+
+            // The admin edits the demo company's card (its alias "demo" differs from its name) and clicks Actualizar.
+            var demo = ajustes.GetAppSettings().Settings.Empresas["demo"];
+            demo.Server = "localhost";
+            tipo.GetMethod("UpdateEmpresa", privado).Invoke(pagina, new object[] { "demo", demo });
+
+            var empresas = ajustes.GetAppSettings().Settings.Empresas;
+            Assert.Equal(new[] { "demo" }, empresas.Keys);
+            Assert.Equal("localhost", empresas["demo"].Server);
+        }
+
+        [Fact]
         public async Task UnServicio_SeProgramaArrancaYSeDetiene()
         {
             var planificador = new JobSchedulerService(new StdSchedulerFactory(), NullLogger<JobSchedulerService>.Instance);

@@ -89,6 +89,57 @@ namespace SylaVel.Tests
         }
 
         [Fact]
+        public void Cuenta_GetUpdate_ConNombreDelLargoDeLaColumna_Graba()
+        {
+            using (Entorno en = NuevoEntorno())
+            {
+                en.Conectar();
+                int numint = 900000 + (int)(DateTime.Now.Ticks % 90000);
+                string err = "";
+                Assert.True(new CUENTAS(en) { NUMINT_ = numint, TIPO_ = 1, NUMERO_ = numint, NOMBRE_ = "Corto", HABILI_ = true }.Agregar(false, ref err), err);
+                try
+                {
+                    string nombre = new string('N', 100);
+                    CUENTAS cta = new CUENTAS(en) { NUMINT_ = numint, NOMBRE_ = nombre };
+                    // The import job hands GetUpdate its dictionary of SQL functions, empty here.
+                    cta.FuncSQLImportacion = new System.Collections.Generic.Dictionary<string, string>();
+                    string sql = cta.GetUpdate("", new[] { "NOMBRE_" });
+                    Assert.True(en.DB.Execute(sql, true, ref err), err);
+                    CUENTAS leida = new CUENTAS(en) { NUMINT_ = numint };
+                    Assert.True(leida.Validar());
+                    Assert.Equal(nombre, leida.NOMBRE_);
+                }
+                finally
+                {
+                    new CUENTAS(en) { NUMINT_ = numint }.Eliminar("", false, ref err);
+                }
+            }
+        }
+
+        [Fact]
+        public void Buscador_TerminosSinFiltroFijo_TraeCadaArticuloEnOrden()
+        {
+            using (Entorno en = NuevoEntorno())
+            {
+                en.Conectar();
+                BuscadorHelper bus = new BuscadorHelper(en)
+                {
+                    CampoPK = "CODIGO_",
+                    SQLSelect = "SELECT CODIGO_, DESCRI_ FROM ARTICULOS",
+                    SQLOrden = "ORDER BY CODIGO_",
+                    Campos_ = new System.Collections.Generic.List<DataColumn>
+                    {
+                        new DataColumn("CODIGO_", typeof(string)),
+                        new DataColumn("DESCRI_", typeof(string))
+                    }
+                };
+                DataTable dt = bus.RetrieveData("ART002,ART001");
+                Assert.NotNull(dt);
+                Assert.Equal(new[] { "ART001", "ART002" }, dt.Rows.Cast<DataRow>().Select(r => r["CODIGO_"].ToString()).ToArray());
+            }
+        }
+
+        [Fact]
         public void SetUser_ConLaClaveDelSeed_DaUsuarioYEmpresa()
         {
             using (Entorno en = NuevoEntorno())

@@ -43,6 +43,7 @@ namespace SabioAPI.Services
 
                 if (r.Errors != null)
                 {
+                    r.Success = false;
                     return r;
                 }
 

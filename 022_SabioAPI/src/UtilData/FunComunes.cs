@@ -86,12 +86,10 @@ namespace SabioAPI.UtilData
                 // an internal login.
                 if (!usuario.Contains('@')) // Procesar logueo interno
                 {
-                    // An empty USUARIO table is reported as a validation failure instead of
+                    // A login with no USUARIO row is reported as a validation failure instead of
                     // attempting the lookup.
-                    if (_context.USUARIOs.Any())
+                    if (_context.USUARIOs.Any(x => x.LOGIN == usuario))
                     {
-                        // If no row matches the login, FirstOrDefault returns null and reading
-                        // NUMERO throws, which this method does not catch.
                         _entorno.Usuario.NUMERO_ = _context.USUARIOs.FirstOrDefault(x => x.LOGIN == usuario).NUMERO;
                     }
                     else
@@ -109,7 +107,17 @@ namespace SabioAPI.UtilData
                 {
                     CUENTA cliente = _context.CUENTAs.FirstOrDefault(x => x.MAIL == usuario);
                     // The cloud password is taken from the CUENTA row; a mail with no matching
-                    // account leaves cliente null and PASSWD throws.
+                    // account is reported as a validation failure.
+                    if (cliente == null)
+                    {
+                        result.State = "Error";
+                        result.Code = StatusCodes.Status500InternalServerError;
+                        result.Type = "https://httpstatuses.com/500";
+                        result.Detail = "No se encontro la cuenta.";
+                        result.Errors.Add(new ErrorModel { Code = StatusCodes.Status500InternalServerError, Detail = "No se encontro la cuenta. No se pudo reestablecer la conexion." });
+                        Serilog.Log.Error("No se encontro la cuenta.");
+                        return result;
+                    }
                     _entorno.SetCliente(usuario, cliente.PASSWD, false);
                 }
                 // These are static, process-wide values, so they reflect the most recent

@@ -111,5 +111,22 @@ namespace DorvaBex.Tests
             Assert.Equal(HttpStatusCode.OK, r.StatusCode);
             Assert.Contains("ART002", await r.Content.ReadAsStringAsync());
         }
+
+        [Fact]
+        public async Task Pedidos_de_un_usuario_dado_de_baja_con_su_token_dan_error()
+        {
+            // A user logs in, is then removed from USUARIOS, and lists the order headers with the token he still holds.
+            api.Sql("delete from USUARIOS where NUMERO_ = @p0", 9902);
+            api.Sql("insert into USUARIOS (NUMERO_, LOGIN_, NOMBRE_, CLAVE_, AREA_, HABILI_, UNINEG_, ESROOT_, DEPOSI_, PTOVTA_, ACTIVO_) select @p0, 'PRUEBA023', 'Prueba', CLAVE_, AREA_, HABILI_, UNINEG_, ESROOT_, DEPOSI_, PTOVTA_, ACTIVO_ from USUARIOS where NUMERO_ = 1", 9902);
+            var login = await (await api.Http.PostAsJsonAsync("/cuenta/login", new { NOMBRE = "PRUEBA023", CLAVE = "admin123", ALIAS = "demo" })).Content.ReadFromJsonAsync<JsonElement>();
+            api.Sql("delete from USUARIOS where NUMERO_ = @p0", 9902);
+
+            var pedido = new HttpRequestMessage(HttpMethod.Get, "/pedido/cabeceras");
+            pedido.Headers.Authorization = new AuthenticationHeaderValue("Bearer", login.GetProperty("Token").GetString());
+            var r = await api.Http.SendAsync(pedido);
+
+            Assert.Equal(HttpStatusCode.BadRequest, r.StatusCode);
+            Assert.Contains("No se encontro el usuario", await r.Content.ReadAsStringAsync());
+        }
     }
 }

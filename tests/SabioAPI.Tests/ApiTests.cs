@@ -104,6 +104,18 @@ namespace SabioAPI.Tests
         }
 
         [Fact]
+        public async Task Modificar_una_cuenta_guarda_zona_localidad_actividad_e_iva()
+        {
+            api.Sql("delete from CUENTAS where NUMINT_ = @p0", 990001);
+            api.Sql("insert into CUENTAS (NUMINT_, TIPO_, NUMERO_, NOMBRE_, ZONA_, LOCALI_, ACTIVI_, REGIVA_, HABILI_, MONEDA_) values (@p0, 1, @p0, 'PRUEBA', 1, 1, 1, 1, TRUE, 1)", 990001);
+            var r = await api.Enviar(HttpMethod.Put, "/cuenta/put", new { NUMINT = 990001, NOM_TIPO = "Cliente", TIPO = 1, NOMBRE = "PRUEBA", ZONA = "3", LOCALI = "12", ACTIVI = "4", REGIVA = "5" });
+            object guardado = api.Sql("select ZONA_ || '-' || LOCALI_ || '-' || ACTIVI_ || '-' || REGIVA_ from CUENTAS where NUMINT_ = @p0", 990001);
+            api.Sql("delete from CUENTAS where NUMINT_ = @p0", 990001);
+            Assert.Equal(HttpStatusCode.OK, r.StatusCode);
+            Assert.Equal("3-12-4-5", guardado);
+        }
+
+        [Fact]
         public async Task Configuracion_de_codigos_de_barra()
         {
             api.Sql("delete from CONFIGS_CODIGOSBARRA where NUMERO_ = @p0", 990001);

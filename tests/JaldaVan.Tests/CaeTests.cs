@@ -37,5 +37,33 @@ namespace JaldaVan.Tests
             Assert.StartsWith("EXITO", campos[5]);
             Assert.True(File.Exists(Path.Combine(entrada, "LOTEIMPORTADO.txt")));
         }
+
+        /// <summary>
+        /// File mode with a voucher without VAT after one with VAT: the second is sent without the
+        /// first one's VAT lines, so the stand-in grants it a CAE too.
+        /// </summary>
+        [Fact]
+        public void ModoArchivosNoArrastraElIvaAlComprobanteSiguiente()
+        {
+            string d = Lugar.Temporal(), entrada = Path.Combine(d, "in") + "/", salida = Path.Combine(d, "out") + "/";
+            Directory.CreateDirectory(entrada);
+            Directory.CreateDirectory(salida);
+            int ptoVta = new Random().Next(1000, 9999);
+            string hoy = DateTime.Today.ToString("yyyyMMdd");
+            File.WriteAllText(Path.Combine(entrada, "LOTEERROR.txt"),
+                "1;" + ptoVta + ";1;" + hoy + ";1;;;;80;20111111112;0;5;100;21;0;0;0\n" +
+                "1;" + ptoVta + ";2;" + hoy + ";1;;;;80;20111111112;100;0;0;0;0;0;0\n");
+            ServiciosBW.ArchLogCAE = Path.Combine(d, "CAE.txt");
+            string ajustes = Lugar.Ajustes(d, "CAE", "BASE", "ARCHIVOS",
+                "CAE_VERSION", "http://127.0.0.1:8180/ws/services/LoginCms", "CAE_CRT", "wsfe",
+                "CAE_KEY", Path.Combine(Lugar.Raiz, "stubs/AfipServer/certs/client.pfx"),
+                "CAE_SIGNER", "http://127.0.0.1:8180/wsfev1/service.asmx", "CAE_SIGNER_TARGET", "20111111112",
+                "CAE_AUTHER", entrada, "CAE_CERTFILE", salida);
+
+            new ServiciosBW().DoCAE(ajustes, "CAE");
+
+            string segunda = File.ReadAllLines(Path.Combine(salida, "LOTEEXITO.txt")).First(l => l.StartsWith("1;" + ptoVta + ";2;"));
+            Assert.StartsWith("EXITO", segunda.Split(';')[5]);
+        }
     }
 }

@@ -14,23 +14,11 @@ namespace JaldaVan.Tests
         [Fact]
         public void ModoArchivosPideYGuardaElCae()
         {
-            string d = Lugar.Temporal(), entrada = Path.Combine(d, "in") + "/", salida = Path.Combine(d, "out") + "/";
-            Directory.CreateDirectory(entrada);
-            Directory.CreateDirectory(salida);
             int ptoVta = new Random().Next(1000, 9999);
             // tipo;ptovta;numero;fecha;concepto;vto;desde;hasta;tipodoc;nrodoc;nogravado;iva;base;importe;iva;base;importe
-            File.WriteAllText(Path.Combine(entrada, "LOTEERROR.txt"), "1;" + ptoVta + ";1;" + DateTime.Today.ToString("yyyyMMdd") + ";1;;;;80;20111111112;0;5;100;21;0;0;0\n");
-            ServiciosBW.ArchLogCAE = Path.Combine(d, "CAE.txt");
-            string ajustes = Lugar.Ajustes(d, "CAE", "BASE", "ARCHIVOS",
-                "CAE_VERSION", "http://127.0.0.1:8180/ws/services/LoginCms", "CAE_CRT", "wsfe",
-                "CAE_KEY", Path.Combine(Lugar.Raiz, "stubs/AfipServer/certs/client.pfx"),
-                "CAE_SIGNER", "http://127.0.0.1:8180/wsfev1/service.asmx", "CAE_SIGNER_TARGET", "20111111112",
-                "CAE_AUTHER", entrada, "CAE_CERTFILE", salida);
+            string[] exito = PedirCaes("1;" + ptoVta + ";1;" + DateTime.Today.ToString("yyyyMMdd") + ";1;;;;80;20111111112;0;5;100;21;0;0;0\n", out string entrada);
 
-            new ServiciosBW().DoCAE(ajustes, "CAE");
-
-            string linea = File.ReadAllLines(Path.Combine(salida, "LOTEEXITO.txt")).First();
-            string[] campos = linea.Split(';');
+            string[] campos = exito.First().Split(';');
             Assert.Equal("1", campos[0]);
             Assert.Equal(ptoVta.ToString(), campos[1]);
             Assert.Matches("^[0-9]{14}$", campos[3]);
@@ -45,14 +33,27 @@ namespace JaldaVan.Tests
         [Fact]
         public void ModoArchivosNoArrastraElIvaAlComprobanteSiguiente()
         {
-            string d = Lugar.Temporal(), entrada = Path.Combine(d, "in") + "/", salida = Path.Combine(d, "out") + "/";
-            Directory.CreateDirectory(entrada);
-            Directory.CreateDirectory(salida);
             int ptoVta = new Random().Next(1000, 9999);
             string hoy = DateTime.Today.ToString("yyyyMMdd");
-            File.WriteAllText(Path.Combine(entrada, "LOTEERROR.txt"),
+            string[] exito = PedirCaes(
                 "1;" + ptoVta + ";1;" + hoy + ";1;;;;80;20111111112;0;5;100;21;0;0;0\n" +
-                "1;" + ptoVta + ";2;" + hoy + ";1;;;;80;20111111112;100;0;0;0;0;0;0\n");
+                "1;" + ptoVta + ";2;" + hoy + ";1;;;;80;20111111112;100;0;0;0;0;0;0\n", out _);
+
+            string segunda = exito.First(l => l.StartsWith("1;" + ptoVta + ";2;"));
+            Assert.StartsWith("EXITO", segunda.Split(';')[5]);
+        }
+
+        /// <summary>
+        /// Writes the lines as a new folder's LOTEERROR.txt, runs DoCAE's file mode on it against
+        /// the AFIP stand-in and returns the lines of LOTEEXITO.txt; entrada is the input folder.
+        /// </summary>
+        static string[] PedirCaes(string lineas, out string entrada)
+        {
+            string d = Lugar.Temporal(), salida = Path.Combine(d, "out") + "/";
+            entrada = Path.Combine(d, "in") + "/";
+            Directory.CreateDirectory(entrada);
+            Directory.CreateDirectory(salida);
+            File.WriteAllText(Path.Combine(entrada, "LOTEERROR.txt"), lineas);
             ServiciosBW.ArchLogCAE = Path.Combine(d, "CAE.txt");
             string ajustes = Lugar.Ajustes(d, "CAE", "BASE", "ARCHIVOS",
                 "CAE_VERSION", "http://127.0.0.1:8180/ws/services/LoginCms", "CAE_CRT", "wsfe",
@@ -62,8 +63,7 @@ namespace JaldaVan.Tests
 
             new ServiciosBW().DoCAE(ajustes, "CAE");
 
-            string segunda = File.ReadAllLines(Path.Combine(salida, "LOTEEXITO.txt")).First(l => l.StartsWith("1;" + ptoVta + ";2;"));
-            Assert.StartsWith("EXITO", segunda.Split(';')[5]);
+            return File.ReadAllLines(Path.Combine(salida, "LOTEEXITO.txt"));
         }
     }
 }

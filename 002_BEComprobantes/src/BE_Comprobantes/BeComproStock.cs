@@ -757,9 +757,7 @@ namespace BE_Comprobantes
         {
             try
             {
-                if (!DtDetalles().Columns.Contains("CODIGO_")) DtDetalles().Columns.Add("CODIGO_", typeof(string));
-                if (!DtDetalles().Columns.Contains("NUMERO_")) DtDetalles().Columns.Add("NUMERO_", typeof(int));
-                DataRow row = DtDetalles().NewRow();
+                DataRow row = NuevaFilaDeDetalle();
                 row["CODIGO_"] = productId;
                 bool ret = false;
                 if (SetArticulo(row))
@@ -813,11 +811,21 @@ namespace BE_Comprobantes
             return agregoOk;
         }
 
+        /// <summary>
+        /// A new detail row for AddArt and AddArtFromAPI, which fill CODIGO_ and NUMERO_: neither
+        /// layout that DtDetalles loads has those columns, so they are added first.
+        /// </summary>
+        private DataRow NuevaFilaDeDetalle()
+        {
+            DataTable dt = DtDetalles();
+            if (!dt.Columns.Contains("CODIGO_")) dt.Columns.Add("CODIGO_", typeof(string));
+            if (!dt.Columns.Contains("NUMERO_")) dt.Columns.Add("NUMERO_", typeof(int));
+            return dt.NewRow();
+        }
+
         public void AddArt(string articu, string descri, decimal cantid, int numero, int ctrcom, int nroser, int conser, string serial, int ubicar)
         {
-            if (!DtDetalles().Columns.Contains("CODIGO_")) DtDetalles().Columns.Add("CODIGO_", typeof(string));
-            if (!DtDetalles().Columns.Contains("NUMERO_")) DtDetalles().Columns.Add("NUMERO_", typeof(int));
-            DataRow row = DtDetalles().NewRow();
+            DataRow row = NuevaFilaDeDetalle();
             row["CODIGO_"] = articu;
             row["DESCRI_"] = descri;
             row["CANTID_"] = cantid;

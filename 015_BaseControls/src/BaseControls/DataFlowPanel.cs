@@ -859,10 +859,7 @@ namespace BaseControls
                     }
                     else if (d.Valor != null && d.Valor.IsNumeric())
                     {
-                        if (d.Valor != null)
-                        {
-                            cp.Add(d.Nombre, d.Valor);
-                        }
+                        cp.Add(d.Nombre, d.Valor);
                     }
                     else if (!string.IsNullOrEmpty(d.Valor?.ToString()))
                     {

@@ -1221,6 +1221,7 @@ namespace UtilData.SQL
         #region "Backup y Restore"
         private FbBackup _FbBack;
         private FbRestore _FbRest;
+        private volatile bool BackupCorrecto;
 
         private FbBackup FbBack
         {
@@ -1430,13 +1431,14 @@ namespace UtilData.SQL
             // Configurar Backup
             var Fb = new FbBackupFile(BkpFile);
             // Runs a backup and then a restore from the same file, blocking the caller until both
-            // threads finish. DoBackup reports failures only through the event, so the drop and
-            // restore below run either way.
+            // threads finish. DoBackup reports failures only through the event; when the backup
+            // does not complete, the drop and restore below are skipped.
             FbBack = new FbBackup() { ConnectionString = strBkp };
             FbBack.BackupFiles.Add(Fb);
             FbBack.Verbose = true;
 
             var t = new Thread(DoBackup);
+            BackupCorrecto = false;
             BackupServiceOutput?.Invoke(StringTable.TXT225() + FuncionesComunes.Now().ToLongTimeString());
             t.Start();
             // Polls every 2 seconds. CancelarHilo is only acted on while the thread is in the
@@ -1455,6 +1457,11 @@ namespace UtilData.SQL
             BackupServiceOutput?.Invoke(StringTable.TXT204() + FuncionesComunes.Now().ToLongTimeString());
             t = null;
             FbBack = null;
+
+            if (!BackupCorrecto)
+            {
+                return;
+            }
 
             // Borrar database destino (o generar error si no se debe borrar y la base ya existe
             if (!NoBorrar)
@@ -1516,6 +1523,7 @@ namespace UtilData.SQL
                 LastErrorBackupOutput = StringTable.TXT168();
                 LastBackupOutput = StringTable.TXT168();
                 FbBack.Execute();
+                BackupCorrecto = true;
             }
             catch (Exception ex)
             {

@@ -260,7 +260,7 @@ namespace UtilData.SQL
             try
             {
                 var connection = _dbContext.Database.GetDbConnection();
-                return connection.QueryFirstOrDefault<int?>(str, _parameters) ?? 0;
+                return connection.QueryFirstOrDefault<int?>(str, _parameters, _transaction?.GetDbTransaction()) ?? 0;
             }
             catch (Exception ex)
             {
@@ -273,7 +273,7 @@ namespace UtilData.SQL
 
         public int GetNumber(string str, bool NoParar, ref string strErr)
         {
-            try { return GetNumber(str); }
+            try { return _dbContext.Database.GetDbConnection().QueryFirstOrDefault<int?>(str, _parameters, _transaction?.GetDbTransaction()) ?? 0; }
             catch (Exception e) { strErr = e.Message; return 0; }
         }
 
@@ -282,7 +282,7 @@ namespace UtilData.SQL
             try
             {
                 var connection = _dbContext.Database.GetDbConnection();
-                return connection.QueryFirstOrDefault<decimal?>(str, _parameters) ?? 0m;
+                return connection.QueryFirstOrDefault<decimal?>(str, _parameters, _transaction?.GetDbTransaction()) ?? 0m;
             }
             catch (Exception ex)
             {
@@ -295,7 +295,7 @@ namespace UtilData.SQL
 
         public decimal GetDecimal(string str, bool NoParar, ref string strErr)
         {
-            try { return GetDecimal(str); }
+            try { return _dbContext.Database.GetDbConnection().QueryFirstOrDefault<decimal?>(str, _parameters, _transaction?.GetDbTransaction()) ?? 0m; }
             catch (Exception e) { strErr = e.Message; return 0m; }
         }
 
@@ -304,7 +304,7 @@ namespace UtilData.SQL
             try
             {
                 var connection = _dbContext.Database.GetDbConnection();
-                return connection.QueryFirstOrDefault<string>(str, _parameters) ?? "";
+                return connection.QueryFirstOrDefault<string>(str, _parameters, _transaction?.GetDbTransaction()) ?? "";
             }
             catch (Exception ex)
             {
@@ -317,7 +317,7 @@ namespace UtilData.SQL
 
         public string GetString(string str, bool NoParar, ref string strErr)
         {
-            try { return GetString(str); }
+            try { return _dbContext.Database.GetDbConnection().QueryFirstOrDefault<string>(str, _parameters, _transaction?.GetDbTransaction()) ?? ""; }
             catch (Exception e) { strErr = e.Message; return ""; }
         }
 
@@ -327,7 +327,7 @@ namespace UtilData.SQL
             {
                 var connection = _dbContext.Database.GetDbConnection();
                 // NULL, no row or an error returns the local clock time, not a server value.
-                return connection.QueryFirstOrDefault<DateTime?>(str, _parameters) ?? DateTime.Now;
+                return connection.QueryFirstOrDefault<DateTime?>(str, _parameters, _transaction?.GetDbTransaction()) ?? DateTime.Now;
             }
             catch (Exception ex)
             {
@@ -340,7 +340,7 @@ namespace UtilData.SQL
 
         public DateTime GetDate(string str, bool NoParar, ref string strErr)
         {
-            try { return GetDate(str); }
+            try { return _dbContext.Database.GetDbConnection().QueryFirstOrDefault<DateTime?>(str, _parameters, _transaction?.GetDbTransaction()) ?? DateTime.Now; }
             catch (Exception e) { strErr = e.Message; return DateTime.Now; }
         }
 
@@ -350,7 +350,7 @@ namespace UtilData.SQL
             {
                 var connection = _dbContext.Database.GetDbConnection();
                 // Returns null both when there is no row and when the query fails.
-                return connection.QueryFirstOrDefault<byte[]>(str, _parameters);
+                return connection.QueryFirstOrDefault<byte[]>(str, _parameters, _transaction?.GetDbTransaction());
             }
             catch (Exception ex)
             {
@@ -364,7 +364,7 @@ namespace UtilData.SQL
             try
             {
                 var conn = _dbContext.Database.GetDbConnection();
-                return await conn.QueryFirstOrDefaultAsync<byte[]>(str, _parameters);
+                return await conn.QueryFirstOrDefaultAsync<byte[]>(str, _parameters, _transaction?.GetDbTransaction());
             }
             catch (Exception ex)
             {
@@ -387,7 +387,7 @@ namespace UtilData.SQL
             try
             {
                 var connection = _dbContext.Database.GetDbConnection();
-                using (var reader = connection.ExecuteReader(str, _parameters))
+                using (var reader = connection.ExecuteReader(str, _parameters, _transaction?.GetDbTransaction()))
                 {
                     dt.Load(reader);
                 }
@@ -418,7 +418,7 @@ namespace UtilData.SQL
                     dt.Clear();
                 }
                 var connection = _dbContext.Database.GetDbConnection();
-                using (var reader = connection.ExecuteReader(str, _parameters))
+                using (var reader = connection.ExecuteReader(str, _parameters, _transaction?.GetDbTransaction()))
                 {
                     dt.Load(reader);
                 }
@@ -432,7 +432,11 @@ namespace UtilData.SQL
         public void Query(string str, DataTable dt, bool NoParar) => Query(str, dt);
         public void Query(string str, DataTable dt, bool NoParar, ref string strErr)
         {
-            try { Query(str, dt); }
+            try
+            {
+                if (dt == null) dt = new DataTable(); else dt.Clear();
+                using (var reader = _dbContext.Database.GetDbConnection().ExecuteReader(str, _parameters, _transaction?.GetDbTransaction())) { dt.Load(reader); }
+            }
             catch (Exception e) { strErr = e.Message; dt = null; }
         }
 
@@ -441,7 +445,7 @@ namespace UtilData.SQL
             try
             {
                 var connection = _dbContext.Database.GetDbConnection();
-                connection.Execute(str, _parameters);
+                connection.Execute(str, _parameters, _transaction?.GetDbTransaction());
                 return true;
             }
             catch (Exception ex)
@@ -456,7 +460,7 @@ namespace UtilData.SQL
         public bool ExecuteDMLNonQuery(string str) => Execute(str);
         public bool Execute(string str, bool NoParar, ref string strErr)
         {
-            try { return Execute(str); }
+            try { _dbContext.Database.GetDbConnection().Execute(str, _parameters, _transaction?.GetDbTransaction()); return true; }
             catch (Exception e) { strErr = e.Message; return false; }
         }
         public async Task<string> ExecuteAsync(string str)
@@ -464,7 +468,7 @@ namespace UtilData.SQL
             try
             {
                 var conn = _dbContext.Database.GetDbConnection();
-                await conn.ExecuteAsync(str, _parameters);
+                await conn.ExecuteAsync(str, _parameters, _transaction?.GetDbTransaction());
                 // Callers compare the result with "OK"; any other text is the exception message.
                 return "OK";
             }
@@ -479,7 +483,7 @@ namespace UtilData.SQL
             try
             {
                 var connection = _dbContext.Database.GetDbConnection();
-                return connection.ExecuteScalar(str, _parameters);
+                return connection.ExecuteScalar(str, _parameters, _transaction?.GetDbTransaction());
             }
             catch (Exception ex)
             {
@@ -490,7 +494,7 @@ namespace UtilData.SQL
         public object ExecuteScalar(string str, bool NoParar) => ExecuteScalar(str);
         public object ExecuteScalar(string str, bool NoParar, ref string strErr)
         {
-            try { return ExecuteScalar(str); }
+            try { return _dbContext.Database.GetDbConnection().ExecuteScalar(str, _parameters, _transaction?.GetDbTransaction()); }
             catch (Exception e) { strErr = e.Message; return null; }
         }
 
@@ -499,7 +503,7 @@ namespace UtilData.SQL
             try
             {
                 var conn = _dbContext.Database.GetDbConnection();
-                return await conn.ExecuteScalarAsync(str, _parameters);
+                return await conn.ExecuteScalarAsync(str, _parameters, _transaction?.GetDbTransaction());
             }
             catch (Exception ex)
             {
@@ -515,7 +519,7 @@ namespace UtilData.SQL
                 var connection = _dbContext.Database.GetDbConnection();
                 // Returns rows affected. A failure also returns 0, with the message in strErr,
                 // which matches a statement that touched nothing.
-                return connection.Execute(str, _parameters);
+                return connection.Execute(str, _parameters, _transaction?.GetDbTransaction());
             }
             catch (Exception e)
             {
@@ -578,10 +582,10 @@ namespace UtilData.SQL
                     return DateTime.Now.Date;
                 }
 
-                string query = "SELECT CAST(CURRENT_TIMESTAMP AS DATETIME) FROM RDB$DATABASE";
+                string query = "SELECT CAST(CURRENT_TIMESTAMP AS TIMESTAMP) FROM RDB$DATABASE";
 
                 DbConnection conn = _dbContext.Database.GetDbConnection();
-                DateTime nowEnServidor = conn.QueryFirstOrDefault<DateTime>(query);
+                DateTime nowEnServidor = conn.QueryFirstOrDefault<DateTime>(query, null, _transaction?.GetDbTransaction());
                 return nowEnServidor;
             }
             catch (Exception ex)
@@ -609,7 +613,7 @@ namespace UtilData.SQL
                     // The value is tried as a TimeSpan first, then through a LocalTime property of
                     // type TimeSpan, then as parsed text. If all three fail it logs the runtime
                     // type and returns the local time of day.
-                    object value = dt.Rows[0]["TIME"]; // <- acá llega el valor crudo de Firebird
+                    object value = dt.Rows[0][0]; // <- acá llega el valor crudo de Firebird
 
                     // 🔹 Caso 1: ya es TimeSpan
                     if (value is TimeSpan ts)
@@ -647,7 +651,7 @@ namespace UtilData.SQL
             // The name and increment go into the SQL text as they are, so Gen must be an existing
             // generator. GEN_ID with i = 0 returns the current value without changing it. A failed
             // call returns 0, the same as a generator whose value is 0.
-            return GetNumber($"SELECT (GEN_ID({Gen}, {i}))");
+            return GetNumber($"SELECT (GEN_ID({Gen}, {i})) FROM RDB$DATABASE");
         }
         /// <summary>
         /// Devuelve el siguiente valor ascendente de un campo de una tabla
@@ -723,7 +727,7 @@ namespace UtilData.SQL
             try
             {
                 var connection = _dbContext.Database.GetDbConnection();
-                return connection.ExecuteReader(sQuery, _parameters);
+                return connection.ExecuteReader(sQuery, _parameters, _transaction?.GetDbTransaction());
             }
             catch
             {

@@ -568,8 +568,9 @@ namespace UtilData.SQL
 
             query = Regex.Replace(query, datePattern, match =>
             {
-                // Same rule as the quote pass, except that the trimmed text is wrapped in single
-                // quotes, so it reaches PostgreSQL as a string literal rather than an identifier.
+                // Same "@" rule as the quote pass. Other text is already captured inside the quotes,
+                // so it is kept whole and wrapped in single quotes, reaching PostgreSQL as a string
+                // literal rather than an identifier.
                 string by = match.Groups[1].Value;
                 if (by.StartsWith("@"))
                 {
@@ -577,7 +578,7 @@ namespace UtilData.SQL
                 }
                 else
                 {
-                    return "'" + by.Substring(1, by.Length - 2) + "'";
+                    return "'" + by + "'";
                 }
             }, RegexOptions.IgnoreCase);
 
@@ -606,6 +607,7 @@ namespace UtilData.SQL
             }
             catch (Exception e)
             {
+                strErr = e.Message;
                 if (e.Message.Contains("Unable to connect ") | e.GetType().ToString().Contains("TimeoutException"))
                 {
                     RaiseConexionException();
@@ -647,7 +649,7 @@ namespace UtilData.SQL
             try
             {
                 // A table passed in loses its rows but keeps its columns. On any error other than
-                // a lost connection, it stays empty and strErr is left untouched.
+                // a lost connection, it stays empty and strErr receives the error message.
                 if (dt == null)
                 {
                     dt = new DataTable();
@@ -668,6 +670,7 @@ namespace UtilData.SQL
             }
             catch (Exception e)
             {
+                strErr = e.Message;
                 if (e.Message.Contains("Unable to connect ") | e.GetType().ToString().Contains("TimeoutException"))
                 {
                     RaiseConexionException();
@@ -994,7 +997,7 @@ namespace UtilData.SQL
         /// <returns></returns>
         public bool CrearGenerador(string Gen)
         {
-            return Execute(@"ALTER SEQUENCE " + Gen);
+            return Execute(@"CREATE SEQUENCE IF NOT EXISTS " + Gen);
         }
         /// <summary>
         /// CDetermina si existe un generador con ese nombre

@@ -63,6 +63,45 @@ namespace UtilDataSQL.Tests
         }
 
         [Fact]
+        public void Firebird_BackupFallido_NoBorraLaBaseDestino()
+        {
+            ISQL db = new SQL();
+            db.ConPool = false;
+            string destino = db.GetConnectionString("127.0.0.1", "/var/lib/firebird/3.0/data/ut_backup_destino.fdb", "SYSDBA", "masterkey", 3050);
+            string origen = db.GetConnectionString("127.0.0.1", "/var/lib/firebird/3.0/data/ut_no_existe.fdb", "SYSDBA", "masterkey", 3050);
+            if (db.ProbarConexion(destino)) db.BorrarBase(destino);
+            db.CrearBase(destino);
+
+            // The source cannot be backed up, so the target must be left as it was.
+            db.BackUp("/tmp/ut_backup_fallido.fbk", origen, destino);
+
+            Assert.True(db.ProbarConexion(destino));
+            db.BorrarBase(destino);
+        }
+
+        [Fact]
+        public void PostgreSQL_CrearGenerador_DentroDeUnaTransaccionCreaLaSecuenciaAunqueYaExista()
+        {
+            ISQL db = AbrirPostgreSQL();
+            db.Execute("DROP SEQUENCE IF EXISTS ut_gen");
+
+            // ExisteGenerador always answers false here, so callers create the generator every time.
+            db.InicioTransaccion();
+            Assert.True(db.CrearGenerador("UT_GEN"));
+            Assert.True(db.CrearGenerador("UT_GEN"));
+            Assert.True(db.SetGenerator("ut_gen", 41));
+            db.FinTransaccion();
+
+            using (IDataReader r = db.GetReader("SELECT nextval('ut_gen')"))
+            {
+                Assert.True(r.Read());
+                Assert.Equal(42L, r.GetInt64(0));
+            }
+            db.Execute("DROP SEQUENCE ut_gen");
+            db.CerrarConexion();
+        }
+
+        [Fact]
         public void PostgreSQL_InsertaConParametrosLeeYDeshaceLaTransaccion()
         {
             ISQL db = AbrirPostgreSQL();

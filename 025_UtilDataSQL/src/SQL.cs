@@ -1513,8 +1513,8 @@ namespace UtilData.SQL
         }
 
         /// <summary>
-        /// The outputs are reset on the worker thread just before Execute. Exceptions are only
-        /// reported through BackupServiceOutput and never reach BackUp.
+        /// The outputs are reset on the worker thread just before Execute. Exceptions are reported
+        /// through BackupServiceOutput; BackupCorrecto tells BackUp whether Execute finished.
         /// </summary>
         private void DoBackup()
         {

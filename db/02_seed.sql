@@ -13,7 +13,7 @@ INSERT INTO GRUPOS (NUMERO_, NOMBRE_) VALUES (2, 'Portal B2B');
 INSERT INTO USUARIOS (NUMERO_, LOGIN_, NOMBRE_, CLAVE_, AREA_, HABILI_, UNINEG_, ESROOT_, DEPOSI_, EMAIL_, PTOVTA_, ACTIVO_) VALUES (1, 'ADMIN', 'Administrador', 'i6AmC5BFsPA=', 0, TRUE, 1, TRUE, 1, 'admin@demo.local', 1, '2024-01-01');
 INSERT INTO USUXGRU (USUARI_, GRUPO_) VALUES (1, 1);
 -- A second root user whose login holds an X: the utilities menu opens its developer tools (class
--- generator, AI chat, tests screen) only for such a user (017 FrmMainSabio.5.vb). Same password as ADMIN.
+-- generator, AI chat, tests screen) only for such a user (017 FrmMainSabio.MenuProcesos.vb). Same password as ADMIN.
 INSERT INTO USUARIOS (NUMERO_, LOGIN_, NOMBRE_, CLAVE_, AREA_, HABILI_, UNINEG_, ESROOT_, DEPOSI_, EMAIL_, PTOVTA_, ACTIVO_) VALUES (2, 'ADMINX', 'Administrador de sistemas', 'i6AmC5BFsPA=', 0, TRUE, 1, TRUE, 1, 'adminx@demo.local', 1, '2024-01-01');
 INSERT INTO USUXGRU (USUARI_, GRUPO_) VALUES (2, 1);
 INSERT INTO VENDEDORES (NUMERO_, NOMBRE_, DESHAB_, USUARI_, MAIL_, PERMISO_, PASSWD_, ACTIVO_) VALUES (1, 'Vendedor Demo', FALSE, 1, 'vendedor@demo.local', 2, 'nKElBpsQ7bF8KWw=', '2024-01-01');

@@ -1,4 +1,4 @@
-// Table and column names that BEStock.9 builds its SqlKata queries with (T: tables, F: columns qualified by their table).
+// Table and column names that BEStock.MarcasRubros builds its SqlKata queries with (T: tables, F: columns qualified by their table).
 namespace BE_Stock
 {
     internal static class T

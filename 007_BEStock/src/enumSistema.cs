@@ -1,4 +1,4 @@
-// The names BEStock.9 imports with "using BE;" and "using static SylaVel.enumSistema;": nothing of either is used, so both stand empty.
+// The names BEStock.MarcasRubros imports with "using BE;" and "using static SylaVel.enumSistema;": nothing of either is used, so both stand empty.
 namespace BE
 {
 }

@@ -1,4 +1,4 @@
-// The namespace BETesoreria.4 imports with "using SylaVel.DataQ;": nothing of it is used, so it stands empty.
+// The namespace BETesoreria.ChequesTerceros imports with "using SylaVel.DataQ;": nothing of it is used, so it stands empty.
 namespace SylaVel.DataQ
 {
 }

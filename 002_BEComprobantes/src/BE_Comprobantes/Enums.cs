@@ -1,7 +1,7 @@
 namespace BE_Comprobantes
 {
     /// <summary>
-    /// Kind of a tax (IMPUESTOS.TIPO_), as the perception rules of BEComproCon.10 read it.
+    /// Kind of a tax (IMPUESTOS.TIPO_), as the perception rules of BEComproCon.Percepciones read it.
     /// </summary>
     public enum ETipoImpuesto : short
     {

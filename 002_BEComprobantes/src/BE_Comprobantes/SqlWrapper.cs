@@ -11,7 +11,7 @@ namespace BE_Comprobantes
     }
 
     /// <summary>
-    /// Kinds of voucher lines and of cash concepts that the print and payment queries of BEComproCon.5 filter by.
+    /// Kinds of voucher lines and of cash concepts that the print and payment queries of BEComproCon.Detalle filter by.
     /// </summary>
     public enum ComprobantesTipo
     {

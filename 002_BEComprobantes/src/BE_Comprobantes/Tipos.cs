@@ -12,7 +12,7 @@ namespace BE_Comprobantes
     }
 
     /// <summary>
-    /// Columns of the current-account lines that BEComproCon.10 names.
+    /// Columns of the current-account lines that BEComproCon.Percepciones names.
     /// </summary>
     internal static class CTACTELIN
     {

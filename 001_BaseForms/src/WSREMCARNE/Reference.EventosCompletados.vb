@@ -1,6 +1,6 @@
 Namespace BaseForms.WSREMCARNE
 
-    ' Completion event arguments and delegate types of RemCarneService's operations that Reference.3 does not hold.
+    ' Completion event arguments and delegate types of RemCarneService's operations that Reference.TiposRetorno does not hold.
     <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.8.4084.0"),  _
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code")>  _

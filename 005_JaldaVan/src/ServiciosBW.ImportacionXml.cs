@@ -1,4 +1,4 @@
-// ServiciosBW.DoImport, moved whole from ServiciosBW.10.cs; it stays out of the build (see JaldaVan.csproj).
+// ServiciosBW.DoImport, moved whole from ServiciosBW.Ftp.cs; it stays out of the build (see JaldaVan.csproj).
 using System;
 using System.Collections.Generic;
 using System.Linq;

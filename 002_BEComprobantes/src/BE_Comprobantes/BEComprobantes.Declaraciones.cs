@@ -3,7 +3,7 @@ namespace BE_Comprobantes
     public partial class BEComprobantes
     {
         /// <summary>
-        /// Importado por BEComproCon.2 con el alias signo.
+        /// Importado por BEComproCon.Carga con el alias signo.
         /// </summary>
         public static class signo
         {

@@ -6,7 +6,7 @@ Imports MainMelvaZa
 Imports Xunit
 
 ''' <summary>
-''' The accounting forms (issue 8) against the seed, each opened as its menu entry opens it
+''' The accounting forms against the seed, each opened as its menu entry opens it
 ''' (AbrirComoElMenu) after a real sign-in. Saving a model entry stops at a hidden
 ''' statement (025 SQL.cs Proximo), so what runs is the ledger and the model entry's line checks.
 ''' </summary>

@@ -6,7 +6,7 @@ Imports MainMelvaZa
 Imports Xunit
 
 ''' <summary>
-''' The import screen (issue 8) against the seed's import definition of articles (db/05_importaciones.sql),
+''' The import screen against the seed's import definition of articles (db/05_importaciones.sql),
 ''' opened as its menu entry IMP01 opens it (AbrirComoElMenu) after a real sign-in.
 ''' Choosing a definition stops at its file layout (006 ARCHIVOSIMP, whose names are hidden), so what
 ''' runs is the list of definitions that the import engine (001 BEImportaciones) reads.

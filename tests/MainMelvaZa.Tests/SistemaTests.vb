@@ -6,7 +6,7 @@ Imports MainMelvaZa
 Imports Xunit
 
 ''' <summary>
-''' The tools of the main window's utilities menu (issue 24) and the staff news form (issue 25). The
+''' The tools of the main window's utilities menu and the staff news form. The
 ''' tools that the menu opens as dialogs are driven from a timer while their dialog runs.
 ''' </summary>
 Partial Public Class PruebasMainSabio

@@ -6,7 +6,7 @@ Imports MainMelvaZa
 Imports Xunit
 
 ''' <summary>
-''' The stock and logistics forms (issue 8) against the seed, each opened as its menu entry opens it
+''' The stock and logistics forms against the seed, each opened as its menu entry opens it
 ''' (AbrirComoElMenu) after a real sign-in. The articles, the stock movements and the transfers stop
 ''' at hidden strings (006 Sistema.Metodos.cs GetUseCase, COMPROBANTES.cs), so what runs is the picking list
 ''' and the drivers' and vehicles' forms.

@@ -6,7 +6,7 @@ Imports MainMelvaZa
 Imports Xunit
 
 ''' <summary>
-''' The sales, point of sale and treasury forms (issue 7) against the seed, each opened as its menu
+''' The sales, point of sale and treasury forms against the seed, each opened as its menu
 ''' entry opens it (AbrirComoElMenu) after a real sign-in. Their vouchers stop at hidden strings (the
 ''' voucher layer's SQL, 006 COMPROBANTES.cs), so what runs is the forms' own start.
 ''' </summary>

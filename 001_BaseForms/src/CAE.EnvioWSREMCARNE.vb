@@ -347,18 +347,18 @@ Partial Public Class CAE
         authRequest.sign = StrSignAut
         Try
             Dim TipificaRechazo As Short = 5   'Rechaza por Demora (se demorala recepción)
-            Dim Estadx As WSREMCARNE.EstadoRecepcionSimpleType
+            Dim estadoRecepcion As WSREMCARNE.EstadoRecepcionSimpleType
             ' For an enum, Nothing is its zero value. An empty or unrecognised NewEstado sends
             ' that value instead of ACE or NAC.
-            Estadx = Nothing
+            estadoRecepcion = Nothing
             If NewEstado = "ACE" Then
-                Estadx = WSREMCARNE.EstadoRecepcionSimpleType.ACE
+                estadoRecepcion = WSREMCARNE.EstadoRecepcionSimpleType.ACE
             End If
             If NewEstado = "NAC" Then
-                Estadx = WSREMCARNE.EstadoRecepcionSimpleType.NAC
+                estadoRecepcion = WSREMCARNE.EstadoRecepcionSimpleType.NAC
             End If
             ' The rejection type is sent whatever the state, including when accepting.
-            resultRecepcion = serviceRC.registrarRecepcion(authRequest, CodRem, Estadx, Nothing, TipificaRechazo)
+            resultRecepcion = serviceRC.registrarRecepcion(authRequest, CodRem, estadoRecepcion, Nothing, TipificaRechazo)
             If Not resultRecepcion.arrayErroresFormato Is Nothing Then
                 For Each E In resultRecepcion.arrayErroresFormato
                     CadError = CadError & E.codigo & ". " & E.descripcion & ". "

@@ -14,7 +14,7 @@ Imports System.Net
 Namespace BaseForms
 Partial Public Class CAE : Implements BE_Comprobantes.ICAE
 
-#Region "c"
+#Region "WSREMCARNE y WSPCI"
    Function WSREMCARNE_GetGruposCarne() As String
       Try
          Dim strSalida As String = "WSREMCARNE_GetGruposCarne" & vbCrLf

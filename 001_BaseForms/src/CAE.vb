@@ -187,8 +187,8 @@ Partial Public Class CAE
         Get
             Dim cv As String = ""
             If OtroCUIT <> "" Then
-                Dim SSS As New SylaVel.Sistema(EN)
-                cv = SSS.GetClavePFX(OtroCUIT)
+                Dim sistema As New SylaVel.Sistema(EN)
+                cv = sistema.GetClavePFX(OtroCUIT)
             End If
             Return cv
         End Get
@@ -197,8 +197,8 @@ Partial Public Class CAE
         Get
             Dim cv As String = ""
             If OtroCUIT <> "" Then
-                Dim SSS As New SylaVel.Sistema(EN)
-                cv = SSS.GetProximaClavePFX
+                Dim sistema As New SylaVel.Sistema(EN)
+                cv = sistema.GetProximaClavePFX
                 ' Takes the last two characters of the current key and adds one, e.g. "PFX07"
                 ' gives "PFX08". Past 99 the format yields three digits, e.g. "PFX100".
                 Dim suf As Int32 = NNInt32(Right(cv, 2)) + 1

@@ -1041,11 +1041,11 @@ Public Class EpsonFiscalInterface
             Case ("N.C.")
                 Select Case CCon.Letra
                     Case "A"
-                        nn = NNInt32(IIf(paraAbrir, 3, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_CREDITO_A))
+                        nn = NNInt32(IIf(paraAbrir, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_CREDITO, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_CREDITO_A))
                     Case "B"
-                        nn = NNInt32(IIf(paraAbrir, 3, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_CREDITO_B))
+                        nn = NNInt32(IIf(paraAbrir, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_CREDITO, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_CREDITO_B))
                     Case "M"
-                        nn = NNInt32(IIf(paraAbrir, 3, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_CREDITO_M))
+                        nn = NNInt32(IIf(paraAbrir, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_CREDITO, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_CREDITO_M))
                     Case Else
                         Return -1
                 End Select
@@ -1053,11 +1053,11 @@ Public Class EpsonFiscalInterface
             Case ("N.D.")
                 Select Case CCon.Letra
                     Case "A"
-                        nn = NNInt32(IIf(paraAbrir, 4, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_DEBITO_A))
+                        nn = NNInt32(IIf(paraAbrir, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_DEBITO, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_DEBITO_A))
                     Case "B"
-                        nn = NNInt32(IIf(paraAbrir, 4, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_DEBITO_B))
+                        nn = NNInt32(IIf(paraAbrir, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_DEBITO, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_DEBITO_B))
                     Case "M"
-                        nn = NNInt32(IIf(paraAbrir, 4, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_DEBITO_M))
+                        nn = NNInt32(IIf(paraAbrir, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_DEBITO, ID_TIPO_COMPROBANTE_TIQUE_NOTA_DE_DEBITO_M))
                     Case Else
                         Return -1
                 End Select
@@ -1066,15 +1066,15 @@ Public Class EpsonFiscalInterface
                 ' A final-consumer sale prints as a ticket unless TicketsEnFacturaB is set. In
                 ' that case it prints as a factura chosen by letter, like any other customer.
                 If CCon.EsConsumidorFinal And TicketsEnFacturaB = False Then
-                    nn = NNInt32(IIf(paraAbrir, 1, ID_TIPO_COMPROBANTE_TIQUET_T))
+                    nn = NNInt32(IIf(paraAbrir, ID_TIPO_COMPROBANTE_TIQUET, ID_TIPO_COMPROBANTE_TIQUET_T))
                 Else 'Factura
                     Select Case CCon.Letra
                         Case "A"
-                            nn = NNInt32(IIf(paraAbrir, 2, ID_TIPO_COMPROBANTE_TIQUE_FACTURA_A))
+                            nn = NNInt32(IIf(paraAbrir, ID_TIPO_COMPROBANTE_TIQUE_FACTURA, ID_TIPO_COMPROBANTE_TIQUE_FACTURA_A))
                         Case "B"
-                            nn = NNInt32(IIf(paraAbrir, 2, ID_TIPO_COMPROBANTE_TIQUE_FACTURA_B))
+                            nn = NNInt32(IIf(paraAbrir, ID_TIPO_COMPROBANTE_TIQUE_FACTURA, ID_TIPO_COMPROBANTE_TIQUE_FACTURA_B))
                         Case "M"
-                            nn = NNInt32(IIf(paraAbrir, 2, ID_TIPO_COMPROBANTE_TIQUE_FACTURA_M))
+                            nn = NNInt32(IIf(paraAbrir, ID_TIPO_COMPROBANTE_TIQUE_FACTURA, ID_TIPO_COMPROBANTE_TIQUE_FACTURA_M))
                         Case Else
                             Return -1
                     End Select
@@ -1167,16 +1167,17 @@ Public Class EpsonFiscalInterface
         RaiseEvent HayAviso("Prod", "Prod: " & d)
         RaiseEvent HayAviso("NetoAint", "Qty: " & ii)
         RaiseEvent HayAviso("Preci", "Prec:" & p)
-        ' estupido is 1 for a positive quantity and 0 otherwise, and it goes in the ii_id slot.
+        ' idImpuestoInterno is ID_IMPUESTO_INTERNO_FIJO for a positive quantity and
+        ' ID_IMPUESTO_NINGUNO otherwise, and it goes in the ii_id slot.
         ' The signed quantity goes in ii_valor.
-        Dim estupido As Int32 = 0
+        Dim idImpuestoInterno As Int32 = ID_IMPUESTO_NINGUNO
         If NNDecimal(r.Item("NetoAint")) > 0 Then
-            estupido = 1
+            idImpuestoInterno = ID_IMPUESTO_INTERNO_FIJO
         End If
 
-        ' The code type is always 1, which is ID_CODIGO_INTERNO. No matrix code is sent, and every
+        ' The code type is always ID_CODIGO_INTERNO. No matrix code is sent, and every
         ' item carries the gram unit code.
-        retorno = ImprimirItem(id_modificador, d, ii, ss, tasa, estupido, Fmt4(NNDecimal(r.Item("NetoAint"))), 1, c, "", AFIP_CODIGO_UNIDAD_MEDIDA_GRAMO)
+        retorno = ImprimirItem(id_modificador, d, ii, ss, tasa, idImpuestoInterno, Fmt4(NNDecimal(r.Item("NetoAint"))), ID_CODIGO_INTERNO, c, "", AFIP_CODIGO_UNIDAD_MEDIDA_GRAMO)
 
         ProcesarRetorno(retorno, "ImprimeItem " + d)
         Return retorno = 0

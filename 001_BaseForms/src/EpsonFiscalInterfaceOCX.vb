@@ -419,11 +419,11 @@ Public Class EpsonFiscalInterfaceOCX
     Dim fisTot As Decimal
     Dim redTot As Decimal
     Public Function ImprimeItem(ByVal r As DataRow) As Boolean Implements IFiscal.ImprimeItem
-        Dim tildi As Decimal = 0
+        Dim precioUnitario As Decimal = 0
 
         ' Code plus description is cut to 18 characters. The prefix added just below comes after
         ' the cut, so the final text can be longer than 18.
-        Dim d As String = Left(NNString(r.Item(CL_CODI_)).Trim & AlphaDescri(NNString(r.Item(CL_DESCRI_)).Trim), 18).ToString
+        Dim d As String = Left(NNString(r.Item(CL_CODI_)).Trim & AlphaDescri(NNString(r.Item(CL_DESCRI_)).Trim), 18)
         Dim c As String = AlphaCodigo(NNString(r.Item(CL_CODIGO_)).Trim)
         ' The sign of the quantity is dropped, so a negative row prints the same quantity as a
         ' positive one.
@@ -447,20 +447,20 @@ Public Class EpsonFiscalInterfaceOCX
         If CCon.DiscrIVA() OrElse (Not CCon.EsConsumidorFinal) Or (CCon.Com.ETIQUE_ = FACTURA_PRESUPUESTO) Or (CCon.Com.ETIQUE_ = VTOS_CORRIENTES) Then
             'SOLO FACTURA A luego DiscinvaB pasa a ser FACTURA_B
             If CCon.DiscrIVA() Then
-                tildi = Math.Abs(NNDecimal(r.Item(CL_IVA_IMP_)))
+                precioUnitario = Math.Abs(NNDecimal(r.Item(CL_IVA_IMP_)))
             Else
                 ' Without IVA breakdown the unit price is the absolute value of the amount plus
                 ' the discount. For example, amount 90 and discount 10 give 100.
-                tildi = Math.Abs(NNDecimal(r.Item(CL_IMPO_)) + NNDecimal(r.Item(CL_DESC_)))
+                precioUnitario = Math.Abs(NNDecimal(r.Item(CL_IMPO_)) + NNDecimal(r.Item(CL_DESC_)))
             End If
 
-            Dim up As String = Fmt2(tildi, 7)
+            Dim up As String = Fmt2(precioUnitario, 7)
 
             'PREGUNTA POR EL PRECIO UNITARIO CON IVA INCLUIDO
-            RaiseEvent HayAviso(CL_UNITARIO_, ANSWER_PREFIX_UNIT & tildi)
+            RaiseEvent HayAviso(CL_UNITARIO_, ANSWER_PREFIX_UNIT & precioUnitario)
 
 
-            ImprimeItem = EF.SendInvoiceItem(d.ToString,
+            ImprimeItem = EF.SendInvoiceItem(d,
                                             qty,
                                             up,
                                             Fmt2(NNDecimal(r.Item(CL_ALIC_)), 2),
@@ -474,12 +474,12 @@ Public Class EpsonFiscalInterfaceOCX
                                             Nothing _
                                             )
         Else
-            tildi = Math.Abs(NNDecimal(r.Item(CL_IMPO_)) + NNDecimal(r.Item(CL_DESC_)))
-            Dim unit As String = Fmt4(tildi, 7)
-            RaiseEvent HayAviso(CL_UNITARIO_, ANSWER_PREFIX_UNIT & tildi)
+            precioUnitario = Math.Abs(NNDecimal(r.Item(CL_IMPO_)) + NNDecimal(r.Item(CL_DESC_)))
+            Dim unit As String = Fmt4(precioUnitario, 7)
+            RaiseEvent HayAviso(CL_UNITARIO_, ANSWER_PREFIX_UNIT & precioUnitario)
 
 
-            ImprimeItem = EF.SendTicketItem(d.ToString,
+            ImprimeItem = EF.SendTicketItem(d,
                                             qty,
                                             unit,
                                             Fmt2(NNDecimal(r.Item(CL_ALIC_)), 2),

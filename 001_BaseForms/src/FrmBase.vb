@@ -242,20 +242,20 @@ Public Class FrmBase
         If Parametros <> "" Then
             Dim p As String = Parametros
             Dim Clase As String = ""
-            Dim M As String = ""
-            Dim Pa As String = ""
+            Dim metodo As String = ""
+            Dim argumento As String = ""
             While p <> ""
                 ' The loop ends only when ExtractValor shortens p to empty. Each GS-separated
                 ' entry holds a method name before the first US, then its argument.
                 Clase = ExtractValor(p, GS)
-                M = ExtractValor(Clase, US).Trim
+                metodo = ExtractValor(Clase, US).Trim
                 Clase = Clase.Replace(US, ".")
-                Pa = ExtractValor(Clase, US)
-                If M <> "" Then
+                argumento = ExtractValor(Clase, US)
+                If metodo <> "" Then
                     ' The named method must exist on the runtime form type and take one argument;
                     ' a public field of that name is set instead. It runs during Load, before the
                     ' size and status bar setup below.
-                    CallByName(Me, M, If(Me.GetType().GetField(M) Is Nothing, CallType.Method, CallType.Let), Pa)
+                    CallByName(Me, metodo, If(Me.GetType().GetField(metodo) Is Nothing, CallType.Method, CallType.Let), argumento)
                 End If
             End While
         End If
@@ -778,8 +778,7 @@ Public Class FrmBase
     Public Shared Function InputBox(ByVal cuerpo As String,
                                     Optional ByVal WinTitulo As String = "MelvaZa",
                                     Optional ByVal Respuesta As String = "") As String
-        Dim text As String = Krypton.Toolkit.KryptonInputBox.Show(cuerpo, WinTitulo, Respuesta)
-        Return text
+        Return Krypton.Toolkit.KryptonInputBox.Show(cuerpo, WinTitulo, Respuesta)
     End Function
 
     Public Shared Sub SinPermiso(Optional ByVal text As String = "")
@@ -982,18 +981,18 @@ Public Class FrmBase
             Next
 
             'Resultado
-            Dim Nport As New IntelliReport
+            Dim reporte As New IntelliReport
 
-            Nport.PH = Ent.PH
+            reporte.PH = Ent.PH
             ' The FastReport template is stored as text in the export record. Its data sources are
             ' the tables named above.
-            Nport.Rep.LoadFromString(Expo.FASTRE_)
-            Nport.Ds = ds
+            reporte.Rep.LoadFromString(Expo.FASTRE_)
+            reporte.Ds = ds
 
             If Not ImprimeDirecto Then
-                Nport.Preview()
+                reporte.Preview()
             Else
-                Nport.Print(puerto)
+                reporte.Print(puerto)
             End If
         Catch ex As Exception
             ProcesarExcepciones(ex)

@@ -109,10 +109,10 @@ Namespace BaseForms
 
          ' For this exact combination Cancelar takes focus and becomes the default button.
          If Tipo = (MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2) Then
-            Dim bt1 As Krypton.Toolkit.KryptonButton = TryCast(bt.Items("Cancelar").Control, Krypton.Toolkit.KryptonButton)
-            If bt1 IsNot Nothing Then
-               bt1.Focus()
-               bt1.NotifyDefault(True)
+            Dim botonCancelar As Krypton.Toolkit.KryptonButton = TryCast(bt.Items("Cancelar").Control, Krypton.Toolkit.KryptonButton)
+            If botonCancelar IsNot Nothing Then
+               botonCancelar.Focus()
+               botonCancelar.NotifyDefault(True)
             End If
          End If
 

@@ -243,7 +243,7 @@ Public Class FrmPreview
                 ' Prepared again so the attachment reflects the report's current data.
                 Rep_.Prepare()
 
-                Dim Vavilo As String
+                Dim resultadoEnvio As String
 
                 If Dialog.DP.items("Original").ValBoolean Then
                     Dim _Pdf As FastReport.Export.Pdf.PDFExport
@@ -268,7 +268,7 @@ Public Class FrmPreview
                 End If
 
 
-                Vavilo = Comunes.FuncionesComunes.SendMail(Ent.PH, Dialog.DP.items("Body").ValString,
+                resultadoEnvio = Comunes.FuncionesComunes.SendMail(Ent.PH, Dialog.DP.items("Body").ValString,
                                     Dialog.DP.items("Email").ValString,
                                     Dialog.DP.items("CC").ValString,
                                     Dialog.DP.items("Asunto").ValString,
@@ -287,10 +287,10 @@ Public Class FrmPreview
                 End Try
 
                 Cursor.Current = Cursors.Default
-                FrmBase.MsgBox(Vavilo, MsgBoxStyle.Information, "Send Email", "Resultado", "", 0, False)
+                FrmBase.MsgBox(resultadoEnvio, MsgBoxStyle.Information, "Send Email", "Resultado", "", 0, False)
                 ' Any other result leaves the dialog open so the user can correct the fields and
                 ' send again.
-                If Vavilo = Comunes.FuncionesComunes.mensaje_genericEnvOK Then
+                If resultadoEnvio = Comunes.FuncionesComunes.mensaje_genericEnvOK Then
                     Dialog.Cerrar()
                 End If
 

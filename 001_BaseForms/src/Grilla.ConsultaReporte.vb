@@ -496,9 +496,9 @@ Partial Public Class Grilla
                 If Tipo = TiposDeGrillas.eConsulta Then
                     ' Without a row argument, a query grid uses the first selected row. An
                     ' editable grid uses the row of the first selected cell.
-                    dr = CType(CType(DG.SelectedRows(0).DataBoundItem, DataRowView).Row, DataRow)
+                    dr = CType(DG.SelectedRows(0).DataBoundItem, DataRowView).Row
                 ElseIf Tipo = TiposDeGrillas.eEditable Then
-                    dr = CType(CType(DG.Rows(DG.SelectedCells.Item(0).RowIndex).DataBoundItem, DataRowView).Row, DataRow)
+                    dr = CType(DG.Rows(DG.SelectedCells.Item(0).RowIndex).DataBoundItem, DataRowView).Row
                 End If
             Else
                 If dgvRow.DataGridView.Rows(dgvRow.Index).IsNewRow Then
@@ -512,7 +512,7 @@ Partial Public Class Grilla
                             dr(column.Name) = dgvRow.Cells(column.Name).Value
                         Next
                     Else
-                        dr = CType(CType(dgvRow.DataGridView.Rows(dgvRow.Index).DataBoundItem, DataRowView).Row, DataRow)
+                        dr = CType(dgvRow.DataGridView.Rows(dgvRow.Index).DataBoundItem, DataRowView).Row
                     End If
                 End If
 

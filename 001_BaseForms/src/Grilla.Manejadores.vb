@@ -182,7 +182,7 @@ Partial Public Class Grilla
 
                 If Not Items(lstrNombre) Is Nothing Then
                     If Items(lstrNombre).TipoControl = TiposDeControl.eBuscador Then
-                        Dim il As DataItem = CType(Items(lstrNombre), DataItem)
+                        Dim il As DataItem = Items(lstrNombre)
                         Dim clTag As IBuscadorHelper = CType(dgv.Columns(lngColumna).Tag, IBuscadorHelper)
                         ' A Tag on the cell overrides the column's lookup helper, so single rows
                         ' can use a different lookup source.
@@ -247,29 +247,29 @@ Partial Public Class Grilla
 
                     If Items(lstrNombre).TipoControl = TiposDeControl.eTextBox Then
                         If Not dgv.Columns(e.ColumnIndex).ValueType Is Nothing Then
-                            Dim kk As String = dgv.Columns(e.ColumnIndex).ValueType.ToString
-                            If kk = "System.Decimal" OrElse kk = "System.Double" OrElse kk = "System.Single" Then
-                                Dim kkLen As String
-                                Dim kkDec As String
+                            Dim tipoColumna As String = dgv.Columns(e.ColumnIndex).ValueType.ToString
+                            If tipoColumna = "System.Decimal" OrElse tipoColumna = "System.Double" OrElse tipoColumna = "System.Single" Then
+                                Dim separadorMiles As String
+                                Dim separadorDecimal As String
                                 If CType(dgv.Rows(e.RowIndex).Cells(e.ColumnIndex), DataGridViewTextBoxCell).IsInEditMode Then
                                     Dim ctrlEdicion As Control = dgv.EditingControl
-                                    kkDec = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
-                                    kkLen = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator
-                                    Dim kkdig As Decimal
-                                    Dim kvals As String = e.FormattedValue.ToString
-                                    Dim kkCantDec As Integer = kvals.Count(Function(c) c = kkDec)
-                                    Dim kkCantLen As Integer = kvals.Count(Function(c) c = kkLen)
+                                    separadorDecimal = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+                                    separadorMiles = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberGroupSeparator
+                                    Dim valorDecimal As Decimal
+                                    Dim textoEditado As String = e.FormattedValue.ToString
+                                    Dim cantSeparadoresDecimales As Integer = textoEditado.Count(Function(c) c = separadorDecimal)
+                                    Dim cantSeparadoresMiles As Integer = textoEditado.Count(Function(c) c = separadorMiles)
                                     ' Text with no current-culture decimal separator and at most
                                     ' one group separator is parsed as es-AR; anything else uses
                                     ' the current culture. Under en-US, "1.5" has one "." and
                                     ' parses as 1.5 in the current culture, while "1,5" has no "."
                                     ' and one ",", so es-AR reads it as 1.5 too. Text that does
-                                    ' not parse leaves kkdig at 0.
-                                    Decimal.TryParse(kvals, Globalization.NumberStyles.Any, If(kkCantDec = 0 And (kkCantLen = 0 Or kkCantLen = 1), Globalization.CultureInfo.CreateSpecificCulture("es-AR"), Globalization.CultureInfo.CurrentCulture), kkdig)
+                                    ' not parse leaves valorDecimal at 0.
+                                    Decimal.TryParse(textoEditado, Globalization.NumberStyles.Any, If(cantSeparadoresDecimales = 0 And (cantSeparadoresMiles = 0 Or cantSeparadoresMiles = 1), Globalization.CultureInfo.CreateSpecificCulture("es-AR"), Globalization.CultureInfo.CurrentCulture), valorDecimal)
                                     ' The editor text is rewritten from the parsed Decimal, so the
                                     ' value the grid commits is the normalized number, not what
                                     ' was typed.
-                                    ctrlEdicion.Text = kkdig
+                                    ctrlEdicion.Text = valorDecimal
                                 End If
                             End If
                         End If

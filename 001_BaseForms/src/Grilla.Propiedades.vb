@@ -222,7 +222,7 @@ Partial Public Class Grilla
                         ' In edit mode the selection may be cells rather than whole rows, so the
                         ' row is taken from the first selected cell.
                         If DG.SelectedCells.Count > 0 Then
-                            r = GetDataRow(DG.Rows(CType(DG.SelectedCells(0), DataGridViewCell).RowIndex))
+                            r = GetDataRow(DG.Rows(DG.SelectedCells(0).RowIndex))
                         End If
                     ElseIf DG.Visible AndAlso DG.SelectedRows.Count > 0 Then
                         r = GetDataRow(DG.SelectedRows(0))

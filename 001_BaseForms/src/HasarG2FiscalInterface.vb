@@ -318,7 +318,7 @@ Handles Ofh.eventoComandoProcesado
     RaiseEvent HayAviso("ImprimeItem", "importe>" + CStr(importe))
 
     Ofh.ImprimirItem(str, CDbl(Cantidad), CDbl(importe), HasarImpresoraFiscalRG3561.CondicionesIVA.IVA_INCLUIDO, CDbl(Precio), HasarImpresoraFiscalRG3561.ModosDeMonto.Estandard, _
-      HasarImpresoraFiscalRG3561.ModosDeImpuestosInternos.Neto, CDbl(Ali), HasarImpresoraFiscalRG3561.ModosDeDisplay.Estandard, HasarImpresoraFiscalRG3561.ModosDePrecio.Unitario, strcod)
+      HasarImpresoraFiscalRG3561.ModosDeImpuestosInternos.Neto, Ali, HasarImpresoraFiscalRG3561.ModosDeDisplay.Estandard, HasarImpresoraFiscalRG3561.ModosDePrecio.Unitario, strcod)
 
     ImprimeItem = True
   End Function

@@ -515,8 +515,7 @@ namespace Comunes
         {
             double score;
 
-            bool esNum = Double.TryParse(valor.ToString(), out score);
-            return esNum;
+            return Double.TryParse(valor.ToString(), out score);
         }
 
         /// <summary>
@@ -526,8 +525,7 @@ namespace Comunes
         public static bool IsDecimal(object valor)
         {
             decimal score;
-            bool esNum = Decimal.TryParse(valor.ToString(), out score);
-            return esNum;
+            return Decimal.TryParse(valor.ToString(), out score);
         }
 
         /// <summary>

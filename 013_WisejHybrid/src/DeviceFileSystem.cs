@@ -25,8 +25,7 @@ namespace Wisej.Hybrid {
             var response = Device.PostModalMessage("fileSystem", "readBytes", path);
             // File bytes travel base64-encoded in the response; a null or malformed payload makes
             // FromBase64String throw.
-            var bytes = Convert.FromBase64String(response.Data);
-            return bytes;
+            return Convert.FromBase64String(response.Data);
         }
 
         /// <summary>

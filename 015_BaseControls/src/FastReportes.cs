@@ -652,22 +652,22 @@ public class FastReportes
         {
             PieDePagina = FuncionesComunes.Now().ToShortDateString() + " " + FuncionesComunes.Now().ToShortTimeString();
         }
-        TextObject jc = new TextObject();
-        jc.CreateUniqueName();
-        jc.Bounds = new System.Drawing.RectangleF(Units.Centimeters * 0, 0, Units.Centimeters * 8, Units.Centimeters * 1);
-        jc.Font = new System.Drawing.Font("Arial", 7, FontStyle.Italic);
-        jc.Text = PieDePagina;
-        jc.HorzAlign = FastReport.HorzAlign.Left;
-        jc.VertAlign = FastReport.VertAlign.Center;
-        jc.Parent = mrBrazo;
-        TextObject jd = new TextObject();
-        jd.CreateUniqueName();
-        jd.Bounds = new System.Drawing.RectangleF(Units.Centimeters * 10, 0, Units.Centimeters * 10, Units.Centimeters * 1);
-        jd.Font = new System.Drawing.Font("Arial", 7, FontStyle.Italic);
-        jd.Text = "Fecha: [Date]                    Hoja [Page#] / [TotalPages#]";
-        jd.HorzAlign = FastReport.HorzAlign.Right;
-        jd.VertAlign = FastReport.VertAlign.Center;
-        jd.Parent = mrBrazo;
+        TextObject textoPie = new TextObject();
+        textoPie.CreateUniqueName();
+        textoPie.Bounds = new System.Drawing.RectangleF(Units.Centimeters * 0, 0, Units.Centimeters * 8, Units.Centimeters * 1);
+        textoPie.Font = new System.Drawing.Font("Arial", 7, FontStyle.Italic);
+        textoPie.Text = PieDePagina;
+        textoPie.HorzAlign = FastReport.HorzAlign.Left;
+        textoPie.VertAlign = FastReport.VertAlign.Center;
+        textoPie.Parent = mrBrazo;
+        TextObject textoHoja = new TextObject();
+        textoHoja.CreateUniqueName();
+        textoHoja.Bounds = new System.Drawing.RectangleF(Units.Centimeters * 10, 0, Units.Centimeters * 10, Units.Centimeters * 1);
+        textoHoja.Font = new System.Drawing.Font("Arial", 7, FontStyle.Italic);
+        textoHoja.Text = "Fecha: [Date]                    Hoja [Page#] / [TotalPages#]";
+        textoHoja.HorzAlign = FastReport.HorzAlign.Right;
+        textoHoja.VertAlign = FastReport.VertAlign.Center;
+        textoHoja.Parent = mrBrazo;
         // Adds the product line to the footer band that was just created, so it shares the footer
         // with the date and page text.
         CrearLinkSabio(ctrl);
@@ -1241,22 +1241,22 @@ public class FastReportes
         {
             PieDePagina = FuncionesComunes.Now().ToShortDateString() + " " + FuncionesComunes.Now().ToShortTimeString();
         }
-        var jc = new TextObject();
-        jc.CreateUniqueName();
-        jc.Bounds = new System.Drawing.RectangleF(Units.Centimeters * 0, 0, Units.Centimeters * 8, Units.Centimeters * 1);
-        jc.Font = new System.Drawing.Font("Arial", 7, FontStyle.Italic);
-        jc.HorzAlign = FastReport.HorzAlign.Left;
-        jc.VertAlign = FastReport.VertAlign.Center;
-        jc.Text = PieDePagina;
-        jc.Parent = mrBrazo;
-        var jd = new TextObject();
-        jd.CreateUniqueName();
-        jd.Bounds = new System.Drawing.RectangleF(Units.Centimeters * 10, 0, Units.Centimeters * 10, Units.Centimeters * 1);
-        jd.Font = new System.Drawing.Font("Arial", 7, FontStyle.Italic);
-        jd.HorzAlign = FastReport.HorzAlign.Right;
-        jd.VertAlign = FastReport.VertAlign.Center;
-        jd.Text = "Fecha: [Date]                    Hoja [Page#] / [TotalPages#]";
-        jd.Parent = mrBrazo;
+        var textoPie = new TextObject();
+        textoPie.CreateUniqueName();
+        textoPie.Bounds = new System.Drawing.RectangleF(Units.Centimeters * 0, 0, Units.Centimeters * 8, Units.Centimeters * 1);
+        textoPie.Font = new System.Drawing.Font("Arial", 7, FontStyle.Italic);
+        textoPie.HorzAlign = FastReport.HorzAlign.Left;
+        textoPie.VertAlign = FastReport.VertAlign.Center;
+        textoPie.Text = PieDePagina;
+        textoPie.Parent = mrBrazo;
+        var textoHoja = new TextObject();
+        textoHoja.CreateUniqueName();
+        textoHoja.Bounds = new System.Drawing.RectangleF(Units.Centimeters * 10, 0, Units.Centimeters * 10, Units.Centimeters * 1);
+        textoHoja.Font = new System.Drawing.Font("Arial", 7, FontStyle.Italic);
+        textoHoja.HorzAlign = FastReport.HorzAlign.Right;
+        textoHoja.VertAlign = FastReport.VertAlign.Center;
+        textoHoja.Text = "Fecha: [Date]                    Hoja [Page#] / [TotalPages#]";
+        textoHoja.Parent = mrBrazo;
         CrearLinkSabio(ctrl);
 
         return ctrl;

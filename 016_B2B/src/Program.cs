@@ -229,8 +229,7 @@ namespace B2B
                     ClockSkew = TimeSpan.Zero
                 };
 
-                var claimsPrincipal = tokenHandler.ValidateToken(token, tokenValidationParameters, out SecurityToken validatedToken);
-                return claimsPrincipal; 
+                return tokenHandler.ValidateToken(token, tokenValidationParameters, out SecurityToken validatedToken);
             }
             catch (Exception)
             {

@@ -274,7 +274,7 @@ namespace BE_Comprobantes {
 													// document affects stock and SIGSTK_ is a blank
 													// space.
 													if (this.ControlarSerialesNegativos && this.Com.AFESTK_ && (this.Com.SIGSTK_ == " ")) {
-														StkSerial = this.StockHelper.ObtenerStkFisPorIDSerial(MSC.NROSER_, (int)this.Asi.DEPOSI_);
+														StkSerial = this.StockHelper.ObtenerStkFisPorIDSerial(MSC.NROSER_, this.Asi.DEPOSI_);
 														if (StkSerial < 0) {
 															throw new Exception("El articulo: " + COM.CODART_ + " se quedara en un saldo menor a cero en el deposito: " + this.Asi.DEPOSI_.ToString() + ", revise lo detalles que quiere generar.");
 														}
@@ -286,7 +286,7 @@ namespace BE_Comprobantes {
 											// only written to the log.
 											if (this.MuestraCheckActCosto && FuncionesComunes.NNBoolean(renglon["Costos"]) && this.Tipo == FuncionesComunes.ETipo.Compras) {
 												//Se actualiza el costo del articulo indicado.
-												if (!StockHelper.ActualizarPrecioCosto(renglon, (int)this.Cab.MONEDA_, this.Cab.FECHA_, ref TempError)) {
+												if (!StockHelper.ActualizarPrecioCosto(renglon, this.Cab.MONEDA_, this.Cab.FECHA_, ref TempError)) {
 													EN.GrabarLog(UseCase, TempError, 0, "");
 												}
 											}

@@ -689,7 +689,7 @@ namespace BE_Comprobantes
                         // only when that reaches the cheque amount.
                         if ((apliOP.TOTAL_ - Saldo(apliOP.ASIENT_)) >= apliChe.MONTO_)
                         {
-                            apliCheque.ESTADO_ = 8;
+                            apliCheque.ESTADO_ = (short)FuncionesComunes.EEstadosCheques.ecCancelado;
                             apliCheque.FECHA_ = Asi.FECHA_;
                             apliCheque.ASIENT_ = Asi.NUMERO_;
                             apliCheque.REGLON_ = 1;

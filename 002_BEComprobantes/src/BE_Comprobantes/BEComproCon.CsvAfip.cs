@@ -31,14 +31,14 @@ namespace BE_Comprobantes
         EN.DB.InicioTransaccion();
         // The entry number comes from the generator before the insert and is reused as ASINUM_ and
         // as the header's ASIENT_, which links the voucher to its entry.
-        this.Asi.NUMERO_ = this.EN.DB.Gen_ID((string) TABLAS.ASIENTOSX.TABLA_, 1);
-        this.Asi.FECHA_ = this.FechaValida((DateTime?) this.Cab.FECHA_);
-        this.Asi.CONCEP_ = this.EN.CHARLARGO((object) "el1693") + this.Cab.COMPRO_ + " " + this.Com.LABEL_ + " " + this.NroComMostrar + " " + this.Cab.TITULA_ + " " + this.Cab.OBSERV_;
-        this.Asi.TIPO_ = FuncionesComunes.NNInt16((object) FuncionesComunes.ETipoAsientos.Auxiliar);
+        this.Asi.NUMERO_ = this.EN.DB.Gen_ID(TABLAS.ASIENTOSX.TABLA_, 1);
+        this.Asi.FECHA_ = this.FechaValida(this.Cab.FECHA_);
+        this.Asi.CONCEP_ = this.EN.CHARLARGO("el1693") + this.Cab.COMPRO_ + " " + this.Com.LABEL_ + " " + this.NroComMostrar + " " + this.Cab.TITULA_ + " " + this.Cab.OBSERV_;
+        this.Asi.TIPO_ = FuncionesComunes.NNInt16(FuncionesComunes.ETipoAsientos.Auxiliar);
         this.Asi.OCULTA_ = false;
         // The warehouse taken from the entry is kept when already set; only zero falls back to the
         // user's warehouse.
-        if (this.Asi.DEPOSI_ == (short) 0)
+        if (this.Asi.DEPOSI_ == 0)
           this.Asi.DEPOSI_ = this.EN.Usuario.DEPOSI_;
         this.Asi.ASIDEP_ = this.EN.Usuario.DEPOSI_;
         this.Asi.ASINUM_ = this.Asi.NUMERO_;
@@ -46,24 +46,24 @@ namespace BE_Comprobantes
         this.Asi.UNINEG_ = this.Cab.UNINEG_;
         this.Asi.FECING_ = this.EN.FechaServer();
         this.Asi.PRESUP_ = this.EsPresupuesto;
-        this.Asi.SUBTIP_ = (short) 0;
+        this.Asi.SUBTIP_ = 0;
         this.Asi.HORA_ = DateTime.Now.TimeOfDay;
-        if (!((SylaVel.Tabla) this.Asi).Agregar())
-          throw new Exception(this.EN.CHARLARGO((object) "el1692"));
+        if (!this.Asi.Agregar())
+          throw new Exception(this.EN.CHARLARGO("el1692"));
         this.Cab.ASIENT_ = this.Asi.NUMERO_;
-        this.Cab.FECHA_ = FuncionesComunes.NNDate((object) this.Cab.FECHA_);
-        this.Cab.FECVEN_ = FuncionesComunes.NNDate((object) this.Cab.FECVEN_);
+        this.Cab.FECHA_ = FuncionesComunes.NNDate(this.Cab.FECHA_);
+        this.Cab.FECVEN_ = FuncionesComunes.NNDate(this.Cab.FECVEN_);
         // The cancellation date is set only for this insert and cleared right after, so the
         // in-memory header does not stay marked as cancelled.
         this.Cab.FECANU_ = this.Asi.FECING_;
         this.Cab.NROCOM_ = this.NroComGraba;
-        this.Cab.OBSERV_ = this.EN.CHARLARGO((object) "el1693") + this.Cab.OBSERV_;
-        if (!((SylaVel.Tabla) this.Cab).Agregar())
-          throw new Exception(this.EN.CHARLARGO((object) "el1695"));
-        this.Cab.FECANU_ = FuncionesComunes.NNDate((object) null);
-        this.EN.GraboTran(this.Com.TABLA_, (string) COMPROBANTES.TABLAX.TABLA_, this.Asi.ASIDEP_, this.Asi.NUMERO_, this.Com.CODIGO_, (int) FuncionesComunes.NNInt16((object) (this.EsPresupuesto ? 1 : 2)), this.Asi.CONCEP_.Trim(), (int) this.PtoVta, (int) this.Cta.ZONA_);
-        string sConcep = this.EN.CHARLARGO((object) "el1693") + this.Cab.COMPRO_ + " " + this.Com.LABEL_ + " " + this.NroComMostrar + " " + this.Cab.TITULA_ + " " + this.Cab.OBSERV_;
-        this.EN.GrabarLog(this.UseCase, sConcep, this.Cab.ASIENT_, this.EN.CHARLARGO((object) "el1691"));
+        this.Cab.OBSERV_ = this.EN.CHARLARGO("el1693") + this.Cab.OBSERV_;
+        if (!this.Cab.Agregar())
+          throw new Exception(this.EN.CHARLARGO("el1695"));
+        this.Cab.FECANU_ = FuncionesComunes.NNDate(null);
+        this.EN.GraboTran(this.Com.TABLA_, COMPROBANTES.TABLAX.TABLA_, this.Asi.ASIDEP_, this.Asi.NUMERO_, this.Com.CODIGO_, FuncionesComunes.NNInt16(this.EsPresupuesto ? 1 : 2), this.Asi.CONCEP_.Trim(), this.PtoVta, this.Cta.ZONA_);
+        string sConcep = this.EN.CHARLARGO("el1693") + this.Cab.COMPRO_ + " " + this.Com.LABEL_ + " " + this.NroComMostrar + " " + this.Cab.TITULA_ + " " + this.Cab.OBSERV_;
+        this.EN.GrabarLog(this.UseCase, sConcep, this.Cab.ASIENT_, this.EN.CHARLARGO("el1691"));
         this.EN.DB.FinTransaccion();
         return this.Asi.NUMERO_;
       }
@@ -71,12 +71,12 @@ namespace BE_Comprobantes
       {
         // The cancellation date is also cleared on failure, so a retry starts from a header
         // without it.
-        this.Cab.FECANU_ = FuncionesComunes.NNDate((object) null);
+        this.Cab.FECANU_ = FuncionesComunes.NNDate(null);
         this.EN.DB.RollbackTransaccion();
-        FuncionesComunes.WriteLog(ex, this.EN.CHARLARGO((object) "el1696") + this.Cab.COMPRO_ + this.EN.CHARLARGO((object) "el1698") + this.NroComGraba);
-        this.HayEvento?.Invoke((string) SystemEvents.CloseFilter, ex.Message);
-        string sConcep = this.EN.CHARLARGO((object) "el1697") + ex.Message + " " + this.Cab.COMPRO_ + " " + this.Com.LABEL_ + " " + this.NroComMostrar + " " + this.Cab.TITULA_ + " " + this.Cab.OBSERV_;
-        this.EN.GrabarLog(this.UseCase, sConcep, this.Cab.ASIENT_, this.EN.CHARLARGO((object) "el1691"));
+        FuncionesComunes.WriteLog(ex, this.EN.CHARLARGO("el1696") + this.Cab.COMPRO_ + this.EN.CHARLARGO("el1698") + this.NroComGraba);
+        this.HayEvento?.Invoke(SystemEvents.CloseFilter, ex.Message);
+        string sConcep = this.EN.CHARLARGO("el1697") + ex.Message + " " + this.Cab.COMPRO_ + " " + this.Com.LABEL_ + " " + this.NroComMostrar + " " + this.Cab.TITULA_ + " " + this.Cab.OBSERV_;
+        this.EN.GrabarLog(this.UseCase, sConcep, this.Cab.ASIENT_, this.EN.CHARLARGO("el1691"));
         // Returning 0 signals failure; on success the new entry number is returned.
         return 0;
       }
@@ -86,23 +86,22 @@ namespace BE_Comprobantes
     {
       AUTOASIENTO autoasiento = new AUTOASIENTO(this.EN);
       this.EN.DB.ClearAllParameters();
-      this.EN.DB.AddParameter<short>(this.EN.CHARLARGO((object) "el1175"), this.Cab.UNINEG_ == (short) 0 ? this.EN.Usuario.UNINEG_ : this.Cab.UNINEG_, (Type) null);
+      this.EN.DB.AddParameter<short>(this.EN.CHARLARGO("el1175"), this.Cab.UNINEG_ == 0 ? this.EN.Usuario.UNINEG_ : this.Cab.UNINEG_, null);
       if (string.IsNullOrEmpty(sCom))
-        this.EN.DB.AddParameter<string>(this.EN.CHARLARGO((object) "el391"), this.Com.CODIGO_, (Type) null);
+        this.EN.DB.AddParameter<string>(this.EN.CHARLARGO("el391"), this.Com.CODIGO_, null);
       else
-        this.EN.DB.AddParameter<string>(this.EN.CHARLARGO((object) "el391"), sCom, (Type) null);
-      string sSql = this.EN.CHARLARGO((object) "el1699");
+        this.EN.DB.AddParameter<string>(this.EN.CHARLARGO("el391"), sCom, null);
+      string sSql = this.EN.CHARLARGO("el1699");
       // A positive value adds a parameter and a different query fragment; zero or a negative value
       // uses the other fragment.
-      if (Imp > (short) 0)
+      if (Imp > 0)
       {
-        this.EN.DB.AddParameter<short>(this.EN.CHARLARGO((object) "el1174"), Imp, (Type) null);
-        sSql += this.EN.CHARLARGO((object) "el1700");
+        this.EN.DB.AddParameter<short>(this.EN.CHARLARGO("el1174"), Imp, null);
+        sSql += this.EN.CHARLARGO("el1700");
       }
       else
-        sSql += this.EN.CHARLARGO((object) "el1701");
-      string str = sSql + this.EN.CHARLARGO((object) "el1702");
-      return this.EN.Query(str);
+        sSql += this.EN.CHARLARGO("el1701");
+      return this.EN.Query(sSql + this.EN.CHARLARGO("el1702"));
     }
 
     public bool ConGrillaDePercepciones()
@@ -113,7 +112,7 @@ namespace BE_Comprobantes
 
     public string AceptaDtosConIVADescri()
     {
-      string str = "";
+      string descri = "";
       if (this.EnModoLiqTar || this.AceptaDtosConIVA)
       {
         string sCuenta = this.GetCuenta(FuncionesComunes.EImputaciones.Ventas, 0);
@@ -121,18 +120,18 @@ namespace BE_Comprobantes
         {
           PLANCUENTAS plancuentas = new PLANCUENTAS(this.EN);
           plancuentas.CUENTA_ = sCuenta;
-          if (((SylaVel.Tabla) plancuentas).Validar())
-            str = plancuentas.DESCRI_;
+          if (plancuentas.Validar())
+            descri = plancuentas.DESCRI_;
         }
       }
-      return str;
+      return descri;
     }
 
     public bool Esimputable(string sCuenta)
     {
       // Only a 12-character account whose last four characters differ from the configured suffix
       // counts as one that can be posted to.
-      return !string.IsNullOrEmpty(sCuenta) && sCuenta.Length == 12 && FuncionesComunes.Right(sCuenta, 4) != this.EN.CHARLARGO((object) "el1703");
+      return !string.IsNullOrEmpty(sCuenta) && sCuenta.Length == 12 && FuncionesComunes.Right(sCuenta, 4) != this.EN.CHARLARGO("el1703");
     }
 
     public bool CerrarTurnoCaja(int nroTurno, bool conCierreZ)
@@ -165,10 +164,10 @@ namespace BE_Comprobantes
             this.DriverFiscal.FinConexion();
           }
           else
-            throw new Exception(this.EN.CHARLARGO((object) "el1704"));
+            throw new Exception(this.EN.CHARLARGO("el1704"));
         }
         if (!this.TesoreriaHelper.CerrarTurnoCaja(nroTurno, ref strErr))
-          throw new Exception(this.EN.CHARLARGO((object) "el1705"));
+          throw new Exception(this.EN.CHARLARGO("el1705"));
         if (!this.NoAtomico)
           this.EN.DB.FinTransaccion();
         return true;
@@ -186,38 +185,38 @@ namespace BE_Comprobantes
     {
       try
       {
-        DataTable dataTable1 = this.CrearColumnasDtAfip();
-        DataTable dataTable2 = this.EN.Query(this.EN.CHARLARGO((object) "el1706"));
-        this.LlenarDtDesdeCsv(filePath, dataTable1);
+        DataTable dtAfip = this.CrearColumnasDtAfip();
+        DataTable dtTiposCom = this.EN.Query(this.EN.CHARLARGO("el1706"));
+        this.LlenarDtDesdeCsv(filePath, dtAfip);
         // These columns are added after the CSV is loaded, so the CSV mapping never writes to them
         // and ProcesarFila fills them per row.
-        dataTable1.Columns.Add(this.EN.CHARLARGO((object) "el1707"), typeof (Decimal));
-        dataTable1.Columns.Add(this.EN.CHARLARGO((object) "el1708"), typeof (DateTime));
-        dataTable1.Columns.Add(this.EN.CHARLARGO((object) "el1709"));
-        dataTable1.Columns.Add(this.EN.CHARLARGO((object) "el1710"));
-        dataTable1.Columns.Add(this.EN.CHARLARGO((object) "el1711"));
-        dataTable1.Columns.Add(this.EN.CHARLARGO((object) "el1712"), typeof (Decimal));
-        dataTable1.Columns.Add(this.EN.CHARLARGO((object) "el1713"), typeof (Decimal));
-        dataTable1.Columns.Add(this.EN.CHARLARGO((object) "el1714"));
-        dataTable1.Columns.Add(this.EN.CHARLARGO((object) "el1715"));
-        foreach (DataRow row1 in (InternalDataCollectionBase) dataTable1.Rows)
+        dtAfip.Columns.Add(this.EN.CHARLARGO("el1707"), typeof (Decimal));
+        dtAfip.Columns.Add(this.EN.CHARLARGO("el1708"), typeof (DateTime));
+        dtAfip.Columns.Add(this.EN.CHARLARGO("el1709"));
+        dtAfip.Columns.Add(this.EN.CHARLARGO("el1710"));
+        dtAfip.Columns.Add(this.EN.CHARLARGO("el1711"));
+        dtAfip.Columns.Add(this.EN.CHARLARGO("el1712"), typeof (Decimal));
+        dtAfip.Columns.Add(this.EN.CHARLARGO("el1713"), typeof (Decimal));
+        dtAfip.Columns.Add(this.EN.CHARLARGO("el1714"));
+        dtAfip.Columns.Add(this.EN.CHARLARGO("el1715"));
+        foreach (DataRow fila in dtAfip.Rows)
         {
-          string str = row1[this.EN.CHARLARGO((object) "el1716")].ToString();
+          string str = fila[this.EN.CHARLARGO("el1716")].ToString();
           DataRow[] dataRows = new DataRow[0];
           // Only rows whose code matches an entry in the reference table are enriched; a row with
           // no match keeps DBNull in every added column, and only the first match is used.
-          dataRows = dataTable2.Select(this.EN.CHARLARGO((object) "el1717") + str + this.EN.CHARLARGO((object) "el1718"));
+          dataRows = dtTiposCom.Select(this.EN.CHARLARGO("el1717") + str + this.EN.CHARLARGO("el1718"));
           if (dataRows.Length != 0)
           {
-            DataRow row2 = dataRows[0];
-            this.ProcesarFila(row1, row2);
+            DataRow tipoCom = dataRows[0];
+            this.ProcesarFila(fila, tipoCom);
           }
         }
-        return dataTable1;
+        return dtAfip;
       }
       catch (Exception ex)
       {
-        throw new Exception(this.EN.CHARLARGO((object) "el1719"), ex);
+        throw new Exception(this.EN.CHARLARGO("el1719"), ex);
       }
     }
 
@@ -225,40 +224,40 @@ namespace BE_Comprobantes
     {
       try
       {
-        row[this.EN.CHARLARGO((object) "el1708")] = row[this.EN.CHARLARGO((object) "el1720")];
-        row[this.EN.CHARLARGO((object) "el1709")] = (object) tipoCom[this.EN.CHARLARGO((object) "el1721")].ToString();
-        row[this.EN.CHARLARGO((object) "el1710")] = (object) tipoCom[this.EN.CHARLARGO((object) "el1710")].ToString();
-        this.EN.AddParameter(this.EN.CHARLARGO((object) "el1722"), (object) FuncionesComunes.NNInt16(row[this.EN.CHARLARGO((object) "el1723")]));
-        string str1 = FuncionesComunes.NNString(row[this.EN.CHARLARGO((object) "el1724")]).Replace(this.EN.CHARLARGO((object) "el1725"), this.EN.CHARLARGO((object) "el1726"));
-        this.EN.AddParameter(this.EN.CHARLARGO((object) "el1727"), (object) str1);
-        int number = this.EN.DB.GetNumber(this.EN.CHARLARGO((object) "el1728"));
-        row[this.EN.CHARLARGO((object) "el1711")] = (object) number;
-        decimal num1 = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO((object) "el1729")]);
-        decimal num2 = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO((object) "el1730")]);
-        decimal num3 = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO((object) "el1731")]);
-        decimal num4 = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO((object) "el1732")]);
-        decimal num5 = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO((object) "el1757")]);
-        decimal num6 = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO((object) "el1734")]);
+        row[this.EN.CHARLARGO("el1708")] = row[this.EN.CHARLARGO("el1720")];
+        row[this.EN.CHARLARGO("el1709")] = tipoCom[this.EN.CHARLARGO("el1721")].ToString();
+        row[this.EN.CHARLARGO("el1710")] = tipoCom[this.EN.CHARLARGO("el1710")].ToString();
+        this.EN.AddParameter(this.EN.CHARLARGO("el1722"), FuncionesComunes.NNInt16(row[this.EN.CHARLARGO("el1723")]));
+        string str1 = FuncionesComunes.NNString(row[this.EN.CHARLARGO("el1724")]).Replace(this.EN.CHARLARGO("el1725"), this.EN.CHARLARGO("el1726"));
+        this.EN.AddParameter(this.EN.CHARLARGO("el1727"), str1);
+        int number = this.EN.DB.GetNumber(this.EN.CHARLARGO("el1728"));
+        row[this.EN.CHARLARGO("el1711")] = number;
+        decimal ingGrav = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO("el1729")]);
+        decimal ingNoGrav = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO("el1730")]);
+        decimal impExe = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO("el1731")]);
+        decimal otrosTributos = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO("el1732")]);
+        decimal iva = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO("el1757")]);
+        decimal impTot = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO("el1734")]);
         // The difference is the total minus the sum of the parts, with the two unused components
         // passed as zero. Example: parts 100 + 0 + 20 + 0 + 5 + 21 and a total of 146 give a
         // difference of 0; a total of 150 gives 4.
-        row[this.EN.CHARLARGO((object) "el1712")] = (object) this.CalcularDiferenciaMontosAfip(num1, 0M, num2, num3, num4, num5, num6, 0M);
+        row[this.EN.CHARLARGO("el1712")] = this.CalcularDiferenciaMontosAfip(ingGrav, 0M, ingNoGrav, impExe, otrosTributos, iva, impTot, 0M);
         // Both amounts are set to a decimal zero with scale 2, that is 0.00, so they keep two
         // decimal places when shown or written out.
-        row[this.EN.CHARLARGO((object) "el1707")] = (object) new Decimal(0, 0, 0, false, (byte) 2);
-        row[this.EN.CHARLARGO((object) "el1713")] = (object) new Decimal(0, 0, 0, false, (byte) 2);
-        this.EN.DB.AddParameter<object>(this.EN.CHARLARGO((object) "el1735"), row[this.EN.CHARLARGO((object) "el1716")], (Type) null);
-        this.EN.DB.AddParameter<string>(this.EN.CHARLARGO((object) "el1736"), str1, (Type) null);
+        row[this.EN.CHARLARGO("el1707")] = new Decimal(0, 0, 0, false, 2);
+        row[this.EN.CHARLARGO("el1713")] = new Decimal(0, 0, 0, false, 2);
+        this.EN.DB.AddParameter<object>(this.EN.CHARLARGO("el1735"), row[this.EN.CHARLARGO("el1716")], null);
+        this.EN.DB.AddParameter<string>(this.EN.CHARLARGO("el1736"), str1, null);
         // The number is left-padded with zeros to eight characters before the lookup, so "123" is
         // compared as "00000123"; a longer value is left as it is.
-        string str2 = row[this.EN.CHARLARGO((object) "el1737")].ToString().PadLeft(8, '0');
-        this.EN.DB.AddParameter<string>(this.EN.CHARLARGO((object) "el1738"), str2, (Type) null);
-        string sSql = this.EN.CHARLARGO((object) "el1739");
+        string str2 = row[this.EN.CHARLARGO("el1737")].ToString().PadLeft(8, '0');
+        this.EN.DB.AddParameter<string>(this.EN.CHARLARGO("el1738"), str2, null);
+        string sSql = this.EN.CHARLARGO("el1739");
         // The flag column is set only when the lookup returns a row; otherwise it stays DBNull,
         // not false.
         if (this.EN.Query(sSql).Rows.Count <= 0)
           return;
-        row[this.EN.CHARLARGO((object) "el1714")] = (object) true;
+        row[this.EN.CHARLARGO("el1714")] = true;
       }
       catch (Exception ex)
       {
@@ -272,83 +271,83 @@ namespace BE_Comprobantes
       {
         CsvConfiguration configuration = new CsvConfiguration(CultureInfo.InvariantCulture)
         {
-          Delimiter = this.EN.CHARLARGO((object) "el1619"),
+          Delimiter = this.EN.CHARLARGO("el1619"),
           IgnoreBlankLines = true
         };
         Dictionary<string, string> columnMappings = new Dictionary<string, string>()
         {
           {
-            this.EN.CHARLARGO((object) "el1741"),
-            this.EN.CHARLARGO((object) "el1720")
+            this.EN.CHARLARGO("el1741"),
+            this.EN.CHARLARGO("el1720")
           },
           {
-            this.EN.CHARLARGO((object) "el1742"),
-            this.EN.CHARLARGO((object) "el1716")
+            this.EN.CHARLARGO("el1742"),
+            this.EN.CHARLARGO("el1716")
           },
           {
-            this.EN.CHARLARGO((object) "el1743"),
-            this.EN.CHARLARGO((object) "el1179")
+            this.EN.CHARLARGO("el1743"),
+            this.EN.CHARLARGO("el1179")
           },
           {
-            this.EN.CHARLARGO((object) "el1744"),
-            this.EN.CHARLARGO((object) "el1177")
+            this.EN.CHARLARGO("el1744"),
+            this.EN.CHARLARGO("el1177")
           },
           {
-            this.EN.CHARLARGO((object) "el1745"),
-            this.EN.CHARLARGO((object) "el1737")
+            this.EN.CHARLARGO("el1745"),
+            this.EN.CHARLARGO("el1737")
           },
           {
-            this.EN.CHARLARGO((object) "el1746"),
-            this.EN.CHARLARGO((object) "el1178")
+            this.EN.CHARLARGO("el1746"),
+            this.EN.CHARLARGO("el1178")
           },
           {
-            this.EN.CHARLARGO((object) "el1747"),
-            this.EN.CHARLARGO((object) "el1723")
+            this.EN.CHARLARGO("el1747"),
+            this.EN.CHARLARGO("el1723")
           },
           {
-            this.EN.CHARLARGO((object) "el1748"),
-            this.EN.CHARLARGO((object) "el1724")
+            this.EN.CHARLARGO("el1748"),
+            this.EN.CHARLARGO("el1724")
           },
           {
-            this.EN.CHARLARGO((object) "el1749"),
-            this.EN.CHARLARGO((object) "el1180")
+            this.EN.CHARLARGO("el1749"),
+            this.EN.CHARLARGO("el1180")
           },
           {
-            this.EN.CHARLARGO((object) "el1750"),
-            this.EN.CHARLARGO((object) "el1176")
+            this.EN.CHARLARGO("el1750"),
+            this.EN.CHARLARGO("el1176")
           },
           {
-            this.EN.CHARLARGO((object) "el1751"),
-            this.EN.CHARLARGO((object) "el1181")
+            this.EN.CHARLARGO("el1751"),
+            this.EN.CHARLARGO("el1181")
           },
           {
-            this.EN.CHARLARGO((object) "el1752"),
-            this.EN.CHARLARGO((object) "el1729")
+            this.EN.CHARLARGO("el1752"),
+            this.EN.CHARLARGO("el1729")
           },
           {
-            this.EN.CHARLARGO((object) "el1753"),
-            this.EN.CHARLARGO((object) "el1730")
+            this.EN.CHARLARGO("el1753"),
+            this.EN.CHARLARGO("el1730")
           },
           {
-            this.EN.CHARLARGO((object) "el1754"),
-            this.EN.CHARLARGO((object) "el1731")
+            this.EN.CHARLARGO("el1754"),
+            this.EN.CHARLARGO("el1731")
           },
           {
-            this.EN.CHARLARGO((object) "el1755"),
-            this.EN.CHARLARGO((object) "el1732")
+            this.EN.CHARLARGO("el1755"),
+            this.EN.CHARLARGO("el1732")
           },
           {
-            this.EN.CHARLARGO((object) "el1757"),
-            this.EN.CHARLARGO((object) "el1757")
+            this.EN.CHARLARGO("el1757"),
+            this.EN.CHARLARGO("el1757")
           },
           {
-            this.EN.CHARLARGO((object) "el1758"),
-            this.EN.CHARLARGO((object) "el1734")
+            this.EN.CHARLARGO("el1758"),
+            this.EN.CHARLARGO("el1734")
           }
         };
         using (StreamReader reader = new StreamReader(filePath))
         {
-          using (CsvReader csvReader = new CsvReader((TextReader) reader, (IReaderConfiguration) configuration))
+          using (CsvReader csvReader = new CsvReader(reader, configuration))
           {
             // The first Read positions the reader on the header record and ReadHeader captures the
             // names, so the loop below only sees data rows.
@@ -360,33 +359,33 @@ namespace BE_Comprobantes
               foreach (KeyValuePair<string, string> keyValuePair in columnMappings)
               {
                 string key = keyValuePair.Key;
-                string str = keyValuePair.Value;
+                string columna = keyValuePair.Value;
                 // Each mapped header is looked up on every record; an empty field gets a typed
                 // default (0 for decimals, the minimum date, or an empty string) so no mapped
                 // column is left DBNull.
                 if (!string.IsNullOrEmpty(csvReader.GetField(key)))
                 {
-                  if (dataTable.Columns[str].DataType == typeof (Decimal))
-                    row[str] = (object) this.ConvertToDecimal(csvReader.GetField(key));
-                  else if (dataTable.Columns[str].DataType == typeof (DateTime))
+                  if (dataTable.Columns[columna].DataType == typeof (Decimal))
+                    row[columna] = this.ConvertToDecimal(csvReader.GetField(key));
+                  else if (dataTable.Columns[columna].DataType == typeof (DateTime))
                   {
                     // The CSV date text is parsed with one fixed pattern under the invariant
                     // culture; a value in any other layout throws and aborts the whole file, since
                     // the catch below rethrows with the message only.
-                    DateTime dateTime = DateTime.ParseExact(csvReader.GetField(key), this.EN.CHARLARGO((object) "el1759"), (IFormatProvider) CultureInfo.InvariantCulture);
+                    DateTime dateTime = DateTime.ParseExact(csvReader.GetField(key), this.EN.CHARLARGO("el1759"), CultureInfo.InvariantCulture);
                     // The parsed date is stored back as a formatted string, so the DateTime column
                     // relies on the DataTable converting that text again when it is assigned.
-                    row[str] = (object) dateTime.ToString(this.EN.CHARLARGO((object) "el1760"));
+                    row[columna] = dateTime.ToString(this.EN.CHARLARGO("el1760"));
                   }
                   else
-                    row[str] = (object) csvReader.GetField(key);
+                    row[columna] = csvReader.GetField(key);
                 }
-                else if (dataTable.Columns[str].DataType == typeof (Decimal))
-                  row[str] = (object) 0M;
-                else if (dataTable.Columns[str].DataType == typeof (DateTime))
-                  row[str] = (object) DateTime.MinValue.ToString(this.EN.CHARLARGO((object) "el1760"));
+                else if (dataTable.Columns[columna].DataType == typeof (Decimal))
+                  row[columna] = 0M;
+                else if (dataTable.Columns[columna].DataType == typeof (DateTime))
+                  row[columna] = DateTime.MinValue.ToString(this.EN.CHARLARGO("el1760"));
                 else
-                  row[str] = (object) string.Empty;
+                  row[columna] = string.Empty;
               }
               dataTable.Rows.Add(row);
             }
@@ -405,29 +404,29 @@ namespace BE_Comprobantes
       // 1234.56; a value that also carries a thousands separator, such as "1.234,56", ends up with
       // two dots and fails to parse.
       value = value.Replace(',', '.');
-      return Decimal.Parse(value, (IFormatProvider) CultureInfo.InvariantCulture);
+      return Decimal.Parse(value, CultureInfo.InvariantCulture);
     }
 
     private DataTable CrearColumnasDtAfip()
     {
       DataTable dataTable = new DataTable();
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1720"), typeof (DateTime));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1716"));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1179"));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1177"));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1737"));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1178"));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1723"));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1724"));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1180"));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1176"));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1181"));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1729"), typeof (Decimal));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1730"), typeof (Decimal));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1731"), typeof (Decimal));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1732"), typeof (Decimal));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1757"), typeof (Decimal));
-      dataTable.Columns.Add(this.EN.CHARLARGO((object) "el1734"), typeof (Decimal));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1720"), typeof (DateTime));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1716"));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1179"));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1177"));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1737"));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1178"));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1723"));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1724"));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1180"));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1176"));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1181"));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1729"), typeof (Decimal));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1730"), typeof (Decimal));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1731"), typeof (Decimal));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1732"), typeof (Decimal));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1757"), typeof (Decimal));
+      dataTable.Columns.Add(this.EN.CHARLARGO("el1734"), typeof (Decimal));
       return dataTable;
     }
 
@@ -443,29 +442,29 @@ namespace BE_Comprobantes
       // Clone copies only the schema, so the result starts empty and receives copies of the rows
       // that pass every filter; with no filters every row is copied.
       DataTable table = dtComprobantes.Clone();
-      foreach (DataRow row in (InternalDataCollectionBase) dtComprobantes.Rows)
+      foreach (DataRow row in dtComprobantes.Rows)
       {
         // The date range applies only when both bounds are given, and both bounds are inclusive; a
         // bound value that is not a DateTime throws an invalid cast.
-        if (filtros != null && filtros.ContainsKey(this.EN.CHARLARGO((object) "el1761")) && filtros.ContainsKey(this.EN.CHARLARGO((object) "el1762")))
+        if (filtros != null && filtros.ContainsKey(this.EN.CHARLARGO("el1761")) && filtros.ContainsKey(this.EN.CHARLARGO("el1762")))
         {
-          DateTime dateTime1 = (DateTime) filtros[this.EN.CHARLARGO((object) "el1761")];
-          DateTime dateTime2 = (DateTime) filtros[this.EN.CHARLARGO((object) "el1762")];
+          DateTime desde = (DateTime) filtros[this.EN.CHARLARGO("el1761")];
+          DateTime hasta = (DateTime) filtros[this.EN.CHARLARGO("el1762")];
           // The cast assumes the row's date column holds a DateTime; a DBNull there throws.
-          DateTime dateTime3 = (DateTime) row[this.EN.CHARLARGO((object) "el1720")];
-          if (dateTime3 < dateTime1 || dateTime3 > dateTime2)
+          DateTime fecha = (DateTime) row[this.EN.CHARLARGO("el1720")];
+          if (fecha < desde || fecha > hasta)
             continue;
         }
-        if (filtros != null && filtros.ContainsKey(this.EN.CHARLARGO((object) "el1763")))
+        if (filtros != null && filtros.ContainsKey(this.EN.CHARLARGO("el1763")))
         {
-          string str = filtros[this.EN.CHARLARGO((object) "el1763")].ToString();
-          if (row[this.EN.CHARLARGO((object) "el1724")].ToString() != str)
+          string str = filtros[this.EN.CHARLARGO("el1763")].ToString();
+          if (row[this.EN.CHARLARGO("el1724")].ToString() != str)
             continue;
         }
-        if (filtros != null && filtros.ContainsKey(this.EN.CHARLARGO((object) "el1716")))
+        if (filtros != null && filtros.ContainsKey(this.EN.CHARLARGO("el1716")))
         {
-          string str = filtros[this.EN.CHARLARGO((object) "el1716")].ToString();
-          if (row[this.EN.CHARLARGO((object) "el1716")].ToString() != str)
+          string str = filtros[this.EN.CHARLARGO("el1716")].ToString();
+          if (row[this.EN.CHARLARGO("el1716")].ToString() != str)
             continue;
         }
         table.ImportRow(row);
@@ -479,40 +478,40 @@ namespace BE_Comprobantes
     {
       try
       {
-        foreach (DataRow c in (InternalDataCollectionBase) dtComprobantesACargar.Rows)
+        foreach (DataRow c in dtComprobantesACargar.Rows)
         {
           // A new instance is used for every row so that lines and header values never carry over
           // from one voucher to the next.
-          BEComproCon elem = new BEComproCon(this.EN);
-          elem.Codigo = FuncionesComunes.NNString(c[this.EN.CHARLARGO((object) "el1709")]);
-          elem.NroCtaCte = FuncionesComunes.NNInt32(c[this.EN.CHARLARGO((object) "el1711")]);
-          elem.PtoVta = FuncionesComunes.NNInt16(c[this.EN.CHARLARGO((object) "el1179")]);
-          elem.Numero = FuncionesComunes.NNInt32(c[this.EN.CHARLARGO((object) "el1737")]);
-          elem.Letra = FuncionesComunes.NNString(c[this.EN.CHARLARGO((object) "el1710")]);
-          Decimal num1 = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO((object) "el1729")]);
-          Decimal num2 = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO((object) "el1707")]);
-          Decimal num3 = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO((object) "el1757")]);
-          Decimal num4 = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO((object) "el1712")]);
-          Decimal num5 = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO((object) "el1732")]);
-          Decimal num6 = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO((object) "el1731")]);
-          Decimal num7 = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO((object) "el1730")]);
+          BEComproCon compro = new BEComproCon(this.EN);
+          compro.Codigo = FuncionesComunes.NNString(c[this.EN.CHARLARGO("el1709")]);
+          compro.NroCtaCte = FuncionesComunes.NNInt32(c[this.EN.CHARLARGO("el1711")]);
+          compro.PtoVta = FuncionesComunes.NNInt16(c[this.EN.CHARLARGO("el1179")]);
+          compro.Numero = FuncionesComunes.NNInt32(c[this.EN.CHARLARGO("el1737")]);
+          compro.Letra = FuncionesComunes.NNString(c[this.EN.CHARLARGO("el1710")]);
+          Decimal neto = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1729")]);
+          Decimal num2 = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1707")]);
+          Decimal iva = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1757")]);
+          Decimal num4 = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1712")]);
+          Decimal otrosTributos = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1732")]);
+          Decimal impExe = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1731")]);
+          Decimal ingNoGrav = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1730")]);
           // Both of these amounts are posted together as the non-taxed amount on the header and on
           // a single line.
-          Decimal num8 = num6 + num7;
-          elem.Cab.TITULA_ = FuncionesComunes.NNString(c[this.EN.CHARLARGO((object) "el1180")]);
-          elem.Cab.OBSERV_ = FuncionesComunes.NNString(c[this.EN.CHARLARGO((object) "el1178")]);
-          elem.Cab.FECHA_ = FuncionesComunes.NNDateTime(c[this.EN.CHARLARGO((object) "el1720")]);
-          elem.Cab.FECVEN_ = FuncionesComunes.NNDateTime(c[this.EN.CHARLARGO((object) "el1708")]);
-          elem.Cab.IVA1_ = num3;
-          elem.Cab.NETO1_ = num1;
-          elem.Cab.NOGRAB_ = num8;
-          elem.Cab.TOTAL_ = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO((object) "el1734")]);
-          this.EN.AddParameter(this.EN.CHARLARGO((object) "el1764"), (object) FuncionesComunes.NNString(c[this.EN.CHARLARGO((object) "el1181")]));
-          int number = this.EN.DB.GetNumber(this.EN.CHARLARGO((object) "el1765"));
-          elem.Cab.MONEDA_ = FuncionesComunes.NNInt16((object) number);
-          elem.Cab.TASA_ = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO((object) "el1176")]);
-          if (!this.EN.PH.Setear(this.EN.CHARLARGO((object) "el1766")))
-            throw new Exception(this.EN.CHARLARGO((object) "el1767"));
+          Decimal noGravado = impExe + ingNoGrav;
+          compro.Cab.TITULA_ = FuncionesComunes.NNString(c[this.EN.CHARLARGO("el1180")]);
+          compro.Cab.OBSERV_ = FuncionesComunes.NNString(c[this.EN.CHARLARGO("el1178")]);
+          compro.Cab.FECHA_ = FuncionesComunes.NNDateTime(c[this.EN.CHARLARGO("el1720")]);
+          compro.Cab.FECVEN_ = FuncionesComunes.NNDateTime(c[this.EN.CHARLARGO("el1708")]);
+          compro.Cab.IVA1_ = iva;
+          compro.Cab.NETO1_ = neto;
+          compro.Cab.NOGRAB_ = noGravado;
+          compro.Cab.TOTAL_ = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1734")]);
+          this.EN.AddParameter(this.EN.CHARLARGO("el1764"), FuncionesComunes.NNString(c[this.EN.CHARLARGO("el1181")]));
+          int moneda = this.EN.DB.GetNumber(this.EN.CHARLARGO("el1765"));
+          compro.Cab.MONEDA_ = FuncionesComunes.NNInt16(moneda);
+          compro.Cab.TASA_ = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1176")]);
+          if (!this.EN.PH.Setear(this.EN.CHARLARGO("el1766")))
+            throw new Exception(this.EN.CHARLARGO("el1767"));
           // The text parameter must hold at least two comma-separated codes; with fewer, indexing
           // [1] throws and the whole import loop stops.
           string articulo1 = this.EN.PH.TEXTO2_.Split(',')[0];
@@ -522,40 +521,40 @@ namespace BE_Comprobantes
           string art4 = this.EN.PH.MEMO2_;
           // The result of this Setear call is not checked, so if it fails the rate below is
           // whatever value PH still holds from the previous setting.
-          this.EN.PH.Setear(this.EN.CHARLARGO((object) "el1768"));
-          Decimal num9 = this.EN.PH.NUMER1_;
+          this.EN.PH.Setear(this.EN.CHARLARGO("el1768"));
+          Decimal alicuota = this.EN.PH.NUMER1_;
           // The rate is applied to the taxed line only when the tax amount is positive; otherwise
           // that line is posted with a zero rate.
-          if (num1 != 0M)
-            elem.AddArt(articulo1, 1M, num1, num3 > 0M ? num9 : 0M, 0M, "", 0M, (short) 0, 0M, 0M, "");
+          if (neto != 0M)
+            compro.AddArt(articulo1, 1M, neto, iva > 0M ? alicuota : 0M, 0M, "", 0M, 0, 0M, 0M, "");
           if (num2 != 0M)
-            elem.AddArt(articulo3, 1M, num2, num9, 0M, "", 0M, (short) 0, 0M, 0M, "");
-          if (num8 != 0M)
-            elem.AddArt(articulo2, 1M, num8, 0M, 0M, "", 0M, (short) 0, 0M, 0M, "");
-          if (num5 != 0M)
-            elem.AddArt(art4, 1M, num5, 0M, 0M, "", 0M, (short) 0, 0M, 0M, "");
+            compro.AddArt(articulo3, 1M, num2, alicuota, 0M, "", 0M, 0, 0M, 0M, "");
+          if (noGravado != 0M)
+            compro.AddArt(articulo2, 1M, noGravado, 0M, 0M, "", 0M, 0, 0M, 0M, "");
+          if (otrosTributos != 0M)
+            compro.AddArt(art4, 1M, otrosTributos, 0M, 0M, "", 0M, 0, 0M, 0M, "");
           // Extra lines are looked up by the voucher number as text; entries whose value is not a
           // nested dictionary, or whose amount is not positive, are skipped.
-          if (dicPercepciones != null && dicPercepciones.ContainsKey(elem.Numero.ToString()))
+          if (dicPercepciones != null && dicPercepciones.ContainsKey(compro.Numero.ToString()))
           {
-            foreach (KeyValuePair<string, object> keyValuePair in dicPercepciones[elem.Numero.ToString()])
+            foreach (KeyValuePair<string, object> keyValuePair in dicPercepciones[compro.Numero.ToString()])
             {
-              string str1 = keyValuePair.Key;
+              string ctaCon = keyValuePair.Key;
               if (keyValuePair.Value is Dictionary<string, object> dictionary)
               {
-                string str2 = dictionary.ContainsKey(this.EN.CHARLARGO((object) "el1769")) ? dictionary[this.EN.CHARLARGO((object) "el1769")].ToString() : string.Empty;
-                Decimal num10 = dictionary.ContainsKey(this.EN.CHARLARGO((object) "el1770")) ? Convert.ToDecimal(dictionary[this.EN.CHARLARGO((object) "el1770")]) : 0M;
-                if (num10 > 0M)
-                  elem.AddArt(art5, 1M, num10, 0M, 0M, str2, 0M, (short) 0, 0M, 0M, str1);
+                string descri = dictionary.ContainsKey(this.EN.CHARLARGO("el1769")) ? dictionary[this.EN.CHARLARGO("el1769")].ToString() : string.Empty;
+                Decimal importe = dictionary.ContainsKey(this.EN.CHARLARGO("el1770")) ? Convert.ToDecimal(dictionary[this.EN.CHARLARGO("el1770")]) : 0M;
+                if (importe > 0M)
+                  compro.AddArt(art5, 1M, importe, 0M, 0M, descri, 0M, 0, 0M, 0M, ctaCon);
               }
             }
           }
           string StrErr = "";
-          int id = elem.Grabar(ref StrErr);
+          int id = compro.Grabar(ref StrErr);
           // Each input row records its own outcome, an error text or the new id, so one voucher
           // that fails to save does not stop the others; an exception, however, ends the whole
           // loop.
-          c[this.EN.CHARLARGO((object) "el1715")] = id == 0 ? this.EN.CHARLARGO((object) "el1771") + StrErr : this.EN.CHARLARGO((object) "el1219") + id.ToString();
+          c[this.EN.CHARLARGO("el1715")] = id == 0 ? this.EN.CHARLARGO("el1771") + StrErr : this.EN.CHARLARGO("el1219") + id.ToString();
         }
         return dtComprobantesACargar;
       }
@@ -571,7 +570,7 @@ namespace BE_Comprobantes
       // left unchanged.
       if (dt.Rows.Count <= 0)
         return;
-      foreach (DataRow row in (InternalDataCollectionBase) dt.Rows)
+      foreach (DataRow row in dt.Rows)
         this.DtRetDet(0, "", false).ImportRow(row);
     }
 
@@ -624,25 +623,25 @@ namespace BE_Comprobantes
       // deducted total.
       if (string.IsNullOrEmpty(this.CodArtSobreFac) || !this.EsVentas || string.IsNullOrEmpty(this.CodCOMSobreFac) || !(this.Cab.DEDTOT_ != 0M))
         return;
-      BEComproCon BEComproCon = new BEComproCon(this.EN);
+      BEComproCon sobreFac = new BEComproCon(this.EN);
       // NoAtomico makes the extra voucher save inside the caller's transaction.
-      BEComproCon.NoAtomico = true;
-      BEComproCon.Codigo = this.CodCOMSobreFac;
-      BEComproCon.NroCtaCte = this.NroCtaCte;
-      BEComproCon.Cab.FORPAG_ = (short) 2;
-      BEComproCon.Cab.FECHA_ = this.Cab.FECHA_;
-      BEComproCon.Cab.OBSERV_ = this.EN.CHARLARGO((object) "el1772") + this.NroComMostrar;
-      BEComproCon.Cab.CONTRA_ = this.Cab.ASIENT_;
-      BEComproCon.Cab.MONEDA_ = this.Cab.MONEDA_;
-      BEComproCon.Cab.TASA_ = this.Cab.TASA_;
-      BEComproCon.TurnoCaja = this.TurnoCaja;
-      BEComproCon.PtoVta = (short) 1;
-      BEComproCon.Letra = this.EN.CHARLARGO((object) "el1693");
-      BEComproCon.GetProximoNro();
+      sobreFac.NoAtomico = true;
+      sobreFac.Codigo = this.CodCOMSobreFac;
+      sobreFac.NroCtaCte = this.NroCtaCte;
+      sobreFac.Cab.FORPAG_ = 2;
+      sobreFac.Cab.FECHA_ = this.Cab.FECHA_;
+      sobreFac.Cab.OBSERV_ = this.EN.CHARLARGO("el1772") + this.NroComMostrar;
+      sobreFac.Cab.CONTRA_ = this.Cab.ASIENT_;
+      sobreFac.Cab.MONEDA_ = this.Cab.MONEDA_;
+      sobreFac.Cab.TASA_ = this.Cab.TASA_;
+      sobreFac.TurnoCaja = this.TurnoCaja;
+      sobreFac.PtoVta = 1;
+      sobreFac.Letra = this.EN.CHARLARGO("el1693");
+      sobreFac.GetProximoNro();
       // The line amount is the deducted total reduced by the percentage. Example: 200 with 10
       // percent gives 200 × 0.9 = 180.
-      BEComproCon.AddArt(this.CodArtSobreFac, 1M, this.Cab.DEDTOT_ * (1M - this.PorcenSobreFac / 100M));
-      BEComproCon.Grabar();
+      sobreFac.AddArt(this.CodArtSobreFac, 1M, this.Cab.DEDTOT_ * (1M - this.PorcenSobreFac / 100M));
+      sobreFac.Grabar();
     }
 
     private void HayErrorFiscal(string cod, string descri)
@@ -652,8 +651,8 @@ namespace BE_Comprobantes
 
     public DataTable ObtenerRemitosLiq()
     {
-      string sSql = this.EN.CHARLARGO((object) "el1773");
-      this.EN.DB.AddParameter<int>(this.EN.CHARLARGO((object) "el1175"), this.Cab.ASIENT_, (Type) null);
+      string sSql = this.EN.CHARLARGO("el1773");
+      this.EN.DB.AddParameter<int>(this.EN.CHARLARGO("el1175"), this.Cab.ASIENT_, null);
       return this.EN.Query(sSql);
     }
   }

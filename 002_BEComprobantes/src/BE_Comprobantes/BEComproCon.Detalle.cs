@@ -805,8 +805,7 @@ namespace BE_Comprobantes
                 return 0;
             EN.DB.AddParameter("@tipolib", Codigo);
             EN.DB.AddParameter("@nrocom", NroComGraba);
-            int nCantid = EN.GetNumber(this.ObtenerUltimo());
-            return nCantid;
+            return EN.GetNumber(this.ObtenerUltimo());
         }
         public bool ValidarNroFiscal()
         {

@@ -170,7 +170,7 @@ namespace BE_Comprobantes
             string text = tiposPermitidos;
             while (!string.IsNullOrEmpty(text))
             {
-                if (Comunes.FuncionesComunes.Val(Comunes.FuncionesComunes.ExtractValor(ref text, ",")) == (double)tipoProd)
+                if (Comunes.FuncionesComunes.Val(Comunes.FuncionesComunes.ExtractValor(ref text, ",")) == tipoProd)
                 {
                     return true;
                 }
@@ -191,7 +191,7 @@ namespace BE_Comprobantes
             string text = tiposPermitidos;
             while (!string.IsNullOrEmpty(text))
             {
-                if (Comunes.FuncionesComunes.Val(Comunes.FuncionesComunes.ExtractValor(ref text, ",")) == (double)idImpuesto)
+                if (Comunes.FuncionesComunes.Val(Comunes.FuncionesComunes.ExtractValor(ref text, ",")) == idImpuesto)
                 {
                     return true;
                 }

@@ -165,8 +165,7 @@ namespace BE_Comprobantes
             // "000123", which matches seller 123.
             string sql = "select t1.NUMERO_ from vendedor t1 where right((replicate('0',6) + cast(t1.NUMERO_ as nvarchar(6))),6) = SUBSTRING(@PNUME,2,6)";
             EN.DB.AddParameter("@PNUME", codigo);
-            var retvendedor = EN.DB.GetNumber(sql).NNInt16();
-            return retvendedor;
+            return EN.DB.GetNumber(sql).NNInt16();
         }
 
         /// <summary>

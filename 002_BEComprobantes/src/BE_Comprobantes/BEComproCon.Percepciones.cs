@@ -659,16 +659,16 @@ namespace BE_Comprobantes
                         else
                         {
                             string condicion = null;
-                            string dalla = null;
+                            string resto = null;
                             int idOrden = 0;
                             bool esverdad = false;
                             // vemos que hay entre el "if" y el "then"
                             condicion = Mid(sFormula, 1, InStr(1, sFormula, S.p.SIGNOMUCHOMENOR) - 1);
-                            dalla = Mid(sFormula, InStr(1, sFormula, S.p.SIGNOMUCHOMENOR) + 1);
-                            idOrden = NNInt32(Mid(dalla, 1, InStr(1, dalla, S.p.SIGNOMUCHOMENOR) - 1));
-                            dalla = Mid(dalla, InStr(1, dalla, S.p.SIGNOMUCHOMENOR) + 1);
-                            string qwe = S.p.APERTURA + condicion + S.p.CIERRE;
-                            esverdad = NNBoolean(EvaRet.EvalDouble(ref qwe).ToString());
+                            resto = Mid(sFormula, InStr(1, sFormula, S.p.SIGNOMUCHOMENOR) + 1);
+                            idOrden = NNInt32(Mid(resto, 1, InStr(1, resto, S.p.SIGNOMUCHOMENOR) - 1));
+                            resto = Mid(resto, InStr(1, resto, S.p.SIGNOMUCHOMENOR) + 1);
+                            string expresion = S.p.APERTURA + condicion + S.p.CIERRE;
+                            esverdad = NNBoolean(EvaRet.EvalDouble(ref expresion).ToString());
                             arrayRet[e][S.c.NUMORIGEN] = esverdad.ToString();
                             // A true condition records the jump target in APLVAL and skips ahead;
                             // a false one, or a condition on one of the last rows, only marks the

@@ -2033,8 +2033,7 @@ namespace BE_Comprobantes
         {
             this.RegIVA.NUMERO_ = this.Cuenta.REGIVA_;
             this.RegIVA.Validar();
-            string res = this.RegIVA.NOMBRE_ + Textos.TxtCuitPrefijo() + this.Cuenta.CUIT_ + ", " + this.Cuenta.OBSERV_;
-            return res;
+            return this.RegIVA.NOMBRE_ + Textos.TxtCuitPrefijo() + this.Cuenta.CUIT_ + ", " + this.Cuenta.OBSERV_;
         }
 
         public bool GetDiscrIVA()

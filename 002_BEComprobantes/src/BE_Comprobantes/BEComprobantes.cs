@@ -639,8 +639,7 @@ namespace BE_Comprobantes {
         public bool TomarFocoDirectoDG { get { return Compor(GlobalesFacturacion.TOMAR_FOCO_DG) == mysql.FLAGAPROBADO; } }
         public int Color {
             get {
-                int retorno = NNInt32(Compor(GlobalesFacturacion.COLOR_DG));
-                return retorno;
+                return NNInt32(Compor(GlobalesFacturacion.COLOR_DG));
             }
         }
         /// <summary>
@@ -1403,8 +1402,7 @@ namespace BE_Comprobantes {
                 //hay un asiento para hacer un select con cadenita sql para hacer un select pq cada uno hace un select distinto por ej en ventas hay un select y un registro sobre el q leo la cadena de select q corresponde al comprobante
                 if ((EN.PH.Setear(GlobalesSistema.RefExtra.R73_Numero_del_Asiento_X_SQL_Comprobante)) && !string.IsNullOrEmpty(EN.PH.MEMO1_)) {
                     string Sql = EN.PH.MEMO1_;
-                    DataTable dt = EN.Query(Sql.Replace(nul.XQAsientoNumero, asi.ToString()));
-                    return dt;
+                    return EN.Query(Sql.Replace(nul.XQAsientoNumero, asi.ToString()));
                 }
                 return null;
             }
@@ -1952,9 +1950,7 @@ namespace BE_Comprobantes {
         }
 
         public DataTable GetTalonariosFiscales() {
-            string str = QRY_CC_CAE;
-            DataTable dt = EN.Query(str);
-            return dt;
+            return EN.Query(QRY_CC_CAE);
         }
         /// <summary>
         /// Consultar talonarios por su codigo

@@ -89,7 +89,7 @@ namespace BE_Comprobantes
 							Deta.CbteDesde = Convert.ToInt64(FuncionesComunes.Mid(_CMCon.NROCOM_, 5, 8));
 							Deta.CbteHasta = Convert.ToInt64(FuncionesComunes.Mid(_CMCon.NROCOM_, 5, 8));
 							Deta.CbteFch = _CMCon.FECHA_.ToString("yyyyMMdd");
-							Deta.Concepto = (int) new Sistema(EN).GetPrimerTipoProducto(_CMCon.ASIENT_);
+							Deta.Concepto = new Sistema(EN).GetPrimerTipoProducto(_CMCon.ASIENT_);
 							Deta.CAEA = _CMCon.NROCAE_;
 							Deta.CbteFchHsGen = _CMCon.FECHA_.ToString("yyyyMMdd") + _Asientos.HORA_.ToString("HHmmss");
 							// A zero product type is sent as 1, and only types above 1 carry
@@ -195,7 +195,7 @@ namespace BE_Comprobantes
 
 							_RegIva.NUMERO_ = _Cuentas.REGIVA_;
 							_RegIva.Validar();
-							Deta.CondicionIVAReceptorId = (int) _RegIva.CODIVA_;
+							Deta.CondicionIVAReceptorId = _RegIva.CODIVA_;
 
 							// Every amount is divided by MonCotiz, so for pesos it stays unchanged
 							// (rate 1) and a zero TASA_ on a foreign currency would make the
@@ -218,7 +218,7 @@ namespace BE_Comprobantes
 
 							Deta.ImpTrib = Math.Round((double)(_CMCon.RETDGR_ + _CMCon.RETGAN_ + _CMCon.RETIVA_) / Deta.MonCotiz,  2);
 
-							Deta.ImpTotal = Math.Round((double) _CMCon.TOTAL_ / (double) Deta.MonCotiz, 2);
+							Deta.ImpTotal = Math.Round((double) _CMCon.TOTAL_ / Deta.MonCotiz, 2);
 							// Any rate other than 1 is treated as a foreign-currency conversion,
 							// so the per-field rounded amounts may not add up to the converted
 							// total.
@@ -244,7 +244,7 @@ namespace BE_Comprobantes
 								{
 									var airva = new AlicIva
 									{
-										Id = (int)this.CodigoAfipIva(_CMCon.ALICU1_),
+										Id = this.CodigoAfipIva(_CMCon.ALICU1_),
 										Importe = Math.Round((double)_CMCon.IVA1_ / Deta.MonCotiz, 2),
 										BaseImp = Math.Round((double)_CMCon.NETO1_ / Deta.MonCotiz, 2)
 									};
@@ -256,7 +256,7 @@ namespace BE_Comprobantes
 								{
 									var airva = new AlicIva
 									{
-										Id = (int)this.CodigoAfipIva(_CMCon.ALICU2_),
+										Id = this.CodigoAfipIva(_CMCon.ALICU2_),
 										Importe = Math.Round((double)_CMCon.IVA2_ / Deta.MonCotiz, 2),
 										BaseImp = Math.Round((double)_CMCon.NETO2_ / Deta.MonCotiz, 2)
 									};

@@ -81,7 +81,7 @@ namespace BE_Comprobantes
                     CbteDesde = nro,
                     CbteHasta = nro,
                     CbteFch = com.FECHA_.ToString("yyyyMMdd"),
-                    Concepto = (int)new Sistema(EN).GetPrimerTipoProducto(com.ASIENT_)
+                    Concepto = new Sistema(EN).GetPrimerTipoProducto(com.ASIENT_)
                 };
                 if (det.Concepto == 0) det.Concepto = 1;
 
@@ -104,7 +104,7 @@ namespace BE_Comprobantes
 
                 regIva.NUMERO_ = ctCta.REGIVA_;
                 regIva.Validar();
-                det.CondicionIVAReceptorId = (int)regIva.CODIVA_;
+                det.CondicionIVAReceptorId = regIva.CODIVA_;
 
                 det.ImpIVA = Math.Round((double)(com.IVA1_ + com.IVA2_) / det.MonCotiz, 2);
                 if (FuncionesComunes.Right(com.NROCOM_, 1) == "B")

@@ -375,7 +375,7 @@ namespace BE_Comprobantes
                         PERIODO_ = nPeriodo,
                         ORDEN_ = nOrden,
                         ASIENT_ = CCon.Cab.ASIENT_,
-                        ESTADO_ = 0,
+                        ESTADO_ = (short)ESTADO_CAEA.Pendiente,
                         OBSERV_ = dd.뀌()
                     };
 

@@ -1774,8 +1774,7 @@ namespace BE_Contabilidad
                 " LEFT JOIN CENCOS AS CC ON D.CENCOS_=CC.CODIGO_" +
                 " WHERE D.NUMERO_ = " + NumAsi.ToString() + " ORDER BY  D.REGLON_";
 
-                var dt = Environment.Query(SQL);
-                return dt;
+                return Environment.Query(SQL);
             }
             catch (Exception e)
             {

@@ -785,7 +785,7 @@ namespace JaldaVan
                 if (Cuentas1Cls.NUMINT_ == 0)
                 {
                     ENr.DB.AddParameter(ENr.DB.ParamPrefix()+"TIPO", Cuentas1Cls.TIPO_);
-                    Cuentas1Cls.NUMERO_ = (int) (ENr.DB.GetNumber("CTAULTNUM") + 1);
+                    Cuentas1Cls.NUMERO_ = ENr.DB.GetNumber("CTAULTNUM") + 1;
                     if (!Cuentas1Cls.Agregar())
                     {
                         throw new Exception("Error al Grabar Cuenta: " + Cuentas1Cls.NOMBRE_);
@@ -867,7 +867,7 @@ namespace JaldaVan
                             }
                         }
                         ENr.DB.AddParameter(ENr.DB.ParamPrefix()+"TIPO", Cuentas2Cls.TIPO_);
-                        Cuentas2Cls.NUMERO_ = (int) (ENr.DB.GetNumber("CTAULTNUM") + 1);
+                        Cuentas2Cls.NUMERO_ = ENr.DB.GetNumber("CTAULTNUM") + 1;
                         if (!Cuentas2Cls.Agregar())
                         {
                             throw new Exception("Error al Grabar Cuenta: " + Cuentas2Cls.NOMBRE_);
@@ -1548,7 +1548,7 @@ namespace JaldaVan
                     {
                         foreach (DataRow dr in dtCaj.Rows)
                         {
-                            AuxCls.ASIENT_ = (int) NNInt32(dr["ORIGEN"]);
+                            AuxCls.ASIENT_ = NNInt32(dr["ORIGEN"]);
                             if (AuxCls.Validar())
                             {
                                 if (AuxCls.FORPAG_ == 1)
@@ -1592,10 +1592,10 @@ namespace JaldaVan
                             EN.DB.AddParameter(EN.DB.ParamPrefix()+"NUMINT", dr["NROSER"]);
                             // A serial stock outside 0..1 after the delete aborts and rolls back.
                             // For example, a stock of 2 throws.
-                            double StockSerial = (double)EN.DB.GetNumber("SERIALESPORNU");
+                            double StockSerial = EN.DB.GetNumber("SERIALESPORNU");
                             if (StockSerial < 0 || StockSerial > 1)
                             {
-                                throw new Exception("Error con el stock del serial seleccionado" + Convert.ToString(NNString(StockSerial)));
+                                throw new Exception("Error con el stock del serial seleccionado" + NNString(StockSerial));
                             }
                         }
                     }
@@ -1861,7 +1861,7 @@ namespace JaldaVan
                         {
                             foreach (DataRow dr in dtTmp.Rows)
                             {
-                                AuxCls.ASIENT_ = (int) NNInt32(dr["ORIGEN"]);
+                                AuxCls.ASIENT_ = NNInt32(dr["ORIGEN"]);
                                 if (AuxCls.Validar())
                                 {
                                     if (AuxCls.FORPAG_ == 1)
@@ -1912,7 +1912,7 @@ namespace JaldaVan
                         foreach (DataRow dr in dtCompSeriales.Rows)
                         {
                             EN.DB.AddParameter(EN.DB.ParamPrefix()+"NUMINT", dr["NROSER"]);
-                            StockSerial = (double) EN.DB.GetNumber("SERIALESPORNU");
+                            StockSerial = EN.DB.GetNumber("SERIALESPORNU");
                             if (StockSerial < 0 || StockSerial > 1)
                             {
                                 throw new Exception("Error con el stock del serial seleccionado" + StockSerial.ToString());

@@ -86,8 +86,7 @@ namespace JaldaVan
             }
             catch (Exception ex)
             {
-                string vErrores = ex.Message;
-                return vErrores;
+                return ex.Message;
             }
         }
     }

@@ -24,22 +24,22 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Server), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Server)),
-                Base = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_DB), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_DB)),
-                Port = int.Parse(LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Port), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Port))),
-                User = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_User), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_User)),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Pass),
+                Server = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Server), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Server)),
+                Base = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_DB), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_DB)),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Port), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Port))),
+                User = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_User), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_User)),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Pass),
                                 EncriptarCadena(FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Pass))))
             };
 
             // The certificate and URL settings are read from the "WSLSP" section, while the
             // database settings and the CUIT come from the general section. This export query also
             // takes its service URL from that WSLSP section.
-            string certificadoAlias = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias));
-            string certificadoKeyFile = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile));
-            string certificadoPath = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath));
-            string urlFile = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile));
-            string Cuit = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT));
+            string certificadoAlias = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias));
+            string certificadoKeyFile = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile));
+            string certificadoPath = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath));
+            string urlFile = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile));
+            string Cuit = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT));
 
             try
             {
@@ -170,17 +170,17 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Server), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Server)),
-                Base = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_DB), "|"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Port), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Port))),
-                User = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_User), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_User)),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Pass),
+                Server = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Server), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Server)),
+                Base = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_DB), "|"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Port), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Port))),
+                User = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_User), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_User)),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Pass),
                                 EncriptarCadena(FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Pass))))
             };
 
             // Val and NNInt16 reduce the configured test mode to a short. A value of 0 means no
             // filter, so all companies are returned.
-            short testM = FuncionesComunes.NNInt16(FuncionesComunes.Val(LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_TestMode), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_TestMode))));
+            short testM = FuncionesComunes.NNInt16(FuncionesComunes.Val(LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_TestMode), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_TestMode))));
 
             //Retornan Cuit, PathCertif, KeyFile, Dominio, TestMode
             DataTable dtb = null;
@@ -304,19 +304,19 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Server), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Server)),
-                Base = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_DB), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_DB)),
-                Port = int.Parse(LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Port), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Port))),
-                User = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_User), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_User)),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Pass),
+                Server = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Server), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Server)),
+                Base = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_DB), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_DB)),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Port), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Port))),
+                User = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_User), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_User)),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Pass),
                                 EncriptarCadena(FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Pass))))
             };
 
-            string certificadoAlias = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias));
-            string certificadoKeyFile = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile));
-            string certificadoPath = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath));
-            string urlFile = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile));
-            string Cuit = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT));
+            string certificadoAlias = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias));
+            string certificadoKeyFile = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile));
+            string certificadoPath = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath));
+            string urlFile = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile));
+            string Cuit = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT));
 
             try
             {
@@ -420,19 +420,19 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Server), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Server)),
-                Base = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_DB), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_DB)),
-                Port = int.Parse(LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Port), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Port))),
-                User = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_User), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_User)),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Pass),
+                Server = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Server), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Server)),
+                Base = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_DB), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_DB)),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Port), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Port))),
+                User = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_User), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_User)),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Pass),
                                 EncriptarCadena(FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Pass))))
             };
 
-            string certificadoAlias = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias));
-            string certificadoKeyFile = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile));
-            string certificadoPath = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath));
-            string urlFile = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile));
-            string Cuit = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT));
+            string certificadoAlias = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias));
+            string certificadoKeyFile = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile));
+            string certificadoPath = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath));
+            string urlFile = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile));
+            string Cuit = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT));
 
             try
             {
@@ -549,19 +549,19 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Server), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Server)),
-                Base = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_DB), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_DB)),
-                Port = int.Parse(LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Port), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Port))),
-                User = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_User), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_User)),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Pass),
+                Server = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Server), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Server)),
+                Base = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_DB), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_DB)),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Port), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Port))),
+                User = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_User), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_User)),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_Pass),
                                 EncriptarCadena(FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Pass))))
             };
 
-            string certificadoAlias = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias));
-            string certificadoKeyFile = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile));
-            string certificadoPath = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath));
-            string urlFile = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile));
-            string Cuit = LeerValor2(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT));
+            string certificadoAlias = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias));
+            string certificadoKeyFile = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile));
+            string certificadoPath = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath));
+            string urlFile = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile));
+            string Cuit = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT));
 
             try
             {

@@ -168,40 +168,40 @@ namespace JaldaVan
         public string DoCAE_mtxca_Dummy(string sPath, string Tarea)
         {
             string luResult = Cadenas.TextoInicial();
-            // Every setting is read with LeerValor2, and the matching PorDefecto value is used
+            // Every setting is read with LeerValorServicio, and the matching PorDefecto value is used
             // when the key is absent. Port goes through Int32.Parse outside the try, so a
             // non-numeric port throws to the caller instead of being logged.
             Entorno EntLocal = new Entorno(FuncionesComunes.EMotores.SqlServer)
             {
                 EntornoUnico = true
-                    ,Server = LeerValor2(sPath, Tarea, Cadenas.ClaveServidor()
+                    ,Server = LeerValorServicio(sPath, Tarea, Cadenas.ClaveServidor()
                     , Cadenas.ServidorPorDefecto()
                 )
-                    , Base = LeerValor2(sPath,
+                    , Base = LeerValorServicio(sPath,
                                         Tarea,
                                         Cadenas.ClaveBase()
                                           , Cadenas.BasePorDefecto()
                     )
-                    , Port = Int32.Parse(LeerValor2(sPath,
+                    , Port = Int32.Parse(LeerValorServicio(sPath,
                                               Tarea,
                                               Cadenas.ClavePuerto()
                                               , Cadenas.PuertoPorDefecto()
                     ))
-                    , User = LeerValor2(sPath, 
+                    , User = LeerValorServicio(sPath, 
                                          Tarea,
                                          Cadenas.ClaveUsuario() 
                                          , Cadenas.UsuarioPorDefecto())
-                    , Pass = DesEncriptarCadena(LeerValor2(sPath,
+                    , Pass = DesEncriptarCadena(LeerValorServicio(sPath,
                                                         Tarea,
                                                         Cadenas.ClavePassword()
                                                         , EncriptarCadena(Cadenas.PasswordPorDefecto()))
                     )
             };
-            String p12Pass = LeerValor2(sPath, Tarea, Cadenas.ClaveP12Pass(), Cadenas.P12PassPorDefecto());
-            String p12File = LeerValor2(sPath, Tarea, Cadenas.ClaveP12File(), Cadenas.P12FilePorDefecto());
-            String EndPoint = LeerValor2(sPath, Tarea, Cadenas.ClaveEndPoint(), Cadenas.EndPointPorDefecto());
-            String UrlServicio = LeerValor2(sPath, Tarea, Cadenas.ClaveUrlServicio(), Cadenas.UrlServicioPorDefecto());
-            String cuit = LeerValor2(sPath, Tarea, Cadenas.ClaveCuit(), Cadenas.CuitPorDefecto());
+            String p12Pass = LeerValorServicio(sPath, Tarea, Cadenas.ClaveP12Pass(), Cadenas.P12PassPorDefecto());
+            String p12File = LeerValorServicio(sPath, Tarea, Cadenas.ClaveP12File(), Cadenas.P12FilePorDefecto());
+            String EndPoint = LeerValorServicio(sPath, Tarea, Cadenas.ClaveEndPoint(), Cadenas.EndPointPorDefecto());
+            String UrlServicio = LeerValorServicio(sPath, Tarea, Cadenas.ClaveUrlServicio(), Cadenas.UrlServicioPorDefecto());
+            String cuit = LeerValorServicio(sPath, Tarea, Cadenas.ClaveCuit(), Cadenas.CuitPorDefecto());
  
             try
             {
@@ -261,34 +261,34 @@ namespace JaldaVan
             Entorno EntLocal = new Entorno(FuncionesComunes.EMotores.SqlServer)
             {
                 EntornoUnico = true
-                    , Server = LeerValor2(sPath, Tarea, Cadenas.ClaveServidor()
+                    , Server = LeerValorServicio(sPath, Tarea, Cadenas.ClaveServidor()
                     , Cadenas.ServidorPorDefecto()
                 )
-                    , Base = LeerValor2(sPath,
+                    , Base = LeerValorServicio(sPath,
                                         Tarea,
                                         Cadenas.ClaveBase()
                                           , Cadenas.BasePorDefecto()
                     )
-                    , Port = Int32.Parse(LeerValor2(sPath,
+                    , Port = Int32.Parse(LeerValorServicio(sPath,
                                               Tarea,
                                               Cadenas.ClavePuerto()
                                               , Cadenas.PuertoPorDefecto()
                     ))
-                    , User = LeerValor2(sPath, 
+                    , User = LeerValorServicio(sPath, 
                                          Tarea,
                                          Cadenas.ClaveUsuario() 
                                          , Cadenas.UsuarioPorDefecto())
-                    , Pass = DesEncriptarCadena(LeerValor2(sPath,
+                    , Pass = DesEncriptarCadena(LeerValorServicio(sPath,
                                                         Tarea,
                                                         Cadenas.ClavePassword()
                                                         , EncriptarCadena(Cadenas.PasswordPorDefecto()))
                     )
             };
-            String p12Pass = LeerValor2(sPath, Tarea, Cadenas.ClaveP12Pass(), Cadenas.P12PassPorDefecto());
-            String p12File = LeerValor2(sPath, Tarea, Cadenas.ClaveP12File(), Cadenas.P12FilePorDefecto());
-            String EndPoint = LeerValor2(sPath, Tarea, Cadenas.ClaveEndPoint(), Cadenas.EndPointPorDefecto());
-            String UrlServicio = LeerValor2(sPath, Tarea, Cadenas.ClaveUrlServicio(), Cadenas.UrlServicioPorDefecto());
-            String cuit = LeerValor2(sPath, Tarea, Cadenas.ClaveCuit(), Cadenas.CuitPorDefecto());
+            String p12Pass = LeerValorServicio(sPath, Tarea, Cadenas.ClaveP12Pass(), Cadenas.P12PassPorDefecto());
+            String p12File = LeerValorServicio(sPath, Tarea, Cadenas.ClaveP12File(), Cadenas.P12FilePorDefecto());
+            String EndPoint = LeerValorServicio(sPath, Tarea, Cadenas.ClaveEndPoint(), Cadenas.EndPointPorDefecto());
+            String UrlServicio = LeerValorServicio(sPath, Tarea, Cadenas.ClaveUrlServicio(), Cadenas.UrlServicioPorDefecto());
+            String cuit = LeerValorServicio(sPath, Tarea, Cadenas.ClaveCuit(), Cadenas.CuitPorDefecto());
 
             try
             {
@@ -433,34 +433,34 @@ namespace JaldaVan
             Entorno EntLocal = new Entorno(FuncionesComunes.EMotores.SqlServer)
             {
                 EntornoUnico = true
-                    , Server = LeerValor2(sPath, Tarea, Cadenas.ClaveServidor()
+                    , Server = LeerValorServicio(sPath, Tarea, Cadenas.ClaveServidor()
                     , Cadenas.ServidorPorDefecto()
                 )
-                    , Base = LeerValor2(sPath,
+                    , Base = LeerValorServicio(sPath,
                                         Tarea,
                                         Cadenas.ClaveBase()
                                           , Cadenas.BasePorDefecto()
                     )
-                    , Port = Int32.Parse(LeerValor2(sPath,
+                    , Port = Int32.Parse(LeerValorServicio(sPath,
                                               Tarea,
                                               Cadenas.ClavePuerto()
                                               , Cadenas.PuertoPorDefecto()
                     ))
-                    , User = LeerValor2(sPath, 
+                    , User = LeerValorServicio(sPath, 
                                          Tarea,
                                          Cadenas.ClaveUsuario() 
                                          , Cadenas.UsuarioPorDefecto())
-                    , Pass = DesEncriptarCadena(LeerValor2(sPath,
+                    , Pass = DesEncriptarCadena(LeerValorServicio(sPath,
                                                         Tarea,
                                                         Cadenas.ClavePassword()
                                                         , EncriptarCadena(Cadenas.PasswordPorDefecto()))
                     )
             };
-            String p12Pass = LeerValor2(sPath, Tarea, Cadenas.ClaveP12Pass(), Cadenas.P12PassPorDefecto());
-            String p12File = LeerValor2(sPath, Tarea, Cadenas.ClaveP12File(), Cadenas.P12FilePorDefecto());
-            String EndPoint = LeerValor2(sPath, Tarea, Cadenas.ClaveEndPoint(), Cadenas.EndPointPorDefecto());
-            String UrlServicio = LeerValor2(sPath, Tarea, Cadenas.ClaveUrlServicio(), Cadenas.UrlServicioPorDefecto());
-            String cuit = LeerValor2(sPath, Tarea, Cadenas.ClaveCuit(), Cadenas.CuitPorDefecto());
+            String p12Pass = LeerValorServicio(sPath, Tarea, Cadenas.ClaveP12Pass(), Cadenas.P12PassPorDefecto());
+            String p12File = LeerValorServicio(sPath, Tarea, Cadenas.ClaveP12File(), Cadenas.P12FilePorDefecto());
+            String EndPoint = LeerValorServicio(sPath, Tarea, Cadenas.ClaveEndPoint(), Cadenas.EndPointPorDefecto());
+            String UrlServicio = LeerValorServicio(sPath, Tarea, Cadenas.ClaveUrlServicio(), Cadenas.UrlServicioPorDefecto());
+            String cuit = LeerValorServicio(sPath, Tarea, Cadenas.ClaveCuit(), Cadenas.CuitPorDefecto());
 
             try
             {
@@ -625,17 +625,17 @@ namespace JaldaVan
             Entorno EntLocal = new Entorno(FuncionesComunes.EMotores.SqlServer)
             {
                  EntornoUnico = true, ConPool = false
-                    , Server = LeerValor2(sPath, Tarea, Cadenas.ClaveServidor(), Cadenas.ServidorPorDefecto())
-                    , Base = LeerValor2(sPath, Tarea, Cadenas.ClaveBase(), Cadenas.SeparadorCodigo())
-                    , Port = Int32.Parse(LeerValor2(sPath, Tarea, Cadenas.ClavePuerto(), Cadenas.PuertoPorDefecto()))
-                    , User = LeerValor2(sPath, Tarea, Cadenas.ClaveUsuario(), Cadenas.UsuarioPorDefecto())
-                    , Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, Cadenas.ClavePassword(), EncriptarCadena(Cadenas.PasswordPorDefecto())))
+                    , Server = LeerValorServicio(sPath, Tarea, Cadenas.ClaveServidor(), Cadenas.ServidorPorDefecto())
+                    , Base = LeerValorServicio(sPath, Tarea, Cadenas.ClaveBase(), Cadenas.SeparadorCodigo())
+                    , Port = Int32.Parse(LeerValorServicio(sPath, Tarea, Cadenas.ClavePuerto(), Cadenas.PuertoPorDefecto()))
+                    , User = LeerValorServicio(sPath, Tarea, Cadenas.ClaveUsuario(), Cadenas.UsuarioPorDefecto())
+                    , Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, Cadenas.ClavePassword(), EncriptarCadena(Cadenas.PasswordPorDefecto())))
             };
-            String p12Pass = LeerValor2(sPath, Tarea, Cadenas.ClaveP12Pass(), Cadenas.P12PassPorDefecto());
-            String p12File = LeerValor2(sPath, Tarea, Cadenas.ClaveP12File(), Cadenas.P12FilePorDefecto());
-            String EndPoint = LeerValor2(sPath, Tarea, Cadenas.ClaveEndPoint(), Cadenas.EndPointPorDefecto());
-            String UrlServicio = LeerValor2(sPath, Tarea, Cadenas.ClaveUrlServicio(), Cadenas.UrlServicioPorDefecto());
-            String cuit = LeerValor2(sPath, Tarea, Cadenas.ClaveCuit(), Cadenas.CuitPorDefecto());
+            String p12Pass = LeerValorServicio(sPath, Tarea, Cadenas.ClaveP12Pass(), Cadenas.P12PassPorDefecto());
+            String p12File = LeerValorServicio(sPath, Tarea, Cadenas.ClaveP12File(), Cadenas.P12FilePorDefecto());
+            String EndPoint = LeerValorServicio(sPath, Tarea, Cadenas.ClaveEndPoint(), Cadenas.EndPointPorDefecto());
+            String UrlServicio = LeerValorServicio(sPath, Tarea, Cadenas.ClaveUrlServicio(), Cadenas.UrlServicioPorDefecto());
+            String cuit = LeerValorServicio(sPath, Tarea, Cadenas.ClaveCuit(), Cadenas.CuitPorDefecto());
 
             try
             {

@@ -30,18 +30,18 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, "DBSERVER", "Servidor"),
-                Base = LeerValor2(sPath, Tarea, "DBDATABASE", "Base de datos"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "DBPORT", "1433")),
-                User = LeerValor2(sPath, Tarea, "DBUSER", "Login"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "DBPASS", EncriptarCadena("No hay password")))
+                Server = LeerValorServicio(sPath, Tarea, "DBSERVER", "Servidor"),
+                Base = LeerValorServicio(sPath, Tarea, "DBDATABASE", "Base de datos"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "DBPORT", "1433")),
+                User = LeerValorServicio(sPath, Tarea, "DBUSER", "Login"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "DBPASS", EncriptarCadena("No hay password")))
             };
 
-            var sPresentacion = LeerValor2(sPath, Tarea, "Entidad.Presentacion.Codigo", "NuevoConcepto");
-            var sCertificado = LeerValor2(sPath, Tarea, "Entidad.Certificado", "");
-            var sClave = LeerValor2(sPath, Tarea, "Entidad.Clave", "");
-            var sUrl = LeerValor2(sPath, Tarea, "Entidad.Url", "NuevoConcepto");
-            var sCuit = LeerValor2(sPath, Tarea, "Entidad.CUIT", "");
+            var sPresentacion = LeerValorServicio(sPath, Tarea, "Entidad.Presentacion.Codigo", "NuevoConcepto");
+            var sCertificado = LeerValorServicio(sPath, Tarea, "Entidad.Certificado", "");
+            var sClave = LeerValorServicio(sPath, Tarea, "Entidad.Clave", "");
+            var sUrl = LeerValorServicio(sPath, Tarea, "Entidad.Url", "NuevoConcepto");
+            var sCuit = LeerValorServicio(sPath, Tarea, "Entidad.CUIT", "");
 
             try
             {
@@ -173,17 +173,17 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, "DBSERVER", "Servidor"),
-                Base = LeerValor2(sPath, Tarea, "DBDATABASE", "No hay base"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "DBPORT", "1433")),
-                User = LeerValor2(sPath, Tarea, "DBUSER", "Login"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "DBPASS", EncriptarCadena("No hay password")))
+                Server = LeerValorServicio(sPath, Tarea, "DBSERVER", "Servidor"),
+                Base = LeerValorServicio(sPath, Tarea, "DBDATABASE", "No hay base"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "DBPORT", "1433")),
+                User = LeerValorServicio(sPath, Tarea, "DBUSER", "Login"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "DBPASS", EncriptarCadena("No hay password")))
             };
-            var sPresentacion = LeerValor2(sPath, Tarea, "Entidad.Presentacion.Codigo", "NuevoConcepto");
-            var sCertificado = LeerValor2(sPath, Tarea, "Entidad.Certificado", "");
-            var sClave = LeerValor2(sPath, Tarea, "Entidad.Clave", "");
-            var sUrl = LeerValor2(sPath, Tarea, "Entidad.Url", "NuevoConcepto");
-            var sCuit = LeerValor2(sPath, Tarea, "Entidad.CUIT", "");
+            var sPresentacion = LeerValorServicio(sPath, Tarea, "Entidad.Presentacion.Codigo", "NuevoConcepto");
+            var sCertificado = LeerValorServicio(sPath, Tarea, "Entidad.Certificado", "");
+            var sClave = LeerValorServicio(sPath, Tarea, "Entidad.Clave", "");
+            var sUrl = LeerValorServicio(sPath, Tarea, "Entidad.Url", "NuevoConcepto");
+            var sCuit = LeerValorServicio(sPath, Tarea, "Entidad.CUIT", "");
 
             try
             {
@@ -238,20 +238,20 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, "DBSERVER", "Servidor"),
-                Base = LeerValor2(sPath, Tarea, "DBDATABASE", "No hay base"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "DBPORT", "1433")),
-                User = LeerValor2(sPath, Tarea, "DBUSER", "Login"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "DBPASS", EncriptarCadena("No hay password")))
+                Server = LeerValorServicio(sPath, Tarea, "DBSERVER", "Servidor"),
+                Base = LeerValorServicio(sPath, Tarea, "DBDATABASE", "No hay base"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "DBPORT", "1433")),
+                User = LeerValorServicio(sPath, Tarea, "DBUSER", "Login"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "DBPASS", EncriptarCadena("No hay password")))
             };
-            var sPresentacion = LeerValor2(sPath, Tarea, "Entidad.Presentacion.Codigo", "NuevoConcepto");
-            var sCertificado = LeerValor2(sPath, Tarea, "Entidad.Certificado", "");
-            var sClave = LeerValor2(sPath, Tarea, "Entidad.Clave", "");
-            var sUrl = LeerValor2(sPath, Tarea, "Entidad.Url", "NuevoConcepto");
-            var sCuit = LeerValor2(sPath, Tarea, "Entidad.CUIT", "");
+            var sPresentacion = LeerValorServicio(sPath, Tarea, "Entidad.Presentacion.Codigo", "NuevoConcepto");
+            var sCertificado = LeerValorServicio(sPath, Tarea, "Entidad.Certificado", "");
+            var sClave = LeerValorServicio(sPath, Tarea, "Entidad.Clave", "");
+            var sUrl = LeerValorServicio(sPath, Tarea, "Entidad.Url", "NuevoConcepto");
+            var sCuit = LeerValorServicio(sPath, Tarea, "Entidad.CUIT", "");
             // Val then NNInt16 turn a missing or non-numeric setting into a short. The default "0"
             // yields point of sale 0.
-            var nPtoVenta = FuncionesComunes.NNInt16(FuncionesComunes.Val(LeerValor2(sPath, Tarea, "Entidad.PuntoVenta", "0")));
+            var nPtoVenta = FuncionesComunes.NNInt16(FuncionesComunes.Val(LeerValorServicio(sPath, Tarea, "Entidad.PuntoVenta", "0")));
 
             try
             {
@@ -439,17 +439,17 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, "DBSERVER", "Servidor"),
-                Base = LeerValor2(sPath, Tarea, "DBDATABASE", "Base de datos"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "DBPORT", "1433")),
-                User = LeerValor2(sPath, Tarea, "DBUSER", "Login"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "DBPASS", EncriptarCadena("No hay password")))
+                Server = LeerValorServicio(sPath, Tarea, "DBSERVER", "Servidor"),
+                Base = LeerValorServicio(sPath, Tarea, "DBDATABASE", "Base de datos"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "DBPORT", "1433")),
+                User = LeerValorServicio(sPath, Tarea, "DBUSER", "Login"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "DBPASS", EncriptarCadena("No hay password")))
             };
-            var sPresentacion = LeerValor2(sPath, Tarea, "Entidad.Presentacion.Codigo", "NuevoConcepto");
-            var sCertificado = LeerValor2(sPath, Tarea, "Entidad.Certificado", "");
-            var sClave = LeerValor2(sPath, Tarea, "Entidad.Clave", "");
-            var sUrl = LeerValor2(sPath, Tarea, "Entidad.Url", "NuevoConcepto");
-            var sCuit = LeerValor2(sPath, Tarea, "Entidad.CUIT", "");
+            var sPresentacion = LeerValorServicio(sPath, Tarea, "Entidad.Presentacion.Codigo", "NuevoConcepto");
+            var sCertificado = LeerValorServicio(sPath, Tarea, "Entidad.Certificado", "");
+            var sClave = LeerValorServicio(sPath, Tarea, "Entidad.Clave", "");
+            var sUrl = LeerValorServicio(sPath, Tarea, "Entidad.Url", "NuevoConcepto");
+            var sCuit = LeerValorServicio(sPath, Tarea, "Entidad.CUIT", "");
 
             try
             {
@@ -498,17 +498,17 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, "DBSERVER", "Servidor"),
-                Base = LeerValor2(sPath, Tarea, "DBDATABASE", "Base de datos"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "DBPORT", "1433")),
-                User = LeerValor2(sPath, Tarea, "DBUSER", "Login"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "DBPASS", EncriptarCadena("No hay password")))
+                Server = LeerValorServicio(sPath, Tarea, "DBSERVER", "Servidor"),
+                Base = LeerValorServicio(sPath, Tarea, "DBDATABASE", "Base de datos"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "DBPORT", "1433")),
+                User = LeerValorServicio(sPath, Tarea, "DBUSER", "Login"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "DBPASS", EncriptarCadena("No hay password")))
             };
-            var sPresentacion = LeerValor2(sPath, Tarea, "Entidad.Presentacion.Codigo", "NuevoConcepto");
-            var sCertificado = LeerValor2(sPath, Tarea, "Entidad.Certificado", "");
-            var sClave = LeerValor2(sPath, Tarea, "Entidad.Clave", "");
-            var sUrl = LeerValor2(sPath, Tarea, "Entidad.Url", "NuevoConcepto");
-            var sCuit = LeerValor2(sPath, Tarea, "Entidad.CUIT", "");
+            var sPresentacion = LeerValorServicio(sPath, Tarea, "Entidad.Presentacion.Codigo", "NuevoConcepto");
+            var sCertificado = LeerValorServicio(sPath, Tarea, "Entidad.Certificado", "");
+            var sClave = LeerValorServicio(sPath, Tarea, "Entidad.Clave", "");
+            var sUrl = LeerValorServicio(sPath, Tarea, "Entidad.Url", "NuevoConcepto");
+            var sCuit = LeerValorServicio(sPath, Tarea, "Entidad.CUIT", "");
 
             try
             {

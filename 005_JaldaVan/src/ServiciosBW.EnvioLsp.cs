@@ -75,13 +75,13 @@ namespace JaldaVan
             objAuthLSP.token = strTokenCert;
             objAuthLSP.sign = strSignCert;
 
-            Int16 intCodOperaciones = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "CodigoOperacion", "1"));
-            Int16 intTipoComprobante = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "TipoComprobante", "331"));
-            Int16 intTipoLiquidacion = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "TipoLiquidacion", "1"));
-            Int16 intCodCaracter = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "CodigoCaracter", "5"));
-            Int16 intCodCarcterCli = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "CodigoCaracterCliente", "2"));
-            Int16 intMotivoOpe = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "MotivoOperacion", "1"));
-            Int16 intNumPlanta = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "NumeroPlanta", "555666777"));
+            Int16 intCodOperaciones = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "CodigoOperacion", "1"));
+            Int16 intTipoComprobante = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "TipoComprobante", "331"));
+            Int16 intTipoLiquidacion = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "TipoLiquidacion", "1"));
+            Int16 intCodCaracter = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "CodigoCaracter", "5"));
+            Int16 intCodCarcterCli = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "CodigoCaracterCliente", "2"));
+            Int16 intMotivoOpe = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "MotivoOperacion", "1"));
+            Int16 intNumPlanta = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "NumeroPlanta", "555666777"));
             MOVCONTABLES maesmovi = new MOVCONTABLES(EN);
             COMPROBANTES maescomp = new COMPROBANTES(EN);
             CUENTAS maesclie = new CUENTAS(EN);

@@ -117,78 +117,78 @@ namespace JaldaVan
             using (var oEnt = new Entorno(default(Comunes.FuncionesComunes.EMotores))
             {
                 EntornoUnico = true,
-                Server = LeerValor2(sPath, Tarea, "Server", ""),
-                Base = LeerValor2(sPath, Tarea, "Base", ""),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "Port", "")),
-                User = LeerValor2(sPath, Tarea, "User", ""),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "Pass", EncriptarCadena("0;"))),
+                Server = LeerValorServicio(sPath, Tarea, "Server", ""),
+                Base = LeerValorServicio(sPath, Tarea, "Base", ""),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "Port", "")),
+                User = LeerValorServicio(sPath, Tarea, "User", ""),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "Pass", EncriptarCadena("0;"))),
                 Version = "2024.12.19.1920",
                 ConPool = false
             })
             {
                 var oDatosMail = new DatosMail()
                 {
-                    Remitente     = LeerValor2(sPath, Tarea, "EnvioMail", ""),
-                    Destinatario  = LeerValor2(sPath, Tarea, "To", ""),
-                    Cc            = LeerValor2(sPath, Tarea, "Cc", ""),
-                    Cco           = LeerValor2(sPath, Tarea, "Cco", ""),
-                    Prefijo       = LeerValor2(sPath, Tarea, "Subject", ""),
-                    Firma         = LeerValor2(sPath, Tarea, "Firma", ""),
-                    SmtpServer    = LeerValor2(sPath, Tarea, "SmtpServer", ""),
-                    SmtpPort      = LeerValor2(sPath, Tarea, "SmtpPort", ""),
-                    SmtpUser      = LeerValor2(sPath, Tarea, "SmtpUser", ""),
-                    SmtpPass      = DesEncriptarCadena(LeerValor2(sPath, Tarea, "SmtpPass", EncriptarCadena("0;"))),
-                    Cuerpo        = LeerValor2(sPath, Tarea, "Cuerpo", "")
+                    Remitente     = LeerValorServicio(sPath, Tarea, "EnvioMail", ""),
+                    Destinatario  = LeerValorServicio(sPath, Tarea, "To", ""),
+                    Cc            = LeerValorServicio(sPath, Tarea, "Cc", ""),
+                    Cco           = LeerValorServicio(sPath, Tarea, "Cco", ""),
+                    Prefijo       = LeerValorServicio(sPath, Tarea, "Subject", ""),
+                    Firma         = LeerValorServicio(sPath, Tarea, "Firma", ""),
+                    SmtpServer    = LeerValorServicio(sPath, Tarea, "SmtpServer", ""),
+                    SmtpPort      = LeerValorServicio(sPath, Tarea, "SmtpPort", ""),
+                    SmtpUser      = LeerValorServicio(sPath, Tarea, "SmtpUser", ""),
+                    SmtpPass      = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "SmtpPass", EncriptarCadena("0;"))),
+                    Cuerpo        = LeerValorServicio(sPath, Tarea, "Cuerpo", "")
                 };
 
                 var oDatosFTP = new DatosFTP()
                 {
                     Host       = FuncionesComunes.LeerValor(sPath, Tarea, "Host", "21"),
                     Puerto     = FuncionesComunes.NNInt32(FuncionesComunes.LeerValor(sPath, Tarea, "Puerto", "0")),
-                    ModoSeguro = LeerValor2(sPath, Tarea, "ModoSeguro", "1") == "1",
-                    Pasivo     = LeerValor2(sPath, Tarea, "Pasivo", "1") == "1",
-                    Usuario    = LeerValor2(sPath, Tarea, "Usuario", ""),
-                    Password   = DesEncriptarCadena(LeerValor2(sPath, Tarea, "Password", EncriptarCadena("0;"))),
-                    Url        = LeerValor2(sPath, Tarea, "UrlPath", ""),
-                    Path       = LeerValor2(sPath, Tarea, "CarpetaFtp", "")
+                    ModoSeguro = LeerValorServicio(sPath, Tarea, "ModoSeguro", "1") == "1",
+                    Pasivo     = LeerValorServicio(sPath, Tarea, "Pasivo", "1") == "1",
+                    Usuario    = LeerValorServicio(sPath, Tarea, "Usuario", ""),
+                    Password   = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "Password", EncriptarCadena("0;"))),
+                    Url        = LeerValorServicio(sPath, Tarea, "UrlPath", ""),
+                    Path       = LeerValorServicio(sPath, Tarea, "CarpetaFtp", "")
                 };
 
                 var oConfig = new ConfigImport()
                 {
-                    XmlRoot           = LeerValor2(sPath, Tarea, "Xmlns", ""),
-                    Debug             = int.Parse(LeerValor2(sPath, Tarea, "Debug", "00")),
-                    Moneda            = LeerValor2(sPath, Tarea, "Moneda", "999999"),
-                    MueStk            = LeerValor2(sPath, Tarea, "MueStk", "999999"),
-                    Perfil            = LeerValor2(sPath, Tarea, "Perfil", "88888888"),
-                    Subrub            = LeerValor2(sPath, Tarea, "Subrub", "00"),
-                    TipMov            = LeerValor2(sPath, Tarea, "TipMov", "00"),
-                    Ubicac            = LeerValor2(sPath, Tarea, "Ubicac", "00"),
-                    Consignados       = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "Consignados", "00")),
-                    TpNoCon           = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "TpNoCon", "999999")),
-                    TpConsi           = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "TpConsi", "0")),
-                    Presen            = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "Presen", "999999")),
-                    Deposi            = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "Deposi", "00")),
-                    Estado            = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "Estado", "999999")),
-                    ForPag            = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "ForPag", "1")),
-                    LisPre            = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "LisPre", "999999")),
-                    Respon            = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "Respon", "00")),
-                    CenCos            = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "CenCos", "999999")),
-                    CtaCte            = FuncionesComunes.NNInt32(LeerValor2(sPath, Tarea, "CtaCte", "-1")),
-                    Compro            = LeerValor2(sPath, Tarea, "Compro", "PI"),
-                    ComproCredito     = LeerValor2(sPath, Tarea, "ComproCredito", "PI"),
-                    TopSecret         = LeerValor2(sPath, Tarea, "TopSecret", ""),
-                    LineasReservadas  = FuncionesComunes.NNInt16(Comunes.FuncionesComunes.Val(LeerValor2(sPath, Tarea, "LineasReservadas", "000"))),
-                    Catego            = FuncionesComunes.NNInt16(Comunes.FuncionesComunes.Val(LeerValor2(sPath, Tarea, "Catego", "999999"))),
-                    NoCon             = FuncionesComunes.NNInt16(Comunes.FuncionesComunes.Val(LeerValor2(sPath, Tarea, "NoCon", "999999"))),
-                    Boca              = FuncionesComunes.NNInt16(LeerValor2(sPath, Tarea, "Boca", "0")),
-                    UrlService        = LeerValor2(sPath, Tarea, "UrlServiceTest", "https://wshomo.afip.gov.ar/wsfev"),
-                    Usuario           = LeerValor2(sPath, Tarea, "Usuario", ""),
-                    Clave             = DesEncriptarCadena(LeerValor2(sPath, Tarea, "Password", EncriptarCadena("0;"))),
+                    XmlRoot           = LeerValorServicio(sPath, Tarea, "Xmlns", ""),
+                    Debug             = int.Parse(LeerValorServicio(sPath, Tarea, "Debug", "00")),
+                    Moneda            = LeerValorServicio(sPath, Tarea, "Moneda", "999999"),
+                    MueStk            = LeerValorServicio(sPath, Tarea, "MueStk", "999999"),
+                    Perfil            = LeerValorServicio(sPath, Tarea, "Perfil", "88888888"),
+                    Subrub            = LeerValorServicio(sPath, Tarea, "Subrub", "00"),
+                    TipMov            = LeerValorServicio(sPath, Tarea, "TipMov", "00"),
+                    Ubicac            = LeerValorServicio(sPath, Tarea, "Ubicac", "00"),
+                    Consignados       = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "Consignados", "00")),
+                    TpNoCon           = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "TpNoCon", "999999")),
+                    TpConsi           = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "TpConsi", "0")),
+                    Presen            = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "Presen", "999999")),
+                    Deposi            = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "Deposi", "00")),
+                    Estado            = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "Estado", "999999")),
+                    ForPag            = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "ForPag", "1")),
+                    LisPre            = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "LisPre", "999999")),
+                    Respon            = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "Respon", "00")),
+                    CenCos            = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "CenCos", "999999")),
+                    CtaCte            = FuncionesComunes.NNInt32(LeerValorServicio(sPath, Tarea, "CtaCte", "-1")),
+                    Compro            = LeerValorServicio(sPath, Tarea, "Compro", "PI"),
+                    ComproCredito     = LeerValorServicio(sPath, Tarea, "ComproCredito", "PI"),
+                    TopSecret         = LeerValorServicio(sPath, Tarea, "TopSecret", ""),
+                    LineasReservadas  = FuncionesComunes.NNInt16(Comunes.FuncionesComunes.Val(LeerValorServicio(sPath, Tarea, "LineasReservadas", "000"))),
+                    Catego            = FuncionesComunes.NNInt16(Comunes.FuncionesComunes.Val(LeerValorServicio(sPath, Tarea, "Catego", "999999"))),
+                    NoCon             = FuncionesComunes.NNInt16(Comunes.FuncionesComunes.Val(LeerValorServicio(sPath, Tarea, "NoCon", "999999"))),
+                    Boca              = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "Boca", "0")),
+                    UrlService        = LeerValorServicio(sPath, Tarea, "UrlServiceTest", "https://wshomo.afip.gov.ar/wsfev"),
+                    Usuario           = LeerValorServicio(sPath, Tarea, "Usuario", ""),
+                    Clave             = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "Password", EncriptarCadena("0;"))),
 
                     DatosFtp          = oDatosFTP
                 };
 
-                var Consulta = LeerValor2(sPath, Tarea, "Consulta", "");
+                var Consulta = LeerValorServicio(sPath, Tarea, "Consulta", "");
                 if (oConfig.Debug == 1)
                     Comunes.FuncionesComunes.WriteServiceLog(ArchLogImport, "Ejecución de Imports... Sql desde " + sPath + " - " + Tarea + " - " + Consulta + " - Programa Entorno Externo", false);
 
@@ -198,7 +198,7 @@ namespace JaldaVan
                     {
                         case "var_IMPORTAR_VENTAS_FRIAR" :
                         {
-                            var FTPRespuestaInformes = LeerValor2(sPath, Tarea, "RutaFTPRespInformes", "");
+                            var FTPRespuestaInformes = LeerValorServicio(sPath, Tarea, "RutaFTPRespInformes", "");
                             oImport.ImportarRespuestaVentas_FRIAR(FTPRespuestaInformes, oConfig, oDatosMail);
                             break;
                         }
@@ -223,7 +223,7 @@ namespace JaldaVan
                                 Password   = oDatosFTP.Password,
                                 Pasivo     = oDatosFTP.Pasivo,
                                 ModoSeguro = oDatosFTP.ModoSeguro,
-                                Path = System.IO.Path.Combine(oDatosFTP.Path, LeerValor2(sPath, Tarea, "CarpetaFtpPrecios", ""))
+                                Path = System.IO.Path.Combine(oDatosFTP.Path, LeerValorServicio(sPath, Tarea, "CarpetaFtpPrecios", ""))
                             };
 
                             oImport.ImportarProductos_FRIAR(Ruta_Carpeta_Destino, oConfig, oDatosFTPArticulo, oDatosMail);
@@ -233,10 +233,10 @@ namespace JaldaVan
                         {
                             var oDatosMailPrecios = new SylaVel.ModelObjects.DatosMail()
                             {
-                                Destinatario = LeerValor2(sPath, Tarea, "ToPrecios", ""),
-                                Cc           = LeerValor2(sPath, Tarea, "CcPrecios", ""),
-                                Cco          = LeerValor2(sPath, Tarea, "Cco", ""),
-                                Prefijo      = LeerValor2(sPath, Tarea, "SubjectPrecios", "")
+                                Destinatario = LeerValorServicio(sPath, Tarea, "ToPrecios", ""),
+                                Cc           = LeerValorServicio(sPath, Tarea, "CcPrecios", ""),
+                                Cco          = LeerValorServicio(sPath, Tarea, "Cco", ""),
+                                Prefijo      = LeerValorServicio(sPath, Tarea, "SubjectPrecios", "")
                             };
 
                             oImport.ImportarPrecios_FRIAR(oConfig, oDatosMail, oDatosMailPrecios);

@@ -53,27 +53,27 @@ namespace JaldaVan
             SylaVel.Entorno empresa = new SylaVel.Entorno(FuncionesComunes.EMotores.PostgreSql);
             empresa.EntornoUnico = true;
             empresa.ConPool = false;
-            empresa.Server = LeerValor2(sPath, Tarea, "SERVER", string.Empty);
-            empresa.Base = LeerValor2(sPath, Tarea, "BASE", string.Empty);
-            empresa.Port = int.Parse(LeerValor2(sPath, Tarea, "PUERTO", string.Empty));
-            empresa.User = LeerValor2(sPath, Tarea, "USUARIO", string.Empty);
+            empresa.Server = LeerValorServicio(sPath, Tarea, "SERVER", string.Empty);
+            empresa.Base = LeerValorServicio(sPath, Tarea, "BASE", string.Empty);
+            empresa.Port = int.Parse(LeerValorServicio(sPath, Tarea, "PUERTO", string.Empty));
+            empresa.User = LeerValorServicio(sPath, Tarea, "USUARIO", string.Empty);
 
-            empresa.Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "CONTRASEÑA", EncriptarCadena("CONTRASEÑA")));
+            empresa.Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "CONTRASEÑA", EncriptarCadena("CONTRASEÑA")));
 
-            string sSQL = LeerValor2(sPath, Tarea, "SQL", string.Empty);
-            string sDirectorio = LeerValor2(sPath, Tarea, "DIRECTORIO", string.Empty);
-            string sDirectorioCtaCtes = LeerValor2(sPath, Tarea, "CTACTES", string.Empty);
-            string from = LeerValor2(sPath, Tarea, "DE", string.Empty);
-            string cc = LeerValor2(sPath, Tarea, "CC", string.Empty);
-            string ccze = LeerValor2(sPath, Tarea, "CCO", string.Empty);
-            string to = LeerValor2(sPath, Tarea, "TO", string.Empty);
-            string prefijo_asunto = LeerValor2(sPath, Tarea, "ASUNTO", string.Empty);
-            string servidor_correo = LeerValor2(sPath, Tarea, "SERVIDOR_CORREO", string.Empty);
-            string puerto_correo = LeerValor2(sPath, Tarea, "PUERTO_CORREO", string.Empty);
-            string usuario_correo = LeerValor2(sPath, Tarea, "CORREO_USUARIO", string.Empty);
-            string pass_correo = DesEncriptarCadena(LeerValor2(sPath, Tarea, "PASS_CORREO", EncriptarCadena("PASS CORREO")));
-            string mensaje_cab = LeerValor2(sPath, Tarea, "MENSAJE_CAB", string.Empty);
-            string mensaje_pie = LeerValor2(sPath, Tarea, "MENSAJE_PIE", string.Empty);
+            string sSQL = LeerValorServicio(sPath, Tarea, "SQL", string.Empty);
+            string sDirectorio = LeerValorServicio(sPath, Tarea, "DIRECTORIO", string.Empty);
+            string sDirectorioCtaCtes = LeerValorServicio(sPath, Tarea, "CTACTES", string.Empty);
+            string from = LeerValorServicio(sPath, Tarea, "DE", string.Empty);
+            string cc = LeerValorServicio(sPath, Tarea, "CC", string.Empty);
+            string cco = LeerValorServicio(sPath, Tarea, "CCO", string.Empty);
+            string to = LeerValorServicio(sPath, Tarea, "TO", string.Empty);
+            string prefijo_asunto = LeerValorServicio(sPath, Tarea, "ASUNTO", string.Empty);
+            string servidor_correo = LeerValorServicio(sPath, Tarea, "SERVIDOR_CORREO", string.Empty);
+            string puerto_correo = LeerValorServicio(sPath, Tarea, "PUERTO_CORREO", string.Empty);
+            string usuario_correo = LeerValorServicio(sPath, Tarea, "CORREO_USUARIO", string.Empty);
+            string pass_correo = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "PASS_CORREO", EncriptarCadena("PASS CORREO")));
+            string mensaje_cab = LeerValorServicio(sPath, Tarea, "MENSAJE_CAB", string.Empty);
+            string mensaje_pie = LeerValorServicio(sPath, Tarea, "MENSAJE_PIE", string.Empty);
 
             try
             {
@@ -92,7 +92,7 @@ namespace JaldaVan
                         if (dtMails.Columns.Contains("CC"))
                             cc = FuncionesComunes.NNString(row["CC"]);
                         if (dtMails.Columns.Contains("CCO"))
-                            ccze = FuncionesComunes.NNString(row["CCO"]);
+                            cco = FuncionesComunes.NNString(row["CCO"]);
                         if (dtMails.Columns.Contains("ASUNTO"))
                             mensaje_cab = FuncionesComunes.NNString(row["ASUNTO"]);
                         string sAsunto = prefijo_asunto;
@@ -104,16 +104,16 @@ namespace JaldaVan
                             MailAddressCollection tos = new MailAddressCollection();
                             tos.Add(to);
                             MailAddressCollection ccs = null;
-                            MailAddressCollection cczes = null;
+                            MailAddressCollection ccos = null;
                             if (!string.IsNullOrEmpty(cc))
                                 ccs = new MailAddressCollection() { cc };
-                            if (!string.IsNullOrEmpty(ccze))
-                                cczes = new MailAddressCollection() { ccze };
+                            if (!string.IsNullOrEmpty(cco))
+                                ccos = new MailAddressCollection() { cco };
                             string body = mensaje_cab + "<br /><br />" + mensaje_pie + "\r\n";
 
                             FuncionesComunes.SendMail(new MailAddress(from), tos,
                                 sAsunto, body
-                                 , servidor_correo, int.Parse(puerto_correo), usuario_correo, pass_correo, ccs, cczes, string.Empty);
+                                 , servidor_correo, int.Parse(puerto_correo), usuario_correo, pass_correo, ccs, ccos, string.Empty);
                         }
                     }
                 }
@@ -169,12 +169,12 @@ namespace JaldaVan
                                         if (!string.IsNullOrEmpty(to))
                                         {
                                             MailAddressCollection ccs = new MailAddressCollection() { to };
-                                            MailAddressCollection cczes = null;
-                                            if (!string.IsNullOrEmpty(ccze))
-                                                cczes = new MailAddressCollection() { ccze };
+                                            MailAddressCollection ccos = null;
+                                            if (!string.IsNullOrEmpty(cco))
+                                                ccos = new MailAddressCollection() { cco };
 
                                             FuncionesComunes.SendMail(new MailAddress(from), ccs,
-                                                sAsunto, mensaje_cab + "<br /><br />" + comp.OBSER2_ + "<br /><strong>Archivo generado: </strong>" + Path.GetFileName(file) + "<br /><br />" + mensaje_pie + "\r\n", servidor_correo, int.Parse(puerto_correo), usuario_correo, pass_correo, tos, cczes, file);
+                                                sAsunto, mensaje_cab + "<br /><br />" + comp.OBSER2_ + "<br /><strong>Archivo generado: </strong>" + Path.GetFileName(file) + "<br /><br />" + mensaje_pie + "\r\n", servidor_correo, int.Parse(puerto_correo), usuario_correo, pass_correo, tos, ccos, file);
 
                                             try
                                             {
@@ -237,11 +237,11 @@ namespace JaldaVan
                                 {
 
                                     MailAddressCollection ccs = new MailAddressCollection() { to };
-                                    MailAddressCollection cczes = null;
-                                    if (!string.IsNullOrEmpty(ccze))
-                                        cczes = new MailAddressCollection() { ccze };
+                                    MailAddressCollection ccos = null;
+                                    if (!string.IsNullOrEmpty(cco))
+                                        ccos = new MailAddressCollection() { cco };
                                     FuncionesComunes.SendMail(new MailAddress(from), ccs,
-                                        sAsunto, mensaje_cab + "<br /><br />" + "<strong>Archivo generado: </strong>" + Path.GetFileName(file) + "<br /><br />" + mensaje_pie + "\r\n", servidor_correo, int.Parse(puerto_correo), usuario_correo, pass_correo, tos, cczes, file);
+                                        sAsunto, mensaje_cab + "<br /><br />" + "<strong>Archivo generado: </strong>" + Path.GetFileName(file) + "<br /><br />" + mensaje_pie + "\r\n", servidor_correo, int.Parse(puerto_correo), usuario_correo, pass_correo, tos, ccos, file);
 
                                     try
                                     {
@@ -460,20 +460,20 @@ namespace JaldaVan
             FuncionesComunes.WriteServiceLog(ArchLogBackup, "Inicio de proceso... Tarea " + Tarea + "\r\n", false);
 
             int VARIABLE_TEST;
-            int.TryParse(LeerValor2(sPath, Tarea, "SMTP_VALIDACERT", "SMTP_VALIDACERT"), out VARIABLE_TEST);
+            int.TryParse(LeerValorServicio(sPath, Tarea, "SMTP_VALIDACERT", "SMTP_VALIDACERT"), out VARIABLE_TEST);
 
             SylaVel.Entorno empresa = new SylaVel.Entorno(FuncionesComunes.EMotores.PostgreSql);
             empresa.EntornoUnico = true;
             empresa.ConPool = false;
-            empresa.Server = LeerValor2(sPath, Tarea, "SERVER", string.Empty);
-            empresa.Base = LeerValor2(sPath, Tarea, "BASE", string.Empty);
-            empresa.Port = int.Parse(LeerValor2(sPath, Tarea, "PUERTO", string.Empty));
-            empresa.User = LeerValor2(sPath, Tarea, "USUARIO", string.Empty);
+            empresa.Server = LeerValorServicio(sPath, Tarea, "SERVER", string.Empty);
+            empresa.Base = LeerValorServicio(sPath, Tarea, "BASE", string.Empty);
+            empresa.Port = int.Parse(LeerValorServicio(sPath, Tarea, "PUERTO", string.Empty));
+            empresa.User = LeerValorServicio(sPath, Tarea, "USUARIO", string.Empty);
 
-            empresa.Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "CONTRASEÑA", EncriptarCadena("CONTRASEÑA")));
+            empresa.Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "CONTRASEÑA", EncriptarCadena("CONTRASEÑA")));
 
-            string BACKUP = LeerValor2(sPath, Tarea, "POST_BACKUP", string.Empty);
-            string LOGS = LeerValor2(sPath, Tarea, "LOGS", string.Empty);
+            string BACKUP = LeerValorServicio(sPath, Tarea, "POST_BACKUP", string.Empty);
+            string LOGS = LeerValorServicio(sPath, Tarea, "LOGS", string.Empty);
 
             if (!string.IsNullOrEmpty(BACKUP))
             {
@@ -483,25 +483,25 @@ namespace JaldaVan
                 return;
             }
 
-            string sCarpeta = LeerValor2(sPath, Tarea, "SERVER_FTP", "SERVER_FTP");
+            string sCarpeta = LeerValorServicio(sPath, Tarea, "SERVER_FTP", "SERVER_FTP");
             if (!sCarpeta.EndsWith("/"))
                 sCarpeta = sCarpeta + "/";
-            string sUsuarioFtp = LeerValor2(sPath, Tarea, "USER_FTP", "USER_FTP");
-            string sPassFtp = DesEncriptarCadena(LeerValor2(sPath, Tarea, "PASS_FTP", EncriptarCadena("PASS_FTP")));
-            bool bSecuencia = LeerValor2(sPath, Tarea, "MEGA_FTP", "SI") == "SI";
-            string from = LeerValor2(sPath, Tarea, "DE", string.Empty);
-            string to = LeerValor2(sPath, Tarea, "TO", string.Empty);
-            string cc = LeerValor2(sPath, Tarea, "CC", string.Empty);
-            string ccze = LeerValor2(sPath, Tarea, "CCO", string.Empty);
-            string asunto = LeerValor2(sPath, Tarea, "ASUNTO", string.Empty);
-            string servidor_correo = LeerValor2(sPath, Tarea, "SERVIDOR_CORREO", string.Empty);
-            string puerto_correo = LeerValor2(sPath, Tarea, "PUERTO_CORREO", string.Empty);
-            string usuario_correo = LeerValor2(sPath, Tarea, "CORREO_USUARIO", string.Empty);
-            string pass_correo = DesEncriptarCadena(LeerValor2(sPath, Tarea, "PASS_CORREO", EncriptarCadena("PASS CORREO")));
-            string mensaje_cab = LeerValor2(sPath, Tarea, "MENSAJE_CAB", string.Empty);
-            string mensaje_pie = LeerValor2(sPath, Tarea, "MENSAJE_PIE", string.Empty);
-            string sTipo = LeerValor2(sPath, Tarea, "TIPO", "F");
-            string bInvierteHoraVerano = LeerValor2(sPath, Tarea, "ES_VERANO", "NO").ToUpper();
+            string sUsuarioFtp = LeerValorServicio(sPath, Tarea, "USER_FTP", "USER_FTP");
+            string sPassFtp = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "PASS_FTP", EncriptarCadena("PASS_FTP")));
+            bool bSecuencia = LeerValorServicio(sPath, Tarea, "MEGA_FTP", "SI") == "SI";
+            string from = LeerValorServicio(sPath, Tarea, "DE", string.Empty);
+            string to = LeerValorServicio(sPath, Tarea, "TO", string.Empty);
+            string cc = LeerValorServicio(sPath, Tarea, "CC", string.Empty);
+            string cco = LeerValorServicio(sPath, Tarea, "CCO", string.Empty);
+            string asunto = LeerValorServicio(sPath, Tarea, "ASUNTO", string.Empty);
+            string servidor_correo = LeerValorServicio(sPath, Tarea, "SERVIDOR_CORREO", string.Empty);
+            string puerto_correo = LeerValorServicio(sPath, Tarea, "PUERTO_CORREO", string.Empty);
+            string usuario_correo = LeerValorServicio(sPath, Tarea, "CORREO_USUARIO", string.Empty);
+            string pass_correo = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "PASS_CORREO", EncriptarCadena("PASS CORREO")));
+            string mensaje_cab = LeerValorServicio(sPath, Tarea, "MENSAJE_CAB", string.Empty);
+            string mensaje_pie = LeerValorServicio(sPath, Tarea, "MENSAJE_PIE", string.Empty);
+            string sTipo = LeerValorServicio(sPath, Tarea, "TIPO", "F");
+            string bInvierteHoraVerano = LeerValorServicio(sPath, Tarea, "ES_VERANO", "NO").ToUpper();
 
             try
             {
@@ -602,13 +602,13 @@ namespace JaldaVan
                             {
                                 MailAddressCollection tos = new MailAddressCollection() { to };
                                 MailAddressCollection ccs = new MailAddressCollection();
-                                MailAddressCollection cczes = null;
+                                MailAddressCollection ccos = null;
 
                                 ccs.Add("soporte@backups.example");
                                 if (!string.IsNullOrEmpty(cc))
                                     ccs.Add(cc);
-                                if (!string.IsNullOrEmpty(ccze))
-                                    cczes = new MailAddressCollection() { ccze };
+                                if (!string.IsNullOrEmpty(cco))
+                                    ccos = new MailAddressCollection() { cco };
 
                                 string body = null;
 
@@ -617,7 +617,7 @@ namespace JaldaVan
 
                                 FuncionesComunes.SendMail(new MailAddress(from, @"Soporte Técnico"), tos,
                                 asunto + " " + Tarea, body
-                                 , servidor_correo, int.Parse(puerto_correo), usuario_correo, pass_correo, ccs, cczes, string.Empty);
+                                 , servidor_correo, int.Parse(puerto_correo), usuario_correo, pass_correo, ccs, ccos, string.Empty);
                             }
                         }
                     }

@@ -123,7 +123,7 @@ namespace JaldaVan
                 // The default password is encrypted before it is passed as a fallback, so
                 // DesEncriptarCadena always gets an encrypted value whether or not PASS is
                 // configured. Pooling is off, so each run opens its own connection.
-                ENr = new Entorno(0) { EntornoUnico = true, Server = LeerValor2(sPath, Tarea, _ServiceNov.SERVER, "."), Base = LeerValor2(sPath, Tarea, _ServiceNov.BASE, _ServiceNov.BASE_DEFAULT), Port = Int32.Parse(LeerValor2(sPath, Tarea, _ServiceNov.PORT, _ServiceNov.PORT_DEFAULT)), User = LeerValor2(sPath, Tarea, _ServiceNov.USER, _ServiceNov.USER_DEFAULT), Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, _ServiceNov.PASS, EncriptarCadena(_ServiceNov.PASS_DEFAULT))), ConPool = false };
+                ENr = new Entorno(0) { EntornoUnico = true, Server = LeerValorServicio(sPath, Tarea, _ServiceNov.SERVER, "."), Base = LeerValorServicio(sPath, Tarea, _ServiceNov.BASE, _ServiceNov.BASE_DEFAULT), Port = Int32.Parse(LeerValorServicio(sPath, Tarea, _ServiceNov.PORT, _ServiceNov.PORT_DEFAULT)), User = LeerValorServicio(sPath, Tarea, _ServiceNov.USER, _ServiceNov.USER_DEFAULT), Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, _ServiceNov.PASS, EncriptarCadena(_ServiceNov.PASS_DEFAULT))), ConPool = false };
 
                 string strSP = _General.VACIO;
                 string strRes = _General.VACIO;
@@ -138,7 +138,7 @@ namespace JaldaVan
                 ENr.Config.xmlPath = sPath;
 
                 //Agregado un empleado por Id como minimo, necesario para logueo por interfaz, 
-                if (string.IsNullOrEmpty(LeerValor2(sPath, Tarea, _ServiceNov.ID_EMP_ADMIN, _General.VACIO)))
+                if (string.IsNullOrEmpty(LeerValorServicio(sPath, Tarea, _ServiceNov.ID_EMP_ADMIN, _General.VACIO)))
                 {
                     strSP = SQL_Protocolo.UsuarioMin;
                     ENr.Usuario.NUMERO_ = (short)ENr.GetNumber(strSP);
@@ -286,27 +286,27 @@ namespace JaldaVan
         /// </summary>
         public void DoNovedades(string sPath, string Tarea, int conDebug = -2)
         {
-            Entorno ENr = new Entorno(0) { EntornoUnico = true, Server = LeerValor2(sPath, Tarea, _ServiceNov.SERVER, "."), Base = LeerValor2(sPath, Tarea, _ServiceNov.BASE, _ServiceNov.BASE_DEFAULT), Port = Int32.Parse(LeerValor2(sPath, Tarea, _ServiceNov.PORT, _ServiceNov.PORT_DEFAULT)), User = LeerValor2(sPath, Tarea, _ServiceNov.USER, _ServiceNov.USER_DEFAULT), Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, _ServiceNov.PASS, EncriptarCadena(_ServiceNov.PASS_DEFAULT))) };
+            Entorno ENr = new Entorno(0) { EntornoUnico = true, Server = LeerValorServicio(sPath, Tarea, _ServiceNov.SERVER, "."), Base = LeerValorServicio(sPath, Tarea, _ServiceNov.BASE, _ServiceNov.BASE_DEFAULT), Port = Int32.Parse(LeerValorServicio(sPath, Tarea, _ServiceNov.PORT, _ServiceNov.PORT_DEFAULT)), User = LeerValorServicio(sPath, Tarea, _ServiceNov.USER, _ServiceNov.USER_DEFAULT), Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, _ServiceNov.PASS, EncriptarCadena(_ServiceNov.PASS_DEFAULT))) };
             int conDebugF ;
 
             if (conDebug == -2)
-                conDebugF = Int32.Parse(LeerValor2(sPath, Tarea, _ServiceNov.LOGIN_DEBUG, _ServiceNov.LOGIN_DEBUG_DEFAULT));
+                conDebugF = Int32.Parse(LeerValorServicio(sPath, Tarea, _ServiceNov.LOGIN_DEBUG, _ServiceNov.LOGIN_DEBUG_DEFAULT));
             else
                 conDebugF = conDebug;
 
-            string sMailFrom = LeerValor2(sPath, Tarea, _ServiceNov.MAIL_FROM, _ServiceNov.MAIL_FROM_DEFAULT);
-            string sMailToAdmin = LeerValor2(sPath, Tarea, _ServiceNov.EAI_MAIL, _General.VACIO);
-            string sMailToAdminCC = LeerValor2(sPath, Tarea, _ServiceNov.EAI_CC, _General.VACIO);
-            string sMailToAdminBCC = LeerValor2(sPath, Tarea, _ServiceNov.EAI_BCC, _General.VACIO);
-            string sMailSubject = LeerValor2(sPath, Tarea, _ServiceNov.MAIL_SUBJECTNovBP, _ServiceNov.MAIL_SUBJECTNovBP_DEFAULT);
-            string sMailUser = LeerValor2(sPath, Tarea, _ServiceNov.SMTPC_USER, _ServiceNov.SMTPC_USER_DEFAULT);
-            string sMailPort = LeerValor2(sPath, Tarea, _ServiceNov.SMTPC_PORT, _ServiceNov.SMTPC_PORT_DEFAULT);
-            string sMailServer = LeerValor2(sPath, Tarea, _ServiceNov.SMTPC_SERV, _ServiceNov.SMTPC_SERV_DEFAULT);
+            string sMailFrom = LeerValorServicio(sPath, Tarea, _ServiceNov.MAIL_FROM, _ServiceNov.MAIL_FROM_DEFAULT);
+            string sMailToAdmin = LeerValorServicio(sPath, Tarea, _ServiceNov.EAI_MAIL, _General.VACIO);
+            string sMailToAdminCC = LeerValorServicio(sPath, Tarea, _ServiceNov.EAI_CC, _General.VACIO);
+            string sMailToAdminBCC = LeerValorServicio(sPath, Tarea, _ServiceNov.EAI_BCC, _General.VACIO);
+            string sMailSubject = LeerValorServicio(sPath, Tarea, _ServiceNov.MAIL_SUBJECTNovBP, _ServiceNov.MAIL_SUBJECTNovBP_DEFAULT);
+            string sMailUser = LeerValorServicio(sPath, Tarea, _ServiceNov.SMTPC_USER, _ServiceNov.SMTPC_USER_DEFAULT);
+            string sMailPort = LeerValorServicio(sPath, Tarea, _ServiceNov.SMTPC_PORT, _ServiceNov.SMTPC_PORT_DEFAULT);
+            string sMailServer = LeerValorServicio(sPath, Tarea, _ServiceNov.SMTPC_SERV, _ServiceNov.SMTPC_SERV_DEFAULT);
             // The SMTP password follows the same encrypted-default pattern as the database
             // password.
-            string sMailPass = DesEncriptarCadena(LeerValor2(sPath, Tarea, _ServiceNov.SMTPC_PASS, EncriptarCadena(_ServiceNov.SMTPC_PASS_DEFAULT)));
-            string sNovMsg = LeerValor2(sPath, Tarea, _ServiceNov.EAI_MSG, _ServiceNov.EAI_MSGNovBP_DEFAULT);
-            string sIdMaquina = LeerValor2(sPath, Tarea, _ServiceNov.ID_MAQUINA, _ServiceNov.ID_MAQUINA_DEFAULT);
+            string sMailPass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, _ServiceNov.SMTPC_PASS, EncriptarCadena(_ServiceNov.SMTPC_PASS_DEFAULT)));
+            string sNovMsg = LeerValorServicio(sPath, Tarea, _ServiceNov.EAI_MSG, _ServiceNov.EAI_MSGNovBP_DEFAULT);
+            string sIdMaquina = LeerValorServicio(sPath, Tarea, _ServiceNov.ID_MAQUINA, _ServiceNov.ID_MAQUINA_DEFAULT);
             
             try
             {
@@ -579,19 +579,19 @@ namespace JaldaVan
         public void DoCAE(string sPath, string Tarea)
         {
             //Motor.AccessODBC, Motor.MSSQL, Motor.Oracle, and Motor.MySQL.
-            Entorno ENr = new Entorno(0) { EntornoUnico = true, Server = LeerValor2(sPath, Tarea, _ServiceNov.SERVER, "."), Base = LeerValor2(sPath, Tarea, _ServiceNov.BASE, _ServiceCAE.MODO_SF_BASE), Port = Int32.Parse(LeerValor2(sPath, Tarea, _ServiceNov.PORT, _ServiceNov.PORT_DEFAULT)), User = LeerValor2(sPath, Tarea, _ServiceNov.USER, _ServiceNov.USER_DEFAULT), Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, _ServiceNov.PASS, EncriptarCadena(_ServiceNov.PASS_DEFAULT))) };
-            string Version = LeerValor2(sPath, Tarea, _ServiceCAE.CAE_VERSION, _ServiceCAE.CAE_VERSION_CURRENT);
-            string CERTFile = LeerValor2(sPath, Tarea, _ServiceCAE.CAE_CRT, _ServiceCAE.CAE_CRT_DEFAULT);
-            string KeyFile = LeerValor2(sPath, Tarea, _ServiceCAE.CAE_KEY, _ServiceCAE.CAE_KEY_DEFAULT);
-            string sSigner = LeerValor2(sPath, Tarea, _ServiceCAE.CAE_SIGNER, _ServiceCAE.CAE_SIGNER_DEFAULT);
-            string sSignerTarget = LeerValor2(sPath, Tarea, _ServiceCAE.CAE_SIGNER_TARGET, _ServiceCAE.CAE_SIGNERTARGET_DEFAULT);
-            string sPVSalesForce = LeerValor2(sPath, Tarea, _ServiceCAE.MODO_SF_PV, _ServiceCAE.MODO_SF_PV_DEFAULT);
+            Entorno ENr = new Entorno(0) { EntornoUnico = true, Server = LeerValorServicio(sPath, Tarea, _ServiceNov.SERVER, "."), Base = LeerValorServicio(sPath, Tarea, _ServiceNov.BASE, _ServiceCAE.MODO_SF_BASE), Port = Int32.Parse(LeerValorServicio(sPath, Tarea, _ServiceNov.PORT, _ServiceNov.PORT_DEFAULT)), User = LeerValorServicio(sPath, Tarea, _ServiceNov.USER, _ServiceNov.USER_DEFAULT), Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, _ServiceNov.PASS, EncriptarCadena(_ServiceNov.PASS_DEFAULT))) };
+            string Version = LeerValorServicio(sPath, Tarea, _ServiceCAE.CAE_VERSION, _ServiceCAE.CAE_VERSION_CURRENT);
+            string CERTFile = LeerValorServicio(sPath, Tarea, _ServiceCAE.CAE_CRT, _ServiceCAE.CAE_CRT_DEFAULT);
+            string KeyFile = LeerValorServicio(sPath, Tarea, _ServiceCAE.CAE_KEY, _ServiceCAE.CAE_KEY_DEFAULT);
+            string sSigner = LeerValorServicio(sPath, Tarea, _ServiceCAE.CAE_SIGNER, _ServiceCAE.CAE_SIGNER_DEFAULT);
+            string sSignerTarget = LeerValorServicio(sPath, Tarea, _ServiceCAE.CAE_SIGNER_TARGET, _ServiceCAE.CAE_SIGNERTARGET_DEFAULT);
+            string sPVSalesForce = LeerValorServicio(sPath, Tarea, _ServiceCAE.MODO_SF_PV, _ServiceCAE.MODO_SF_PV_DEFAULT);
             // A non-numeric concurrency value is turned into a number by NNInt32 rather than
             // failing to parse, and it limits how many pending invoices are read.
-            int sConcurrency = FuncionesComunes.NNInt32(LeerValor2(sPath, Tarea, _ServiceCAE.CAE_CONCURRECY, _ServiceCAE.CAE_CONCURRECY_DEFAULT));
-            string sCertLocation = LeerValor2(sPath, Tarea, _ServiceCAE.CAE_AUTHER, FuncionesComunes.PUBLIC_PATH + _ServiceCAE.CAE_AUTHER_DEFAULT + FuncionesComunes.SB);
-            string sCertFile = LeerValor2(sPath, Tarea, _ServiceCAE.CAE_CERTFILE, FuncionesComunes.PUBLIC_PATH + _ServiceCAE.CAE_CERTFILE_DEFAULT + FuncionesComunes.SB);
-            string CUIT = LeerValor2(sPath, Tarea, _ServiceCAE.CAE_CUIT, _ServiceCAE.CAE_CUIT_DEFAULT);
+            int sConcurrency = FuncionesComunes.NNInt32(LeerValorServicio(sPath, Tarea, _ServiceCAE.CAE_CONCURRECY, _ServiceCAE.CAE_CONCURRECY_DEFAULT));
+            string sCertLocation = LeerValorServicio(sPath, Tarea, _ServiceCAE.CAE_AUTHER, FuncionesComunes.PUBLIC_PATH + _ServiceCAE.CAE_AUTHER_DEFAULT + FuncionesComunes.SB);
+            string sCertFile = LeerValorServicio(sPath, Tarea, _ServiceCAE.CAE_CERTFILE, FuncionesComunes.PUBLIC_PATH + _ServiceCAE.CAE_CERTFILE_DEFAULT + FuncionesComunes.SB);
+            string CUIT = LeerValorServicio(sPath, Tarea, _ServiceCAE.CAE_CUIT, _ServiceCAE.CAE_CUIT_DEFAULT);
 
             try
             {

@@ -16,19 +16,19 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, "BD_SERVER", "servidor-bd.example"),
-                Base = LeerValor2(sPath, Tarea, "BD_BASE", "bdEjemplo"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "BD_PORT", "3308")),
-                User = LeerValor2(sPath, Tarea, "BD_USERID", "usuario_bd"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "BD_PASSWORD", EncriptarCadena("CAMBIAR_CLAVE")))
+                Server = LeerValorServicio(sPath, Tarea, "BD_SERVER", "servidor-bd.example"),
+                Base = LeerValorServicio(sPath, Tarea, "BD_BASE", "bdEjemplo"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "BD_PORT", "3308")),
+                User = LeerValorServicio(sPath, Tarea, "BD_USERID", "usuario_bd"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "BD_PASSWORD", EncriptarCadena("CAMBIAR_CLAVE")))
             };
 
             // Parámetros del WSLSP
-            string sCertPath     = LeerValor2(sPath, Tarea, "CERT_PATH", "");
-            string sKeyPath      = LeerValor2(sPath, Tarea, "KEY_PATH", "");
-            string sKeyPass      = LeerValor2(sPath, Tarea, "KEY_PASSWORD", "");
-            string sWsUrl        = LeerValor2(sPath, Tarea, "WS_URL", "");
-            string sCuit         = LeerValor2(sPath, Tarea, "CUIT", "");
+            string sCertPath     = LeerValorServicio(sPath, Tarea, "CERT_PATH", "");
+            string sKeyPath      = LeerValorServicio(sPath, Tarea, "KEY_PATH", "");
+            string sKeyPass      = LeerValorServicio(sPath, Tarea, "KEY_PASSWORD", "");
+            string sWsUrl        = LeerValorServicio(sPath, Tarea, "WS_URL", "");
+            string sCuit         = LeerValorServicio(sPath, Tarea, "CUIT", "");
 
             try
             {
@@ -127,20 +127,20 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, "BD_SERVER", "servidor-bd.example"),
-                Base = LeerValor2(sPath, Tarea, "BD_BASE", "bdEjemplo"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "BD_PORT", "3308")),
-                User = LeerValor2(sPath, Tarea, "BD_USERID", "usuario_bd"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "BD_PASSWORD", 
+                Server = LeerValorServicio(sPath, Tarea, "BD_SERVER", "servidor-bd.example"),
+                Base = LeerValorServicio(sPath, Tarea, "BD_BASE", "bdEjemplo"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "BD_PORT", "3308")),
+                User = LeerValorServicio(sPath, Tarea, "BD_USERID", "usuario_bd"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "BD_PASSWORD", 
                                                       EncriptarCadena("CAMBIAR_CLAVE")))
             };
 
             // Parámetros del WSLSP
-            string sCertPath     = LeerValor2(sPath, Tarea, "CERT_PATH", "");
-            string sKeyPath      = LeerValor2(sPath, Tarea, "KEY_PATH", "");
-            string sKeyPass      = LeerValor2(sPath, Tarea, "KEY_PASSWORD", "");
-            string sWsUrl        = LeerValor2(sPath, Tarea, "WS_URL", "");
-            string sCuit         = LeerValor2(sPath, Tarea, "CUIT", "");
+            string sCertPath     = LeerValorServicio(sPath, Tarea, "CERT_PATH", "");
+            string sKeyPath      = LeerValorServicio(sPath, Tarea, "KEY_PATH", "");
+            string sKeyPass      = LeerValorServicio(sPath, Tarea, "KEY_PASSWORD", "");
+            string sWsUrl        = LeerValorServicio(sPath, Tarea, "WS_URL", "");
+            string sCuit         = LeerValorServicio(sPath, Tarea, "CUIT", "");
 
             try
             {
@@ -240,20 +240,20 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, "BD_SERVER", "servidor-bd.example"),
-                Base = LeerValor2(sPath, Tarea, "BD_BASE", "bdEjemplo"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "BD_PORT", "3308")),
-                User = LeerValor2(sPath, Tarea, "BD_USERID", "usuario_bd"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "BD_PASSWORD", 
+                Server = LeerValorServicio(sPath, Tarea, "BD_SERVER", "servidor-bd.example"),
+                Base = LeerValorServicio(sPath, Tarea, "BD_BASE", "bdEjemplo"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "BD_PORT", "3308")),
+                User = LeerValorServicio(sPath, Tarea, "BD_USERID", "usuario_bd"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "BD_PASSWORD", 
                                                       EncriptarCadena("CAMBIAR_CLAVE")))
             };
 
             // Parámetros del WSLSP
-            string sCertPath     = LeerValor2(sPath, Tarea, "CERT_PATH", "");
-            string sKeyPath      = LeerValor2(sPath, Tarea, "KEY_PATH", "");
-            string sKeyPass      = LeerValor2(sPath, Tarea, "KEY_PASSWORD", "");
-            string sWsUrl        = LeerValor2(sPath, Tarea, "WS_URL", "");
-            string sCuit         = LeerValor2(sPath, Tarea, "CUIT", "");
+            string sCertPath     = LeerValorServicio(sPath, Tarea, "CERT_PATH", "");
+            string sKeyPath      = LeerValorServicio(sPath, Tarea, "KEY_PATH", "");
+            string sKeyPass      = LeerValorServicio(sPath, Tarea, "KEY_PASSWORD", "");
+            string sWsUrl        = LeerValorServicio(sPath, Tarea, "WS_URL", "");
+            string sCuit         = LeerValorServicio(sPath, Tarea, "CUIT", "");
 
             try
             {
@@ -353,19 +353,19 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, "BD_SERVER", "servidor-bd.example"),
-                Base = LeerValor2(sPath, Tarea, "BD_BASE", "bdEjemplo"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "BD_PORT", "3308")),
-                User = LeerValor2(sPath, Tarea, "BD_USERID", "usuario_bd"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "BD_PASSWORD", EncriptarCadena("CAMBIAR_CLAVE")))
+                Server = LeerValorServicio(sPath, Tarea, "BD_SERVER", "servidor-bd.example"),
+                Base = LeerValorServicio(sPath, Tarea, "BD_BASE", "bdEjemplo"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "BD_PORT", "3308")),
+                User = LeerValorServicio(sPath, Tarea, "BD_USERID", "usuario_bd"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "BD_PASSWORD", EncriptarCadena("CAMBIAR_CLAVE")))
             };
 
             // Parámetros del WSLSP
-            string sCertPath     = LeerValor2(sPath, Tarea, "CERT_PATH", "");
-            string sKeyPath      = LeerValor2(sPath, Tarea, "KEY_PATH", "");
-            string sKeyPass      = LeerValor2(sPath, Tarea, "KEY_PASSWORD", "");
-            string sWsUrl        = LeerValor2(sPath, Tarea, "WS_URL", "");
-            string sCuit         = LeerValor2(sPath, Tarea, "CUIT", "");
+            string sCertPath     = LeerValorServicio(sPath, Tarea, "CERT_PATH", "");
+            string sKeyPath      = LeerValorServicio(sPath, Tarea, "KEY_PATH", "");
+            string sKeyPass      = LeerValorServicio(sPath, Tarea, "KEY_PASSWORD", "");
+            string sWsUrl        = LeerValorServicio(sPath, Tarea, "WS_URL", "");
+            string sCuit         = LeerValorServicio(sPath, Tarea, "CUIT", "");
 
             try
             {
@@ -465,19 +465,19 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, "BD_SERVER", "servidor-bd.example"),
-                Base = LeerValor2(sPath, Tarea, "BD_BASE", "bdEjemplo"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "BD_PORT", "3308")),
-                User = LeerValor2(sPath, Tarea, "BD_USERID", "usuario_bd"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "BD_PASSWORD", EncriptarCadena("CAMBIAR_CLAVE")))
+                Server = LeerValorServicio(sPath, Tarea, "BD_SERVER", "servidor-bd.example"),
+                Base = LeerValorServicio(sPath, Tarea, "BD_BASE", "bdEjemplo"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "BD_PORT", "3308")),
+                User = LeerValorServicio(sPath, Tarea, "BD_USERID", "usuario_bd"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "BD_PASSWORD", EncriptarCadena("CAMBIAR_CLAVE")))
             };
 
             // Parámetros del WSLSP
-            string sCertPath     = LeerValor2(sPath, Tarea, "CERT_PATH", "");
-            string sKeyPath      = LeerValor2(sPath, Tarea, "KEY_PATH", "");
-            string sKeyPass      = LeerValor2(sPath, Tarea, "KEY_PASSWORD", "");
-            string sWsUrl        = LeerValor2(sPath, Tarea, "WS_URL", "");
-            string sCuit         = LeerValor2(sPath, Tarea, "CUIT", "");
+            string sCertPath     = LeerValorServicio(sPath, Tarea, "CERT_PATH", "");
+            string sKeyPath      = LeerValorServicio(sPath, Tarea, "KEY_PATH", "");
+            string sKeyPass      = LeerValorServicio(sPath, Tarea, "KEY_PASSWORD", "");
+            string sWsUrl        = LeerValorServicio(sPath, Tarea, "WS_URL", "");
+            string sCuit         = LeerValorServicio(sPath, Tarea, "CUIT", "");
 
             try
             {
@@ -576,20 +576,20 @@ namespace JaldaVan
             {
                 EntornoUnico = true,
                 ConPool = false,
-                Server = LeerValor2(sPath, Tarea, "BD_SERVER", "servidor-bd.example"),
-                Base = LeerValor2(sPath, Tarea, "BD_BASE", "bdEjemplo"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "BD_PORT", "3308")),
-                User = LeerValor2(sPath, Tarea, "BD_USERID", "usuario_bd"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "BD_PASSWORD", 
+                Server = LeerValorServicio(sPath, Tarea, "BD_SERVER", "servidor-bd.example"),
+                Base = LeerValorServicio(sPath, Tarea, "BD_BASE", "bdEjemplo"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "BD_PORT", "3308")),
+                User = LeerValorServicio(sPath, Tarea, "BD_USERID", "usuario_bd"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "BD_PASSWORD", 
                                                       EncriptarCadena("CAMBIAR_CLAVE")))
             };
 
             // Parámetros del WSLSP
-            string sCertPath     = LeerValor2(sPath, Tarea, "CERT_PATH", "");
-            string sKeyPath      = LeerValor2(sPath, Tarea, "KEY_PATH", "");
-            string sKeyPass      = LeerValor2(sPath, Tarea, "KEY_PASSWORD", "");
-            string sWsUrl        = LeerValor2(sPath, Tarea, "WS_URL", "");
-            string sCuit         = LeerValor2(sPath, Tarea, "CUIT", "");
+            string sCertPath     = LeerValorServicio(sPath, Tarea, "CERT_PATH", "");
+            string sKeyPath      = LeerValorServicio(sPath, Tarea, "KEY_PATH", "");
+            string sKeyPass      = LeerValorServicio(sPath, Tarea, "KEY_PASSWORD", "");
+            string sWsUrl        = LeerValorServicio(sPath, Tarea, "WS_URL", "");
+            string sCuit         = LeerValorServicio(sPath, Tarea, "CUIT", "");
 
             try
             {

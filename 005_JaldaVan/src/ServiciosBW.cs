@@ -136,14 +136,14 @@ namespace JaldaVan
             Entorno enFuente = new Entorno(FuncionesComunes.EMotores.SQLServer)
             {
                 EntornoUnico = true,
-                Server = LeerValor2(sPath, Tarea, "EPFuente", "localhost"),
-                Base = LeerValor2(sPath, Tarea, "BDFuente", "SIBO"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "PortFuente", "1433")),
-                User = LeerValor2(sPath, Tarea, "UserFuente", "SistBO"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "PassFuente", EncriptarCadena("<password>")))
+                Server = LeerValorServicio(sPath, Tarea, "EPFuente", "localhost"),
+                Base = LeerValorServicio(sPath, Tarea, "BDFuente", "SIBO"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "PortFuente", "1433")),
+                User = LeerValorServicio(sPath, Tarea, "UserFuente", "SistBO"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "PassFuente", EncriptarCadena("<password>")))
             };
-            int nDays = int.Parse(LeerValor2(sPath, Tarea, "Days", "365"));
-            int nID = int.Parse(LeerValor2(sPath, Tarea, "nID", "0"));
+            int nDays = int.Parse(LeerValorServicio(sPath, Tarea, "Days", "365"));
+            int nID = int.Parse(LeerValorServicio(sPath, Tarea, "nID", "0"));
             FuncionesComunes.WriteServiceLog(ArchLogTransac, "Comienzo Servicio " + sPath + ", " + Tarea + " nID=" + nID.ToString() + ".", false);
             FuncionesComunes.WriteServiceLog(ArchLogTransac, "BDFuente: " + enFuente.Server + "/" + enFuente.Port.ToString() + "-" + enFuente.Base + "-" + enFuente.User + ".", false);
 
@@ -217,7 +217,7 @@ namespace JaldaVan
 
         }
         /// <summary>
-        /// Maps each setting tag to its default value, in the same layout LeerValor2 reads.
+        /// Maps each setting tag to its default value, in the same layout LeerValorServicio reads.
         /// </summary>
         public static Dictionary<string, string> GetTagsTransac()
         {
@@ -249,9 +249,9 @@ namespace JaldaVan
         /// Reads /Servicio/{section}/{key} from the XML file. A missing file, missing node or any
         /// load error returns sDefault. The file is reloaded on each call.
         /// </summary>
-        private string LeerValor2(string XMLPath, string sSeccion, string sClave, string sDefault)
+        private string LeerValorServicio(string XMLPath, string sSeccion, string sClave, string sDefault)
         {
-            string LeerValor2 = "";
+            string valor = "";
             try
             {
                 if (File.Exists(XMLPath))
@@ -261,10 +261,10 @@ namespace JaldaVan
                     XmlDocument xmldoc = new XmlDocument();
                     xmldoc.Load(XMLPath);
                     XmlNode node = xmldoc.SelectSingleNode("/Servicio/" + sSeccion + "/" + sClave);
-                    LeerValor2 = sDefault;
+                    valor = sDefault;
                     if (node != null)
                     {
-                        LeerValor2 = node.InnerText;
+                        valor = node.InnerText;
                     }
                 }
                 else
@@ -278,7 +278,7 @@ namespace JaldaVan
                 return sDefault;
             }
 
-            return LeerValor2;
+            return valor;
 
         }
         public void DoTransacciones(string sPath, string Tarea)
@@ -302,13 +302,13 @@ namespace JaldaVan
             {
                 ConPool = false,
                 EntornoUnico = true,
-                Server = LeerValor2(sPath, Tarea, "EPFuente", "localhost"),
-                Base = LeerValor2(sPath, Tarea, "BDFuente", "SIBO"),
-                Port = int.Parse(LeerValor2(sPath, Tarea, "PortFuente", "1433")),
-                User = LeerValor2(sPath, Tarea, "UserFuente", "SistBO"),
-                Pass = DesEncriptarCadena(LeerValor2(sPath, Tarea, "PassFuente", EncriptarCadena("<password>")))
+                Server = LeerValorServicio(sPath, Tarea, "EPFuente", "localhost"),
+                Base = LeerValorServicio(sPath, Tarea, "BDFuente", "SIBO"),
+                Port = int.Parse(LeerValorServicio(sPath, Tarea, "PortFuente", "1433")),
+                User = LeerValorServicio(sPath, Tarea, "UserFuente", "SistBO"),
+                Pass = DesEncriptarCadena(LeerValorServicio(sPath, Tarea, "PassFuente", EncriptarCadena("<password>")))
             };
-            int nDays = int.Parse(LeerValor2(sPath, Tarea, "Days", "365"));
+            int nDays = int.Parse(LeerValorServicio(sPath, Tarea, "Days", "365"));
 
             int TareaLog;
 
@@ -316,7 +316,7 @@ namespace JaldaVan
             // setting in the XML chooses it.
             if (nID == 0)
             {
-                TareaLog = int.Parse(LeerValor2(sPath, Tarea, "nID", "0"));
+                TareaLog = int.Parse(LeerValorServicio(sPath, Tarea, "nID", "0"));
             }
             else
             {
@@ -357,7 +357,7 @@ namespace JaldaVan
                         ET.NUMERO_ = FuncionesComunes.NNInt32(r["NUMERO_"]);
                         // ET is reused for every row; setting NUMERO_ and calling Validar reloads
                         // its fields. Rows that fail to load are skipped and left untouched.
-                        if (!(bool)ET.Validar())
+                        if (!ET.Validar())
                         {
                             if (TareaLog == 1)
                             {
@@ -761,10 +761,10 @@ namespace JaldaVan
                         MOVNOCONTABLES MC = new MOVNOCONTABLES(ENr);
                         COMPROBANTES COMPRA = new COMPROBANTES(ENr);
                         MC.NUMINT_ = FuncionesComunes.NNInt32(r["PKORIGEN_"]);
-                        if ((bool)MC.Validar())
+                        if (MC.Validar())
                         {
                             COMPRA.CODIGO_ = MC.COMPRO_;
-                            if ((bool)COMPRA.Validar())
+                            if (COMPRA.Validar())
                             {
                                 // The last flag is true only for vouchers of TIPO_ 1.
                                 if (NBWA.Elimino(PKANUL, MC.FECANU_, true, COMPRA.TIPO_ == 1))

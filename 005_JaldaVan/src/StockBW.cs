@@ -110,7 +110,7 @@ namespace JaldaVan
 				// The remote internal number is kept in INTDEP before NROINT is replaced with a
 				// fresh local number.
 				movST.INTDEP_ = movST.NROINT_;
-				movST.NROINT_ = (int)ENr.DB.Gen_ID("MOV_ARTICULOS", 1);
+				movST.NROINT_ = ENr.DB.Gen_ID("MOV_ARTICULOS", 1);
 				movST.RESPON_ = user.NUMERO_;
 				// When the remote number is above NROCON, the movement is linked to the local
 				// transfer with the same NROCON and NRODEP. If none is found (0), or the condition
@@ -206,7 +206,7 @@ namespace JaldaVan
 					ds.Tables["MOVSERIALESART"].DefaultView.RowFilter = "MOVART = " + det.NUMERO_;
 					// TRANID keeps the remote line number once NUMERO becomes local.
 					det.TRANID_ = det.NUMERO_;
-					det.NUMERO_ = (int)ENr.DB.Gen_ID("DET_MOV_ARTICULOS", 1);
+					det.NUMERO_ = ENr.DB.Gen_ID("DET_MOV_ARTICULOS", 1);
 					cantNUme++;
 					det.NROINT_ = movST.NROINT_;
 

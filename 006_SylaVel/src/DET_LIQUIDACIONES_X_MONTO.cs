@@ -24,11 +24,11 @@ public class DET_LIQUIDACIONES_X_MONTO : Tabla
     // earlier call.
     Rows.Clear();
     DataRow row = this.NewRow();
-    row[a.ai.뀒끃()] = (object) this.DETREM_;
-    row[a.ai.뀣뀶()] = (object) this.ASIENT_;
-    row[a.ai.뀣끧()] = (object) this.REGLON_;
-    row[a.ai.뀤뀾()] = (object) this.MONTO_;
-    row[a.ai.뀒끐()] = (object) this.COMLIQ_;
+    row[a.ai.뀒끃()] = this.DETREM_;
+    row[a.ai.뀣뀶()] = this.ASIENT_;
+    row[a.ai.뀣끧()] = this.REGLON_;
+    row[a.ai.뀤뀾()] = this.MONTO_;
+    row[a.ai.뀒끐()] = this.COMLIQ_;
     this.Rows.Add(row);
   }
 
@@ -84,9 +84,9 @@ public class DET_LIQUIDACIONES_X_MONTO : Tabla
     };
     // ASIENT_ and REGLON_ share one extended-property key, each holding its own column name as the
     // value. COMLIQ_ uses a different key whose value is the ASIENT_ column name.
-    this.Columns[a.ai.뀣뀶()].ExtendedProperties.Add((object) a.ai.꿸끵(), (object) a.ai.뀣뀶());
-    this.Columns[a.ai.뀣끧()].ExtendedProperties.Add((object) a.ai.꿸끵(), (object) a.ai.뀣끧());
-    this.Columns[a.ai.뀒끐()].ExtendedProperties.Add((object) a.ai.끆뀫(), (object) a.ai.뀣뀶());
-    this.Columns[a.ai.뀒끃()].ExtendedProperties.Add((object) a.ai.꿸뀈(), (object) a.ai.뀻뀴());
+    this.Columns[a.ai.뀣뀶()].ExtendedProperties.Add(a.ai.꿸끵(), a.ai.뀣뀶());
+    this.Columns[a.ai.뀣끧()].ExtendedProperties.Add(a.ai.꿸끵(), a.ai.뀣끧());
+    this.Columns[a.ai.뀒끐()].ExtendedProperties.Add(a.ai.끆뀫(), a.ai.뀣뀶());
+    this.Columns[a.ai.뀒끃()].ExtendedProperties.Add(a.ai.꿸뀈(), a.ai.뀻뀴());
   }
 }

@@ -19,9 +19,9 @@ public class DET_LOGREPARTOS : Tabla
     // earlier calls.
     Rows.Clear();
     DataRow row = this.NewRow();
-    row[a.ai.뀒꿽()] = (object) this.NUMRTO_;
-    row[a.ai.뀒끱()] = (object) this.BULTO_;
-    row[a.ai.뀻끙()] = (object) this.ORDEN_;
+    row[a.ai.뀒꿽()] = this.NUMRTO_;
+    row[a.ai.뀒끱()] = this.BULTO_;
+    row[a.ai.뀻끙()] = this.ORDEN_;
     this.Rows.Add(row);
   }
 
@@ -63,7 +63,7 @@ public class DET_LOGREPARTOS : Tabla
       this.Columns[a.ai.뀒꿽()],
       this.Columns[a.ai.뀒끱()]
     };
-    this.Columns[a.ai.뀒꿽()].ExtendedProperties.Add((object) a.ai.뀒끫(), (object) a.ai.뀀());
-    this.Columns[a.ai.뀒끱()].ExtendedProperties.Add((object) a.ai.꿸뀮(), (object) a.ai.뀻뀴());
+    this.Columns[a.ai.뀒꿽()].ExtendedProperties.Add(a.ai.뀒끫(), a.ai.뀀());
+    this.Columns[a.ai.뀒끱()].ExtendedProperties.Add(a.ai.꿸뀮(), a.ai.뀻뀴());
   }
 }

@@ -29,17 +29,17 @@ public class DET_MOV_ARTICULOS : Tabla
   {
     Rows.Clear();
     DataRow row = this.NewRow();
-    row[a.ai.뀀()] = (object) this.NUMERO_;
-    row[a.ai.뀒뀵()] = (object) this.NROINT_;
+    row[a.ai.뀀()] = this.NUMERO_;
+    row[a.ai.뀒뀵()] = this.NROINT_;
     // Left gets the same limit, 20, as the column's MaxLength. DataColumn throws when a cell is
     // set to a longer string, so the two numbers must change together.
-    row[a.ai.뀣뀕()] = (object) FuncionesComunes.Left(this.ARTICU_, 20);
-    row[a.ai.끣뀋()] = (object) this.CANTID_;
-    row[a.ai.뀲끏()] = (object) this.CTRCOM_;
-    row[a.ai.뀤뀌()] = (object) this.TRANID_;
-    row[a.ai.뀤뀃()] = (object) this.STKFIS_;
-    row[a.ai.뀲뀎()] = (object) this.UBICAR_;
-    row[a.ai.뀲뀃()] = (object) this.PREPAR_;
+    row[a.ai.뀣뀕()] = FuncionesComunes.Left(this.ARTICU_, 20);
+    row[a.ai.끣뀋()] = this.CANTID_;
+    row[a.ai.뀲끏()] = this.CTRCOM_;
+    row[a.ai.뀤뀌()] = this.TRANID_;
+    row[a.ai.뀤뀃()] = this.STKFIS_;
+    row[a.ai.뀲뀎()] = this.UBICAR_;
+    row[a.ai.뀲뀃()] = this.PREPAR_;
     this.Rows.Add(row);
   }
 
@@ -78,7 +78,7 @@ public class DET_MOV_ARTICULOS : Tabla
     DataColumn dataColumn1 = this.Columns.Add(a.ai.뀀(), System.Type.GetType(a.ai.끮끥()));
     dataColumn1.Caption = a.ai.뀧끗();
     dataColumn1.AllowDBNull = false;
-    this.Columns[a.ai.뀀()].ExtendedProperties.Add((object) a.ai.뀂뀰(), (object) a.ai.뀒뀋());
+    this.Columns[a.ai.뀀()].ExtendedProperties.Add(a.ai.뀂뀰(), a.ai.뀒뀋());
     DataColumn dataColumn2 = this.Columns.Add(a.ai.뀒뀵(), System.Type.GetType(a.ai.끮끥()));
     dataColumn2.Caption = a.ai.끣끣();
     DataColumn dataColumn3 = this.Columns.Add(a.ai.뀣뀕(), System.Type.GetType(a.ai.뀟끦()));
@@ -106,10 +106,10 @@ public class DET_MOV_ARTICULOS : Tabla
     {
       this.Columns[a.ai.뀀()]
     };
-    this.Columns[a.ai.뀲끏()].ExtendedProperties.Add((object) a.ai.꿸끰(), (object) a.ai.뀀());
+    this.Columns[a.ai.뀲끏()].ExtendedProperties.Add(a.ai.꿸끰(), a.ai.뀀());
     // These tags only carry metadata. They change no constraint on the DataTable itself.
-    this.Columns[a.ai.뀲뀎()].ExtendedProperties.Add((object) a.ai.뀣끞(), (object) a.ai.뀀());
-    this.Columns[a.ai.뀣뀕()].ExtendedProperties.Add((object) a.ai.뀣끯(), (object) a.ai.뀃());
-    this.Columns[a.ai.뀒뀵()].ExtendedProperties.Add((object) a.ai.뀒뀎(), (object) a.ai.뀒뀵());
+    this.Columns[a.ai.뀲뀎()].ExtendedProperties.Add(a.ai.뀣끞(), a.ai.뀀());
+    this.Columns[a.ai.뀣뀕()].ExtendedProperties.Add(a.ai.뀣끯(), a.ai.뀃());
+    this.Columns[a.ai.뀒뀵()].ExtendedProperties.Add(a.ai.뀒뀎(), a.ai.뀒뀵());
   }
 }

@@ -16,8 +16,8 @@ public class DET_PRECUO : Tabla
   {
     Rows.Clear();
     DataRow row = this.NewRow();
-    row[a.ai.끣뀴()] = (object) this.PRESEN_;
-    row[a.ai.뀒꿶()] = (object) this.ASICUO_;
+    row[a.ai.끣뀴()] = this.PRESEN_;
+    row[a.ai.뀒꿶()] = this.ASICUO_;
     this.Rows.Add(row);
   }
 
@@ -57,7 +57,7 @@ public class DET_PRECUO : Tabla
     };
     // Both columns carry the same key-value pair that COMLIQ_ carries in
     // DET_LIQUIDACIONES_X_MONTO: the value is the ASIENT_ column name.
-    this.Columns[a.ai.뀒꿶()].ExtendedProperties.Add((object) a.ai.끆뀫(), (object) a.ai.뀣뀶());
-    this.Columns[a.ai.끣뀴()].ExtendedProperties.Add((object) a.ai.끆뀫(), (object) a.ai.뀣뀶());
+    this.Columns[a.ai.뀒꿶()].ExtendedProperties.Add(a.ai.끆뀫(), a.ai.뀣뀶());
+    this.Columns[a.ai.끣뀴()].ExtendedProperties.Add(a.ai.끆뀫(), a.ai.뀣뀶());
   }
 }

@@ -34,17 +34,17 @@ public class DET_TIPOS_CONTRATOS : Tabla
   {
     Rows.Clear();
     DataRow row = this.NewRow();
-    row[a.ai.뀻뀴()] = (object) this.NUMINT_;
-    row[a.ai.뀩()] = (object) this.NUMTIP_;
-    row[a.ai.끮꿹()] = (object) this.DESDE_;
-    row[a.ai.끮뀻()] = (object) this.HASTA_;
-    row[a.ai.끣뀋()] = (object) this.CANTID_;
+    row[a.ai.뀻뀴()] = this.NUMINT_;
+    row[a.ai.뀩()] = this.NUMTIP_;
+    row[a.ai.끮꿹()] = this.DESDE_;
+    row[a.ai.끮뀻()] = this.HASTA_;
+    row[a.ai.끣뀋()] = this.CANTID_;
     // Each Left limit (20, 250, 100) equals the MaxLength of its column. A text longer than
     // MaxLength makes the cell assignment throw, so keep them in step.
-    row[a.ai.뀭뀚()] = (object) FuncionesComunes.Left(this.CODART_, 20);
-    row[a.ai.뀨끦()] = (object) FuncionesComunes.Left(this.DESCRI_, 250);
-    row[a.ai.뀤뀾()] = (object) this.MONTO_;
-    row[a.ai.끆뀁()] = (object) FuncionesComunes.Left(this.FORMUL_, 100);
+    row[a.ai.뀭뀚()] = FuncionesComunes.Left(this.CODART_, 20);
+    row[a.ai.뀨끦()] = FuncionesComunes.Left(this.DESCRI_, 250);
+    row[a.ai.뀤뀾()] = this.MONTO_;
+    row[a.ai.끆뀁()] = FuncionesComunes.Left(this.FORMUL_, 100);
     this.Rows.Add(row);
   }
 
@@ -109,9 +109,9 @@ public class DET_TIPOS_CONTRATOS : Tabla
     {
       this.Columns[a.ai.뀻뀴()]
     };
-    this.Columns[a.ai.뀭뀚()].ExtendedProperties.Add((object) a.ai.뀣끯(), (object) a.ai.뀃());
+    this.Columns[a.ai.뀭뀚()].ExtendedProperties.Add(a.ai.뀣끯(), a.ai.뀃());
     // The value attached to NUMTIP_ is the same string used as the NUMERO_ column name in the
     // other tables.
-    this.Columns[a.ai.뀩()].ExtendedProperties.Add((object) a.ai.끞뀤(), (object) a.ai.뀀());
+    this.Columns[a.ai.뀩()].ExtendedProperties.Add(a.ai.끞뀤(), a.ai.뀀());
   }
 }

@@ -15,10 +15,10 @@ public class DOCUMENTOS : Tabla
   {
     Rows.Clear();
     DataRow row = this.NewRow();
-    row[a.ai.뀀()] = (object) this.NUMERO_;
+    row[a.ai.뀀()] = this.NUMERO_;
     // The limit of 40 matches the name column's MaxLength. Text longer than that would make the
     // cell assignment throw.
-    row[a.ai.뀻뀙()] = (object) FuncionesComunes.Left(this.NOMBRE_, 40);
+    row[a.ai.뀻뀙()] = FuncionesComunes.Left(this.NOMBRE_, 40);
     this.Rows.Add(row);
   }
 

@@ -32,20 +32,20 @@ public class DOMICILIOS : Tabla
   {
     Rows.Clear();
     DataRow row = this.NewRow();
-    row[a.ai.뀀()] = (object) this.NUMERO_;
-    row[a.ai.끆꿼()] = (object) this.CUENTA_;
+    row[a.ai.뀀()] = this.NUMERO_;
+    row[a.ai.끆꿼()] = this.CUENTA_;
     // The Left limits match the MaxLength of each column: 100 for name and street, 40 for barrio
     // and phone, 10 for postal code. A longer value in the cell throws, so change both numbers
     // together.
-    row[a.ai.뀻뀙()] = (object) FuncionesComunes.Left(this.NOMBRE_, 100);
-    row[a.ai.뀤끃()] = (object) FuncionesComunes.Left(this.DOMICI_, 100);
-    row[a.ai.끌꿼()] = (object) FuncionesComunes.Left(this.BARRIO_, 40);
-    row[a.ai.끌뀪()] = (object) this.LOCALI_;
-    row[a.ai.끌끅()] = (object) FuncionesComunes.Left(this.CODPOS_, 10);
-    row[a.ai.끌뀂()] = (object) FuncionesComunes.Left(this.TELEFO_, 40);
-    row[a.ai.끌끃()] = (object) this.TRANSP_;
+    row[a.ai.뀻뀙()] = FuncionesComunes.Left(this.NOMBRE_, 100);
+    row[a.ai.뀤끃()] = FuncionesComunes.Left(this.DOMICI_, 100);
+    row[a.ai.끌꿼()] = FuncionesComunes.Left(this.BARRIO_, 40);
+    row[a.ai.끌뀪()] = this.LOCALI_;
+    row[a.ai.끌끅()] = FuncionesComunes.Left(this.CODPOS_, 10);
+    row[a.ai.끌뀂()] = FuncionesComunes.Left(this.TELEFO_, 40);
+    row[a.ai.끌끃()] = this.TRANSP_;
     // CODAFI_ is Int16, the same width as its column.
-    row[a.ai.끣뀔()] = (object) this.CODAFI_;
+    row[a.ai.끣뀔()] = this.CODAFI_;
     this.Rows.Add(row);
   }
 
@@ -120,9 +120,9 @@ public class DOMICILIOS : Tabla
     {
       this.Columns[a.ai.뀀()]
     };
-    this.Columns[a.ai.끆꿼()].ExtendedProperties.Add((object) a.ai.뀣뀢(), (object) a.ai.뀻뀴());
-    this.Columns[a.ai.끌뀪()].ExtendedProperties.Add((object) a.ai.끌뀱(), (object) a.ai.뀀());
+    this.Columns[a.ai.끆꿼()].ExtendedProperties.Add(a.ai.뀣뀢(), a.ai.뀻뀴());
+    this.Columns[a.ai.끌뀪()].ExtendedProperties.Add(a.ai.끌뀱(), a.ai.뀀());
     // The value stored for TRANSP_ is the same string used as the CUENTA_ column name.
-    this.Columns[a.ai.끌끃()].ExtendedProperties.Add((object) a.ai.뀤뀎(), (object) a.ai.끆꿼());
+    this.Columns[a.ai.끌끃()].ExtendedProperties.Add(a.ai.뀤뀎(), a.ai.끆꿼());
   }
 }

@@ -21,9 +21,9 @@ public class DTOS_X_CONT : Tabla
   {
     Rows.Clear();
     DataRow row = this.NewRow();
-    row[a.ai.뀣뀶()] = (object) this.ASIENT_;
-    row[a.ai.뀣끧()] = (object) this.REGLON_;
-    row[a.ai.뀲끱()] = (object) this.DESCUE_;
+    row[a.ai.뀣뀶()] = this.ASIENT_;
+    row[a.ai.뀣끧()] = this.REGLON_;
+    row[a.ai.뀲끱()] = this.DESCUE_;
     this.Rows.Add(row);
   }
 
@@ -68,8 +68,8 @@ public class DTOS_X_CONT : Tabla
     };
     // These are the same tags as ASIENT_ and REGLON_ carry in DET_LIQUIDACIONES_X_MONTO: each
     // column's value is its own column name.
-    this.Columns[a.ai.뀣뀶()].ExtendedProperties.Add((object) a.ai.꿸끵(), (object) a.ai.뀣뀶());
-    this.Columns[a.ai.뀣끧()].ExtendedProperties.Add((object) a.ai.꿸끵(), (object) a.ai.뀣끧());
-    this.Columns[a.ai.뀲끱()].ExtendedProperties.Add((object) a.ai.뀒뀰(), (object) a.ai.뀻뀴());
+    this.Columns[a.ai.뀣뀶()].ExtendedProperties.Add(a.ai.꿸끵(), a.ai.뀣뀶());
+    this.Columns[a.ai.뀣끧()].ExtendedProperties.Add(a.ai.꿸끵(), a.ai.뀣끧());
+    this.Columns[a.ai.뀲끱()].ExtendedProperties.Add(a.ai.뀒뀰(), a.ai.뀻뀴());
   }
 }

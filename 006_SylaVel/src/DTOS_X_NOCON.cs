@@ -16,8 +16,8 @@ public class DTOS_X_NOCON : Tabla
   {
     Rows.Clear();
     DataRow row = this.NewRow();
-    row[a.ai.뀒끴()] = (object) this.NOCONT_;
-    row[a.ai.뀲끱()] = (object) this.DESCUE_;
+    row[a.ai.뀒끴()] = this.NOCONT_;
+    row[a.ai.뀲끱()] = this.DESCUE_;
     this.Rows.Add(row);
   }
 
@@ -56,8 +56,8 @@ public class DTOS_X_NOCON : Tabla
       this.Columns[a.ai.뀒끴()],
       this.Columns[a.ai.뀲끱()]
     };
-    this.Columns[a.ai.뀲끱()].ExtendedProperties.Add((object) a.ai.뀒뀰(), (object) a.ai.뀻뀴());
+    this.Columns[a.ai.뀲끱()].ExtendedProperties.Add(a.ai.뀒뀰(), a.ai.뀻뀴());
     // Both columns point at the NUMINT_ column name, but through different extended-property keys.
-    this.Columns[a.ai.뀒끴()].ExtendedProperties.Add((object) a.ai.꿸뀈(), (object) a.ai.뀻뀴());
+    this.Columns[a.ai.뀒끴()].ExtendedProperties.Add(a.ai.꿸뀈(), a.ai.뀻뀴());
   }
 }

@@ -15,8 +15,8 @@ public class EMPRESAORIGEN : Tabla
   {
     Rows.Clear();
     DataRow row = this.NewRow();
-    row[a.ai.뀀()] = (object) this.NUMERO_;
-    row[a.ai.뀻뀙()] = (object) FuncionesComunes.Left(this.NOMBRE_, 40);
+    row[a.ai.뀀()] = this.NUMERO_;
+    row[a.ai.뀻뀙()] = FuncionesComunes.Left(this.NOMBRE_, 40);
     this.Rows.Add(row);
   }
 

@@ -214,9 +214,7 @@ namespace BE_Stock
             {
                 var query = Context.Queries.Familias.SConsultarAplicacionesArticulo(CodArt);
                 var result = await Context.DB.connection.QueryAsync<Comunes.Models.Stock.AplicacionXArticulo>(query.Query);
-                List<Comunes.Models.Stock.AplicacionXArticulo> lst = result.ToList();
-
-                return lst;
+                return result.ToList();
             }
             catch (Exception ex)
             {
@@ -247,8 +245,7 @@ namespace BE_Stock
             {
                 var query = Context.Queries.Familias.SConsultarFamilias();
                 var result = await Context.DB.connection.QueryAsync<Comunes.Models.Stock.Tipo_Familia>(query.Query);
-                List<Comunes.Models.Stock.Tipo_Familia> lst = result.ToList();
-                return lst;
+                return result.ToList();
             }
             catch (Exception ex)
             {
@@ -291,9 +288,7 @@ namespace BE_Stock
             {
                 var query = Context.Queries.Familias.PConsultarFamiliasXTipoXArticulo(codArt,tipoFamilia, numcli, depo);
                 var result = await Context.DB.connection.QueryAsync<Comunes.Models.Stock.FamiliaXTipoXArticulo>(query.Query, (Dictionary<string, object>)query.Parametros);
-                List<Comunes.Models.Stock.FamiliaXTipoXArticulo> lst = result.ToList();
-
-                return lst;
+                return result.ToList();
             }
             catch (Exception ex)
             {

@@ -661,7 +661,7 @@ namespace BE_Stock
             try
             {
                 if (!Context.PH.Setear("EDITARPROORSTOCK")) return true;
-                if (!(bool)Context.PH.BOOLE1_)
+                if (!Context.PH.BOOLE1_)
                 {
                     return true;
                 }

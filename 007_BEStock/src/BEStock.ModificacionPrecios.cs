@@ -190,10 +190,9 @@ namespace BE_Stock
                     }
                 }
 
-                bool rt = true;
                 Context.DB.FinTransaccion();
 
-                return rt;
+                return true;
             }
             catch (Exception ex)
             {

@@ -53,9 +53,7 @@ namespace BE_Stock
                 // Consulta SQL
                 string strQuery = SQLPreparadas.ObtenerImagenBase64();
 
-                byte[] imageBytes = await Context.DB.GetBytesAsync(strQuery);
-
-                return imageBytes;
+                return await Context.DB.GetBytesAsync(strQuery);
             }
             catch (Exception)
             {
@@ -152,9 +150,7 @@ namespace BE_Stock
             {
 
                 DataTable resultado = ConsultarArticulosWeb(filtros);
-                List<Comunes.Models.Stock.Producto> Productos = MapDataTableToProductos(resultado);
-
-                return Productos;
+                return MapDataTableToProductos(resultado);
             }
             catch (Exception ex)
             {
@@ -304,8 +300,7 @@ namespace BE_Stock
             var sQuery = SQLPreparadas.sqlInicialRemitosValorizados + cJoinPreRemitos + sFiltro + SQLPreparadas.sOrderRemitosValorizados;
 
             Context.DB.ImportParameters(cp);
-            var dRes = Context.Query(sQuery);
-            return dRes;
+            return Context.Query(sQuery);
         }
 
 
@@ -344,8 +339,7 @@ namespace BE_Stock
             var sQuery = SQLPreparadas.sqlInicialRemitosALiquidar + cJoinPreRemitos + sFiltro + SQLPreparadas.sOrderRemitosALiquidar;
 
             Context.DB.ImportParameters(cp);
-            var dRes = Context.Query(sQuery);
-            return dRes;
+            return Context.Query(sQuery);
         }
 
         public DataTable GetReglasXPedido(int idPedido)
@@ -356,9 +350,7 @@ namespace BE_Stock
                 Context.DB.AddParameter("@NumInt", idPedido);
                 string sQuery = SQLPreparadas.ConsultarReglasPorPedido();
 
-                var dRes = Context.Query(sQuery);
-
-                return dRes;
+                return Context.Query(sQuery);
             }
             catch (Exception ex)
             {
@@ -578,9 +570,7 @@ namespace BE_Stock
                 Context.DB.ImportParameters(result.NamedBindings);
 
                 // Ejecutar consulta + inyectar parámetros
-                var dRes = Context.Query(sQuery);
-
-                return dRes;
+                return Context.Query(sQuery);
             }
             catch (Exception ex)
             {

@@ -599,8 +599,7 @@ namespace BE_Stock
                     throw new Exception(msje);
 
                 Context.DB.FinTransaccion();
-                bool vuelta = true;
-                return vuelta;
+                return true;
             }
             catch (Exception ex)
             {

@@ -282,7 +282,7 @@ namespace BE_Tesoreria
                                 mMovCheques.NUMINT_ = mCheq.NUMINT_;
                                 mMovCheques.ASIENT_ = mDet.NUMERO_;
                                 mMovCheques.REGLON_ = mDet.REGLON_;
-                                mMovCheques.ESTADO_ = 1;
+                                mMovCheques.ESTADO_ = (short)FuncionesComunes.EEstadosCheques.EnCartera;
                                 mMovCheques.FECHA_ = mAsientos.FECHA_;
 
                                 // New cheques go to the destination shift if one was given, and
@@ -560,7 +560,7 @@ namespace BE_Tesoreria
                                         mMovCheques.ASIENT_ = mDet.NUMERO_;
                                         // Recording state 4 against this entry line marks the
                                         // handed-over cheque as exchanged.
-                                        mMovCheques.ESTADO_ = 4; //Canjeado
+                                        mMovCheques.ESTADO_ = (short)FuncionesComunes.EEstadosCheques.ecCanjeado;
                                         mMovCheques.FECHA_ = mAsientos.FECHA_;
                                         mMovCheques.NUMINT_ = FuncionesComunes.NNInt32(rch["Codigo"]);
                                         mMovCheques.REGLON_ = mDet.REGLON_;

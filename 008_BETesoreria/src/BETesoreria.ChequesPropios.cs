@@ -381,7 +381,7 @@ namespace BE_Tesoreria
                 movCheq.REGLON_ = 1;
                 movCheq.CHEQUE_ = Convert.ToInt16(nroChequera);
                 movCheq.NUMERO_ = Convert.ToInt32(nroCheque);
-                movCheq.ESTADO_ = 7;
+                movCheq.ESTADO_ = (short)FuncionesComunes.EEstadosCheques.Anulado;
                 movCheq.FECHA_ = DateTime.Now.Date;
                 if (!movCheq.Agregar(false, ref nTabla))
                 {
@@ -427,7 +427,7 @@ namespace BE_Tesoreria
                 movCheq.ASIENT_ = -1; 
                 movCheq.CHEQUE_ = Convert.ToInt16(nroChequera);
                 movCheq.NUMERO_ = Convert.ToInt32(nroCheque);
-                movCheq.ESTADO_ = 7;
+                movCheq.ESTADO_ = (short)FuncionesComunes.EEstadosCheques.Anulado;
                 if (!movCheq.Validar())
                 {
                     motivo = "No se pudo validar el estado del cheque";

@@ -250,7 +250,6 @@ namespace BE_Tesoreria
                 DataTable dtMonedaOrigen = ConsultarMovEfectivoPorTurno(turnoOrigen);
                 foreach (DataRow row in dtMonedaOrigen.Rows)
                 {
-                    DataRow or = row;
                     // Currency 1 and 2 take the turn's CMONE1 and CMONE2 change amounts, any other
                     // currency takes COTRAS; the result overwrites the IMPORTE read from the cash
                     // query.
@@ -260,7 +259,7 @@ namespace BE_Tesoreria
                         2 => movcajaturnoOrigen.CMONE2_,
                         _ => movcajaturnoOrigen.COTRAS_
                     };
-                    or["IMPORTE"] = importeMovEfectivo;
+                    row["IMPORTE"] = importeMovEfectivo;
                     // Each account row of the matching currency receives the change amount, so
                     // both sides of the entry carry the same figure per currency.
                     foreach (DataRow fila in dtCtasOrigen.Rows)
@@ -410,14 +409,13 @@ namespace BE_Tesoreria
                     // register's accounts.
                     row["CUENTA"] = plancambio.CUENTA_;
                     row["DESCRI"] = plancambio.DESCRI_;
-                    DataRow or = row;
                     decimal importeMovEfectivo = FuncionesComunes.NNInt32(row["MONEDA"]) switch
                     {
                         1 => espresup ? turnoOrigen.CMONE1X2_ : turnoOrigen.CMONE1_,
                         2 => espresup ? turnoOrigen.CMONE2X2_ : turnoOrigen.CMONE2_,
                         _ => espresup ? turnoOrigen.COTRASX2_ : turnoOrigen.COTRAS_
                     };
-                    or["IMPORTE"] = importeMovEfectivo;
+                    row["IMPORTE"] = importeMovEfectivo;
 
                     foreach (DataRow fila in dtdestino.Rows)
                     {
@@ -525,7 +523,7 @@ namespace BE_Tesoreria
                 }
 
                 //Grababamos en log
-                Environment.GrabarLog("Abr", "Abrir Turno Caja: " + nroCaja.ToString() + " del Usuario N°: " + nroUsuario.ToString(), (int)MovCajas.NROCAJ_);
+                Environment.GrabarLog("Abr", "Abrir Turno Caja: " + nroCaja.ToString() + " del Usuario N°: " + nroUsuario.ToString(), MovCajas.NROCAJ_);
 
                 Environment.DB.FinTransaccion();
                 return MovCajas.NROMOV_;

@@ -1279,9 +1279,7 @@ namespace BE_Ventas
                 EN.DB.ImportParameters(compiled.NamedBindings);
 
                 int nrov = EN.GetNumber(compiled.Sql) + 1;
-                string codigo_gen = Motivo_Visita.LETRAS_.Trim() + nrov.ToString(Literals.끮뀈());
-
-                return codigo_gen;
+                return Motivo_Visita.LETRAS_.Trim() + nrov.ToString(Literals.끮뀈());
             }
             catch(Exception) {
                 throw new System.Exception(Literals.끮뀍());

@@ -1129,8 +1129,7 @@ namespace UtilData.SQL
                 AsegurarConexionAbierta();
                 cmd.CommandType = CommandType.Text;
                 cmd.CommandText = sQuery;
-                IDataReader reader = cmd.ExecuteReader();
-                return reader;
+                return cmd.ExecuteReader();
             }
             catch (Exception)
             {

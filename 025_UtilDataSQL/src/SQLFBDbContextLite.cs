@@ -585,8 +585,7 @@ namespace UtilData.SQL
                 string query = "SELECT CAST(CURRENT_TIMESTAMP AS TIMESTAMP) FROM RDB$DATABASE";
 
                 DbConnection conn = _dbContext.Database.GetDbConnection();
-                DateTime nowEnServidor = conn.QueryFirstOrDefault<DateTime>(query, null, _transaction?.GetDbTransaction());
-                return nowEnServidor;
+                return conn.QueryFirstOrDefault<DateTime>(query, null, _transaction?.GetDbTransaction());
             }
             catch (Exception ex)
             {

@@ -1264,8 +1264,7 @@ namespace UtilData.SQL
             {
                 cmd.CommandType = CommandType.Text;
                 cmd.CommandText = sQuery;
-                IDataReader t = cmd.ExecuteReader(CommandBehavior.Default);
-                return t;
+                return cmd.ExecuteReader(CommandBehavior.Default);
             }
             catch (Exception)
             {

@@ -35,7 +35,7 @@ namespace BEComprobantes.Tests
         /// <summary>
         /// As the API does it: add through Cuenta, then a new BECuentas for each step, which
         /// validates the number before it modifies or deletes. The number is given, since a new
-        /// account's number comes from the hidden Proximo query (025 SQL.cs:1165).
+        /// account's number comes from the hidden Proximo query (025 SQL.cs:1164).
         /// </summary>
         [Fact]
         public void Cuenta_Agregada_Modificada_Listada_Eliminada()

@@ -102,8 +102,7 @@ namespace SylaVel
             EN.Conectar();
             EN.DB.ClearAllParameters();
             EN.DB.AddParameter<short>(a.ai.뀂(), Usu.DEPOSI_);
-            int num = FuncionesComunes.NNInt16(EN.DB.GetNumber(qry, true));
-            return num;
+            return FuncionesComunes.NNInt16(EN.DB.GetNumber(qry, true));
         }
 
         public DataTable ObtenerTableros()

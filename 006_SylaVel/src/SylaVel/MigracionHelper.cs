@@ -232,7 +232,7 @@ namespace SylaVel
                         // A domain name, when present, takes priority over the raw field type when
                         // the column type is chosen.
                         querycreate = querycreate + Str.ADD + column_name + Str.SPACE + TypeDDLFB4(tname_Ori, column_name, string.IsNullOrEmpty(tdominio) ? tuktipo : tdominio, tndim, tpreci, tescal) + Str.SPACE
-                            + tdefault + ((object)FuncionesComunes.IIf(tnulls == Str.IS_NULLABLE, Str.SPACE, Str.NOTNULL)).ToString() + Str.COMMA;
+                            + tdefault + FuncionesComunes.IIf(tnulls == Str.IS_NULLABLE, Str.SPACE, Str.NOTNULL).ToString() + Str.COMMA;
                     }
 
                     // Removes the trailing comma left by the last column before the statement is
@@ -1463,7 +1463,7 @@ namespace SylaVel
                         string tnulls = FuncionesComunes.NNString(w[Str.NULLABLE]).ToUpper();
 
                         querycreate = querycreate + Str.ADD + column_name + Str.SPACE + TypeDDLFB4(tname_Ori, column_name, string.IsNullOrEmpty(tdominio) ? tuktipo : tdominio, tndim, tpreci, tescal) + Str.SPACE
-                            + tdefault + ((object)FuncionesComunes.IIf(tnulls == Str.IS_NULLABLE, Str.SPACE, Str.NOTNULL)).ToString() + Str.COMMA;
+                            + tdefault + FuncionesComunes.IIf(tnulls == Str.IS_NULLABLE, Str.SPACE, Str.NOTNULL).ToString() + Str.COMMA;
                     }
 
                     querycreate = FuncionesComunes.Left(querycreate.Trim(), FuncionesComunes.Len(querycreate.Trim()) - 1);

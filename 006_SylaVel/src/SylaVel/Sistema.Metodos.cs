@@ -29,10 +29,7 @@ namespace SylaVel
             try
             {
                 Type t = Type.GetType(tn) ?? Type.GetType("SylaVel." + tn, true);
-                object uu = Activator.CreateInstance(t, ENr);
-                Tabla tbl = (Tabla)uu;
-
-                return tbl;
+                return (Tabla)Activator.CreateInstance(t, ENr);
             }
             catch (Exception ex)
             {
@@ -50,10 +47,7 @@ namespace SylaVel
             try
             {
                 Type t = Type.GetType(tn, true);
-                object uu = Activator.CreateInstance(t, ENr);
-                DataTable dt = (DataTable)uu;
-
-                return dt;
+                return (DataTable)Activator.CreateInstance(t, ENr);
             }
             catch (Exception ex)
             {
@@ -2875,7 +2869,7 @@ namespace SylaVel
             EN.DB.ClearAllParameters();
             EN.DB.AddParameter(a.ai.뀂(), Asi);
             string sql = a.ai.뀂끠();
-            return FuncionesComunes.NNInt16((object)EN.DB.GetNumber(sql));
+            return FuncionesComunes.NNInt16(EN.DB.GetNumber(sql));
         }
         public DataTable ObtenerComprobantesConCAE(int PtoVta = 0, int Tipo = 0, string Letra = "")
         {

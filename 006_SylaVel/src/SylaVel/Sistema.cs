@@ -56,9 +56,9 @@ namespace SylaVel
                 
                 // The fields are read in order. If one conversion throws, the properties before it
                 // already hold the new values and the rest keep the old ones.
-                NUMINT_ = (Int16)FuncionesComunes.NNInt16(r[IntelliReportCampos.NUMINT_]);
-                USUARI_ = (Int16)FuncionesComunes.NNInt16(r[IntelliReportCampos.USUARI_]);
-                FECALT_ = (DateTime)FuncionesComunes.NNDateTime(r[IntelliReportCampos.FECALT_]);
+                NUMINT_ = FuncionesComunes.NNInt16(r[IntelliReportCampos.NUMINT_]);
+                USUARI_ = FuncionesComunes.NNInt16(r[IntelliReportCampos.USUARI_]);
+                FECALT_ = FuncionesComunes.NNDateTime(r[IntelliReportCampos.FECALT_]);
                 DESCRI_ = FuncionesComunes.NNString(r[IntelliReportCampos.DESCRI_]);
                 REPORT_ = FuncionesComunes.NNString(r[IntelliReportCampos.REPORT_]);
             }
@@ -149,7 +149,7 @@ namespace SylaVel
                     r = Rows[0];
                 
                 CODIGO_ = FuncionesComunes.NNString(r[InternacionalCampos.CODIGO_]);
-                PAIS_ = (Int16)FuncionesComunes.NNInt16(r[InternacionalCampos.PAIS_]);
+                PAIS_ = FuncionesComunes.NNInt16(r[InternacionalCampos.PAIS_]);
                 VALOR_ = FuncionesComunes.NNString(r[InternacionalCampos.VALOR_]);
             }
             catch (Exception){}
@@ -227,8 +227,8 @@ namespace SylaVel
                 
                 // EMITE_ and RECIBE_ together form the key, so each (EMITE_, RECIBE_) pair holds
                 // one LETRA_.
-                EMITE_ = (Int16)FuncionesComunes.NNInt16(r[LetrasCampos.EMITE_]);
-                RECIBE_ = (Int16)FuncionesComunes.NNInt16(r[LetrasCampos.RECIBE_]);
+                EMITE_ = FuncionesComunes.NNInt16(r[LetrasCampos.EMITE_]);
+                RECIBE_ = FuncionesComunes.NNInt16(r[LetrasCampos.RECIBE_]);
                 LETRA_ = FuncionesComunes.NNString(r[LetrasCampos.LETRA_]);
             }
             catch (Exception){}
@@ -320,14 +320,14 @@ namespace SylaVel
                 
                 // Each NN helper result is cast to the property's exact type. Changing a column
                 // type in Nueva also requires changing the matching cast here.
-                NUMERO_ = (Int16)FuncionesComunes.NNInt16(r[ListaPreciosCampos.NUMERO_]);
+                NUMERO_ = FuncionesComunes.NNInt16(r[ListaPreciosCampos.NUMERO_]);
                 DESCRI_ = FuncionesComunes.NNString(r[ListaPreciosCampos.DESCRI_]);
-                CATEGO_ = (Int16)FuncionesComunes.NNInt16(r[ListaPreciosCampos.CATEGO_]);
+                CATEGO_ = FuncionesComunes.NNInt16(r[ListaPreciosCampos.CATEGO_]);
                 FACTOR_ = FuncionesComunes.NNDecimal(r[ListaPreciosCampos.FACTOR_]);
-                DIAVEN_ = (Int32)FuncionesComunes.NNInt32(r[ListaPreciosCampos.DIAVEN_]);
+                DIAVEN_ = FuncionesComunes.NNInt32(r[ListaPreciosCampos.DIAVEN_]);
                 FACSUB_ = FuncionesComunes.NNBoolean(r[ListaPreciosCampos.FACSUB_]);
-                VALDES_ = (DateTime)FuncionesComunes.NNDateTime(r[ListaPreciosCampos.VALDES_]);
-                VALHAS_ = (DateTime)FuncionesComunes.NNDateTime(r[ListaPreciosCampos.VALHAS_]);
+                VALDES_ = FuncionesComunes.NNDateTime(r[ListaPreciosCampos.VALDES_]);
+                VALHAS_ = FuncionesComunes.NNDateTime(r[ListaPreciosCampos.VALHAS_]);
                 EXCLUS_ = FuncionesComunes.NNBoolean(r[ListaPreciosCampos.EXCLUS_]);
                 SOLOPRE_ = FuncionesComunes.NNBoolean(r[ListaPreciosCampos.SOLOPRE_]);
             }
@@ -424,11 +424,11 @@ namespace SylaVel
                 if (r == null)
                     r = Rows[0];
                 
-                NUMERO_ = (Int32)FuncionesComunes.NNInt32(r[LocalidadesCampos.NUMERO_]);
+                NUMERO_ = FuncionesComunes.NNInt32(r[LocalidadesCampos.NUMERO_]);
                 NOMBRE_ = FuncionesComunes.NNString(r[LocalidadesCampos.NOMBRE_]);
                 CODPOS_ = FuncionesComunes.NNString(r[LocalidadesCampos.CODPOS_]);
-                PROVIN_ = (Int16)FuncionesComunes.NNInt16(r[LocalidadesCampos.PROVIN_]);
-                PAIS_ = (Int16)FuncionesComunes.NNInt16(r[LocalidadesCampos.PAIS_]);
+                PROVIN_ = FuncionesComunes.NNInt16(r[LocalidadesCampos.PROVIN_]);
+                PAIS_ = FuncionesComunes.NNInt16(r[LocalidadesCampos.PAIS_]);
             }
             catch (Exception){}
         }
@@ -507,7 +507,7 @@ namespace SylaVel
                     r = Rows[0];
                 
                 REQUESTID_ = FuncionesComunes.NNString(r[LockRequestCampos.REQUESTID_]);
-                FECHA_ = (DateTime)FuncionesComunes.NNDateTime(r[LockRequestCampos.FECHA_]);
+                FECHA_ = FuncionesComunes.NNDateTime(r[LockRequestCampos.FECHA_]);
             }
             catch (Exception){}
         }
@@ -582,17 +582,17 @@ namespace SylaVel
                 if (r == null)
                     r = Rows[0];
                 
-                NUMERO_ = (Int32)FuncionesComunes.NNInt32(r[LogrepartosCampos.NUMERO_]);
-                FECHA_ = (DateTime)FuncionesComunes.NNDateTime(r[LogrepartosCampos.FECHA_]);
+                NUMERO_ = FuncionesComunes.NNInt32(r[LogrepartosCampos.NUMERO_]);
+                FECHA_ = FuncionesComunes.NNDateTime(r[LogrepartosCampos.FECHA_]);
                 // HORA_ goes through NNTimeSpan and is cast, to match the TimeSpan column type set
                 // in Nueva.
                 HORA_ = (TimeSpan)FuncionesComunes.NNTimeSpan(r[LogrepartosCampos.HORA_]);
-                USUARI_ = (Int16)FuncionesComunes.NNInt16(r[LogrepartosCampos.USUARI_]);
+                USUARI_ = FuncionesComunes.NNInt16(r[LogrepartosCampos.USUARI_]);
                 OBSERV_ = FuncionesComunes.NNString(r[LogrepartosCampos.OBSERV_]);
-                ESTADO_ = (Int16)FuncionesComunes.NNInt16(r[LogrepartosCampos.ESTADO_]);
-                VEHICULO_ = (Int16)FuncionesComunes.NNInt16(r[LogrepartosCampos.VEHICULO_]);
-                CHOFER_ = (Int16)FuncionesComunes.NNInt16(r[LogrepartosCampos.CHOFER_]);
-                TRANSPORTE_ = (Int32)FuncionesComunes.NNInt32(r[LogrepartosCampos.TRANSPORTE_]);
+                ESTADO_ = FuncionesComunes.NNInt16(r[LogrepartosCampos.ESTADO_]);
+                VEHICULO_ = FuncionesComunes.NNInt16(r[LogrepartosCampos.VEHICULO_]);
+                CHOFER_ = FuncionesComunes.NNInt16(r[LogrepartosCampos.CHOFER_]);
+                TRANSPORTE_ = FuncionesComunes.NNInt32(r[LogrepartosCampos.TRANSPORTE_]);
             }
             catch (Exception){}
         }
@@ -705,12 +705,12 @@ namespace SylaVel
                 if (r == null)
                     r = Rows[0];
                 
-                NUMERO_ = (Int32)FuncionesComunes.NNInt32(r[LogsCampos.NUMERO_]);
+                NUMERO_ = FuncionesComunes.NNInt32(r[LogsCampos.NUMERO_]);
                 CASOUS_ = FuncionesComunes.NNString(r[LogsCampos.CASOUS_]);
-                FECHA_ = (DateTime)FuncionesComunes.NNDateTime(r[LogsCampos.FECHA_]);
+                FECHA_ = FuncionesComunes.NNDateTime(r[LogsCampos.FECHA_]);
                 HORA_ = FuncionesComunes.NNString(r[LogsCampos.HORA_]);
-                USUARI_ = (Int16)FuncionesComunes.NNInt16(r[LogsCampos.USUARI_]);
-                PKNUME_ = (Int32)FuncionesComunes.NNInt32(r[LogsCampos.PKNUME_]);
+                USUARI_ = FuncionesComunes.NNInt16(r[LogsCampos.USUARI_]);
+                PKNUME_ = FuncionesComunes.NNInt32(r[LogsCampos.PKNUME_]);
                 PKTEXT_ = FuncionesComunes.NNString(r[LogsCampos.PKTEXT_]);
                 OBSERV_ = FuncionesComunes.NNString(r[LogsCampos.OBSERV_]);
                 WINUSE_ = FuncionesComunes.NNString(r[LogsCampos.WINUSE_]);
@@ -819,7 +819,7 @@ namespace SylaVel
                 if (r == null)
                     r = Rows[0];
                 
-                NUMERO_ = (Int16)FuncionesComunes.NNInt16(r[LugarCargaCampos.NUMERO_]);
+                NUMERO_ = FuncionesComunes.NNInt16(r[LugarCargaCampos.NUMERO_]);
                 NOMBRE_ = FuncionesComunes.NNString(r[LugarCargaCampos.NOMBRE_]);
             }
             catch (Exception){}

@@ -254,14 +254,14 @@ Public Class FrmBuscarConAtributos : Inherits FrmBase
             Dim str As String = ConstFiltro5 & strFiltro & Constpunto & limitecoma.ToString
             Dim dt2 = Ent.Query(str)
             If dt2 IsNot Nothing AndAlso dt2.Rows.Count > 0 Then
-                Dim x2 As String = S
+                Dim codigos As String = S
                 For Each dr As DataRow In dt2.Rows
-                    x2 = x2 & ComillaSimple & dr.Item(Cns.Codigo).ToString & ComillaSimpleym
+                    codigos = codigos & ComillaSimple & dr.Item(Cns.Codigo).ToString & ComillaSimpleym
                 Next
                 ' Drops the final character, which the last appended ComillaSimpleym leaves
                 ' behind. For example, two codes give a list ending in the second code.
-                x2 = x2.Substring(0, x2.Length - 1)
-                dt.DefaultView.RowFilter = Cns.IN & x2 & Cns.ParentesisCierra
+                codigos = codigos.Substring(0, codigos.Length - 1)
+                dt.DefaultView.RowFilter = Cns.IN & codigos & Cns.ParentesisCierra
             Else
                 dt.DefaultView.RowFilter = ConstFiltro1
             End If

@@ -9,7 +9,7 @@ Public Class FrmConexion
     Public archXML As String
     Public seccion As String
 
-    Private Sub FrmConexion_Load1(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmConexion_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         With DP
             .columnas = 2
 

@@ -42,7 +42,7 @@ Partial Public Class FrmConsultaCom
                         CNoCon = New BEComproNoCon(Ent)
                         ' The voucher is reloaded by Asi, not by the grid row, and an empty
                         ' Codigo stops here before any state is read.
-                        CNoCon.SetearDatos(CInt(Asi), "", True)
+                        CNoCon.SetearDatos(Asi, "", True)
                         If CNoCon.Codigo = "" Then
                             MsgBox(MENSAJE_105B, MsgBoxStyle.Critical, Me.Text, TTITULO_INFO, "")
                             Exit Sub
@@ -50,12 +50,12 @@ Partial Public Class FrmConsultaCom
                         ' This is checked only when annulling. A NRODES_ other than empty or
                         ' MENSAJE_COMPROMETIO blocks it, so restoring is never stopped here.
                         If CNoCon.Cab.FECANU_ = Nothing And CNoCon.Cab.NRODES_ <> "" And CNoCon.Cab.NRODES_ <> MENSAJE_COMPROMETIO Then
-                            MsgBox(MENSAJE_15A & CStr(CNoCon.Cab.NRODES_), MsgBoxStyle.Critical, Me.Text, TTITULO_INFO, "")
+                            MsgBox(MENSAJE_15A & CNoCon.Cab.NRODES_, MsgBoxStyle.Critical, Me.Text, TTITULO_INFO, "")
                             Exit Sub
                         End If
-                        ' Starting at 7 (No) means nothing changes unless the confirmation
-                        ' returns Yes or silent mode sets 6 (Yes).
-                        Msg = 7
+                        ' Starting at No means nothing changes unless the confirmation
+                        ' returns Yes or silent mode sets Yes.
+                        Msg = MsgBoxResult.No
                         ' Applications are counted only before annulling, and restoring skips
                         ' both queries. Either count above zero blocks.
                         If CNoCon.Cab.FECANU_ = Nothing Then
@@ -72,7 +72,7 @@ Partial Public Class FrmConsultaCom
                         End If
 
                         If Silencioso Then
-                            Msg = 6 'Anular sin preguntar
+                            Msg = MsgBoxResult.Yes 'Anular sin preguntar
                         Else
                             Msg = MsgBox(MENSAJE_8 &
                                          NNString(IIf(CNoCon.Cab.FECANU_ = Nothing, "ANULANDO", "DES-ANULANDO")) & NEW_LINE &
@@ -102,7 +102,7 @@ Partial Public Class FrmConsultaCom
                                 ' REF_COMPORESUELTO itself. That flag or EsVentas is passed as
                                 ' Eliminar's last argument.
                                 Dim EsResueltoNC As Boolean = (ExtractTexto(CNoCon.Com.COMPOR_, REF_COMPORESUELTO, "", CHR_SEPARAINI, CHR_SEPARAFIN) = REF_COMPORESUELTO)
-                                If CNoCon.Eliminar(CInt(Asi), CNoCon.Cab.FECANU_, True, CNoCon.EsVentas Or EsResueltoNC) Then
+                                If CNoCon.Eliminar(Asi, CNoCon.Cab.FECANU_, True, CNoCon.EsVentas Or EsResueltoNC) Then
                                     ' FECANU_ now holds the target state, so Nothing means a
                                     ' restore just completed and a date means an annulment.
                                     If CNoCon.Cab.FECANU_ = Nothing Then
@@ -131,7 +131,7 @@ Partial Public Class FrmConsultaCom
                         CCon = New BEComproCon(Ent)
                         ' The voucher is reloaded by Asi, and the grid row only supplies
                         ' NUMINT_, SALDOS and display text for the checks below.
-                        CCon.SetearDatos(CInt(Asi), "", True)
+                        CCon.SetearDatos(Asi, "", True)
                         If CCon.Codigo = "" Then
                             MsgBox(MENSAJE_105B, MsgBoxStyle.Critical, Me.Text, TTITULO_INFO, "")
                             Exit Sub
@@ -162,7 +162,7 @@ Partial Public Class FrmConsultaCom
                         ' This is checked only when annulling. A NROCAE_ other than empty or
                         ' MENSAJE_COMPROMETIO blocks it, so restoring is not stopped here.
                         If CCon.Cab.FECANU_ = Nothing And CCon.Cab.NROCAE_ <> "" And CCon.Cab.NROCAE_ <> MENSAJE_COMPROMETIO Then
-                            MsgBox(MENSAJE_7 & NEW_LINE & "Nro: " & CStr(CCon.Cab.NROCAE_), MsgBoxStyle.Critical, Me.Text, TTITULO_INFO, "")
+                            MsgBox(MENSAJE_7 & NEW_LINE & "Nro: " & CCon.Cab.NROCAE_, MsgBoxStyle.Critical, Me.Text, TTITULO_INFO, "")
                             Exit Sub
                         End If
                         If CCon.EsCobros Or CCon.EsPagos Then
@@ -176,14 +176,14 @@ Partial Public Class FrmConsultaCom
                         End If
                         ' Internal vouchers are never annulled or restored from here.
                         If Not CCon.EsInterno Then
-                            Msg = 7
+                            Msg = MsgBoxResult.No
                             ' Payments, collections and FORPAG_ 1 with TARCRE_ above 0 can
                             ' only be annulled here. Trying to restore one shows MENSAJE_20
                             ' and leaves Msg at No.
                             If CCon.EsPagos Or CCon.EsCobros Or (CCon.Cab.FORPAG_ = 1 And CCon.Cab.TARCRE_ > 0) Then
                                 If CCon.Cab.FECANU_ = Nothing Then
                                     If Silencioso Then
-                                        Msg = 6 'Anular sin preguntar
+                                        Msg = MsgBoxResult.Yes 'Anular sin preguntar
                                     Else
                                         Msg = MsgBox(MENSAJE_17 & NNString(drow(Campo_LABEL_)) & " Nro. " & NNString(drow(Campo_NUMCOM)) &
                                                      " entre las fechas del " & Trim(CCon.Com.LABEL_) & " Nro. " & NNString(drow(Campo_NUMINT)) &
@@ -211,7 +211,7 @@ Partial Public Class FrmConsultaCom
                                     Sq = SQL_COMCON_PAGOSCOB & SQLNumero(NNInt64(drow(Campo_NUMINT))) & SQL_COMCON_ORDENPAGO
                                     TPgsCob += Ent.GetDecimal(Sq)
                                     If Silencioso Then
-                                        Msg = 6 'Anular sin preguntar
+                                        Msg = MsgBoxResult.Yes 'Anular sin preguntar
                                     Else
                                         Msg = MsgBox("Usted está " & NNString(IIf(CCon.Cab.FECANU_ = Nothing, "ANULANDO", "DES-ANULANDO")) & " " &
                                                      NNString(IIf(TPgsCob = 0, "El Comprobante", "LA LIQUIDACIÓN")) & " : " & NEW_LINE &
@@ -237,7 +237,7 @@ Partial Public Class FrmConsultaCom
                                     CCon.UseCase = UC_DELANUDES
                                 End If
                                 If Ent.UH.TienePermiso(CCon.UseCase) Then
-                                    If CCon.Anular(CInt(Asi), CCon.Cab.FECANU_) Then
+                                    If CCon.Anular(Asi, CCon.Cab.FECANU_) Then
                                         If CCon.Cab.FECANU_ = Nothing Then
                                             If Not Silencioso Then
                                                 MsgBox(MENSAJE_11, MsgBoxStyle.Information, Me.Text, TTITULO_INFO, "")
@@ -366,12 +366,12 @@ Partial Public Class FrmConsultaCom
             If (Ent.UH.TienePermiso(UC_MODCOMPROADISP)) OrElse (Ent.UH.TienePermiso(COMPROBANTE_PERMISO & ComproHelper.Codigo)) Then
                 If ComproHelper.EsContable Then
                     CCon = New BEComproCon(Ent)
-                    CCon.SetearDatos(CInt(Asi), "", True)
+                    CCon.SetearDatos(Asi, "", True)
                     MostrarDialogModif()
                 Else
                     If ComproHelper.EsNOContable Then
                         CNoCon = New BEComproNoCon(Ent)
-                        CNoCon.SetearDatos(CInt(Asi), "", True)
+                        CNoCon.SetearDatos(Asi, "", True)
                         Dim PN_ComproElaborada As Short = 0
                         Dim PN_ComproPedida As Short = 0
                         Dim PN_ComproControlada As Short = 0

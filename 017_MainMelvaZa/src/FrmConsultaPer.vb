@@ -51,7 +51,7 @@ Public Class FrmConsultaPer
             Select Case d.Nombre
                 Case "CLAVE_IMPUESTO"
                     cp.Add("CODIGO_IMPUESTO_RET", 1)
-                    cp.Add("CLAVE_TIPO_COMP", CShort(Tipo))
+                    cp.Add("CLAVE_TIPO_COMP", Tipo)
                     bh = Sis.GetBuscadorHelperXTabla("IMPUESTO_COMP", "NUMERO_", cp, "", 500, "", "")
                 Case "CLAVE_TIP_RET"
                     cp.Add("CODIGO_IMPUESTO_RET", 1)

@@ -225,19 +225,19 @@ Public Class FrmConsultaPosnet
                 If Not PosNetHelper.ProbarConexion() Then
 
                     txtDatos.Text = "Posnet Apagado"
-                    txtDatos.Text = "No se pudo conectar con " & Ent.PH.CODIGO_ & Chr(10) &
-                    "IP:" & Ent.PH.TEXTO1_ & Chr(10) &
-                    "Puerto:" & Ent.PH.NUMER1_.ToString & Chr(10) &
-                    "Terminal:" & Ent.PH.NUMER2_.ToString & Chr(10) &
-                    "Canal:" & Comunes.FuncionesComunes.NNInt32(Ent.PH.TEXTO2_).ToString & Chr(10)
+                    txtDatos.Text = "No se pudo conectar con " & Ent.PH.CODIGO_ & vbLf &
+                    "IP:" & Ent.PH.TEXTO1_ & vbLf &
+                    "Puerto:" & Ent.PH.NUMER1_.ToString & vbLf &
+                    "Terminal:" & Ent.PH.NUMER2_.ToString & vbLf &
+                    "Canal:" & Comunes.FuncionesComunes.NNInt32(Ent.PH.TEXTO2_).ToString & vbLf
 
                 Else
 
-                    txtDatos.Text = "Posnet Encendido " & Ent.PH.CODIGO_ & Chr(10) &
-                    "IP:" & Ent.PH.TEXTO1_ & Chr(10) &
-                    "Puerto:" & Ent.PH.NUMER1_.ToString & Chr(10) &
-                    "Terminal:" & Ent.PH.NUMER2_.ToString & Chr(10) &
-                    "Canal:" & Comunes.FuncionesComunes.NNInt32(Ent.PH.TEXTO2_).ToString & Chr(10)
+                    txtDatos.Text = "Posnet Encendido " & Ent.PH.CODIGO_ & vbLf &
+                    "IP:" & Ent.PH.TEXTO1_ & vbLf &
+                    "Puerto:" & Ent.PH.NUMER1_.ToString & vbLf &
+                    "Terminal:" & Ent.PH.NUMER2_.ToString & vbLf &
+                    "Canal:" & Comunes.FuncionesComunes.NNInt32(Ent.PH.TEXTO2_).ToString & vbLf
 
                 End If
 
@@ -248,7 +248,7 @@ Public Class FrmConsultaPosnet
                 ' have every column read below, or the indexer throws.
                 If Not PosNetHelper.DtTarjetas Is Nothing AndAlso PosNetHelper.DtTarjetas.Rows.Count > 0 Then
                     For Each row As DataRow In PosNetHelper.DtTarjetas.Rows
-                        Texto &= NNString(row("CODIGO_")) & vbTab & NNString(row("NOMBRE_")) & vbTab & NNString(row("DESCRIPCION")) & vbTab & NNString(row("COD_CLIENTE_POSNET")) & vbTab & NNString(row("CODIGO_TARJETA_POSNET")) & vbTab & NNString(row("TIPO_EMPRESA")) & Chr(10)
+                        Texto &= NNString(row("CODIGO_")) & vbTab & NNString(row("NOMBRE_")) & vbTab & NNString(row("DESCRIPCION")) & vbTab & NNString(row("COD_CLIENTE_POSNET")) & vbTab & NNString(row("CODIGO_TARJETA_POSNET")) & vbTab & NNString(row("TIPO_EMPRESA")) & vbLf
                     Next
                     txtDatos.Text = Texto
                 Else
@@ -262,7 +262,7 @@ Public Class FrmConsultaPosnet
                 ' have every column read below.
                 If Not PosNetHelper.DtPlanes Is Nothing AndAlso PosNetHelper.DtPlanes.Rows.Count > 0 Then
                     For Each row As DataRow In PosNetHelper.DtPlanes.Rows
-                        Texto &= NNString(row("CODIGO_")) & vbTab & NNString(row("DESCRIPCION")) & vbTab & NNString(row("PLAN_")) & vbTab & NNString(row("NOMBRE_")) & vbTab & NNString(row("TIPO_EMPRESA")) & Chr(10)
+                        Texto &= NNString(row("CODIGO_")) & vbTab & NNString(row("DESCRIPCION")) & vbTab & NNString(row("PLAN_")) & vbTab & NNString(row("NOMBRE_")) & vbTab & NNString(row("TIPO_EMPRESA")) & vbLf
                     Next
                     txtDatos.Text = Texto
                 Else
@@ -337,7 +337,7 @@ Public Class FrmConsultaPosnet
                     If respuestaVtaTarjeta.codigoHost = CodigoRespuestaHostPosNet.Host_Aprobada Then
                         Me.Invoke(New Action(Sub() txtDatos.Text &= "Aprobada: " & vbCrLf))
                     Else
-                        Me.Invoke(New Action(Sub() txtDatos.Text &= "No autorizada por host: " & respuestaVtaTarjeta.Mensaje & Chr(10)))
+                        Me.Invoke(New Action(Sub() txtDatos.Text &= "No autorizada por host: " & respuestaVtaTarjeta.Mensaje & vbLf))
                     End If
                 Else
                     Me.Invoke(New Action(Sub() txtDatos.Text &= "Error en la transacción." & vbCrLf))

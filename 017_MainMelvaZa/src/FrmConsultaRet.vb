@@ -383,7 +383,7 @@ Public Class FrmConsultaRet
 
                 .Filtros = FP.FiltrosAplicados
                 ' The date follows the current culture's short format.
-                .Fecha = Mensaje104 & CStr(System.DateTime.Now.ToShortDateString)
+                .Fecha = Mensaje104 & System.DateTime.Now.ToShortDateString
                 .Total = MensajeTotalRegistros & CStr(dtRetenciones.Rows.Count)
                 .PieDePagina = Ent.Empresa.NOMBRE_ & Mensaje46 & Ent.Usuario.NOMBRE_
 

@@ -199,7 +199,7 @@ Public Class FrmDBComparer
                         ' one.
                         pb.Value += 1
                         accion = EntDestino.EjecutarDDL(i)
-                        txt.Text += accion & Chr(10) & Chr(10)
+                        txt.Text += accion & vbLf & vbLf
                     Next
                     MsgBox("Sincronizacíón completada.", vbInformation, "Destino", "Reparado!", "", 0, False)
                     ' The queue is cleared only after every statement ran. An exception skips

@@ -672,15 +672,14 @@ Public Class FrmFacMasiva
 
                         If ComproHelper.SeImprime And Not ComproHelper.EsFiscal Then
 
-                            ' 6 is the value of MsgBoxResult.Yes, so printing goes ahead unless
-                            ' the user is asked and declines.
-                            Dim res As Integer = 6
+                            ' Printing goes ahead unless the user is asked and declines.
+                            Dim res As Integer = MsgBoxResult.Yes
 
                             If ComproHelper.PreguntaSiImprime Then
                                 res = FrmBase.MsgBox(Environment.Strings.ImprimeComprobant, MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
                             End If
 
-                            If res = 6 And ComproHelper.Reporte <> Environment.Strings.Empty Then
+                            If res = MsgBoxResult.Yes And ComproHelper.Reporte <> Environment.Strings.Empty Then
 
                                 Dim IntelliReporte As New BaseForms.IntelliReport With {.PH = Ent.PH}
 
@@ -794,13 +793,13 @@ Public Class FrmFacMasiva
 
                         If ComproHelper.SeImprime And Not ComproHelper.EsFiscal Then
 
-                            Dim res As Integer = 6
+                            Dim res As Integer = MsgBoxResult.Yes
 
                             If ComproHelper.PreguntaSiImprime Then
                                 res = FrmBase.MsgBox(Environment.Strings.ImprimeComprobant, MsgBoxStyle.YesNo Or MsgBoxStyle.Question)
                             End If
 
-                            If res = 6 And ComproHelper.Reporte <> Environment.Strings.Empty Then
+                            If res = MsgBoxResult.Yes And ComproHelper.Reporte <> Environment.Strings.Empty Then
 
                                 Dim IntelliReporte As New BaseForms.IntelliReport With {.PH = Ent.PH}
 

@@ -209,9 +209,9 @@ Public Class FrmImportaciones
       Dim dr = dtCamposADef.Select("ID_CAMPO=" & idCampo & " AND TABLA_ID=" & idTabla)(0)
       Dim tabla = NNString(dr("TABLA_NAME"))
       Dim campo = NNString(dr("CAMPO_NAME"))
-      Dim d2 = ImportacionesHelper.ObtenerRelacionesFK(tabla, campo)
-      If d2.Key IsNot Nothing Then
-        bh = Sis.GetBuscadorHelperXTabla(d2.Key, "", Nothing, "", 500, "", "")
+      Dim relFK = ImportacionesHelper.ObtenerRelacionesFK(tabla, campo)
+      If relFK.Key IsNot Nothing Then
+        bh = Sis.GetBuscadorHelperXTabla(relFK.Key, "", Nothing, "", 500, "", "")
       End If
     End If
   End Sub

@@ -49,7 +49,7 @@ Public Class FrmIntelliCom
         Consultar()
     End Sub
 
-    Private Sub DP_NecesitoBuscadorHelper1(d As DataItem, ByRef bh As IBuscadorHelper) Handles DP.NecesitoBuscadorHelper
+    Private Sub DP_NecesitoBuscadorHelper(d As DataItem, ByRef bh As IBuscadorHelper) Handles DP.NecesitoBuscadorHelper
         bh = Sis.GetBuscadorHelperXTabla(d.Parametros(Grbenerales.NOMBRE_CAMPO).ToString, "", Nothing, "", 500, "", "")
     End Sub
 

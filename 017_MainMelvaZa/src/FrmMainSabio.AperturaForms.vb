@@ -77,15 +77,15 @@ Partial Public Class FrmMainSabio
 
 
     Public Sub AbreForm(ByVal skey As String, Optional ByVal Param As String = "", Optional ByVal ModoDialogo As Boolean = False, Optional ByRef result As String = "")
-        Dim var As New USECASE(Ent) With {.CODIGO_ = skey}
+        Dim casoUso As New USECASE(Ent) With {.CODIGO_ = skey}
         Dim Frm As FrmBase
 
         Try
 
-            If var.Validar() Then
+            If casoUso.Validar() Then
 
-                Dim str1 As String = HayForm(var.FORMUL_)
-                If str1 <> "-" Then
+                Dim tipoForm As String = HayForm(casoUso.FORMUL_)
+                If tipoForm <> "-" Then
 
                     Me.Cursor = Cursors.WaitCursor
 
@@ -98,7 +98,7 @@ Partial Public Class FrmMainSabio
                         For Each f As FrmBase In ListOfOpenForms
                             If f IsNot Nothing Then
                                 If f.IsDisposed = False Then
-                                    If (f.Name.ToUpper = "frmPromociones".ToUpper AndAlso var.FORMUL_.ToUpper = "frmPromociones".ToUpper) Or (f.UseCase = skey And f.Name.ToUpper = "FrmConstancias".ToUpper) Then
+                                    If (f.Name.ToUpper = "frmPromociones".ToUpper AndAlso casoUso.FORMUL_.ToUpper = "frmPromociones".ToUpper) Or (f.UseCase = skey And f.Name.ToUpper = "FrmConstancias".ToUpper) Then
                                         Frm = f
                                         Exit For
                                     End If
@@ -108,11 +108,11 @@ Partial Public Class FrmMainSabio
                     End If
 
                     If Frm Is Nothing Then
-                        Frm = CType(Activator.CreateInstance(Assembly.GetExecutingAssembly().[GetType](str1)), FrmBase)
-                        Frm.UseCase = var.CODIGO_
+                        Frm = CType(Activator.CreateInstance(Assembly.GetExecutingAssembly().[GetType](tipoForm)), FrmBase)
+                        Frm.UseCase = casoUso.CODIGO_
                         ' The two parts are always joined by a space. For example, PARAME_ "A"
                         ' with no Param gives "A ".
-                        Frm.Parametros = var.PARAME_ & " " & Param
+                        Frm.Parametros = casoUso.PARAME_ & " " & Param
                         Frm.MainForm = Me
                         AddHandler Frm.EstaEnFavoritos, AddressOf EstaEnLosFavoritos
                         AddHandler Frm.AddFavoritos, AddressOf AddFavorito
@@ -196,9 +196,9 @@ Partial Public Class FrmMainSabio
 
         Else
 
-            Dim n1 As XmlNode = doc.CreateElement(NNString(r("CODI")))
-            n1.InnerText = NNString(r("DESCR"))
-            NodoExiste.AppendChild(n1)
+            Dim nuevoNodo As XmlNode = doc.CreateElement(NNString(r("CODI")))
+            nuevoNodo.InnerText = NNString(r("DESCR"))
+            NodoExiste.AppendChild(nuevoNodo)
 
         End If
 
@@ -253,11 +253,10 @@ Partial Public Class FrmMainSabio
 
         If g Is Nothing Then
             g = New KryptonRibbonGroup
-            Dim w As String = sGroup
+            Dim textoGrupo As String = sGroup
             g.Tag = sGroup
-            Dim spt As String = " "
-            g.TextLine1 = ExtractValor(w, spt)
-            g.TextLine2 = w
+            g.TextLine1 = ExtractValor(textoGrupo, " ")
+            g.TextLine2 = textoGrupo
             g.MinimumWidth = 60
             Dim nom As String = NombreImagen(sKey, sGroup, frm, tipcom, presup, signo)
             g.Image = PoneImagen(nom, Tipo_Icono.Grande32)
@@ -277,8 +276,8 @@ Partial Public Class FrmMainSabio
                 End If
             Next
         Else
-            Dim sparador As New KryptonRibbonGroupSeparator
-            g.Items.Add(sparador)
+            Dim separador As New KryptonRibbonGroupSeparator
+            g.Items.Add(separador)
         End If
 
         If m Is Nothing Then

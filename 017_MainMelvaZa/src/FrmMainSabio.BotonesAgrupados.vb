@@ -35,14 +35,14 @@ Partial Public Class FrmMainSabio
     ''' order of the blocks below.
     ''' </summary>
     Private Sub CreoBotonesAgrupados(ByVal sTab As String, ByVal sGroup As String, ByVal n As Xml.XmlNode)
-        Dim cAN As Integer
-        Dim cAV As Integer
-        Dim cI As Integer
-        Dim cU As Integer
-        Dim cE As Integer
-        Dim cUD As Integer
-        Dim cAD As Integer
-        Dim cAS As Integer
+        Dim cantAccesos As Integer
+        Dim cantTitulos As Integer
+        Dim cantEnlaces As Integer
+        Dim cantGraficos As Integer
+        Dim cantAvisos As Integer
+        Dim cantListas As Integer
+        Dim cantTablas As Integer
+        Dim cantConexiones As Integer
         Dim nAvisoTipo As Int16
         Dim nAvisoCantidad As Int16
         Dim nAvisoSoloContador As Short
@@ -78,24 +78,24 @@ Partial Public Class FrmMainSabio
             End If
         Next
 
-        cAN = 0
-        cAV = 0
-        cI = 0
-        cU = 0
-        cE = 0
-        cUD = 0
-        cAD = 0
-        cAS = 0
+        cantAccesos = 0
+        cantTitulos = 0
+        cantEnlaces = 0
+        cantGraficos = 0
+        cantAvisos = 0
+        cantListas = 0
+        cantTablas = 0
+        cantConexiones = 0
         nAvisoTipo = 0
         nAvisoSoloContador = 1
         nAvisoDespliegue = 0
         nAvisoCantidad = 0
         For Each drR In dtNodos.Select(NodPadre, NodSubNodo)
             If NNString(drR(NodTipoOpciones)) = n.Name And Not NNInt16(drR(NodTienehijos)) = 1 Then
-                If NNString(drR(NodOpcion)).ToUpper = TipoNodoTitulo Then cAV += 1
-                If NNString(drR(NodOpcion)).ToUpper = TipoNodoEnlaceconofice Then cI += 1
+                If NNString(drR(NodOpcion)).ToUpper = TipoNodoTitulo Then cantTitulos += 1
+                If NNString(drR(NodOpcion)).ToUpper = TipoNodoEnlaceconofice Then cantEnlaces += 1
                 If NNString(drR(NodOpcion)).ToUpper = TipoNodoAvisos Then
-                    cE += 1
+                    cantAvisos += 1
                     ' nAvisoTipo keeps the first key of the last warning row read, and a zero
                     ' there is stored as 1. Earlier warning rows have no effect on it.
                     nAvisoTipo = NNInt16(drR(NodClave1))
@@ -106,23 +106,23 @@ Partial Public Class FrmMainSabio
                     If nAvisoTipo = 0 Then nAvisoTipo = 1
                 End If
                 If NNString(drR(NodOpcion)).ToUpper = TipoNodoGraficos Then
-                    cU += 1
+                    cantGraficos += 1
                     ' Only the last chart row's first key is kept, and it is passed on to the
                     ' chart dropdown button.
                     nAvisoDespliegue = NNInt16(drR(NodClave1))
                 End If
                 If NNString(drR(NodOpcion)).ToUpper = TipoNodoListas Then
-                    cUD += 1
+                    cantListas += 1
                     ' Only the last list row's first key is kept. A value of 4 selects the
                     ' extended list caption below, unless the tab is the start tab.
                     nAvisoCantidad = NNInt16(drR(NodClave1))
                 End If
-                If NNString(drR(NodOpcion)).ToUpper = TipoNodoTablas Then cAD += 1
+                If NNString(drR(NodOpcion)).ToUpper = TipoNodoTablas Then cantTablas += 1
                 ' Access and connection rows whose name starts with NodoALI are not counted. The
                 ' first loop has already created them as single buttons with their own separator,
                 ' so they never join a dropdown.
-                If NNString(drR(NodOpcion)).ToUpper = TipoNodoAcceso AndAlso Not NNString(drR(NodNombre)).StartsWith(NodoALI) Then cAN += 1
-                If NNString(drR(NodOpcion)).ToUpper = TipoNodoConexion AndAlso Not NNString(drR(NodNombre)).StartsWith(NodoALI) Then cAS += 1
+                If NNString(drR(NodOpcion)).ToUpper = TipoNodoAcceso AndAlso Not NNString(drR(NodNombre)).StartsWith(NodoALI) Then cantAccesos += 1
+                If NNString(drR(NodOpcion)).ToUpper = TipoNodoConexion AndAlso Not NNString(drR(NodNombre)).StartsWith(NodoALI) Then cantConexiones += 1
             End If
         Next
         ' Makes string comparisons in the Select filters below ignore case. The counts above came
@@ -133,7 +133,7 @@ Partial Public Class FrmMainSabio
         ' of the last item listed in its own loop.
         xImagen = sNull
         ' Crea los botones con imagen
-        If cAV > 1 Then
+        If cantTitulos > 1 Then
             Dim cMnu As New Krypton.Toolkit.KryptonContextMenu
             Dim cMnuItem As New Krypton.Toolkit.KryptonContextMenuItems
             ' Sets the form's font on the menu's common state. Each item also sets it on its own
@@ -149,9 +149,9 @@ Partial Public Class FrmMainSabio
             btn.ButtonType = GroupButtonType.DropDown
             btn.KryptonContextMenu = cMnu
 
-            ' This filter must select the same rows that were counted as cAV. Otherwise the choice
-            ' between dropdown and plain buttons no longer matches what is listed. Items follow
-            ' NodSubNodo order.
+            ' This filter must select the same rows that were counted as cantTitulos. Otherwise
+            ' the choice between dropdown and plain buttons no longer matches what is listed.
+            ' Items follow NodSubNodo order.
             For Each drM In dtNodos.Select(CommandButton & n.Name & CommandWhere, NodSubNodo)
                 Dim m As New Krypton.Toolkit.KryptonContextMenuItem With {
                 .Text = NNString(drM(CarpetaNombre))
@@ -184,7 +184,7 @@ Partial Public Class FrmMainSabio
             Next
         End If
         ' Crea los botones con imagen
-        If cI > 1 Then
+        If cantEnlaces > 1 Then
             Dim cMnu As New Krypton.Toolkit.KryptonContextMenu
             Dim cMnuItem As New Krypton.Toolkit.KryptonContextMenuItems
             CType(cMnu.StateCommon.ItemTextStandard, Krypton.Toolkit.PaletteContent).ShortText.Font = Me.Font
@@ -222,7 +222,7 @@ Partial Public Class FrmMainSabio
 
         ' Unlike the title, link, table, access and connection dropdowns, this button gets no
         ' image from its items after the loop.
-        If cE > 1 Then
+        If cantAvisos > 1 Then
             Dim cMnu As New Krypton.Toolkit.KryptonContextMenu
             Dim cMnuItem As New Krypton.Toolkit.KryptonContextMenuItems
             CType(cMnu.StateCommon.ItemTextStandard, Krypton.Toolkit.PaletteContent).ShortText.Font = Me.Font
@@ -258,7 +258,7 @@ Partial Public Class FrmMainSabio
             Next
         End If
 
-        If cU > 1 Then
+        If cantGraficos > 1 Then
             Dim cMnu As New Krypton.Toolkit.KryptonContextMenu
             Dim cMnuItem As New Krypton.Toolkit.KryptonContextMenuItems
             CType(cMnu.StateCommon.ItemTextStandard, Krypton.Toolkit.PaletteContent).ShortText.Font = Me.Font
@@ -292,7 +292,7 @@ Partial Public Class FrmMainSabio
             Next
         End If
 
-        If cUD > 1 Then
+        If cantListas > 1 Then
             Dim cMnu As New Krypton.Toolkit.KryptonContextMenu
             Dim cMnuItem As New Krypton.Toolkit.KryptonContextMenuItems
             CType(cMnu.StateCommon.ItemTextStandard, Krypton.Toolkit.PaletteContent).ShortText.Font = Me.Font
@@ -324,7 +324,7 @@ Partial Public Class FrmMainSabio
                     NNString(drM(NodParametro)), sNull)
             Next
         End If
-        If cAD > 1 Then
+        If cantTablas > 1 Then
             Dim cMnu As New Krypton.Toolkit.KryptonContextMenu
             Dim cMnuItem As New Krypton.Toolkit.KryptonContextMenuItems
             CType(cMnu.StateCommon.ItemTextStandard, Krypton.Toolkit.PaletteContent).ShortText.Font = Me.Font
@@ -358,7 +358,7 @@ Partial Public Class FrmMainSabio
             Next
         End If
 
-        If cAN > 1 Then
+        If cantAccesos > 1 Then
             Dim cMnu As New Krypton.Toolkit.KryptonContextMenu
             Dim cMnuItem As New Krypton.Toolkit.KryptonContextMenuItems
             CType(cMnu.StateCommon.ItemTextStandard, Krypton.Toolkit.PaletteContent).ShortText.Font = Me.Font
@@ -400,7 +400,7 @@ Partial Public Class FrmMainSabio
             Next
         End If
 
-        If cAS > 1 Then
+        If cantConexiones > 1 Then
             Dim cMnu As New Krypton.Toolkit.KryptonContextMenu
             Dim cMnuItem As New Krypton.Toolkit.KryptonContextMenuItems
             CType(cMnu.StateCommon.ItemTextStandard, Krypton.Toolkit.PaletteContent).ShortText.Font = Me.Font

@@ -259,13 +259,12 @@ Partial Public Class FrmMainSabio
     Private Sub MnuQuickTeam_Click(sender As Object, e As EventArgs) Handles mnuQuickTeam.Click
         Dim local As String
 
-        Dim urlTransmitir As String = S_URL_Transmitir
         local = LOCAL_PATH & S_NombreQuickTeam
 
         If Not File.Exists(local) Then
             ' Downloads only when the file is not already in LOCAL_PATH. The call shows progress
             ' UI, waits up to 60000 ms for the connection and overwrites the destination.
-            My.Computer.Network.DownloadFile(urlTransmitir, local, S_Vacio, S_Vacio, True, 60000, True)
+            My.Computer.Network.DownloadFile(S_URL_Transmitir, local, S_Vacio, S_Vacio, True, 60000, True)
         End If
 
         ' Checked again so the program is started only when the file is really on disk.
@@ -338,19 +337,19 @@ Partial Public Class FrmMainSabio
 
         xmlEntrada.Load(Ent.ArchXML)
         Dim nodoAMover As XmlNode = xmlEntrada.SelectSingleNode(S_ExprAcc & sec)
-        Dim even As XmlNode
+        Dim hermano As XmlNode
         If haciaArriba Then
-            even = nodoAMover.PreviousSibling
-            If even Is Nothing Then Exit Sub
+            hermano = nodoAMover.PreviousSibling
+            If hermano Is Nothing Then Exit Sub
 
             ' The node is already in the document, so InsertBefore moves it rather than adding a
             ' copy. Sibling order is the order of the connection list.
-            nodoAMover.ParentNode.InsertBefore(nodoAMover, even)
+            nodoAMover.ParentNode.InsertBefore(nodoAMover, hermano)
         Else
-            even = nodoAMover.NextSibling
-            If even Is Nothing Then Exit Sub
+            hermano = nodoAMover.NextSibling
+            If hermano Is Nothing Then Exit Sub
 
-            nodoAMover.ParentNode.InsertAfter(nodoAMover, even)
+            nodoAMover.ParentNode.InsertAfter(nodoAMover, hermano)
         End If
 
         xmlEntrada.Save(Ent.ArchXML)

@@ -52,10 +52,10 @@ Partial Public Class FrmPrepara1
         End If
 
         Try
-            Dim ff As New FrmNoCon
+            Dim formulario As New FrmNoCon
             ' The handler is attached before MostrarDatos so that closing the form triggers the
             ' refresh.
-            AddHandler ff.FormClosed,
+            AddHandler formulario.FormClosed,
             Async Sub(s As Object, ev As FormClosedEventArgs)
                 ' Exceptions must be caught here, because an Async Sub handler has no caller to
                 ' receive them.
@@ -69,7 +69,7 @@ Partial Public Class FrmPrepara1
                 End Try
 
             End Sub
-            ff.MostrarDatos(idCabecera, CABECERA_NOCON, Nothing)
+            formulario.MostrarDatos(idCabecera, CABECERA_NOCON, Nothing)
         Catch ex As Exception
             MsgBox("No se proceso correctamente, Error: " & ex.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, TITULO_MENSAJE, BOTON, "", MsgBoxStyle.OkOnly, False)
         End Try

@@ -108,7 +108,7 @@ Partial Public Class FrmPrepara1
                     If dtSeriales.Rows.Count < NNInt32(DGDetallePedidos.FilaSeleccionada("CantidadPendiente")) And EsLineaSerial Then
                         ' This is taken before padding so the footer reports the serials that
                         ' really exist, not the blank rows added below.
-                        Dim CantSeriales As Integer = NNInt32(dtSeriales.Rows.Count)
+                        Dim CantSeriales As Integer = dtSeriales.Rows.Count
                         Dim mIDArt As Integer = NNInt32(DGDetallePedidos.FilaSeleccionada("IDArticulo"))
 
                         ' VB evaluates the For end value once, so adding rows inside the loop does
@@ -329,7 +329,7 @@ Partial Public Class FrmPrepara1
                                     ' A contable rule counts as done only when Etapas_Fac is not
                                     ' 1. With Etapas_Fac = 1, a later contable rule can still be
                                     ' recorded.
-                                    efectuadoContable = CBool(auxCom.Etapas_Fac <> 1)
+                                    efectuadoContable = auxCom.Etapas_Fac <> 1
                                 End If
                                 If Not efectuadoNoContable And auxCom.EsNOContable Then
                                     GrabarNoContableSilencioso(item)

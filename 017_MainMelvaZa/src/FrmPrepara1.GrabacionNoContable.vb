@@ -178,9 +178,9 @@ Partial Public Class FrmPrepara1
             End If
 
             If ComproNoConHelper.SeImprime Then
-                ' 6 is the value of MsgBoxResult.Yes, so printing goes ahead without asking when
+                ' Starts at MsgBoxResult.Yes, so printing goes ahead without asking when
                 ' PreguntaSiImprime is off.
-                Dim Imprimir As Integer = 6
+                Dim Imprimir As Integer = MsgBoxResult.Yes
                 If ComproNoConHelper.PreguntaSiImprime Then
                     Imprimir = FrmBase.MsgBox(eo.QuiereImprimirELComp & ComproNoConHelper.DescriCorta & eo.InterrogacionCierre, MsgBoxStyle.Question + MsgBoxStyle.YesNo, eo.StockConMoviDepositos, eo.SeñorOperadorElSigEr, eo.BLANCO)
                 End If
@@ -200,7 +200,7 @@ Partial Public Class FrmPrepara1
                         Report.Preview()
                     Else
                         IniciarPaso(String.Format(eo.ImprimiendoElComprobante, codi), True)
-                        Report.Print(ComproNoConHelper.Tal.PUERTO_, CType(ComproNoConHelper.Tal.COPIAS_, Integer), ComproNoConHelper.Tal.ELIIMP_)
+                        Report.Print(ComproNoConHelper.Tal.PUERTO_, ComproNoConHelper.Tal.COPIAS_, ComproNoConHelper.Tal.ELIIMP_)
                     End If
                     FinPaso()
                     If ComproNoConHelper.Tal.NROREP_ > 0 Then

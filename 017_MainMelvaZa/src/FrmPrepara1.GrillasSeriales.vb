@@ -420,7 +420,7 @@ Partial Public Class FrmPrepara1
                     Dim d As Decimal = NNDecimal(e.FormattedValue.ToString.Replace(".", ","))
                     ' A quantity above CanArt is rejected. For example, with CanArt 5, 6 fails and
                     ' 5 passes.
-                    If NNDecimal(d) > CanArt Then
+                    If d > CanArt Then
                         FrmBase.MsgBox("Exceeded limit: " + CanArt.ToString, MsgBoxStyle.Information, LM._Msg0001, LM._Msg0002, LM._Msg0003)
                         e.Cancel = True
                         Return

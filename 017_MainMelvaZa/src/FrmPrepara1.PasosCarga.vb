@@ -69,7 +69,7 @@ Partial Public Class FrmPrepara1
             Dim segs As Double = (Now - pasoDesde).TotalSeconds
             ' A step that took 10 seconds or more is always spoken and logged, even when it was
             ' started with registrar=False.
-            If segs >= 10 Then
+            If segs >= SegundosPasoDemorado Then
                 AvisarPaso(String.Format("TERMINA {0} en {1} segundos", pasoActual, segs))
             ElseIf pasoRegistrado Then
                 EscribirPaso(String.Format("TERMINA {0} en {1} segundos", pasoActual, segs))
@@ -89,7 +89,7 @@ Partial Public Class FrmPrepara1
             Dim segs As Double = (Now - pasoDesde).TotalSeconds
             ' With ticks every 10 seconds, a hung step is first reported between 10 and 20 seconds
             ' after it started.
-            If segs < 10 Then Exit Sub                     'paso rápido / punto normal: nada
+            If segs < SegundosPasoDemorado Then Exit Sub   'paso rápido / punto normal: nada
             ' After a spoken warning, later ticks only write to the file until 60 seconds have
             ' passed. At 10-second ticks that is one spoken warning and about five file-only lines
             ' per minute.

@@ -10,7 +10,7 @@ Public Class FrmPrepara1ROWA
 
     Private IP As String = ""
     Private Puerto As Integer = 0
-    Private Sub FrmConsultaListaPrecios_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmPrepara1ROWA_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         RowaHelper = New BE_Stock.BE_ROWA(Ent)
         NeoHelper = New BE_Stock.BE_NEO(Ent2)
         ' SS_StateChange is attached only when a robot of that kind is present. Otherwise no

@@ -304,10 +304,10 @@ Partial Public Class FrmPtoVtaSuper
     ''' </summary>
     Private Function ControlarCtaAFIP(Optional ByRef errores As String = "") As Boolean
         If comproConHelper.ValidaCtaAFIP = True Then
-            Dim e1 = String.Empty
+            Dim detalle = String.Empty
             cuentasHelper = New BECuentas(Ent2)
-            If Not cuentasHelper.ValidarCuentaAFIP(CAEHelper, comproConHelper.Cta, e1) Then
-                errores = "La cuenta del comprobante posee datos incorrectos para AFIP. " & e1
+            If Not cuentasHelper.ValidarCuentaAFIP(CAEHelper, comproConHelper.Cta, detalle) Then
+                errores = "La cuenta del comprobante posee datos incorrectos para AFIP. " & detalle
                 Return False
             End If
         End If

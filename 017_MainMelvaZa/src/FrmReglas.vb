@@ -250,9 +250,9 @@ Public Class FrmReglas
                     ' shown.
                     MsgBox(MSG1001, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, TTG1001, APL1001)
                 Else
-                    Dim tmpF1 As New FrmNoCon
+                    Dim frm As New FrmNoCon
                     Dim IDC As Integer = NNInt32(DG.FilaAgrupadaSeleccionada.Cells(FN.IDC).Value)
-                    tmpF1.MostrarDatos(IDC)
+                    frm.MostrarDatos(IDC)
                 End If
 
             Case BTO.LimpiarPendientes

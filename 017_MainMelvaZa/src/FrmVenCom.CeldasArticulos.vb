@@ -41,34 +41,34 @@ Partial Public Class FrmVenCom
 
             '******************** Código a insertar en las PRECODITDTO de las clases hijas *******
             '******************** para controlar el ingreso de artículos por reglas only (precio actualizable) *******
-            If Campo = ART_.CODIGO_.ToString _
+            If Campo = ART_.CODIGO_ _
             AndAlso Not PermitirCargaManualSiExigeRegla() _
                 Then
                 ' FilaDeLaGrilla can return Nothing, so every write to dr is guarded.
                 If dr IsNot Nothing Then
-                    dr(ART_.CODIGO_.ToString) = ""
+                    dr(ART_.CODIGO_) = ""
                 End If
                 MsgBox(EXIGE_NOMBRES, MsgBoxStyle.Exclamation, Titulo, Entorno, "", 0, False)
                 ' Rejections leave through here before the subtotal and totals below, so they
                 ' are not recalculated for the rejected code.
                 Exit Sub
-            ElseIf Campo = ART_.CODIGO_.ToString _
+            ElseIf Campo = ART_.CODIGO_ _
             AndAlso Not PermitirNuevaLineaPorRegla(dr) _
                 Then
                 If dr IsNot Nothing Then
-                    dr(ART_.CODIGO_.ToString) = ""
+                    dr(ART_.CODIGO_) = ""
                 End If
                 MsgBox(EXIGE_NULOS, MsgBoxStyle.Exclamation, Titulo, Entorno, "", 0, False)
                 Exit Sub
-            ElseIf Campo = ART_.CODIGO_.ToString _
-            AndAlso Not PermitirCambioArticuloPorRegla(dr, If(dr Is Nothing, "", NNString(dr.Item(ART_.CODIGO_.ToString)))) Then
+            ElseIf Campo = ART_.CODIGO_ _
+            AndAlso Not PermitirCambioArticuloPorRegla(dr, If(dr Is Nothing, "", NNString(dr.Item(ART_.CODIGO_)))) Then
                 ' Si se cambia un articulo ya cargado y no se permite, lo deja con el valor anterior
                 ' y emite el mensaje
                 If dr IsNot Nothing AndAlso articulosPorRegla IsNot Nothing AndAlso articulosPorRegla.ContainsKey(dr) Then
                     ' The previous code is restored only for rows the dictionary tracks.
                     ' DataRow keys compare by reference, so this has to be the same row
                     ' instance. Untracked rows keep the rejected code.
-                    dr(ART_.CODIGO_.ToString) = articulosPorRegla(dr)
+                    dr(ART_.CODIGO_) = articulosPorRegla(dr)
                 End If
                 MsgBox(NO_SE_PUEDE_CAMBIAR_ART, MsgBoxStyle.Exclamation, Titulo, Entorno, "", 0, False)
                 Exit Sub
@@ -76,7 +76,7 @@ Partial Public Class FrmVenCom
             '***************************************************************
 
             Select Case Campo
-                Case ART_.CODIGO_.ToString
+                Case ART_.CODIGO_
                     'Evento disparado en campo código de artículo de DGArt
                     'Verificamos si ingreso algo, un codigo, para traer el resto
                     If NNString(row.Cells(Campo).Value) <> "" Then
@@ -228,8 +228,8 @@ Partial Public Class FrmVenCom
                         ' StockHelper.Art is shared with other handlers, such as the stock
                         ' button. It is reloaded when it holds another code, so the supplier
                         ' price is read for this row's article.
-                        If ComproConHelper.StockHelper.Art.CODIGO_ <> NNString(row.Cells(ART_.CODIGO_.ToString).Value) Then
-                            ComproConHelper.StockHelper.Art.CODIGO_ = NNString(row.Cells(ART_.CODIGO_.ToString).Value)
+                        If ComproConHelper.StockHelper.Art.CODIGO_ <> NNString(row.Cells(ART_.CODIGO_).Value) Then
+                            ComproConHelper.StockHelper.Art.CODIGO_ = NNString(row.Cells(ART_.CODIGO_).Value)
                             ComproConHelper.StockHelper.Art.Validar()
                         End If
 
@@ -357,7 +357,7 @@ Partial Public Class FrmVenCom
             Select Case Campo
                 ' Every field handled above that affects amounts must be listed here as well,
                 ' or its change will not refresh the subtotal and totals.
-                Case STOCK_COL, PRECIO_UNITARIO, PRECIO_UNI_CTA_CTE, ART_.CODIGO_.ToString, DGART_PCTJDTO, PRECIO_COMPRA_PEDIDO, CANTIDAD_EN_UNIDAD, CANTIDAD_EN_BULTO, NUMINT_ART, BULTOS, UNIDXBULTO, PRECIO_PRESENTACION
+                Case STOCK_COL, PRECIO_UNITARIO, PRECIO_UNI_CTA_CTE, ART_.CODIGO_, DGART_PCTJDTO, PRECIO_COMPRA_PEDIDO, CANTIDAD_EN_UNIDAD, CANTIDAD_EN_BULTO, NUMINT_ART, BULTOS, UNIDXBULTO, PRECIO_PRESENTACION
 
                     'Actualizamos el subtotal después
                     ' de los eventos                                    
@@ -387,7 +387,7 @@ Partial Public Class FrmVenCom
                 If ComproConHelper.PrecioBloqueado _
                 AndAlso NNDecimal(row.Cells(Campo).Value) = 0 _
                 AndAlso NNInt16(row.Cells(IMPRIMIBLE).Value) = 0 _
-                AndAlso NNString(row.Cells(ART_.CODIGO_.ToString).Value) <> "" Then
+                AndAlso NNString(row.Cells(ART_.CODIGO_).Value) <> "" Then
                     'Dejamos el precio editable
                     row.Cells(Campo).ReadOnly = False
                 End If
@@ -422,11 +422,11 @@ Partial Public Class FrmVenCom
             Case DGART_STOCK_COL
                 ' This writes to the shared StockHelper.Art, which the price branches reload
                 ' when its code differs from the row's.
-                ComproConHelper.StockHelper.Art.CODIGO_ = NNString(row.Cells(ART_.CODIGO_.ToString).Value)
+                ComproConHelper.StockHelper.Art.CODIGO_ = NNString(row.Cells(ART_.CODIGO_).Value)
                 'obtenemos el stock depositario del articulo
                 If ComproConHelper.StockHelper.Art.Validar Then MostrarDialogStockPorDepositos(ComproConHelper.StockHelper.Art.CODIGO_)
             Case BOTON_ABRIR
-                MostrarDialogCargaBultos(NNString(row.Cells(ART_.CODIGO_.ToString).Value))
+                MostrarDialogCargaBultos(NNString(row.Cells(ART_.CODIGO_).Value))
             Case DGART_BOTON
                 'Mostrar los memos de descripcion adicional y observaciones
                 'de un item de comprobante

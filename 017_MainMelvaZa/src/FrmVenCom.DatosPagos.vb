@@ -105,11 +105,11 @@ Partial Public Class FrmVenCom
                 Case "FECHA"
                     ComproConHelper.Cab.FECHA_ = d.ValDateTime
                     Dim fechaN As Date = d.ValDateTime
-                    Dim aux As Date = DPCom.items(FLD_FECVEN).ValDateTime
+                    Dim vencimientoActual As Date = DPCom.items(FLD_FECVEN).ValDateTime
                     ' The due date is recalculated only when a default day count exists, no
                     ' day-count field overrides it, and the current due date differs. With
                     ' DiasVence 30 it becomes the new date plus 30 days.
-                    If ComproConHelper.DiasVence <> 0 AndAlso ComproConHelper.DiasVenceCampo = 0 AndAlso aux <> fechaN.AddDays(ComproConHelper.DiasVence) Then
+                    If ComproConHelper.DiasVence <> 0 AndAlso ComproConHelper.DiasVenceCampo = 0 AndAlso vencimientoActual <> fechaN.AddDays(ComproConHelper.DiasVence) Then
                         ' When Setear returns True for MODOPTOVTA, the due date changes without
                         ' asking.
                         If Ent.PH.Setear(MODOPTOVTA) Then
@@ -213,7 +213,7 @@ Partial Public Class FrmVenCom
             Case "MONEDA"
                 ' The change handler is called directly so rate, lock and formats follow the
                 ' default currency.
-                d.Valor = CType(ComproConHelper, BE_Comprobantes.BEComprobantes).MonedaXDefecto
+                d.Valor = ComproConHelper.MonedaXDefecto
                 DPDatos_ComboChange(d)
             Case "TASA"
                 d.Valor = TesoreriaHelper.ObtenerTasa(DPDatos.items("MONEDA").ValInt32, 1, DPCom.items("FECHA").ValDateTime)

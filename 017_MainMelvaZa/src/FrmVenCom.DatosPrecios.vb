@@ -255,19 +255,19 @@ Partial Public Class FrmVenCom
             If compoId > 0 AndAlso Not CompoIds.Contains(compoId) Then CompoIds.Add(compoId)
         Next
         If CompoIds.Count = 0 Then Return res
-        Dim adoComp = "select NUMERO_, COMPOR from advc where NUMERO_ in ("
+        Dim sqlBase = "select NUMERO_, COMPOR from advc where NUMERO_ in ("
         Dim i as Integer = 0
         While i < CompoIds.Count
             ' Queries go in batches of at most 400 ids. For example, 950 ids give batches of 400,
             ' 400 and 150.
-            Dim amasta = Math.Min(i+400, CompoIds.Count)
+            Dim hasta = Math.Min(i+400, CompoIds.Count)
             Dim lista as List(Of String) = New List(Of String)
-            For a As Integer = i To amasta - 1
+            For a As Integer = i To hasta - 1
                 lista.Add(CompoIds(a).toString)
             Next
             ' Only integer ids converted with ToString go into the IN list.
-            Dim ads as String = adoComp & String.Join(", ", lista) & ")"
-            Dim Dt = Ent.Query(ads)
+            Dim sqlConsulta as String = sqlBase & String.Join(", ", lista) & ")"
+            Dim Dt = Ent.Query(sqlConsulta)
             If Not Dt Is Nothing Then
                 For Each r As DataRow In Dt.Rows
                     Dim ListaSinSinObra as Short = ListaSinObraDelCompor(NNString(r(COMPOR)))
@@ -276,7 +276,7 @@ Partial Public Class FrmVenCom
                     End If
                 Next
             End If
-            i = amasta
+            i = hasta
         End While
         Return res
     End Function
@@ -348,8 +348,8 @@ Partial Public Class FrmVenCom
     ''' </summary>
     Private Sub AddLog(ByVal code As String, ByVal descri As String)
         If plog Is Nothing Then plog = New Dictionary(Of String, String)
-        plog.Add(c.ToString & ":" & code, descri)
-        c += 1
+        plog.Add(contadorLog.ToString & ":" & code, descri)
+        contadorLog += 1
     End Sub
 
     Private Sub CambiarFormatoTotales()

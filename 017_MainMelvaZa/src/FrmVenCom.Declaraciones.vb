@@ -33,7 +33,7 @@ Partial Public Class FrmVenCom : Inherits BaseForms.FrmBase
     Dim fCache As String = ""
     Dim fCacheModo As New MemoryStream
     '
-    Dim c As Integer = 1
+    Dim contadorLog As Integer = 1
     Dim strErr As String = ""
     '
     Dim NroAsi As Integer = 0  'Nro de Asiento contable

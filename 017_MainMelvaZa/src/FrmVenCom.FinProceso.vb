@@ -36,9 +36,9 @@ Partial Public Class FrmVenCom
                     End If
                     Dim popupmsg = PopupMessage.GetInstance
                     If (ComproConHelper.SeImprime And Not ComproConHelper.EsFiscal) Then
-                        ' 6 is the value of MsgBoxResult.Yes, so printing goes ahead when no
-                        ' question is asked.
-                        Dim vRta As Integer = 6
+                        ' Starts at MsgBoxResult.Yes, so printing goes ahead when no question
+                        ' is asked.
+                        Dim vRta As Integer = MsgBoxResult.Yes
                         If ComproConHelper.PreguntaSiImprime Then vRta = MsgBox("¿Vamos a imprimir el comprobante?", MsgBoxStyle.Question + MsgBoxStyle.YesNo)
                         ' An empty Reporte skips printing even after a Yes.
                         If vRta = MsgBoxResult.Yes And ComproConHelper.Reporte <> "" Then
@@ -114,7 +114,7 @@ Partial Public Class FrmVenCom
 
                         ' Nothing is sent unless at least one address contains "@".
                         If strMail.Contains("@") Then
-                            Dim vRta As Integer = 6
+                            Dim vRta As Integer = MsgBoxResult.Yes
                             If Not ComproConHelper.NoPreguntaSiEnviaMail Then vRta = MsgBox("¿Vamos a enviar copia de comprobante a: " & strMail, MsgBoxStyle.Question + MsgBoxStyle.YesNo)
                             If vRta = MsgBoxResult.Yes And ComproConHelper.Reporte <> "" Then
                                 ' Sending runs off the UI thread; the task is kept so closing can

@@ -31,9 +31,8 @@ Partial Public Class FrmVenCom
 
         ' Codes are compared trimmed and case-insensitive, so a line added by a rule passes only
         ' while it keeps the article the rule gave it.
-        Dim permitido As Boolean = FuncionesComunes.NNString(articulosPorRegla.Item(r)).Trim.ToUpper() =
-                               FuncionesComunes.NNString(nuevoCodArt).Trim.ToUpper()
-        Return permitido
+        Return FuncionesComunes.NNString(articulosPorRegla.Item(r)).Trim.ToUpper() =
+               FuncionesComunes.NNString(nuevoCodArt).Trim.ToUpper()
     End Function
 
     ''' <summary>

@@ -350,7 +350,7 @@ Partial Public Class FrmVenCom
                 End If
 
                 If ComproConHelper.CenCosGral AndAlso ComproConHelper.CentroDeCostoGral <> 0 Then
-                    DPDatos.items("CENTROCOSTO_").Valor(True) = CObj(ComproConHelper.CentroDeCostoGral)
+                    DPDatos.items("CENTROCOSTO_").Valor(True) = ComproConHelper.CentroDeCostoGral
                 End If
 
                 CalcularTotales()
@@ -449,8 +449,8 @@ Partial Public Class FrmVenCom
         ' when the column is not present.
         DGArt.Items("CODIGO_").SoloLectura = solicitaBloqueo
 
-        If DirectCast(DGArt.DG, DataGridView).Columns.Contains("CODIGO_") Then
-            DirectCast(DGArt.DG, DataGridView).Columns("CODIGO_").ReadOnly = solicitaBloqueo
+        If DGArt.DG.Columns.Contains("CODIGO_") Then
+            DGArt.DG.Columns("CODIGO_").ReadOnly = solicitaBloqueo
         End If
     End Sub
 

@@ -111,8 +111,8 @@ Partial Public Class FrmVenCom
 
     ' CONTROL PARA NO REPETIR EN CARGA
     Dim cambiando As Boolean
-    Dim flagAMano As Boolean 'cuando ingresa una CAE a Mano y la acepta el usuairo no preguntar mas,en el mismo comprobante. 064053
-    Dim yaSalioLimCred As Boolean '055841
+    Dim flagAMano As Boolean 'cuando ingresa una CAE a Mano y la acepta el usuairo no preguntar mas,en el mismo comprobante.
+    Dim yaSalioLimCred As Boolean
 
     Dim controlCajasAbiertas As Boolean
     ''' <summary>

@@ -25,10 +25,8 @@ namespace SabioWeb.Services
         }
         public async Task<List<CuentaCorriente>> ObtenerCtaCteAsync(Dictionary<string, object> filtros)
         {
-            var cuentas = (await _bECuentas.ConsultarCuentasCorrientesWeb(filtros))
+            return (await _bECuentas.ConsultarCuentasCorrientesWeb(filtros))
                 .ToList();
-
-            return cuentas;
         }
 
         public async Task<List<MovimientoCtaCte>> ObtenerMovCtasAsync(Dictionary<string, object> filtros, int numCta)
@@ -55,10 +53,8 @@ namespace SabioWeb.Services
         }
         public async Task<List<Cuenta>> ObtenerCuentasAsync(int nroCuenta)
         {
-            var cuentas = (await _bECuentas.ConsultarCuentasWeb(nroCuenta))
+            return (await _bECuentas.ConsultarCuentasWeb(nroCuenta))
                 .ToList();
-
-            return cuentas;
         }
     }
 }

@@ -116,8 +116,7 @@ namespace SabioWeb.Services
                 // not saved back by SaveChanges unless attached.
                 optionsBuilder.UseFirebird(connectionString).UseQueryTrackingBehavior(QueryTrackingBehavior.NoTracking);
 
-                var context = new dbContext(optionsBuilder.Options);
-                return context;
+                return new dbContext(optionsBuilder.Options);
             }
             catch (Exception)
             {
@@ -129,8 +128,7 @@ namespace SabioWeb.Services
             // Cached per user name for up to one hour, with a 30-minute sliding window; the key
             // omits the alias, so one user name sees the same tree across companies until it
             // expires.
-            var arbol = await CacheService.GetOrCreateAsync("Arbol_" + UserStateService.User.Name, LoadArbolAsync, TimeSpan.FromHours(1), TimeSpan.FromMinutes(30));
-            return arbol;
+            return await CacheService.GetOrCreateAsync("Arbol_" + UserStateService.User.Name, LoadArbolAsync, TimeSpan.FromHours(1), TimeSpan.FromMinutes(30));
         }
         private async Task<List<Rama>> LoadArbolAsync()
         {
@@ -151,8 +149,7 @@ namespace SabioWeb.Services
         public async Task<List<Nodo>> GetNodosAsync()
         {
             // Same per-user cache rules as the tree, under its own key.
-            var nodos = await CacheService.GetOrCreateAsync("Nodos_" + UserStateService.User.Name, LoadNodosAsync, TimeSpan.FromHours(1), TimeSpan.FromMinutes(30));
-            return nodos;
+            return await CacheService.GetOrCreateAsync("Nodos_" + UserStateService.User.Name, LoadNodosAsync, TimeSpan.FromHours(1), TimeSpan.FromMinutes(30));
         }
         private async Task<List<Nodo>> LoadNodosAsync()
         {

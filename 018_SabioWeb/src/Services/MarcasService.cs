@@ -30,8 +30,7 @@ namespace SabioWeb.Services
             using (var EN = _entornoFactoryService.GetNuevoEntorno())
             {
                 BEStock stockHelper = new BEStock(EN);
-                var dt = await stockHelper.ObtenerMarcasAsync();
-                return dt;
+                return await stockHelper.ObtenerMarcasAsync();
             }
         }
         /// <summary>
@@ -42,8 +41,7 @@ namespace SabioWeb.Services
             using (var EN = _entornoFactoryService.GetNuevoEntorno())
             {
                 BEStock stockHelper = new BEStock(EN);
-                var dt = await stockHelper.ObtenerMarcaAsync(where);
-                return dt;
+                return await stockHelper.ObtenerMarcaAsync(where);
             }
         }
     }

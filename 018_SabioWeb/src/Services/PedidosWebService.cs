@@ -69,7 +69,7 @@ namespace SabioWeb.Services
             using (var EN = _entornoFactoryService.GetNuevoEntorno())
             {
                 SetearNoConHelper(EN);
-                _comproNoConHelper.AgregarOEditarCarrito(codart, (decimal)cantidad, _comproNoConHelper.NroCuenta.ToString());
+                _comproNoConHelper.AgregarOEditarCarrito(codart, cantidad, _comproNoConHelper.NroCuenta.ToString());
             }
         }
         public async Task<List<Pedido>> ConsultarPedidosWebAsync(Dictionary<string, object> filtros, string filtroCom, int nroPagina = 0, int nRegistros = 100)
@@ -146,9 +146,7 @@ namespace SabioWeb.Services
                     _context = _entornoFactoryService.GetDBContext();
                     try
                     {
-                        var clientes = await _context.CUENTAs.Take(100).ToListAsync();
-
-                        return clientes;
+                        return await _context.CUENTAs.Take(100).ToListAsync();
                     }
                     finally
                     {

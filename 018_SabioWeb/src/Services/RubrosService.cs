@@ -24,8 +24,7 @@ namespace SabioWeb.Services
             using (var EN = _entornoFactoryService.GetNuevoEntorno())
             {
                 BEStock stockHelper = new BEStock(EN);
-                var dt = await stockHelper.ObtenerRubrosAsync();
-                return dt;
+                return await stockHelper.ObtenerRubrosAsync();
             }
         }
         /// <summary>
@@ -36,8 +35,7 @@ namespace SabioWeb.Services
             using (var EN = _entornoFactoryService.GetNuevoEntorno())
             {
                 BEStock stockHelper = new BEStock(EN);
-                var dt = await stockHelper.ObtenerRubroAsync(where);
-                return dt;
+                return await stockHelper.ObtenerRubroAsync(where);
             }
         }
     }

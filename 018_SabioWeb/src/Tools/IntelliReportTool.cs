@@ -81,10 +81,10 @@ namespace SabioWeb.Tools
             if (qr != null)
             {
                 string sQR = @"https://www.afip.gob.ar/fe/qr/?p=";
-                DataRow r=Ds.Tables["Principal"].Rows[0];
-                DataRow e = Ds.Tables["Empresa"].Rows[0];
-                var dt = new { ver = 1, fecha=r["fecha"].NNDate().ToString("yyyy-MM-dd"),cuit = e["cuit"].NNString().Replace("-", "").NNInt64() , ptoVta=r["boca"].NNInt32(), tipoCmp = r["codform"].NNInt32(), nCmp = r["numcom"].NNInt32(), imp= r["totmon"].NNDecimal(),moneda=r["codmon"].NNString(),ctz=r["tasa"].NNDecimal(), tipoDocRec = r["tipodocrec"].NNInt32(), nroDocRec = r["ccuit"].NNString().Replace("-", "").NNInt64(), tipoCodAutorizacion="E",codAutorizacion= r["nrocae"].NNString().NNInt64() };
-                string jsonString = Newtonsoft.Json.JsonConvert.SerializeObject(dt);
+                DataRow principal = Ds.Tables["Principal"].Rows[0];
+                DataRow empresa = Ds.Tables["Empresa"].Rows[0];
+                var datosQR = new { ver = 1, fecha=principal["fecha"].NNDate().ToString("yyyy-MM-dd"),cuit = empresa["cuit"].NNString().Replace("-", "").NNInt64() , ptoVta=principal["boca"].NNInt32(), tipoCmp = principal["codform"].NNInt32(), nCmp = principal["numcom"].NNInt32(), imp= principal["totmon"].NNDecimal(),moneda=principal["codmon"].NNString(),ctz=principal["tasa"].NNDecimal(), tipoDocRec = principal["tipodocrec"].NNInt32(), nroDocRec = principal["ccuit"].NNString().Replace("-", "").NNInt64(), tipoCodAutorizacion="E",codAutorizacion= principal["nrocae"].NNString().NNInt64() };
+                string jsonString = Newtonsoft.Json.JsonConvert.SerializeObject(datosQR);
                 sQR = sQR + Convert.ToBase64String(System.Text.Encoding.Default.GetBytes(jsonString));
                 qr.Text = sQR;
                 qr.Hyperlink.Kind = FastReport.HyperlinkKind.URL;

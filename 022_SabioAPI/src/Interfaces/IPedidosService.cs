@@ -12,9 +12,9 @@ namespace SabioAPI.Interfaces
         Task<ObtenerCabeceraPedidosResponseDTO> ObtenerCabeceraPedidosAsync();
         Task<ResponseModelDTO> CheckearPedidoAsync(int pedidoID);
         /// <summary>
-        /// skipeado defaults to 0 when omitted.
+        /// specialState defaults to 0 when omitted.
         /// </summary>
-        ResponseModelDTO CambiarEstadoLinea(DetallePedidoDTO lineaPreparada, int skipeado = 0);
+        ResponseModelDTO CambiarEstadoLinea(DetallePedidoDTO lineaPreparada, int specialState = 0);
         Task<ObtenerDetallePedidoResponseDTO> ObtenerDetallePedidoAsync(int pedidoID);
 		ObtenerSerialesResponseDTO ObtenerSeriales(int pedidoID);
 		ResponseModelDTO CambioEstadoCabecera(int pedidoid);

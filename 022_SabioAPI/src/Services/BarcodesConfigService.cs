@@ -42,10 +42,9 @@ namespace SabioAPI.Services
                 {
                     // Mapping runs only when rows exist. An empty table falls through to the 404
                     // branch instead of returning an empty list.
-                    var ConfigCodBar = _mapper.Map<List<ConfigCodigosBarraDTO>>(CodsBarra);
                     // AddRange appends to the list the response already holds rather than
                     // replacing it.
-                    response.ConfigCodigosBarra.AddRange(ConfigCodBar);
+                    response.ConfigCodigosBarra.AddRange(_mapper.Map<List<ConfigCodigosBarraDTO>>(CodsBarra));
 
                     MyLogger.logger.Information("Se obtuvieron las configuraciones de codigos de barra con exito");
                     return response; // Retornar la respuesta exitosa con los datos obtenidos

@@ -138,8 +138,7 @@ namespace SabioAPI.Services
                 // empty list is never returned with success.
                 if (dt != null && dt.Rows.Count > 0)
                 {
-                    var selectsql1 = _mapper.Map<List<SelectSql1ModelDTO>>(dt);
-                    r.selectsql1 = selectsql1;
+                    r.selectsql1 = _mapper.Map<List<SelectSql1ModelDTO>>(dt);
                 }
                 else
                 {
@@ -215,8 +214,7 @@ namespace SabioAPI.Services
                 // As in GetSelectSql1, both null and zero rows produce the 404 body.
                 if (dt != null && dt.Rows.Count > 0)
                 {
-                    var selectsql2 = _mapper.Map<List<SelectSql2ModelDTO>>(dt);
-                    r.selectsql2 = selectsql2;
+                    r.selectsql2 = _mapper.Map<List<SelectSql2ModelDTO>>(dt);
                 }
                 else
                 {
@@ -292,8 +290,7 @@ namespace SabioAPI.Services
                 // Both null and zero rows produce the 404 body.
                 if (dt != null && dt.Rows.Count > 0)
                 {
-                    var selectsql3 = _mapper.Map<List<SelectSql3ModelDTO>>(dt);
-                    r.selectsql3 = selectsql3;
+                    r.selectsql3 = _mapper.Map<List<SelectSql3ModelDTO>>(dt);
                 }
                 else
                 {

@@ -69,11 +69,11 @@ namespace SabioAPI.Services
             CuentaDTO? cuenta = new CuentaDTO
             {
                 NUMINT = becuentas.Cuenta.NUMINT_,
-                NOMBRE = @becuentas.Cuenta.NOMBRE_,
-                ZONA = @becuentas.Cuenta.ZONA_.ToString(),
-                LOCALI = @becuentas.Cuenta.LOCALI_.ToString(),
-                ACTIVI = @becuentas.Cuenta.ACTIVI_.ToString(),
-                REGIVA = @becuentas.Cuenta.REGIVA_.ToString(),
+                NOMBRE = becuentas.Cuenta.NOMBRE_,
+                ZONA = becuentas.Cuenta.ZONA_.ToString(),
+                LOCALI = becuentas.Cuenta.LOCALI_.ToString(),
+                ACTIVI = becuentas.Cuenta.ACTIVI_.ToString(),
+                REGIVA = becuentas.Cuenta.REGIVA_.ToString(),
 
             };
 

@@ -31,13 +31,13 @@ namespace SabioAPI.Services
     /// </summary>
     public class LecturasService : BaseService, ILecturasService
     {
-        private SylaVel.Entorno bj;
+        private SylaVel.Entorno _entornoInicial;
         public LecturasService(Entorno entorno, dbContext context, IHttpContextAccessor httpContextAccessor, IConfiguration configuration, IMapper mapper) : base(entorno, context, httpContextAccessor, configuration, mapper)
         {
-            // bj holds the Entorno passed to the constructor. _entorno can be replaced by
-            // reference in ReestablecerConexion, so reads through bj may see a different instance
-            // than reads through _entorno.
-            bj = entorno;
+            // _entornoInicial holds the Entorno passed to the constructor. _entorno can be
+            // replaced by reference in ReestablecerConexion, so reads through _entornoInicial may
+            // see a different instance than reads through _entorno.
+            _entornoInicial = entorno;
         }
         /// <summary>
         /// Subida de lecturas que puedan llegar desde la aplicacion
@@ -117,9 +117,9 @@ namespace SabioAPI.Services
                 cs.MovArticulos.DEPOSI_ = _entorno.Usuario.DEPOSI_;
                 cs.MovArticulos.OBSERV_ = dto.OBSERV;
                 // A user point of sale of 0 falls back to the parameter's NUMER1_, cast to short.
-                cs.PtoVta = bj.Usuario.PTOVTA_ == 0
-                ? (short)bj.PH.NUMER1_
-                : bj.Usuario.PTOVTA_;
+                cs.PtoVta = _entornoInicial.Usuario.PTOVTA_ == 0
+                ? (short)_entornoInicial.PH.NUMER1_
+                : _entornoInicial.Usuario.PTOVTA_;
                 cs.Letra = _entorno.PH.MEMO1_;
                 cs.GetProximoNro();
                 // A zero number is recorded as an error and the method returns without saving.

@@ -51,7 +51,7 @@ namespace SabioAPI.Services
             // Type 0 (staff) gets a one-year token and any other type gets 24 hours. Times come
             // from local DateTime.Now rather than UTC, and the JWT handler converts them when it
             // writes the exp claim.
-            if (tipoUsuario == 0) expiration = DateTime.Now.AddYears(1);
+            if (tipoUsuario == (int)TipoUsuario.Interno) expiration = DateTime.Now.AddYears(1);
             else expiration = DateTime.Now.AddHours(24);
 
             // Issuer and audience are left null, so the token carries neither claim.
@@ -100,7 +100,7 @@ namespace SabioAPI.Services
             FunComunes.setEntorno(ref _entorno, _httpContextAccessor);
 
             // Login para el Cliente
-            if (dto.TIPOUSUARIO == 1)
+            if (dto.TIPOUSUARIO == (int)TipoUsuario.Cliente)
             {
                 var result = _entorno.SetCliente(dto.NOMBRE, dto.CLAVE, false);
 
@@ -138,7 +138,7 @@ namespace SabioAPI.Services
                         MyLogger.logger.Warning("El cliente {usuario} no existe", dto.NOMBRE);
                         break;
                     case "OK":
-                        Map(ref response, dto.ALIAS, dto.NOMBRE, true, 1);
+                        Map(ref response, dto.ALIAS, dto.NOMBRE, true, (int)TipoUsuario.Cliente);
                         break;
                     case "PIDE_CLAVE":
                         response.Success = false;
@@ -156,7 +156,7 @@ namespace SabioAPI.Services
             }
 
             // Login para el Usuario
-            else if (dto.TIPOUSUARIO == 0)
+            else if (dto.TIPOUSUARIO == (int)TipoUsuario.Interno)
             {
                 var result = await _entorno.SetUserAsync(dto.NOMBRE, dto.CLAVE);
 
@@ -232,7 +232,7 @@ namespace SabioAPI.Services
         /// it earlier are lost. For customers, clientId takes the Usuario number; for staff it is
         /// 0.
         /// </summary>
-        internal void Map(ref AuthenticationResponseDTO response, string ALIAS, string NOMBRE, bool esCliente = false, int tipoUsuario = 0)
+        internal void Map(ref AuthenticationResponseDTO response, string ALIAS, string NOMBRE, bool esCliente = false, int tipoUsuario = (int)TipoUsuario.Interno)
         {
             response = BuildToken(ALIAS, NOMBRE, tipoUsuario);
             response.businessId = _entorno.Empresa.NUMERO_;

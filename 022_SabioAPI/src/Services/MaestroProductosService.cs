@@ -55,12 +55,10 @@ namespace SabioAPI.Services
                         // 404 and does not fall back to the table read.
                         if (dtMaestroProductos is not null && dtMaestroProductos.Rows.Count > 0)
                         {
-                            List<MaestroProductosDTO> maestroProductosDtos =
-                            _mapper.Map<List<MaestroProductosDTO>>(dtMaestroProductos);
                             // The rows are appended to the response's existing MaestroProductos
                             // collection. Success is not set on this path, so it keeps whatever
                             // default the DTO has.
-                            response.MaestroProductos.AddRange(maestroProductosDtos);
+                            response.MaestroProductos.AddRange(_mapper.Map<List<MaestroProductosDTO>>(dtMaestroProductos));
                             MyLogger.logger.Information("Se descargo el maestro de productos correctamente mediante consulta especifica de tabla parametros.");
                             return response;
                         }
@@ -136,11 +134,9 @@ namespace SabioAPI.Services
                         // size of 50 and page 3, rows 100–149 are returned. A page of 0 or less
                         // gives a negative Skip, which throws and is caught below as a 500.
                         var limitPerPage = (int)_entorno.PH.NUMER1_;
-                        var nPage = page;
                         // Rows are ordered by CODIGO, so the order from one page to the next is
                         // stable.
-                        List<MaestroProductosDTO> mapping = await query.Skip((nPage - 1) * limitPerPage).Take(limitPerPage).ToListAsync();
-                        response.MaestroProductos = mapping;
+                        response.MaestroProductos = await query.Skip((page - 1) * limitPerPage).Take(limitPerPage).ToListAsync();
                         response.Success = true;
                         return response;
                     }

@@ -74,8 +74,6 @@ namespace SabioAPI.Services
                     { "FECHAS", DateTime.UtcNow }
                 };
 
-                var listaPedidos = new List<PedidoDTO>();
-
                 DataTable dtPedidos = StockHelper.ConsultarPedidos(dParams, false, _entorno.PH.TEXTO1_, "", 0, 0);
 
                 if (dtPedidos != null && dtPedidos.Rows.Count > 0)

@@ -34,9 +34,7 @@ namespace SabioAPI.Services
                     TestDTO test = new TestDTO();
 
                     // The child key of each company entry is used as its alias.
-                    var alias = empresa.Key ?? "";
-
-                    test.Alias = alias;
+                    test.Alias = empresa.Key ?? "";
                     // Missing keys come back as null rather than throwing.
                     test.Nombre = empresa["nombre"];
                     test.Server = empresa["server"];

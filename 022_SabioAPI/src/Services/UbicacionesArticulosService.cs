@@ -33,8 +33,7 @@ namespace SabioAPI.Services
                 }
 
                 // Loads every position with no filter or paging, mapped to DTOs.
-                var ubicacionesDTO = _mapper.Map<List<UbicacionArticuloDTO>>(await _context.UBICACIONES_ARTs.ToListAsync());
-                response.UbicacionesArticulos = ubicacionesDTO;
+                response.UbicacionesArticulos = _mapper.Map<List<UbicacionArticuloDTO>>(await _context.UBICACIONES_ARTs.ToListAsync());
 
                 return response;
             }

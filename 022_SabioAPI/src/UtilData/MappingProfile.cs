@@ -215,8 +215,7 @@ namespace SabioAPI.UtilData
             // table throws here.
             foreach (DataRow row in table.Rows)
             {
-                var item = context.Mapper.Map<DataRow, SelectSql3ModelDTO>(row);
-                list.Add(item);
+                list.Add(context.Mapper.Map<DataRow, SelectSql3ModelDTO>(row));
             }
             return list;
         }
@@ -225,8 +224,7 @@ namespace SabioAPI.UtilData
             var list = new List<SelectSql2ModelDTO>();
             foreach (DataRow row in table.Rows)
             {
-                var item = context.Mapper.Map<DataRow, SelectSql2ModelDTO>(row);
-                list.Add(item);
+                list.Add(context.Mapper.Map<DataRow, SelectSql2ModelDTO>(row));
             }
             return list;
         }
@@ -237,8 +235,7 @@ namespace SabioAPI.UtilData
             var list = new List<SelectSql1ModelDTO>();
             foreach (DataRow row in table.Rows)
             {
-                var item = context.Mapper.Map<DataRow, SelectSql1ModelDTO>(row);
-                list.Add(item);
+                list.Add(context.Mapper.Map<DataRow, SelectSql1ModelDTO>(row));
             }
             return list;
         }
@@ -249,8 +246,7 @@ namespace SabioAPI.UtilData
             var list = new List<SerialDTO>();
             foreach (DataRow row in table.Rows)
             {
-                var item = context.Mapper.Map<DataRow, SerialDTO>(row);
-                list.Add(item);
+                list.Add(context.Mapper.Map<DataRow, SerialDTO>(row));
             }
             return list;
         }
@@ -261,8 +257,7 @@ namespace SabioAPI.UtilData
             var list = new List<DetallePedidoDTO>();
             foreach (DataRow row in table.Rows)
             {
-                var item = context.Mapper.Map<DataRow, DetallePedidoDTO>(row);
-                list.Add(item);
+                list.Add(context.Mapper.Map<DataRow, DetallePedidoDTO>(row));
             }
             return list;
         }
@@ -273,8 +268,7 @@ namespace SabioAPI.UtilData
             var list = new List<PedidoDTO>();
             foreach (DataRow row in table.Rows)
             {
-                var item = context.Mapper.Map<DataRow, PedidoDTO>(row);
-                list.Add(item);
+                list.Add(context.Mapper.Map<DataRow, PedidoDTO>(row));
             }
             return list;
         }
@@ -311,8 +305,7 @@ namespace SabioAPI.UtilData
             var list = new List<MaestroProductosDTO>();
             foreach (DataRow row in table.Rows)
             {
-                var item = context.Mapper.Map<DataRow, MaestroProductosDTO>(row);
-                list.Add(item);
+                list.Add(context.Mapper.Map<DataRow, MaestroProductosDTO>(row));
             }
             return list;
         }
@@ -322,8 +315,7 @@ namespace SabioAPI.UtilData
             var list = new List<CuentaDTO>();
             foreach (DataRow row in table.Rows)
             {
-                var item = context.Mapper.Map<DataRow, CuentaDTO>(row);
-                list.Add(item);
+                list.Add(context.Mapper.Map<DataRow, CuentaDTO>(row));
             }
             return list;
         }

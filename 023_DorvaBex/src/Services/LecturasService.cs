@@ -208,7 +208,7 @@ namespace DorvaBex.Services
             catch (Exception ex)
             {
                 logger.Error(ex, "Error al grabar el movimiento de stock." + ex.Message + ex.InnerException?.Message);
-                var err = new ResponseModelDTO()
+                return new ResponseModelDTO()
                 {
                     Success = false,
                     Errors = new ErrorDetailModel()
@@ -229,7 +229,6 @@ namespace DorvaBex.Services
                         }
                     }
                 };
-                return err;
 
             }
         }
@@ -344,7 +343,7 @@ namespace DorvaBex.Services
             catch (Exception ex)
             {
                 logger.Error(ex, "Error al grabar el movimiento de stock.");
-                var err = new ResponseModelDTO()
+                return new ResponseModelDTO()
                 {
                     Success = false,
                     Errors = new ErrorDetailModel()
@@ -365,7 +364,6 @@ namespace DorvaBex.Services
                         }
                     }
                 };
-                return err;
 
             }
         }

@@ -64,10 +64,9 @@ namespace DorvaBex.Services
                         // configured.
                         if (dt is not null && dt.Rows.Count > 0)
                         {
-                            var lista = _mapper.Map<List<MaestroProductosDTO>>(dt);
                             // Appends to the list the response already holds, unlike the
                             // article-table path, which replaces it.
-                            response.MaestroProductos.AddRange(lista);
+                            response.MaestroProductos.AddRange(_mapper.Map<List<MaestroProductosDTO>>(dt));
                             MyLogger.logger.Information("Se descargo el maestro de productos correctamente mediante consulta especifica de tabla parametros.");
                         }
                         else

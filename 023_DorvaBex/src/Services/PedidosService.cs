@@ -106,8 +106,6 @@ namespace DorvaBex.Services
                 // NUMER1_ therefore changes which orders count as waiting to be picked.
                 var filtros = new Dictionary<string, object> { { "ESTADO", _entorno.PH.NUMER1_ } };
 
-                List<PedidoDTO> pedidos = new List<PedidoDTO>();
-
                 // TEXTO1_ comes from the same PEDPICKING parameter row, so it is only meaningful
                 // after Setear has succeeded.
                 DataTable dt = StockHelper.ConsultarPedidos(filtros,false, _entorno.PH.TEXTO1_, null, 0, 0);

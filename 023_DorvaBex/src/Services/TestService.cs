@@ -35,8 +35,7 @@ namespace DorvaBex.Services
 
                     // The alias is the child key under settings:empresas. Missing fields are
                     // returned as null.
-                    var alias = item.Key;
-                    testDto.Alias = alias;
+                    testDto.Alias = item.Key;
                     testDto.Nombre = item["nombre"];
                     testDto.Server = item["server"];
                     testDto.Puerto = item["port"];

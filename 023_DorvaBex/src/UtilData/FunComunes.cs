@@ -32,7 +32,7 @@ namespace DorvaBex.UtilData
                 _entorno.ModoServer = true;
 
                 _entorno.Logueado = false;
-                _entorno.Motor = FuncionesComunes.EMotores.firbird;
+                _entorno.Motor = FuncionesComunes.EMotores.Firebird;
             }
             catch (Exception ex)
             {

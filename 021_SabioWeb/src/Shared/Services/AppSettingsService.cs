@@ -30,8 +30,7 @@ namespace SabioWeb.Shared.Services
             var settingsJson = File.ReadAllText(_filePath);
             // Newtonsoft returns null for empty or whitespace-only content, so callers can receive
             // null.
-            var settings = JsonConvert.DeserializeObject<AppSettings>(settingsJson);
-            return settings;
+            return JsonConvert.DeserializeObject<AppSettings>(settingsJson);
         }
 
         public void SaveAppSettings(AppSettings appSettings)

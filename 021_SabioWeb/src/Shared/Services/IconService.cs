@@ -32,43 +32,43 @@ namespace SabioWeb.Shared.Services
                 return new Bug();
             }
 
-            Icon? icon1 = null;
+            Icon? icono = null;
             // ToUpper makes the match case-insensitive, so "home" and "Home" both give Home. A
             // value with no matching case falls back to AppGeneric below.
             switch (menuItem.Nodo.Formul.ToUpper())
             {
                 case "HOME":
-                    icon1 = new Home();
+                    icono = new Home();
                     break;
 
                 case "CATALOGO":
                 case "PRODUCTOS":
-                    icon1 = new BoxMultipleSearch();
+                    icono = new BoxMultipleSearch();
                     break;
                 case "CARRITO":
-                    icon1 = new Cart();
+                    icono = new Cart();
                     break;
                 case "CTACTE":
-                    icon1 = new MoneyCalculator();
+                    icono = new MoneyCalculator();
                     break;
                 case "PEDIDOS":
-                    icon1 = new DocumentBulletList();
+                    icono = new DocumentBulletList();
                     break;
                 case "FRMABMOBJ":
-                    icon1 = new AppGeneric();
+                    icono = new AppGeneric();
                     // Both checks run in order, so a Codigo containing both VENDED and PARAME ends
                     // with Settings.
-                    if (menuItem.Codigo.Contains("VENDED")) { icon1 = new PeopleCall(); };
-                    if (menuItem.Codigo.Contains("PARAME")) { icon1 = new Settings(); };
+                    if (menuItem.Codigo.Contains("VENDED")) { icono = new PeopleCall(); };
+                    if (menuItem.Codigo.Contains("PARAME")) { icono = new Settings(); };
                     break;
             }
 
-            if (icon1 == null)
+            if (icono == null)
             {
-                icon1 = new AppGeneric();
+                icono = new AppGeneric();
             }
 
-            return icon1;
+            return icono;
         }
 
         /// <summary>
@@ -100,49 +100,48 @@ namespace SabioWeb.Shared.Services
             if (nombreIcon != "_nada_") return nombreIcon; //si encuentro me salgo
 
             //busco x el nombre del FRM
-            string N = nombre.ToUpper().Trim();
-            string F = frm.ToUpper().Trim();
+            string nombreMayus = nombre.ToUpper().Trim();
+            string frmMayus = frm.ToUpper().Trim();
 
 
             // The order of the checks decides ties. For example "VENTAS NO CONTABLES" matches
             // VENTA first and gets "ventas". "NO CONTABLES" has to stay above "CONTABLES", or it
             // would become "ventamas".
-            string C = N;
-            if (N.Contains("TARJE")) nombreIcon = "tarjeta";
+            if (nombreMayus.Contains("TARJE")) nombreIcon = "tarjeta";
 
-            else if (N.Contains("USUARIO")) nombreIcon = "user";
-            else if (N.Contains("CONSULTA"))
+            else if (nombreMayus.Contains("USUARIO")) nombreIcon = "user";
+            else if (nombreMayus.Contains("CONSULTA"))
             {
                 nombreIcon = "info";
                 // The form name only refines the icon for names that contain CONSULTA. Any other
                 // form keeps "info".
-                if (F == "FRMCONSULTACOM") nombreIcon = "libro";
-                if (F == "FRMCONSULTALISTAPRECIOS") nombreIcon = "hand";
+                if (frmMayus == "FRMCONSULTACOM") nombreIcon = "libro";
+                if (frmMayus == "FRMCONSULTALISTAPRECIOS") nombreIcon = "hand";
             }
             else if (key.StartsWith("SEC_")) { nombreIcon = "database"; }
 
-            else if (C.Contains("VENTA")) { nombreIcon = "ventas"; }                      // venta
-            else if (C.Contains("CLIENTE") || C.Contains("PROVEEDOR")) { nombreIcon = "gente"; } //cliente proveduu
+            else if (nombreMayus.Contains("VENTA")) { nombreIcon = "ventas"; }                      // venta
+            else if (nombreMayus.Contains("CLIENTE") || nombreMayus.Contains("PROVEEDOR")) { nombreIcon = "gente"; } //cliente proveduu
 
-            else if (C.Contains("PRECIO")) { nombreIcon = "precios"; }                    // listas de precio
-            else if (C.Contains("NO CONTABLES")) { nombreIcon = "nocon_venta"; }          // no contabl ventas
-            else if (C.Contains("CONTABLES")) { nombreIcon = "ventamas"; }                // contabl ventas
-            else if (C.Contains("COMPROB")) { nombreIcon = "movx1_"; }                    // comprobantes
-            else if (C.Contains("PRESUP")) { nombreIcon = "movx2_"; }                     // presupuest
-            else if (C.Contains("COBR")) { nombreIcon = "pesos"; }                        // cobros
-            else if (C.Contains("PAGO")) {  nombreIcon = "plata"; }                       //Pagos
-            else if (C.Contains("INFO")) {  nombreIcon = "info"; }                        //informes
-            else if (C.Contains("ARCHIV")) {nombreIcon = "archivo"; }                    //archivos
-            else if (C.Contains("LIQ")) {   nombreIcon = "calendar"; }                   // consolidaciones
-            else if (C.Contains("MOV"))  {  nombreIcon = "anota"; }                       //mov caja
-            else if (C.Contains("COMPRAS")) { nombreIcon = "compra"; }                    //compras
+            else if (nombreMayus.Contains("PRECIO")) { nombreIcon = "precios"; }                    // listas de precio
+            else if (nombreMayus.Contains("NO CONTABLES")) { nombreIcon = "nocon_venta"; }          // no contabl ventas
+            else if (nombreMayus.Contains("CONTABLES")) { nombreIcon = "ventamas"; }                // contabl ventas
+            else if (nombreMayus.Contains("COMPROB")) { nombreIcon = "movx1_"; }                    // comprobantes
+            else if (nombreMayus.Contains("PRESUP")) { nombreIcon = "movx2_"; }                     // presupuest
+            else if (nombreMayus.Contains("COBR")) { nombreIcon = "pesos"; }                        // cobros
+            else if (nombreMayus.Contains("PAGO")) {  nombreIcon = "plata"; }                       //Pagos
+            else if (nombreMayus.Contains("INFO")) {  nombreIcon = "info"; }                        //informes
+            else if (nombreMayus.Contains("ARCHIV")) {nombreIcon = "archivo"; }                    //archivos
+            else if (nombreMayus.Contains("LIQ")) {   nombreIcon = "calendar"; }                   // consolidaciones
+            else if (nombreMayus.Contains("MOV"))  {  nombreIcon = "anota"; }                       //mov caja
+            else if (nombreMayus.Contains("COMPRAS")) { nombreIcon = "compra"; }                    //compras
 
-            else if (C.Contains("ASIENT")) {nombreIcon = "asiento"; }                     // asientos contables 
-            else if (C.Contains("TESOR") || C.Contains("FINAN")) { nombreIcon = "correr"; }                // tesoreria
-            else if (C.Contains("CONTAB")) { nombreIcon = "balance"; }                 // contabilidad
-            else if (C.Contains("TAREA")) { nombreIcon = "tools"; }                    //tareas
-            else if (C.Contains("TABLA")) { nombreIcon = "tools"; }                    // tablas basicas
-            else if (C.Contains("SISTEM") || C.Contains("CONFI")) { nombreIcon = "settings"; }             // sistema configuracion
+            else if (nombreMayus.Contains("ASIENT")) {nombreIcon = "asiento"; }                     // asientos contables 
+            else if (nombreMayus.Contains("TESOR") || nombreMayus.Contains("FINAN")) { nombreIcon = "correr"; }                // tesoreria
+            else if (nombreMayus.Contains("CONTAB")) { nombreIcon = "balance"; }                 // contabilidad
+            else if (nombreMayus.Contains("TAREA")) { nombreIcon = "tools"; }                    //tareas
+            else if (nombreMayus.Contains("TABLA")) { nombreIcon = "tools"; }                    // tablas basicas
+            else if (nombreMayus.Contains("SISTEM") || nombreMayus.Contains("CONFI")) { nombreIcon = "settings"; }             // sistema configuracion
             // Nothing matched the key or the name, so the generic "doc" icon is used.
             if (nombreIcon == "_nada_")
             {

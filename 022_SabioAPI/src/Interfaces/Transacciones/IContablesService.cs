@@ -10,7 +10,7 @@ namespace SabioAPI.Interfaces.Transacciones
 	public interface IContablesService
 	{
 		ResponseModelDTO InsertarMovimientoContable(TransacContableDTO dto);
-		ResponseModelDTO EliminarMovimientoContable(string r);
-		ResponseModelDTO AnularMovimientoContable(string r);
+		ResponseModelDTO EliminarMovimientoContable(string elkey);
+		ResponseModelDTO AnularMovimientoContable(string elkey);
 	}
 }

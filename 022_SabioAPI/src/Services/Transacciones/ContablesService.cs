@@ -20,10 +20,10 @@ namespace SabioAPI.Services.Transacciones
     /// </summary>
     public class ContablesService: BaseService, IContablesService
     {
-        private Entorno bk;
+        private Entorno _entornoInicial;
         public ContablesService(Entorno entorno,DBContext.dbContext context, IMapper mapper, IHttpContextAccessor httpContextAccessor, IConfiguration configuration) : base(entorno, context, httpContextAccessor, configuration, mapper)
         {
-            bk = entorno;
+            _entornoInicial = entorno;
         }
 
         /// <summary>
@@ -49,7 +49,7 @@ namespace SabioAPI.Services.Transacciones
                     ds.ReadXml(theReader);
                 }
                 // Proceso de envio
-                var x = GuardarMovContables(ds, bk, dto.tipoctadestino);
+                GuardarMovContables(ds, _entornoInicial, dto.tipoctadestino);
                 resp.Success = true;
             }
             catch (Exception ex)
@@ -91,18 +91,15 @@ namespace SabioAPI.Services.Transacciones
                 int para = int.TryParse(row["pkdest"].ToString(), out int v) ? v : 0;
                 if (para==0)
                 {
-                    bk.DB.AddParameter("@1", "ASIMANUAL");
-                    bk.DB.AddParameter("@2", "INSERT");
-                    bk.DB.AddParameter("@3", row["pknume"]);
-                    bk.DB.AddParameter("@4", row["NUMDES"]);
-                    para = bk.DB.GetNumber("select t.pkdest from transacciones t inner join plantran p on t.numpla=p.numero where p.tabla=@1 and t.accion=@2 and t.pknume=@3 and p.destin=@4 ");
-                    // The exception is built before the lookup result is checked, but it is thrown
-                    // only when no local entry is found.
-                    Exception exe = new Exception("No se puede eliminar hasta que se haya insertado.") { Source = "CANCELAR" };
+                    _entornoInicial.DB.AddParameter("@1", "ASIMANUAL");
+                    _entornoInicial.DB.AddParameter("@2", "INSERT");
+                    _entornoInicial.DB.AddParameter("@3", row["pknume"]);
+                    _entornoInicial.DB.AddParameter("@4", row["NUMDES"]);
+                    para = _entornoInicial.DB.GetNumber("select t.pkdest from transacciones t inner join plantran p on t.numpla=p.numero where p.tabla=@1 and t.accion=@2 and t.pknume=@3 and p.destin=@4 ");
                     if (para ==0 )
-                        throw exe;
+                        throw new Exception("No se puede eliminar hasta que se haya insertado.") { Source = "CANCELAR" };
                 }
-                if (Eliminar(para, bk))
+                if (Eliminar(para, _entornoInicial))
                 {
                     resp.Success = true;
                 }
@@ -153,24 +150,24 @@ namespace SabioAPI.Services.Transacciones
                 int para = int.TryParse(row["pkdest"].ToString(), out int v) ? v : 0;
                 if (para == 0)
                 {
-                    bk.DB.AddParameter("@1", "MOVCONTABLES");
-                    bk.DB.AddParameter("@2", "INSERT");
-                    bk.DB.AddParameter("@3", row["pknume"]);
-                    bk.DB.AddParameter("@4", row["NUMDES"]);
-                    para = bk.DB.GetNumber("select t.pkdest from transacciones t inner join plantran p on t.numpla=p.numero where p.tabla=@1 and t.accion=@2 and t.pknume=@3 and p.destin=@4 ");
+                    _entornoInicial.DB.AddParameter("@1", "MOVCONTABLES");
+                    _entornoInicial.DB.AddParameter("@2", "INSERT");
+                    _entornoInicial.DB.AddParameter("@3", row["pknume"]);
+                    _entornoInicial.DB.AddParameter("@4", row["NUMDES"]);
+                    para = _entornoInicial.DB.GetNumber("select t.pkdest from transacciones t inner join plantran p on t.numpla=p.numero where p.tabla=@1 and t.accion=@2 and t.pknume=@3 and p.destin=@4 ");
                     if (para == 0)
                         throw new Exception("No se puede eliminar hasta que se haya insertado.");
                 }
-                bk.DB.ClearAllParameters();
-                bk.DB.AddParameter("@1", row["pknume"]);
+                _entornoInicial.DB.ClearAllParameters();
+                _entornoInicial.DB.AddParameter("@1", row["pknume"]);
                 // When a header exists with asient equal to the incoming pknume, its current
                 // FECANU is passed on. Otherwise the current time is used.
-                int nrMovs = bk.DB.GetNumber("select count(*) from movcontables m where m.asient=@1");
+                int nrMovs = _entornoInicial.DB.GetNumber("select count(*) from movcontables m where m.asient=@1");
                 if (nrMovs > 0 )
                 {
-                    bk.DB.AddParameter("@1", row["pknume"]);
-                    DateTime fecanu = bk.DB.GetDate("select m.fecanu from movcontables m where m.asient=@1");
-                    if (Anular(para, fecanu, bk))
+                    _entornoInicial.DB.AddParameter("@1", row["pknume"]);
+                    DateTime fecanu = _entornoInicial.DB.GetDate("select m.fecanu from movcontables m where m.asient=@1");
+                    if (Anular(para, fecanu, _entornoInicial))
                     {
                         resp.Success = true;
                     }
@@ -186,7 +183,7 @@ namespace SabioAPI.Services.Transacciones
                 }
                 else
                 {
-                    if (Anular(para, DateTime.Now, bk))
+                    if (Anular(para, DateTime.Now, _entornoInicial))
                     {
                         resp.Success = true;
                     }
@@ -693,7 +690,7 @@ namespace SabioAPI.Services.Transacciones
                     //
                     // Grabar Cheques 3ro
                     //
-                    if (cmp.TIPO_ == 4)
+                    if (cmp.TIPO_ == (short)FuncionesComunes.ETipo.tcCobros)
                     {
                         ds.Tables["CHEQUES3"].DefaultView.RowFilter = "NUMINT=" + mc3.NUMINT_.ToString();
                         ch3.SetProperty(ds.Tables["CHEQUES3"].DefaultView[0].Row);
@@ -719,7 +716,7 @@ namespace SabioAPI.Services.Transacciones
                     }
                     // Type 5 never creates third-party cheques. It only links to copies already
                     // imported through TRANDE and TRANID.
-                    if (cmp.TIPO_ == 5)
+                    if (cmp.TIPO_ == (short)FuncionesComunes.ETipo.tcPagos)
                     {
                         ENr.DB.ClearAllParameters();
                         ENr.DB.AddParameter("@1", ams.ASIDEP_);
@@ -739,7 +736,7 @@ namespace SabioAPI.Services.Transacciones
                         }
                     }
                 }
-                if (cmp.TIPO_ == 5)
+                if (cmp.TIPO_ == (short)FuncionesComunes.ETipo.tcPagos)
                 {
                     CUEBANCOS ba1 = new CUEBANCOS(ENr);
                     CHEQUERAS cq1 = new CHEQUERAS(ENr);
@@ -850,7 +847,7 @@ namespace SabioAPI.Services.Transacciones
                     mtj.SetProperty(tjs);
                     // Types 1 and 4 create a new coupon with its sender number kept in TRANID.
                     // Type 5 looks up the coupon imported earlier.
-                    if (cmp.TIPO_ == 4 || cmp.TIPO_ == 1)
+                    if (cmp.TIPO_ == (short)FuncionesComunes.ETipo.tcCobros || cmp.TIPO_ == (short)FuncionesComunes.ETipo.tcVentas)
                     {
                         ds.Tables["CUPONES"].DefaultView.RowFilter = "NUMINT=" + mtj.NUMINT_.ToString();
                         tar.SetProperty(ds.Tables["CUPONES"].DefaultView[0].Row);
@@ -862,7 +859,7 @@ namespace SabioAPI.Services.Transacciones
                             throw new Exception($"Error al agregar el cupón de tarjeta: {tar.NUMTAR_}");
                         }
                     }
-                    if (cmp.TIPO_ == 5)
+                    if (cmp.TIPO_ == (short)FuncionesComunes.ETipo.tcPagos)
                     {
                         ENr.DB.ClearAllParameters();
                         ENr.DB.AddParameter("@1", ams.ASIDEP_);
@@ -917,7 +914,7 @@ namespace SabioAPI.Services.Transacciones
                     sre.NUMINT_ = ENr.DB.GetNumber("select numint from seriales where serial=@1");
                     if (sre.NUMINT_ == 0)
                     {
-                        if (cmp.TIPO_ == 2) { sre.PROVEE_ = cli.NUMINT_; }
+                        if (cmp.TIPO_ == (short)FuncionesComunes.ETipo.tcCompras) { sre.PROVEE_ = cli.NUMINT_; }
                         if (!sre.Agregar())
                         {
                             throw new Exception($"No se pudo agregar el serial: {sre.SERIAL_}");
@@ -1213,7 +1210,7 @@ namespace SabioAPI.Services.Transacciones
                 }
                 EN.DB.AddParameter("@1", mct.ASIENT_);
                 // Actualiza la que forma de pago del comprobante destino a cta.cte (FORPAG=2) si tiene aplicaciones
-                if (cmp.DETALL_ == 4)
+                if (cmp.DETALL_ == (short)FuncionesComunes.EDetall.deCargaComp)
                 {
                     MOVCONTABLES mct2 = new MOVCONTABLES(EN);
                     EN.DB.Query("select destin from detaplicaciones where origen=@1", ds);
@@ -1222,9 +1219,9 @@ namespace SabioAPI.Services.Transacciones
                         foreach (DataRow row in ds.Rows)
                         {
                             mct2.ASIENT_ = Comunes.FuncionesComunes.NNInt32(row["destin"]);
-                            if (mct2.Validar() && mct2.FORPAG_ == 1)
+                            if (mct2.Validar() && mct2.FORPAG_ == (short)FuncionesComunes.EForPag.fpContado)
                             {
-                                mct2.FORPAG_ = 2;
+                                mct2.FORPAG_ = (short)FuncionesComunes.EForPag.fpCtaCte;
                                 if (!mct2.Modificar())
                                 {
                                     throw new Exception("No se pudo actualizar el comprobante destino a cta.cte.");
@@ -1250,7 +1247,7 @@ namespace SabioAPI.Services.Transacciones
                 //
                 // Borra los nro de serie asignados y libera los nros de serie que hayan salido para otros clientes
                 //
-                if (cmp.TIPO_ == 1 || (cmp.TIPO_ == 2 && cmp.SIGSTK_ == "-"))
+                if (cmp.TIPO_ == (short)FuncionesComunes.ETipo.tcVentas || (cmp.TIPO_ == (short)FuncionesComunes.ETipo.tcCompras && cmp.SIGSTK_ == "-"))
                 {
                     DataTable tbser = new DataTable();
                     EN.DB.AddParameter("@1", mct.ASIENT_);
@@ -1389,7 +1386,7 @@ namespace SabioAPI.Services.Transacciones
                 // undone only for voucher types 4 and 5, or for a payment form of 1 with a card
                 // number above zero. Other vouchers keep those records and only get their header
                 // flagged.
-                if (cmp.TIPO_ == 4 || cmp.TIPO_ == 5 || (mct.FORPAG_ == 1 && mct.TARCRE_ > 0))
+                if (cmp.TIPO_ == (short)FuncionesComunes.ETipo.tcCobros || cmp.TIPO_ == (short)FuncionesComunes.ETipo.tcPagos || (mct.FORPAG_ == (short)FuncionesComunes.EForPag.fpContado && mct.TARCRE_ > 0))
                 {
                     // Inside this branch an entry cannot be restored, because its cheques and
                     // coupons are deleted below and could not be rebuilt.
@@ -1528,7 +1525,7 @@ namespace SabioAPI.Services.Transacciones
                     }
                     EN.DB.AddParameter("@1", mct.ASIENT_);
                     // Actualiza la que forma de pago del comprobante destino a cta.cte (FORPAG=2) si tiene aplicaciones
-                    if (cmp.DETALL_ == 4)
+                    if (cmp.DETALL_ == (short)FuncionesComunes.EDetall.deCargaComp)
                     {
                         MOVCONTABLES mct2 = new MOVCONTABLES(EN);
                         EN.DB.Query("select destin from detaplicaciones where origen=@1", ds);
@@ -1537,9 +1534,9 @@ namespace SabioAPI.Services.Transacciones
                             foreach (DataRow row in ds.Rows)
                             {
                                 mct2.ASIENT_ = Comunes.FuncionesComunes.NNInt32(row["destin"]);
-                                if (mct2.Validar() && mct2.FORPAG_ == 1)
+                                if (mct2.Validar() && mct2.FORPAG_ == (short)FuncionesComunes.EForPag.fpContado)
                                 {
-                                    mct2.FORPAG_ = 2; // cta.cte.
+                                    mct2.FORPAG_ = (short)FuncionesComunes.EForPag.fpCtaCte; // cta.cte.
                                     if (!mct2.Modificar())
                                     {
                                         throw new Exception("No se pudo actualizar el comprobante destino a cta.cte.");
@@ -1575,7 +1572,7 @@ namespace SabioAPI.Services.Transacciones
                 //
                 // Borra los nros de serie asignados y libera los nros de serie que hayan salido para otros clientes
                 //
-                if (cmp.TIPO_ == 1 && !cmp.AFESTK_)
+                if (cmp.TIPO_ == (short)FuncionesComunes.ETipo.tcVentas && !cmp.AFESTK_)
                 {
                     EN.DB.AddParameter("@1", mct.ASIENT_);
                     DataTable tbser = new DataTable();
@@ -1629,7 +1626,7 @@ namespace SabioAPI.Services.Transacciones
                     EN.DB.AddParameter("@2", mct.ASIENT_);
                     int pa = EN.DB.GetNumber("select first 1 asient from movcontables where compro=@1 and contra=@2");
                     // This recursive call passes the service's own environment rather than EN.
-                    if (pa != 0 && !Anular(pa, mct.FECANU_, bk))
+                    if (pa != 0 && !Anular(pa, mct.FECANU_, _entornoInicial))
                     {
                         throw new Exception($"¡No se pudo anular el contracomprobante de la sobrefacturación!");
                     }

@@ -44,7 +44,7 @@ public class AuthenticationProcessor : ComponentBase
         {
             builder.AddMarkupContent(11, "<h1>Autenticando...</h1>\r\n    ");
             builder.OpenComponent<FluentProgressRing>(12);
-            builder.AddComponentParameter(13, "Size", (object)"ProgressRingSize.Large");
+            builder.AddComponentParameter(13, "Size", "ProgressRingSize.Large");
             builder.CloseComponent();
         }
     }

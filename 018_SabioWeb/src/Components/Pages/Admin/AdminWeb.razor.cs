@@ -48,9 +48,7 @@ namespace SabioWeb.Components.Pages.Admin
                 newKey = $"empresa{next}";
             }
 
-            var newEmpresa = new Empresa { Nombre = "Nueva Empresa", Server = "localhost", Database = "default_db", Port = "3050", User = "SYSDBA", Pass = "CHANGE_ME" };
-
-            empresas[newKey] = newEmpresa;
+            empresas[newKey] = new Empresa { Nombre = "Nueva Empresa", Server = "localhost", Database = "default_db", Port = "3050", User = "SYSDBA", Pass = "CHANGE_ME" };
 
             SaveAppSettings();
         }
@@ -129,9 +127,7 @@ namespace SabioWeb.Components.Pages.Admin
 
         private Dictionary<string, Dictionary<string, string>> GetDataSources()
         {
-            var dataSources = new Dictionary<string, Dictionary<string, string>>();
-
-            return dataSources;
+            return new Dictionary<string, Dictionary<string, string>>();
         }
     }
 }

@@ -188,8 +188,7 @@ public class Services : ComponentBase
                 jobNumber++;
             }
             var jobName = $"job{jobNumber}";
-            var newService = new Servicio() { Nombre = jobName, Empresa = empresa, CRON = cronExpression, Tipo = tiposDeServicio[0], MandaMail = false, CorreoAviso = string.Empty };
-            servicios[jobName] = newService;
+            servicios[jobName] = new Servicio() { Nombre = jobName, Empresa = empresa, CRON = cronExpression, Tipo = tiposDeServicio[0], MandaMail = false, CorreoAviso = string.Empty };
             // The job is registered with the scheduler before the settings are saved, under the
             // same name used as the dictionary key.
             await JobSchedulerService.AddOrUpdateJobAsync(jobName, cronExpression);

@@ -103,8 +103,7 @@ namespace SabioWeb.Components.Pages.B2B
             filtros = new Dictionary<string, object>();
             // The filter dictionary is always empty here, so whatever the service treats as the
             // unfiltered cart is what gets loaded.
-            var carrito = ProductoService.ObtenerCarritoAsync(filtros);
-            ProductosFiltrados = carrito;
+            ProductosFiltrados = ProductoService.ObtenerCarritoAsync(filtros);
             // The total is the sum of each row's Subtotal, formatted with N2. For example, rows of
             // 10.5 and 4.25 show "Total (costo): 14.75", with separators taken from the current
             // culture. An empty cart shows 0.00.

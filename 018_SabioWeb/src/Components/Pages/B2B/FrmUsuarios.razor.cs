@@ -74,7 +74,7 @@ public class FrmUsuarios : ComponentBase
     /// </summary>
     private async Task<IDialogReference> MostrarDialogoAsync(RenderFragment fragmento, string accion)
     {
-        var result = await DialogService.ShowDialogAsync(
+        return await DialogService.ShowDialogAsync(
             fragmento,
             new DialogParameters
             {
@@ -83,8 +83,6 @@ public class FrmUsuarios : ComponentBase
                 ShowDismiss = false
             }
         );
-
-        return result;
     }
 
     /// <summary>

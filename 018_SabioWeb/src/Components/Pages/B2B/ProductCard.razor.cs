@@ -75,12 +75,9 @@ namespace SabioWeb.Components.Pages.B2B;
         private NavigationManager Navigation { get; set; }
         private void MostrarDetalle()
         {
-
-            var codart = producto.CODART;
-
             // replace: true swaps the current history entry, so Back skips the catalogue page this
             // card was on.
-            Navigation.NavigateTo($"/detalleproducto/{codart}", forceLoad: false, replace: true);
+            Navigation.NavigateTo($"/detalleproducto/{producto.CODART}", forceLoad: false, replace: true);
         }
         private string codart = "";
         private int cantidad = 1;

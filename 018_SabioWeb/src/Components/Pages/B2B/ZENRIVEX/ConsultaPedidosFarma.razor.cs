@@ -195,9 +195,7 @@ namespace SabioWeb.Components.Pages.B2B.ZENRIVEX
                 // page.
                 filtros = new();
                 // agrego el nro de pagina
-                var Pedidos = await ProductoService.ConsultarPedidosWebAsync(filtros, filtroCom, nroPagina, nRegistros);
-
-                PedidosFiltrados = Pedidos;
+                PedidosFiltrados = await ProductoService.ConsultarPedidosWebAsync(filtros, filtroCom, nroPagina, nRegistros);
 
                 Clientes = await ProductoService.ObtenerClientesAsync(filtros);
 

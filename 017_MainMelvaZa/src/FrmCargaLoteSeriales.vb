@@ -14,7 +14,7 @@ Public Class FrmCargaLoteSeriales
 
 #Region "Inicio del Formulario"
 
-    Private Sub FrmConsultaListaPrecios_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmCargaLoteSeriales_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Importar uses ComproStockHelper, which is created here.
         LoadFormulario()
         ConfigurarControles()

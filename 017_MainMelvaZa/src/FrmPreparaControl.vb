@@ -45,7 +45,7 @@ Public Class FrmPreparaControl
     Private preparado As Integer = 0
     Private result As String = NNCadena
 
-    Private Sub FrmConsultaListaPrecios_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FrmPreparaControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Both flags must be read before ConfigurarControles, which shapes the serial grid and
         ' option buttons from them.
         If Me.Ent.PH.Setear(&H444) AndAlso Me.Ent.PH.BOOLE1_ Then

@@ -346,7 +346,7 @@ Public Class BEImportaciones
                 Dim relFK As KeyValuePair(Of String, String) = tablaAImportar.ObtenerRelacionesFK(campoActual.CAMPDB_)
                 Dim strSQL As String
                 Try
-                    strSQL = "SELECT TOP 1 " & relFK.Value & " FROM " & relFK.Key & " WHERE " & relFK.Value
+                    strSQL = "SELECT TOP 1 " & relFK.Value & " FROM " & relFK.Key & " WHERE " & relFK.Value & " IS NOT NULL"
                     valCampOrigen = NNString(EN.Query(strSQL)(0)(0))
                     valoresFK.Add(campoActual.CAMPDB_, valCampOrigen)
                 Catch ex As Exception
@@ -535,9 +535,10 @@ Public Class BEImportaciones
             End Select
 
             'Obtengo el indice donde comienza el detalle
+            indiceOrigen = indiceCabecera
             If filaCom <> 0 Then indiceOrigen = filaCom
 
-            For nroFila As Integer = indiceCabecera To cantFilasXLS - 1
+            For nroFila As Integer = 0 To cantFilasXLS - 1
                 If indiceOrigen <> 0 Then
                     indiceOrigen -= 1
                     Continue For
@@ -677,6 +678,7 @@ Public Class BEImportaciones
                 nroTabla = NNInt32(rDetalle(EXTPROPORDEN))
                 Dim dtcmpos As DataTable = lsDtCampos.Find(Function(t As DataTable) NNInt32(t.ExtendedProperties(EXTPROPORDEN)) = nroTabla)
 
+                If dtcmpos Is Nothing Then Continue For
                 dtcmpos.AcceptChanges()
                 For Each rCampImp As DataRow In dtcmpos.Rows
                     Dim nroFila As Integer = NNInt32(rCampImp(CAMPCFILA))
@@ -1132,9 +1134,10 @@ Public Class BEImportaciones
             trie.Build()
 
             'Obtengo el indice donde comienza el detalle 
+            indiceOrigen = indiceCabecera
             If filaCom <> 0 Then indiceOrigen = filaCom
 
-            For nroRow As Integer = indiceCabecera To cantFilasXLS - 1
+            For nroRow As Integer = 0 To cantFilasXLS - 1
                 If indiceOrigen <> 0 Then
                     indiceOrigen -= 1
                     Continue For
@@ -1445,7 +1448,7 @@ Public Class BEImportaciones
                 End If
             End If
 
-            valCampOrigen = valCampOrigen.Replace(E_espacio, E_vacio)
+            valCampOrigen = valCampOrigen.Trim()
 
         Catch ex As Exception
             Throw New Exception(String.Format(ERR_OBT_VAL_CA, ex.Message), ex)
@@ -1705,7 +1708,7 @@ Public Class BEImportaciones
 
                 For Each rw As DataRow In DtCamposImp.Rows
                     Dim nbDB As String = NNString(rw(CAMPNOMBDB))
-                    If NNString(rw(CAMPCAMPO)).Contains(FRMSQL) Then
+                    If NNInt32(rw(CAMPDETIMP)) = detalleActual.NUMERO_ AndAlso NNString(rw(CAMPCAMPO)).Contains(FRMSQL) Then
                         dtEstructuraHasta = tablaAImportar.ObtenerEstructura
                         dtEstructuraHasta.Columns(nbDB).DataType = GetType(String)
                         drAImportar = dtEstructuraHasta.NewRow
@@ -1812,6 +1815,7 @@ Public Class BEImportaciones
         Dim dt As DataTable = ObtenerDtReemplazoDeCampo(indexDetalle, indexCampo)
         Dim kvFormato As KeyValuePair(Of String, String())
         Dim lsFmtosFinal As List(Of KeyValuePair(Of String, String()))
+        Dim lista As New List(Of KeyValuePair(Of String, String()))
         Try
             kvFormato = Nothing
             lsFmtosFinal = New List(Of KeyValuePair(Of String, String()))
@@ -1819,7 +1823,7 @@ Public Class BEImportaciones
             'Busco el sepval
             If campoImp.FORMAT_ <> E_vacio Then
                 'Obtengo la lista con la información del formato
-                Dim lista As List(Of KeyValuePair(Of String, String())) = ObtenerFormatoCampoLista(campoImp.FORMAT_)
+                lista = ObtenerFormatoCampoLista(campoImp.FORMAT_)
                 'Busco el SEPVAL para guardarlo
                 kvFormato = lista.Find(Function(x) x.Key = SEPVALOR)
 
@@ -1832,10 +1836,11 @@ Public Class BEImportaciones
                     Dim arrValores(1) As String
                     arrValores(0) = NNString(r("HASTA"))
                     arrValores(1) = NNString(r("DESDE"))
+                    Dim oper As String = If(lista.Exists(Function(x) x.Key = HASTA AndAlso x.Value(0) = arrValores(0) AndAlso x.Value(1) = arrValores(1)), HASTA, DESDE)
                     'Si los valores son comas los reemplazo por *
                     arrValores(0) = If(arrValores(0) = CharComa, ASTERISCO, arrValores(0))
                     arrValores(1) = If(arrValores(1) = CharComa, ASTERISCO, arrValores(1))
-                    lsFmtosFinal.Add(New KeyValuePair(Of String, String())(DESDE, arrValores))
+                    lsFmtosFinal.Add(New KeyValuePair(Of String, String())(oper, arrValores))
                 Next
             End If
 
@@ -2196,6 +2201,7 @@ Public Class BEImportaciones
 
                         'Salto las filas hasta la cabecera inclusive
                         If NNBoolean(archivo.CONCAB_) Then
+                            If filaCab = 0 Then filaCab = 1
                             If filaCab <> 0 Then
                                 For index As Integer = 0 To filaCab - 1
                                     tfp.ReadFields()
@@ -2430,6 +2436,7 @@ Public Class BEImportaciones
     End Function
 
     Private Sub AbrirDocumentoExcel(pathArchivo As String)
+        If doc IsNot Nothing Then doc.Dispose()
         doc = SpreadsheetDocument.Open(pathArchivo, False)
     End Sub
 

@@ -188,7 +188,9 @@ Public Class Balanza
             Dim fin = buf.IndexOf(&HD, idx + 1)
             If fin > idx Then
                 Dim contenido = Encoding.ASCII.GetString(buf.ToArray(), idx + 1, fin - idx - 1)
-                Return ParsearCondec(contenido)
+                Dim rc = ParsearCondec(contenido)
+                If rc Is Nothing Then buf.RemoveRange(0, fin + 1)
+                Return rc
             End If
             Return Nothing
         End If
@@ -297,7 +299,7 @@ Public Class Balanza
 
                             Dim valor As Decimal
                             If Decimal.TryParse(contenido, NumberStyles.Any, CultureInfo.InvariantCulture, valor) Then
-                                r.Peso = valor / CDec(Divide) : r.Estado = "Estable" : Exit For
+                                r.Peso = valor / CDec(If(Divide = 0, 1, Divide)) : r.Estado = "Estable" : Exit For
                             Else
                                 r.Estado = "Unstable"
                             End If
@@ -319,7 +321,7 @@ Public Class Balanza
                             Dim valor As Decimal
 
                             If Decimal.TryParse(contenido, NumberStyles.Any, CultureInfo.InvariantCulture, valor) Then
-                                r.Peso = valor / CDec(Divide) : r.Estado = "Estable" : Exit For
+                                r.Peso = valor / CDec(If(Divide = 0, 1, Divide)) : r.Estado = "Estable" : Exit For
                             Else
                                 r.Estado = "Unstable"
                             End If
@@ -375,11 +377,10 @@ Public Class Balanza
             Dim b = LeerByte(sp, 50)
             If b = -1 Then Continue While
             buf.Add(CByte(b))
-            ' The first byte after ETX is the check byte and ends the frame. Further 0x03 bytes
-            ' are appended and reading goes on.
+            ' The first byte after ETX is the check byte and ends the frame, whatever its value.
             If Not sawEtx AndAlso b = 3 Then
                 sawEtx = True
-            ElseIf sawEtx AndAlso buf.Count >= 1 AndAlso buf(buf.Count - 1) <> 3 Then
+            ElseIf sawEtx Then
                 Return True
             End If
         End While

@@ -104,6 +104,9 @@ Public Class Botonera
 
     Public Overloads Sub ReCrearControles()
         Me.SuspendLayout()
+        For idx As Integer = Me.Controls.Count - 1 To 0 Step -1
+            Me.Controls(idx).Dispose()
+        Next
         Me.Controls.Clear()
         Dim b As KryptonButton
         Dim Desde As Integer

@@ -27,6 +27,7 @@ Public Class BuscadorTextBox
 
     Public frm As FrmBuscar
     Public tamañoFuente As Decimal
+    Private fuenteItalica As Font
 
 
     Private WithEvents btnLimpiar As New Krypton.Toolkit.ButtonSpecAny
@@ -117,11 +118,12 @@ Public Class BuscadorTextBox
         If AbreForm IsNot Nothing AndAlso BH.UseCaseABM <> "" Then
             ' Only when no Params were supplied, the current text is passed, prefixed with
             ' MiSchema.IDReadOnly.
-            If Params = "" AndAlso txt.Text <> "" Then Params = MiSchema.IDReadOnly + txt.Text 'antes de abrir hay que chequear el id de actual buscador que podria contener el valor y llegar por parametro en caso del ABM, ej: Poliza, pasando unicamente parametros al formulario del buscador en el caso de la poliza
+            Dim parametros As String = Params
+            If parametros = "" AndAlso txt.Text <> "" AndAlso txt.Text <> My.Resources.General.Buscar Then parametros = MiSchema.IDReadOnly + txt.Text 'antes de abrir hay que chequear el id de actual buscador que podria contener el valor y llegar por parametro en caso del ABM, ej: Poliza, pasando unicamente parametros al formulario del buscador en el caso de la poliza
             Dim ret As String = ""
             ' ret is filled by the delegate through ByRef. VolvioDelABM is raised with whatever it
             ' holds, even an empty string.
-            AbreForm.Invoke(BH.UseCaseABM, Params, True, ret)
+            AbreForm.Invoke(BH.UseCaseABM, parametros, True, ret)
             RaiseEvent VolvioDelABM(Me, ret)
         End If
     End Sub
@@ -154,6 +156,7 @@ Public Class BuscadorTextBox
                 txt.Text = BH.Seleccionado
                 RaiseEvent PresionoEnter(Me, New EventArgs)
             Else
+                If frm IsNot Nothing Then frm.Dispose()
                 frm = New FrmBuscar
                 frm.DG.PH = PH
                 frm.DG.Items.ImportFromColumns(BH.Campos)
@@ -212,7 +215,10 @@ Public Class BuscadorTextBox
     Private Sub CambiaFont()
         If txt.Text = My.Resources.General.Buscar Then
             txt.StateCommon.Content.Color1 = Color.Gray
-            txt.StateCommon.Content.Font = New Font(Font, FontStyle.Italic)
+            Dim anterior As Font = fuenteItalica
+            fuenteItalica = New Font(Font, FontStyle.Italic)
+            txt.StateCommon.Content.Font = fuenteItalica
+            If anterior IsNot Nothing Then anterior.Dispose()
         Else
             txt.StateCommon.Content.Color1 = Color.Black
             txt.StateCommon.Content.Font = Font
@@ -226,7 +232,7 @@ Public Class BuscadorTextBox
             Try
                 ' Reading this property can rewrite the text and raise PresionoEnter, so it is not
                 ' free of side effects.
-                If txt.Text = "" Then Return False
+                If txt.Text = "" OrElse txt.Text = My.Resources.General.Buscar Then Return False
 
                 If BH.ValidaTexto(txt.Text) Then
                     If txt.Text <> BH.Seleccionado Then

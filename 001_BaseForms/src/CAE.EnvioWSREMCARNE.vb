@@ -87,7 +87,10 @@ Partial Public Class CAE
 
             'Consulto ultimo numero         
             CantAjustar = 0
-            WSLSP_ConsultaUltimo(PtoVta, codCompro, CantAjustar)
+            Dim RetUlt As String = WSLSP_ConsultaUltimo(PtoVta, codCompro, CantAjustar)
+            If RetUlt Is Nothing OrElse Not RetUlt.Contains("<ULT>") Then
+                Throw New Exception("Problemas Con AFIP al consultar el ultimo comprobante " & RetUlt)
+            End If
 
             With ModelSolicitud.emisor
                 ' Next number is last plus one; e.g. a last number of 41 issues 42.
@@ -98,7 +101,7 @@ Partial Public Class CAE
             ModelSolicitud.fechaComprobante = FuncionesComunes.Now()
 
             'todos los elementos a ajustar
-            ReDim Preserve DetalleAjuste(RespLSPAvicola.itemDetalleLiquidacion.Length)
+            ReDim Preserve DetalleAjuste(RespLSPAvicola.itemDetalleLiquidacion.Length - 1)
 
             CantAjustar = 0
             For Each Item In RespLSPAvicola.itemDetalleLiquidacion
@@ -254,7 +257,7 @@ Partial Public Class CAE
             requestRemito.viaje = viaje
             'Preparo los productos contados
             DT = (New Sistema(EN)).GetProductosRemitados(CNoC.Cab.NUMINT_)
-            ReDim items(DT.Rows.Count)
+            ReDim items(DT.Rows.Count - 1)
             Dim Row As DataRow
             ' orden is 1-based while the array index is cont - 1; cont also gives the 1-based row
             ' position named in the error at 243.

@@ -301,7 +301,7 @@ Partial Public Class CAE
             For Each Fila As DataRow In Resulta.Rows
                 Tipo = NNInt32(Fila("Comnumero"))
                 PtoVta = NNInt32(Fila("CMPPtoVta"))
-                Dim Res As FERecuperaLastCbteResponse = FEServ.FECompUltimoAutorizado(FEAuth, Tipo, PtoVta)
+                Dim Res As FERecuperaLastCbteResponse = FEServ.FECompUltimoAutorizado(FEAuth, PtoVta, Tipo)
 
                 ITCAE &= NNString(Fila("CIE")) & " - Comprobante: " & Res.CbteNro.ToString & ""
                 If Res.Errors IsNot Nothing Then

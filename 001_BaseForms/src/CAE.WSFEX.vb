@@ -307,11 +307,13 @@ Partial Public Class CAE
                 wsfeRst.Cbte_Tipo = Tc
                 wsfeRst.Pto_venta = pv
 
-                ' The result is read before FEXErr is checked. An exception on any row replaces
-                ' all text gathered so far with only the exception message.
+                ' The result is read, when present, before FEXErr is checked. An exception on any
+                ' row replaces all text gathered so far with only the exception message.
                 wsfeRsp = wsfe.FEXGetLast_CMP(wsfeRst)
 
-                rtaS = rtaS & NNString(rwp(fld.DESCRI_)) & " n°: " & wsfeRsp.FEXResult_LastCMP.Cbte_nro.ToString & " el día: " & wsfeRsp.FEXResult_LastCMP.Cbte_fecha & rtn.LOG
+                If wsfeRsp.FEXResult_LastCMP IsNot Nothing Then
+                    rtaS = rtaS & NNString(rwp(fld.DESCRI_)) & " n°: " & wsfeRsp.FEXResult_LastCMP.Cbte_nro.ToString & " el día: " & wsfeRsp.FEXResult_LastCMP.Cbte_fecha & rtn.LOG
+                End If
                 If wsfeRsp.FEXErr IsNot Nothing Then
                     rtaS = rtaS & wsfeRsp.FEXErr.ErrCode.ToString & " - " & wsfeRsp.FEXErr.ErrMsg & rtn.LOG
                 End If
@@ -324,7 +326,9 @@ Partial Public Class CAE
                 If Modo = ModosCAE.WSFE Then
                     wsfeRst.Pto_venta = 1
                     wsfeRsp = wsfe.FEXGetLast_CMP(wsfeRst)
-                    rtaS = rtaS & NNString(rwp(fld.DESCRIP)) & ": " & NNString(rwp(fld.DESCRI_)) & msg.OK_UC_CMP_ENV_2 & wsfeRsp.FEXResult_LastCMP.Cbte_nro.ToString & rtn.LOG
+                    If wsfeRsp.FEXResult_LastCMP IsNot Nothing Then
+                        rtaS = rtaS & NNString(rwp(fld.DESCRIP)) & ": " & NNString(rwp(fld.DESCRI_)) & msg.OK_UC_CMP_ENV_2 & wsfeRsp.FEXResult_LastCMP.Cbte_nro.ToString & rtn.LOG
+                    End If
                     If wsfeRsp.FEXErr IsNot Nothing Then
                         rtaS = rtaS & wsfeRsp.FEXErr.ErrCode.ToString & " - " & wsfeRsp.FEXErr.ErrMsg & rtn.LOG
                     End If
@@ -374,9 +378,11 @@ Partial Public Class CAE
 
             wsfeRsp = wsfe.FEXGetPARAM_Cbte_Tipo(wsfeRst)
 
-            For Each o As WSFEXv1.ClsFEXResponse_Cbte_Tipo In wsfeRsp.FEXResultGet
-                rtaS = rtaS & o.Cbte_Id.ToString & msg.OK_TIPO_CPBTE & o.Cbte_Ds & msg.OK_TIPO_CPBTE_VIG & o.Cbte_vig_hasta & rtn.LOG
-            Next
+            If wsfeRsp.FEXResultGet IsNot Nothing Then
+                For Each o As WSFEXv1.ClsFEXResponse_Cbte_Tipo In wsfeRsp.FEXResultGet
+                    rtaS = rtaS & o.Cbte_Id.ToString & msg.OK_TIPO_CPBTE & o.Cbte_Ds & msg.OK_TIPO_CPBTE_VIG & o.Cbte_vig_hasta & rtn.LOG
+                Next
+            End If
 
             If wsfeRsp.FEXErr IsNot Nothing Then
                 rtaS = rtaS & wsfeRsp.FEXErr.ErrCode.ToString & " - " & wsfeRsp.FEXErr.ErrMsg & rtn.LOG
@@ -419,10 +425,12 @@ Partial Public Class CAE
 
             wsfeRsp = wsfe.FEXGetPARAM_DST_pais(wsfeRst)
 
-            For Each o As WSFEXv1.ClsFEXResponse_DST_pais In wsfeRsp.FEXResultGet
-                ' Null entries in the country list are skipped.
-                If o IsNot Nothing Then rtaS = rtaS & o.DST_Codigo & msg.OK_TIPO_CPBTE & o.DST_Ds & rtn.LOG
-            Next
+            If wsfeRsp.FEXResultGet IsNot Nothing Then
+                For Each o As WSFEXv1.ClsFEXResponse_DST_pais In wsfeRsp.FEXResultGet
+                    ' Null entries in the country list are skipped.
+                    If o IsNot Nothing Then rtaS = rtaS & o.DST_Codigo & msg.OK_TIPO_CPBTE & o.DST_Ds & rtn.LOG
+                Next
+            End If
 
             If wsfeRsp.FEXErr IsNot Nothing Then
                 rtaS = rtaS & wsfeRsp.FEXErr.ErrCode.ToString & " - " & wsfeRsp.FEXErr.ErrMsg & rtn.LOG
@@ -465,9 +473,11 @@ Partial Public Class CAE
 
             wsfeRsp = wsfe.FEXGetPARAM_Incoterms(wsfeRst)
 
-            For Each o As WSFEXv1.ClsFEXResponse_Inc In wsfeRsp.FEXResultGet
-                If o IsNot Nothing Then rtaS = rtaS & o.Inc_Id & msg.OK_TIPO_CPBTE & o.Inc_Ds & msg.OK_TIPO_CPBTE_VIG_2 & o.Inc_vig_hasta & rtn.LOG
-            Next
+            If wsfeRsp.FEXResultGet IsNot Nothing Then
+                For Each o As WSFEXv1.ClsFEXResponse_Inc In wsfeRsp.FEXResultGet
+                    If o IsNot Nothing Then rtaS = rtaS & o.Inc_Id & msg.OK_TIPO_CPBTE & o.Inc_Ds & msg.OK_TIPO_CPBTE_VIG_2 & o.Inc_vig_hasta & rtn.LOG
+                Next
+            End If
 
             If wsfeRsp.FEXErr IsNot Nothing Then
                 rtaS = rtaS & wsfeRsp.FEXErr.ErrCode.ToString & " - " & wsfeRsp.FEXErr.ErrMsg & rtn.LOG

@@ -267,11 +267,12 @@ Partial Public Class CAE
                 Return Me.CCon.Cab.Modificar()
             Else
 
-                If ResponseLiq.errores(0).descripcion IsNot Nothing Then
+                CCon.Cab.NROCAE_ = Cons.Vacio
+                If ResponseLiq.errores IsNot Nothing AndAlso ResponseLiq.errores.Length > 0 AndAlso ResponseLiq.errores(0).descripcion IsNot Nothing Then
                     For Each da As WSLSP.CodigoDescripcion In ResponseLiq.errores
                         ' Error texts are appended to NROCAE_ so the exception message carries
-                        ' them. This method does not clear NROCAE_ first, so they follow any
-                        ' earlier content.
+                        ' them. NROCAE_ is cleared just above, so only the current texts are
+                        ' collected.
                         CCon.Cab.NROCAE_ = CCon.Cab.NROCAE_ & Cons.IntEnt & da.codigo & Cons.IntPar & da.descripcion & Cons.VbCrLf
                         RaiseEvent HayError(da.codigo, da.codigo & Cons.Guion & da.descripcion)
                     Next
@@ -549,7 +550,7 @@ Partial Public Class CAE
 
             Else
 
-                If ResponseLiq.errores(0).descripcion IsNot Nothing Then
+                If ResponseLiq.errores IsNot Nothing AndAlso ResponseLiq.errores.Length > 0 AndAlso ResponseLiq.errores(0).descripcion IsNot Nothing Then
                     For Each da As WSLSP.CodigoDescripcion In ResponseLiq.errores
                         CCon.Cab.NROCAE_ = CCon.Cab.NROCAE_ & Cons.IntEnt & da.codigo & Cons.IntPar & da.descripcion & Cons.VbCrLf
                         RaiseEvent HayError(da.codigo, da.codigo & Cons.Guion & da.descripcion)

@@ -275,7 +275,7 @@ Partial Public Class CAE
                 ' On rejection, each error code and description is appended to NROCAE_ and raised
                 ' through HayError. The same text goes into the log and the exception. Modificar
                 ' is not called on this path, so this method does not save it.
-                If rta.errores(0).descripcion IsNot Nothing Then
+                If rta.errores IsNot Nothing AndAlso rta.errores.Length > 0 AndAlso rta.errores(0).descripcion IsNot Nothing Then
                     For Each err As WSLSP.CodigoDescripcion In rta.errores
                         CCon.Cab.NROCAE_ &= K.L067 & err.codigo & K.L068 & err.descripcion & K.wAMP
                         RaiseEvent HayError(err.codigo, err.codigo + K.sC9 + err.descripcion)

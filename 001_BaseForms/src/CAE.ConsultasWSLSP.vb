@@ -238,13 +238,16 @@ Partial Public Class CAE
             Dim Ult As Integer
             Dim LUlt As Long
             Ult = 0
-            WSLSP_ConsultaUltimo(PtoVta, CodComp, LUlt)
+            Dim RetUlt As String = WSLSP_ConsultaUltimo(PtoVta, CodComp, LUlt)
+            If RetUlt Is Nothing OrElse Not RetUlt.Contains("<ULT>") Then
+                Throw New Exception("Problemas Con AFIP al consultar el ultimo comprobante " & RetUlt)
+            End If
             Ult = LUlt
             ent.emisor.nroComprobante = Ult + 1
             ent.emisor.puntoVenta = PtoVta
 
             ent.fechaComprobante = Now
-            ReDim Preserve Items(RespLSP.itemDetalleLiquidacion.Length)
+            ReDim Preserve Items(RespLSP.itemDetalleLiquidacion.Length - 1)
             Dim i As Integer = 0
 
             For Each it As BaseForms.WSLSP.ItemDetalleLiquidacionRespuesta In RespLSP.itemDetalleLiquidacion

@@ -126,7 +126,7 @@ Public Class CRUD
         End Get
         Set(Value As FilterTextBox)
             FilterTextbox_ = Value
-            If GrillaABM IsNot Nothing Then FilterTextbox_.Grilla = GrillaABM
+            If GrillaABM IsNot Nothing AndAlso Value IsNot Nothing Then FilterTextbox_.Grilla = GrillaABM
         End Set
     End Property
 
@@ -146,7 +146,7 @@ Public Class CRUD
         End Get
         Set(Value As DataPanel)
             DataPanel_ = Value
-            If GrillaABM IsNot Nothing Then DPABM.GrillaEnlazada = GrillaABM
+            If GrillaABM IsNot Nothing AndAlso Value IsNot Nothing Then DPABM.GrillaEnlazada = GrillaABM
         End Set
     End Property
     Private ReadOnly Paneles_ As New List(Of DataPanel)

@@ -645,8 +645,11 @@ Public Class DataItem
 
     Public ReadOnly Property ValTimeSpan() As TimeSpan
         Get
-            ' Takes the time of day from the date conversion of Valor, to whole seconds.
-            Dim d As Date = NNDateTime(Me.Valor)
+            ' A TimeSpan Valor is returned as it is. Otherwise takes the time of day from the date
+            ' conversion of Valor, to whole seconds.
+            Dim v As Object = Me.Valor
+            If TypeOf v Is TimeSpan Then Return DirectCast(v, TimeSpan)
+            Dim d As Date = NNDateTime(v)
 
             Return New TimeSpan(d.Hour, d.Minute, d.Second)
         End Get

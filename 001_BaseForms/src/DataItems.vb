@@ -45,14 +45,15 @@ Namespace BaseForms
 				Me.Add(nuevo)
 			Else
 				' The reference match is exact and case-sensitive, unlike the trimmed, upper-cased
-				' match in EsEste. If no item carries that name, the list is left unchanged and
-				' the caller still receives the new item.
+				' match in EsEste. The new item goes after the first item with that name. If no
+				' item carries that name, the new item is appended at the end.
 				For i = 0 To Count - 1
 					If MyBase.Item(i).Nombre = nControlReferencia Then
 						Me.Insert(i + 1, nuevo)
-
+						Return nuevo
 					End If
 				Next
+				Me.Add(nuevo)
 			End If
 
 
@@ -155,8 +156,8 @@ Namespace BaseForms
 			Return r
 		End Function
 		''' <summary>
-		''' Unlike GetRow, this keeps eEspacioBlanco items as columns and writes each Value without
-		''' mapping Nothing to DBNull. The returned table always holds exactly one row.
+		''' Unlike GetRow, this keeps eEspacioBlanco items as columns. A Nothing value is written
+		''' as DBNull. The returned table always holds exactly one row.
 		''' </summary>
 		Public Function GetTable(Optional ByVal name As String = "") As DataTable
 			Dim t As New DataTable(name)
@@ -166,7 +167,7 @@ Namespace BaseForms
 			Dim r As DataRow
 			r = t.NewRow
 			For Each i As DataItem In Me
-				r.Item(i.Nombre) = i.Value
+				r.Item(i.Nombre) = If(i.Value Is Nothing, DBNull.Value, i.Value)
 			Next
 
 			t.Rows.Add(r)
@@ -264,11 +265,10 @@ Namespace BaseForms
 							  {DataItem.kEtiquetaTabla, Comunes.FuncionesComunes.NNString(k).Substring(4)},
 							  {DataItem.kEtiquetaCampo, c.ExtendedProperties(Comunes.FuncionesComunes.NNString(k)).ToString}
 						  }
-					' Scanning stops at the first table key. ExtendedProperties is a Hashtable
-					' with no fixed key order, so width and format keys reached after that point
-					' are never read. Whether a column gets its Ancho and Formato can therefore
-					' change from one column to the next.
-					Exit For
+					' Scanning goes on after a table key. ExtendedProperties is a Hashtable
+					' with no fixed key order, so width and format keys are read wherever
+					' they fall in that order.
+					Continue For
 				End If
 				If Comunes.FuncionesComunes.NNString(k) = DataItem.kEtiquetaLargoVisible Then
 					d.Ancho = Comunes.FuncionesComunes.NNInt32(c.ExtendedProperties(DataItem.kEtiquetaLargoVisible))

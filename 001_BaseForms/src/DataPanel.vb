@@ -1314,12 +1314,18 @@ Public Class DataPanel
 
 
     Public Async Function ReCrearControlesAsync() As Task
-        Task.Factory.StartNew(AddressOf MuestraWaiting)
+        f = Nothing
+        Dim espera As Task = Task.Factory.StartNew(AddressOf MuestraWaiting)
 
         Await Task.Factory.StartNew(Sub()
-                                        BeginInvoke(New MethodInvoker(AddressOf ReCrearControles))
+                                        Invoke(New MethodInvoker(AddressOf ReCrearControles))
                                     End Sub)
-        f.Dispose()
+        Do Until espera.IsCompleted OrElse (f IsNot Nothing AndAlso f.IsHandleCreated)
+            Await Task.Delay(10)
+        Loop
+        If Not espera.IsCompleted AndAlso Not f.IsDisposed Then
+            f.Invoke(New MethodInvoker(AddressOf f.Close))
+        End If
         Me.ParentForm.Activate()
     End Function
 

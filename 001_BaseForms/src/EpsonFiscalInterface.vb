@@ -852,7 +852,7 @@ Public Class EpsonFiscalInterface
     Public Function EstaLista() As Boolean
         Dim conexion As String = Estado(ESTADO_CONEXION)
 
-        If conexion <> "Desconectado" And Not (conexion.StartsWith("Obtener")) Then
+        If conexion <> "Desconectado" And Not (conexion.StartsWith("Obteniendo")) Then
             If Estado(IMPRESORA_EN_LINEA) = "En Línea" Then
                 If Estado(IMPRESORA_CON_ERROR) = "Sin Errores" Then
                     Return True
@@ -1276,7 +1276,7 @@ OtrasPercepciones:
         End If
 
         If CCon.Cab.PORDES_ < 0 And CCon.Cab.STRDES_ <> "" Then
-            retorno = CargarAjuste(ID_MODIFICADOR_AJUSTE, "D'", Fmt3(CCon.Cab.DESCUE_), 0, CCon.Cab.STRDES_)
+            retorno = CargarAjuste(ID_MODIFICADOR_AJUSTE, CCon.Cab.STRDES_, Fmt3(CCon.Cab.DESCUE_), 0, "D'")
         End If
         ProcesarRetorno(retorno, "CargarAjuste Descuento o Desc Financ.")
 

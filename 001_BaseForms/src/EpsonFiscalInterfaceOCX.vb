@@ -517,13 +517,13 @@ Public Class EpsonFiscalInterfaceOCX
         'La coincidencia debe ser exacta. Para ganacias debe ser "Percepción a las Ganancias". Para IB deber ser "Percepción a los Ingresos Brutos" y para Percepcion de Iva "Percepción a los Responsables al IVA". La idea es que el mensaje que va en el Field 1 tiene que coincidir con el de la AFIP.
 
         If CCon.Cab.RETDGR_ > 0 Then
-            EF.SendInvoicePerception(GAN, CONT0, Fmt4(CCon.Cab.RETDGR_), Nothing)
+            EF.SendInvoicePerception(IIBB, CONT0, Fmt4(CCon.Cab.RETDGR_), Nothing)
         End If
         If CCon.Cab.RETIVA_ > 0 Then
             EF.SendInvoicePerception(IVA, CONT0, Fmt4(CCon.Cab.RETIVA_), Nothing)
         End If
         If CCon.Cab.RETGAN_ > 0 Then
-            EF.SendInvoicePerception(IIBB, CONT0, Fmt4(CCon.Cab.RETGAN_), Nothing)
+            EF.SendInvoicePerception(GAN, CONT0, Fmt4(CCon.Cab.RETGAN_), Nothing)
         End If
 
         Return True
@@ -636,7 +636,7 @@ Public Class EpsonFiscalInterfaceOCX
             ' The port is opened directly, not through EF. It is closed, set to a fixed 9600 baud
             ' with 8 data bits, no parity and one stop bit (Velocidad is ignored), then opened
             ' again so the settings apply. If opening fails, the catch swallows the error, no
-            ' cancel command is written, and True is still returned.
+            ' cancel command is written, and False is returned.
             Using sp As SerialPort = My.Computer.Ports.OpenSerialPort(COM & Puerto.ToString)
                 If sp.IsOpen Then sp.Close()
                 sp.PortName = COM & Puerto.ToString
@@ -663,7 +663,8 @@ Public Class EpsonFiscalInterfaceOCX
             End Using
         Catch e As Exception
             ' e.g. the port is closed already, etc. etc.
-            ' just ignore this exception and carry on
+            ' the cancel command was not sent, so report it to the caller
+            Return False
         End Try
         Return True
     End Function
@@ -686,14 +687,15 @@ Public Class EpsonFiscalInterfaceOCX
                 fisTot = 0
                 redTot = 0
                 Dim dtItems As DataTable = CCon.ObtenerDetalleDeImpresion(CCon.Cab.ASIENT_)
-                For Each oRow As DataRow In dtItems.Rows
 
-                    ' This block runs once per row, so TEXTO1_ and OBSERV_ are printed before
-                    ' every item, not just once per document.
-                    If CCon.EN.PH.Setear(OPC_PRINT_TEXTO1) Then
-                        If CCon.EN.PH.TEXTO1_ <> CONT0 Then ImprimeTextoExtra(CCon.EN.PH.TEXTO1_)
-                        If CCon.EN.PH.BOOLE1_ AndAlso CCon.Cab.OBSERV_ <> CONT0 Then ImprimeTextoExtra(CCon.Cab.OBSERV_)
-                    End If
+                ' This block runs once per document, so TEXTO1_ and OBSERV_ are printed only
+                ' before the first item.
+                If CCon.EN.PH.Setear(OPC_PRINT_TEXTO1) Then
+                    If CCon.EN.PH.TEXTO1_ <> CONT0 Then ImprimeTextoExtra(CCon.EN.PH.TEXTO1_)
+                    If CCon.EN.PH.BOOLE1_ AndAlso CCon.Cab.OBSERV_ <> CONT0 Then ImprimeTextoExtra(CCon.Cab.OBSERV_)
+                End If
+
+                For Each oRow As DataRow In dtItems.Rows
 
                     If Not ImprimeItem(oRow) Then
                         ' Each failure stores the current printer number in CancelarCabeceraFiscal

@@ -207,6 +207,8 @@ Namespace BaseForms
             Dim exporTo As New FastReport.Export.Pdf.PDFExport
             Dim stream As New MemoryStream()
             exporTo.Export(Rep, stream)
+            exporTo.Dispose()
+            Rep.Dispose()
             Return stream
         End Function
 
@@ -236,6 +238,8 @@ Namespace BaseForms
             Dim exporTo As New FastReport.Export.Pdf.PDFExport
 
             exporTo.Export(Rep, sPath)
+            exporTo.Dispose()
+            Rep.Dispose()
         End Sub
 
 #Region "Reporte Clásico"
@@ -254,10 +258,10 @@ Namespace BaseForms
             With page
                 .CreateUniqueName()
                 .Landscape = Apaisada
-                .TopMargin = Units.Centimeters * 0.3F
-                .BottomMargin = Units.Centimeters * 0.3F
-                .LeftMargin = Units.Centimeters * 0.3F
-                .RightMargin = Units.Centimeters * 0.3F
+                .TopMargin = 3
+                .BottomMargin = 3
+                .LeftMargin = 3
+                .RightMargin = 3
             End With
             rep.Pages.Add(page)
 
@@ -549,7 +553,7 @@ Namespace BaseForms
                                         .CreateUniqueName()
                                         .Font = New Font("Tahoma", CSng(Comunes.FuncionesComunes.IIf(FontSize = 0, 9, FontSize)), FontStyle.Bold)
                                         .Bounds = New RectangleF(Units.Centimeters * Convert.ToSingle(TextoInicial), 0, Units.Centimeters * Convert.ToSingle(TextoWidth), DataFooter.Height)
-                                        .Text = "[Total" & TotalDato.Name & "]"
+                                        .Text = "[" & TotalDato.Name & "]"
                                         .WordWrap = True
                                         .AutoShrink = AutoShrinkMode.FontWidth
                                         .VertAlign = VertAlign.Center
@@ -783,10 +787,10 @@ Namespace BaseForms
             With page
                 .CreateUniqueName()
                 .Landscape = Apaisada
-                .TopMargin = Units.Centimeters * 0.3F
-                .BottomMargin = Units.Centimeters * 0.3F
-                .LeftMargin = Units.Centimeters * 0.3F
-                .RightMargin = Units.Centimeters * 0.3F
+                .TopMargin = 3
+                .BottomMargin = 3
+                .LeftMargin = 3
+                .RightMargin = 3
             End With
             rep.Pages.Add(page)
 
@@ -886,10 +890,11 @@ Namespace BaseForms
 
             ' Create Condition
             Dim Condicion As String = ""
-            ' The condition is the bracketed names of all grouped items joined with no separator,
-            ' such as "[Zona][Vendedor]". With no grouped item it stays empty.
+            ' The condition is the bracketed names of all grouped items joined as text with "|",
+            ' such as [Zona] + "|" + [Vendedor]. With no grouped item it stays empty.
             For Each item As DataItem In Items
                 If item.Grupo <> "" Then
+                    If Condicion <> "" Then Condicion += " + ""|"" + "
                     Condicion += "[" + item.Nombre + "]"
                 End If
             Next
@@ -1037,6 +1042,7 @@ Namespace BaseForms
                         Else
                             .Parent = GroupHeaderBand1c
                             .Bounds = New RectangleF((Units.Centimeters * Convert.ToSingle(ValorPrimer)) + (Units.Centimeters * 0.5F), Units.Centimeters * 0.5F, Units.Centimeters * 10, Units.Centimeters * 1)
+                            ValorPrimer = ValorPrimer + 10.5D
                             .Font = New Font("Tahoma", (FontSize + 2), FontStyle.Bold)
 
                         End If
@@ -1096,7 +1102,7 @@ Namespace BaseForms
                                         .CreateUniqueName()
                                         .Font = New Font("Tahoma", CSng(Comunes.FuncionesComunes.IIf(FontSize = 0, 9, FontSize)), FontStyle.Bold)
                                         .Bounds = New RectangleF(Units.Centimeters * Convert.ToSingle(TextoInicial), 0, Units.Centimeters * Convert.ToSingle(TextoWidth), DataFooter.Height)
-                                        .Text = "[Total" & TotalDato.Name & "]"
+                                        .Text = "[" & TotalDato.Name & "]"
                                         .WordWrap = True
                                         .AutoShrink = AutoShrinkMode.FontWidth
                                         .VertAlign = VertAlign.Center
@@ -1111,9 +1117,8 @@ Namespace BaseForms
                         End If
                     End If
 
-                    ' For a grouped item TextoWidth still holds the last detail column's width, or
-                    ' 0 if there is none yet, and that amount is added here too.
-                    TextoInicial = TextoInicial + TextoWidth
+                    ' Only detail columns advance the cursor; grouped items sit in the group header.
+                    If item.Grupo = "" Then TextoInicial = TextoInicial + TextoWidth
                 End If
             Next
 
@@ -1198,10 +1203,10 @@ Namespace BaseForms
             With page
                 .CreateUniqueName()
                 .Landscape = Apaisada
-                .TopMargin = Units.Centimeters * 0.3F
-                .BottomMargin = Units.Centimeters * 0.3F
-                .LeftMargin = Units.Centimeters * 0.3F
-                .RightMargin = Units.Centimeters * 0.3F
+                .TopMargin = 3
+                .BottomMargin = 3
+                .LeftMargin = 3
+                .RightMargin = 3
             End With
             rep.Pages.Add(page)
 

@@ -274,10 +274,10 @@ public class FastReportes
         // All four margins are 3 mm, so the usable width depends only on the paper size and
         // orientation.
         mrReportPage.Landscape = System.Convert.ToBoolean(Apaisada);
-        mrReportPage.TopMargin = Units.Centimeters * 0.3f;
-        mrReportPage.BottomMargin = Units.Centimeters * 0.3f;
-        mrReportPage.LeftMargin = Units.Centimeters * 0.3f;
-        mrReportPage.RightMargin = Units.Centimeters * 0.3f;
+        mrReportPage.TopMargin = 3;
+        mrReportPage.BottomMargin = 3;
+        mrReportPage.LeftMargin = 3;
+        mrReportPage.RightMargin = 3;
         ReportTitleBand mrTitulo = null;
         PageHeaderBand mrCabecera = null;
         // mrEncabezado is whichever band was created, so the title, logo and filter line below are
@@ -843,10 +843,10 @@ public class FastReportes
         page1.CreateUniqueName();
         ctrl.Pages.Add(page1);
         page1.Landscape = Convert.ToBoolean(Apaisada);
-        page1.TopMargin = Units.Centimeters * 0.3f;
-        page1.BottomMargin = Units.Centimeters * 0.3f;
-        page1.LeftMargin = Units.Centimeters * 0.3f;
-        page1.RightMargin = Units.Centimeters * 0.3f;
+        page1.TopMargin = 3;
+        page1.BottomMargin = 3;
+        page1.LeftMargin = 3;
+        page1.RightMargin = 3;
         ReportTitleBand mrTitulo = null;
         PageHeaderBand mrCabecera = null;
         FastReport.BandBase mrEncabezado;
@@ -936,14 +936,14 @@ public class FastReportes
         gr1.CreateUniqueName();
         gr1.CanGrow = true;
         string oWGrupos = "";
-        // The group condition joins every grouped column, for example "[dt.Zona][dt.Cliente]". A
-        // row starts a new group when that joined text changes. With no grouped items the
-        // condition is empty.
+        // The group condition joins every grouped column as text, for example
+        // [dt.Zona] + "|" + [dt.Cliente]. A row starts a new group when that joined text
+        // changes. With no grouped items the condition is empty.
         foreach (DataItem mrDr in Items)
         {
             if (string.IsNullOrEmpty(mrDr.Grupo) == false)
             {
-                oWGrupos = oWGrupos + "[dt." + mrDr.Nombre + "]";
+                oWGrupos = oWGrupos + (oWGrupos == "" ? "" : " + \"|\" + ") + "[dt." + mrDr.Nombre + "]";
             }
         }
         gr1.Condition = oWGrupos;

@@ -606,6 +606,7 @@ Public Class FilterPanel
                         itm.Val = Nothing
                     End If
                     Tildar(itm, False)
+                    If itm.TipoControl = TiposDeControl.eCheckBox Then itm.Val = CheckState.Indeterminate
                 End If
             Next
         Catch ex As Exception
@@ -629,7 +630,7 @@ Public Class FilterPanel
     ''' Disabling also unticks the check box, which through Marcar drops the item from Filtros.
     ''' </summary>
     Public Sub Habilitar(ByVal d As DataItem, Optional habilita As Boolean = True)
-        If d IsNot Nothing Then
+        If d IsNot Nothing AndAlso d.Control IsNot Nothing Then
 
             If d.Control IsNot Nothing Then d.Control.Enabled = habilita
             Dim c As Krypton.Toolkit.KryptonCheckBox = TryCast(d.Control.Parent.Controls.Find("Chk_" & d.Nombre, True).FirstOrDefault, Krypton.Toolkit.KryptonCheckBox)
@@ -1192,9 +1193,9 @@ Public Class FilterPanel
                 If Me.AutoSize = True Then
                     'Esto se tiene que hacer una vez armadas las grillas
                     Me.Height = 0
-                    ' The height is RowCount times 25, e.g. 4 rows give 100 pixels. It is set
-                    ' again for every tab, so the last tab built decides it.
-                    For i As Integer = 0 To tlp.RowCount - 1
+                    ' The height is 25 per row, up to the row styles added, e.g. 4 rows give 100
+                    ' pixels. It is set again for every tab, so the last tab built decides it.
+                    For i As Integer = 0 To Math.Min(tlp.RowCount, tlp.RowStyles.Count) - 1
                         Me.Height += tlp.RowStyles(i).Height
                     Next
                 End If
@@ -1213,8 +1214,8 @@ Public Class FilterPanel
     End Sub
 
     ''' <summary>
-    ''' Label items also lose their caption text. Other kinds hide their "Lbl_" label together with
-    ''' the control.
+    ''' Label items also lose their caption text. Other kinds hide their "Lbl_" label or "Chk_" box,
+    ''' if any, together with the control.
     ''' </summary>
     Public Sub Ocultar(item As DataItem, Optional oculto As Boolean = True)
         If item.TipoControl <> TiposDeControl.eEspacioBlanco Then
@@ -1225,7 +1226,9 @@ Public Class FilterPanel
                 item.Control.Visible = Not oculto
                 item.Etiqueta = ""
             Else
-                item.Control.Parent.Controls.Find("Lbl_" & item.Nombre, True).ElementAt(0).Visible = Not oculto
+                Dim cap As Windows.Forms.Control = item.Control.Parent.Controls.Find("Lbl_" & item.Nombre, True).FirstOrDefault
+                If cap Is Nothing Then cap = item.Control.Parent.Controls.Find("Chk_" & item.Nombre, True).FirstOrDefault
+                If cap IsNot Nothing Then cap.Visible = Not oculto
                 item.Control.Visible = Not oculto
             End If
 

@@ -135,6 +135,7 @@ Public Class FrmDialogo
                 AndAlso Me.BTOpciones.Items("Aceptar") IsNot Nothing _
                 AndAlso Not Me.BTOpciones.Items("Aceptar").Control.Equals(Me.ActiveControl) Then
                     Me.Bt_HizoClick(Me.BTOpciones.Items("Aceptar"))
+                    Return True
                 Else
                     Return MyBase.ProcessCmdKey(msg, keyData)
                 End If
@@ -152,9 +153,9 @@ Public Class FrmDialogo
 
         End Select
 
-        ' Returning False leaves the key marked as not handled, so normal key processing
+        ' Any other key goes to the base command key processing, so normal key processing
         ' continues.
-        Return False
+        Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
 End Class

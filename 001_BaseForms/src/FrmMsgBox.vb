@@ -138,7 +138,7 @@ Namespace BaseForms
                End Select
             Case "Cancelar"
                Select Case Tipo
-                  Case MsgBoxStyle.YesNo, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2
+                  Case MsgBoxStyle.YesNo, MsgBoxStyle.Question, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2
                      Me.DialogResult = DialogResult.No
                   Case Else
                      Me.DialogResult = DialogResult.Cancel

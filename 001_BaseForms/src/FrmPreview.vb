@@ -114,10 +114,10 @@ Public Class FrmPreview
             Case "Diseñar"
                 Try
                     ' Rep_ stays Nothing until Mostrar or ExportarExcel assigns it. Any exception
-                    ' from the designer is caught and ignored.
+                    ' from the designer is caught and shown to the user.
                     Rep_.Design()
                 Catch ex As Exception
-
+                    FrmBase.MsgBox(ex.Message, MsgBoxStyle.Critical, "Diseñar", "Error", "", 0, False)
                 End Try
             Case "Salir"
                 Me.Close()
@@ -219,7 +219,7 @@ Public Class FrmPreview
                     Dialog.DP.SetError(d, err)
                 End If
 
-            Case "CC", "Asunto"
+            Case "CC"
                 Dialog.DP.SetError(d, "")
 
                 Dim err As String = ""
@@ -239,6 +239,7 @@ Public Class FrmPreview
                 Cursor.Current = Cursors.WaitCursor
 
                 If Archivo = "" Then Archivo = "Documento"
+                Dim NombreAnexo As String = Archivo
 
                 ' Prepared again so the attachment reflects the report's current data.
                 Rep_.Prepare()
@@ -248,8 +249,8 @@ Public Class FrmPreview
                 If Dialog.DP.items("Original").ValBoolean Then
                     Dim _Pdf As FastReport.Export.Pdf.PDFExport
                     _Pdf = New FastReport.Export.Pdf.PDFExport
-                    Archivo += ".pdf"
-                    _Pdf.Export(Rep_, Comunes.FuncionesComunes.LOCAL_PATH & Archivo)
+                    NombreAnexo += ".pdf"
+                    _Pdf.Export(Rep_, Comunes.FuncionesComunes.LOCAL_PATH & NombreAnexo)
                 Else
                     With New FastReport.Export.OoXML.Excel2007Export
 
@@ -262,8 +263,8 @@ Public Class FrmPreview
                         .OpenAfterExport = False
                         .Seamless = True
 
-                        Archivo += ".xlsx"
-                        .Export(Rep_, Comunes.FuncionesComunes.LOCAL_PATH & Archivo)
+                        NombreAnexo += ".xlsx"
+                        .Export(Rep_, Comunes.FuncionesComunes.LOCAL_PATH & NombreAnexo)
                     End With
                 End If
 
@@ -273,15 +274,15 @@ Public Class FrmPreview
                                     Dialog.DP.items("CC").ValString,
                                     Dialog.DP.items("Asunto").ValString,
                                     Dialog.DP.items("Anexo").ValString,
-                                    Comunes.FuncionesComunes.LOCAL_PATH & Archivo,
+                                    Comunes.FuncionesComunes.LOCAL_PATH & NombreAnexo,
                                     Nothing,
-                                    Archivo
+                                    NombreAnexo
                                 )
 
                 Try
                     ' The file serves only as the attachment, so it is removed whether or not the
                     ' send succeeded; a failed delete is ignored.
-                    File.Delete(Comunes.FuncionesComunes.LOCAL_PATH & Archivo)
+                    File.Delete(Comunes.FuncionesComunes.LOCAL_PATH & NombreAnexo)
                 Catch ex As Exception
 
                 End Try
@@ -375,7 +376,7 @@ Public Class FrmPreview
                 ' later TLS connection in the application, not only this send.
                 System.Net.ServicePointManager.ServerCertificateValidationCallback = AddressOf ValidarCertificado
                 smtp.Credentials = New System.Net.NetworkCredential(DestUserName, DestPassword)
-                smtp.EnableSsl = True
+                smtp.EnableSsl = DestSSL
                 Try
                     smtp.Send(Mensaje)
                     Return mensaje_genericEnvOK
@@ -541,6 +542,7 @@ Public Class FrmPreview
                 _Email.Name = Ent.PH.DESCRI_
                 _Email.Host = Ent.PH.TEXTO2_
                 _Email.Port = Ent.PH.NUMER1_
+                _Email.UserName = Ent.PH.TEXTO1_
                 _Email.Password = Ent.PH.MEMO1_
                 _Email.EnableSSL = Ent.PH.BOOLE1_
                 _Email.MessageTemplate = ""

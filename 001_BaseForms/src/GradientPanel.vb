@@ -44,8 +44,11 @@ Public Class GradientPanel
    ''' always vertical.
    ''' </summary>
    Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
-      Dim gradientBrush As New Drawing2D.LinearGradientBrush(Me.DisplayRectangle, Me.TopColor, Me.BottomColor, Drawing2D.LinearGradientMode.Vertical)
-      e.Graphics.FillRectangle(gradientBrush, Me.DisplayRectangle)
+      If Me.DisplayRectangle.Width > 0 AndAlso Me.DisplayRectangle.Height > 0 Then
+         Using gradientBrush As New Drawing2D.LinearGradientBrush(Me.DisplayRectangle, Me.TopColor, Me.BottomColor, Drawing2D.LinearGradientMode.Vertical)
+            e.Graphics.FillRectangle(gradientBrush, Me.DisplayRectangle)
+         End Using
+      End If
       MyBase.OnPaint(e)
    End Sub
 

@@ -261,13 +261,12 @@ Partial Public Class Grilla
                             End If
                         Else
                             If DG.SelectedCells.Count > 0 Then
-                                ' fr holds the row index of the previous cell. It starts at -1
-                                ' because no grid row has that index.
-                                Dim fr As Integer = -1
+                                ' fr holds the row indexes already imported, so each row is
+                                ' imported once however many of its cells are selected.
+                                Dim fr As New HashSet(Of Integer)
                                 For Each f As DataGridViewCell In DG.SelectedCells
-                                    If f.RowIndex <> fr Then
-                                        fr = f.RowIndex
-                                        r.ImportRow(GetDataRow(DG.Rows(fr)))
+                                    If fr.Add(f.RowIndex) Then
+                                        r.ImportRow(GetDataRow(DG.Rows(f.RowIndex)))
                                     End If
                                 Next
 
@@ -490,30 +489,34 @@ Partial Public Class Grilla
             ' grey but FilaSel keeps its previous row.
             BandaSeleccionada = b
 
-            For Each text As TextObject In BandaSeleccionada.ChildObjects
+            For Each obj As Object In BandaSeleccionada.ChildObjects
+                If Not TypeOf obj Is TextObject Then Continue For
+                Dim text As TextObject = CType(obj, TextObject)
                 If text.Name.StartsWith("Text") Then
                     ' The field name is the text after the last underscore. For example,
                     ' "Text_Cliente_Nombre" gives "Nombre". A name with no underscore gives the
                     ' whole name, since LastIndexOf returns -1.
                     Dim dataField As String = text.Name.Substring(text.Name.LastIndexOf("_") + 1)
-                    Dim DataItemValor As String = text.Text
                     ' Two text objects with the same field name make Add throw. The catch then
                     ' skips the row search and the refresh.
-                    camposDataband.Add(dataField, DataItemValor)
+                    camposDataband.Add(dataField, text)
                 End If
             Next
-            ' A row is taken as soon as one field equals the shown text. The other fields of that
-            ' row are not compared, and the scan stops at the first such row.
+            ' A row is taken only when every field matches its shown text, and the scan stops at
+            ' the first such row.
             For Each f As DataRow In dt.Rows
+                Dim coincide As Boolean = camposDataband.Count > 0
                 For Each item As KeyValuePair(Of String, Object) In camposDataband
-                    ' The cell value is compared with the displayed string through late binding,
-                    ' so the comparison follows Visual Basic conversion rules.
-                    If f(item.Key) = item.Value Then
-                        FilaSel = f
-                        GoTo FilaEncontrada
-
+                    ' The cell value is compared with the displayed text, raw or formatted.
+                    If Not CoincideCampo(f(item.Key), CType(item.Value, TextObject)) Then
+                        coincide = False
+                        Exit For
                     End If
                 Next
+                If coincide Then
+                    FilaSel = f
+                    GoTo FilaEncontrada
+                End If
             Next
 FilaEncontrada:
             b.Page.Refresh()
@@ -521,6 +524,12 @@ FilaEncontrada:
 
         End Try
     End Sub
+    Private Function CoincideCampo(valor As Object, texto As TextObject) As Boolean
+        If valor Is Nothing OrElse IsDBNull(valor) Then
+            Return texto.Text = String.Empty
+        End If
+        Return texto.Text = valor.ToString() OrElse texto.Text = texto.Format.FormatValue(valor)
+    End Function
     ''' <summary>
     ''' This has no Handles clause, so it runs only when attached at run time. Its steps match
     ''' RowBand_Click.

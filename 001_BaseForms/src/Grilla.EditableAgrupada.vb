@@ -100,6 +100,7 @@ Partial Public Class Grilla
                         ctb.HeaderCell.Style.BackColor = Color.LightBlue
                         ctb.SortMode = DataGridViewColumnSortMode.NotSortable
                         Me.DG.Columns.Add(ctb)
+                        RemoveHandler DG.KeyPress, AddressOf DG_PresionoTeclas
                         AddHandler DG.KeyPress, AddressOf DG_PresionoTeclas
 
                     Case TiposDeControl.eBoton
@@ -256,7 +257,7 @@ Partial Public Class Grilla
                 .RowHeadersVisible = False
                 .HideColumnOnGrouping = True
                 .SelectionMode = Me.ModoSeleccion
-                .AllowUserToResizeRows = False
+                .AllowUserToResizeRows = PermitirReajustarTamañoFilas
                 .AllowUserToOrderColumns = False
 
                 'Antes de definir las columnas se deben establecer todas las propiedades que dependan de la tabla, ya que cuando se asigna el evento

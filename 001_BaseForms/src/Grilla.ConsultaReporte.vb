@@ -292,7 +292,8 @@ Partial Public Class Grilla
                 txtRP.Text = txtRP.Text & "" & kvp.Key & IIf(kvp.Value <> lDefault, lDosPuntos, lDefault) & "" & kvp.Value & "<br/>"
             Next
 
-            txtRP.Text = txtRP.Text.Remove(txtRP.Text.LastIndexOf(vbCr))
+            Dim iUltimoSalto As Integer = txtRP.Text.LastIndexOf("<br/>")
+            If iUltimoSalto >= 0 Then txtRP.Text = txtRP.Text.Remove(iUltimoSalto)
         Else
             ' Without filters the placeholder object is hidden, so it does not print.
             If txtRP IsNot Nothing Then txtRP.Visible = False
@@ -381,7 +382,7 @@ Partial Public Class Grilla
                         ' Only visible string columns take part in the filter.
                         If Not _item.Oculto AndAlso
                            dt.Columns(_item.Nombre).DataType Is Type.GetType(lString) Then
-                            vSFiltro += _item.Nombre & lFiltroLike & txtFiltro.Trim & ""
+                            vSFiltro += _item.Nombre & lFiltroLike & EscaparLike(txtFiltro.Trim) & ""
                         End If
                     Next
 
@@ -399,6 +400,21 @@ Partial Public Class Grilla
         End Try
 
     End Sub
+
+    Private Function EscaparLike(valor As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        For Each c As Char In valor
+            Select Case c
+                Case "'"c
+                    sb.Append("''")
+                Case "["c, "]"c, "%"c, "*"c
+                    sb.Append("[").Append(c).Append("]")
+                Case Else
+                    sb.Append(c)
+            End Select
+        Next
+        Return sb.ToString()
+    End Function
 
     Public Function Buscar(TextoABuscar As String, Optional Columna As String = "") As Boolean
         Dim vRetorno As Boolean = False
@@ -456,7 +472,7 @@ Partial Public Class Grilla
     Public Function GetDataTableFromRows() As DataTable
         Dim ret = DirectCast(DG.DataSource, DataTable)
         For Each newfila As DataGridViewRow In DG.Rows
-            If newfila.IsNewRow Then
+            If newfila.IsNewRow AndAlso TypeOf newfila.DataBoundItem Is DataRow Then
                 ret.Rows.Add(CType(newfila.DataBoundItem, DataRow))
             End If
         Next

@@ -577,7 +577,10 @@ Public Class HasarG1FiscalInterface
         Catch ex As Exception
             CCon.Cab.OBSERV_ = a.am.뀟끪() & ex.Message
             RaiseEvent HayError(ex.Source, ex.Message)
-            CancelaComprobante()
+            Try
+                CancelaComprobante()
+            Catch
+            End Try
             FinConexion()
 
             Return False
@@ -624,7 +627,10 @@ Public Class HasarG1FiscalInterface
 
         Catch ex As Exception
             RaiseEvent HayError(ex.Source, ex.Message)
-            CancelaComprobante()
+            Try
+                CancelaComprobante()
+            Catch
+            End Try
             FinConexion()
 
             Return False
@@ -699,11 +705,18 @@ Public Class HasarG1FiscalInterface
     End Function
 
     ''' <summary>
-    ''' Only codes 52, 53, 65, 66 and 84 are mapped; anything else, including 50 and 51, gives -1.
-    ''' Tickets and B invoices read the same controller counter.
+    ''' Only codes 50, 51, 52, 53, 65, 66 and 84 are mapped; anything else gives -1.
+    ''' Tickets and B invoices read the same controller counter, and 50 and 51 read the A and B
+    ''' document counters.
     ''' </summary>
     Private Function NroCompro(tipo As Integer, nombre As String) As Integer
         Select Case tipo
+            Case 50
+                Return UltimoNroFacA()
+
+            Case 51
+                Return UltimoNroFacB()
+
             Case 52
                 Return UltimoNroNCRA()
 

@@ -533,10 +533,13 @@ Handles Ofh.eventoComandoProcesado
     Catch ex As Exception
       ' Every failure above lands here. The message goes into OBSERV_ prefixed with
       ' "PrnFiscalHsr>", HayError is raised and the open document is cancelled. An exception
-      ' thrown by Cancelar inside this handler reaches the caller instead of the False result.
+      ' thrown by Cancelar inside this handler is ignored, so the caller gets the False result.
       CCon.Cab.OBSERV_ = "PrnFiscalHsr>" + ex.Message
       RaiseEvent HayError(ex.Source, ex.Message)
-      CancelaComprobante()
+      Try
+        CancelaComprobante()
+      Catch
+      End Try
       FinConexion()
       ImprimeComprobante = False
     End Try
@@ -623,9 +626,9 @@ Handles Ofh.eventoComandoProcesado
       Case "FC-B"
         Select Case CCon.Letra
           Case "A"
-            Return HasarImpresoraFiscalRG3561.TiposComprobante.Tique_Nota_Credito_A
+            Return HasarImpresoraFiscalRG3561.TiposComprobante.Tique_Factura_A
           Case "B"
-            Return HasarImpresoraFiscalRG3561.TiposComprobante.Tique_Nota_Credito_B
+            Return HasarImpresoraFiscalRG3561.TiposComprobante.Tique_Factura_B
           Case Else
             ' This returns -1 when the letter is neither A nor B, and NroCompro maps -1 to -1.
             Return -1
@@ -633,9 +636,9 @@ Handles Ofh.eventoComandoProcesado
       Case "NC-B"
         Select Case CCon.Letra
           Case "A"
-            Return HasarImpresoraFiscalRG3561.TiposComprobante.Tique_Nota_Debito_A
+            Return HasarImpresoraFiscalRG3561.TiposComprobante.Tique_Nota_Credito_A
           Case "B"
-            Return HasarImpresoraFiscalRG3561.TiposComprobante.Tique_Nota_Debito_B
+            Return HasarImpresoraFiscalRG3561.TiposComprobante.Tique_Nota_Credito_B
           Case Else
             Return -1
         End Select

@@ -61,7 +61,8 @@ Public Class NumericTextBox2
 
     Public Property Valor() As Double
         Get
-            Dim d = tex.Text.Replace(",", "").Replace("-", "").Replace(".", "-")
+            Dim nf = System.Globalization.CultureInfo.CurrentCulture.NumberFormat
+            Dim d = tex.Text.Replace(nf.NumberGroupSeparator, "").Replace(Neg, "-").Replace(Sep, ".")
             Return Comunes.FuncionesComunes.Val(d)
         End Get
         Set(ByVal value As Double)

@@ -119,7 +119,7 @@ Public Class TextBoxMemo
             Return scrolleable_
         End Get
         Set(value As Boolean)
-            scrolleable_ = True
+            scrolleable_ = value
             If scrolleable_ Then
                 txt.ScrollBars = ScrollBars.Vertical
             End If
@@ -146,6 +146,7 @@ Public Class TextBoxMemo
                     txt.Text = .Texto
                     RaiseEvent Validar(Me, e)
                 End If
+                .Dispose()
             End With
         End If
     End Sub

@@ -126,7 +126,7 @@ Public Class Form1
                 If totalMuestras >= 10 Then Exit For
                 For Each campo As String In dest.Campos
                     If totalMuestras >= 10 Then Exit For
-                    Dim query As String = "SELECT TOP 10 " & dest.CampoPk & " AS CLAVE, " & campo & " AS VALOR FROM " & dest.Tabla & " WHERE " & SqlWhereEsRtf(campo)
+                    Dim query As String = "SELECT FIRST 10 " & dest.CampoPk & " AS CLAVE, " & campo & " AS VALOR FROM " & dest.Tabla & " WHERE " & SqlWhereEsRtf(campo)
                     Dim dt As DataTable = Ent.Query(query)
                     If dt Is Nothing Then Continue For
 
@@ -187,7 +187,7 @@ Public Class Form1
 
     ''' <summary>
     ''' Converts every RTF field of one table to plain text, one UPDATE per row, with the table's
-    ''' active type-1 triggers paused for the run.
+    ''' active before-update triggers paused for the run.
     ''' </summary>
     Private Sub ConvertirDestinoRtf(ByVal dest As DestinoRtf, ByVal confirmar As Boolean, Optional ByVal manejarEstado As Boolean = True)
         ' Used only as the progress denominator; rows that appear or vanish after this count make
@@ -285,7 +285,7 @@ Public Class Form1
         Dim nombres As New List(Of String)
         ' Only triggers active now are selected, so the triggers already inactive before the run
         ' are not switched on afterwards.
-        Dim dt As DataTable = Ent.Query("SELECT RDB$TRIGGER_NAME AS NOMBRE FROM RDB$TRIGGERS WHERE RDB$RELATION_NAME = " & FuncionesComunes.SQLTexto(tabla) & " AND RDB$TRIGGER_TYPE = 1 AND COALESCE(RDB$TRIGGER_INACTIVE, 0) = 0")
+        Dim dt As DataTable = Ent.Query("SELECT RDB$TRIGGER_NAME AS NOMBRE FROM RDB$TRIGGERS WHERE RDB$RELATION_NAME = " & FuncionesComunes.SQLTexto(tabla) & " AND RDB$TRIGGER_TYPE = 3 AND COALESCE(RDB$TRIGGER_INACTIVE, 0) = 0")
         If dt Is Nothing Then Return nombres
 
         For Each dr As DataRow In dt.Rows
@@ -295,7 +295,7 @@ Public Class Form1
             Dim err As String = String.Empty
             ' A name is kept only if the statement succeeded, so the later reactivation touches
             ' exactly the triggers turned off here.
-            If Ent.EjecutarQuery("ALTER TABLE " & nombre & " INACTIVE", True, err) Then
+            If Ent.EjecutarQuery("ALTER TRIGGER " & nombre & " INACTIVE", True, err) Then
                 nombres.Add(nombre)
             Else
                 AppendLogRtf("No se pudo pausar trigger " & nombre & ": " & err)
@@ -314,7 +314,7 @@ Public Class Form1
 
         For Each nombre In nombres
             Dim err As String = String.Empty
-            If Not Ent.EjecutarQuery("ALTER TABLE " & nombre & " ACTIVE", True, err) Then
+            If Not Ent.EjecutarQuery("ALTER TRIGGER " & nombre & " ACTIVE", True, err) Then
                 AppendLogRtf("No se pudo reactivar trigger " & nombre & ": " & err)
             End If
         Next
@@ -458,15 +458,15 @@ Public Class Form1
             Case "INSERTAR_ENVIADA"
                 bw.GetMovContable(54, ds, False)
                 Await InsertarMovimientoContable(ds, 0)
-                ds = Nothing
+                ds = New DataSet
             Case "ELIMINAR_ENVIADA"
                 bw.GetMovContable(54, ds, False)
                 Await EliminarMovimientoContable(ds)
-                ds = Nothing
+                ds = New DataSet
             Case "ANULAR_ENVIADA"
                 bw.GetMovContable(54, ds, False)
                 Await AnularMovimientoContable(ds)
-                ds = Nothing
+                ds = New DataSet
             Case "INGRESAR", "INGRESAR_Sobre_Cierre_De_Caja"
                 If Ent.TryInsertLockRequest(d.Nombre) Then
                     MsgBox("Entrando a " & d.Nombre, MsgBoxStyle.Information, "Atención", "Aviso", "", 0, False)

@@ -135,6 +135,7 @@ Public Class FrmABMExportaciones
                         f.Estado = ESTADO_CRUD_CONSULTA
                         f.NroExport = export.NUMERO_
                         f.ShowDialog()
+                        f.Dispose()
                     End If
                 Case BTN_EXPORTAR_EXPORTACION
                     If DGExportaciones.Filas.Count > 0 AndAlso DGExportaciones.Seleccionados.Count > 0 Then
@@ -172,16 +173,16 @@ Public Class FrmABMExportaciones
                                 End If
                                 For Each ldrArchs As DataRow In drArchs.Rows
                                     ldtArchivos.ImportRow(ldrArchs)
-                                    Dim drSale As DataTable = exportHelper.ConsultarSalidas(NNInt32(ldrArchs(COL_NRO_EXPORTA)))
-                                    If Not drSale Is Nothing Then
-                                        If ldtSalidas.Columns.Count = 0 Then
-                                            ldtSalidas = drSale.Clone
-                                        End If
-                                        For Each ldrSalidas As DataRow In drSale.Rows
-                                            ldtSalidas.ImportRow(ldrSalidas)
-                                        Next
-                                    End If
                                 Next
+                                Dim drSale As DataTable = exportHelper.ConsultarSalidas(NNInt32(ldgr.Cells(COL_NRO_EXPORTA).Value))
+                                If Not drSale Is Nothing Then
+                                    If ldtSalidas.Columns.Count = 0 Then
+                                        ldtSalidas = drSale.Clone
+                                    End If
+                                    For Each ldrSalidas As DataRow In drSale.Rows
+                                        ldtSalidas.ImportRow(ldrSalidas)
+                                    Next
+                                End If
                             End If
 
                         Next
@@ -240,7 +241,7 @@ Public Class FrmABMExportaciones
                     End If
             End Select
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, MSG_CAPTION_ADVERTENCIA)
         End Try
     End Sub
 
@@ -266,11 +267,12 @@ Public Class FrmABMExportaciones
             Case CONSULTA
                 ' A new table is built on every query and bound to the grid in EndAsyncProcess.
                 ' Its key on the number column is what the export's Find depends on.
-                moDtEsquemas = New DataTable
-                export.Consultar(moDtEsquemas, "", False, "", False, COL_NRO_EXPORTA)
+                Dim ldtEsquemas As New DataTable
+                export.Consultar(ldtEsquemas, "", False, "", False, COL_NRO_EXPORTA)
                 Dim pk(0) As DataColumn
-                pk(0) = moDtEsquemas.Columns(COL_NRO_EXPORTA)
-                moDtEsquemas.PrimaryKey = pk
+                pk(0) = ldtEsquemas.Columns(COL_NRO_EXPORTA)
+                ldtEsquemas.PrimaryKey = pk
+                moDtEsquemas = ldtEsquemas
             Case BAJAR_DESDE_FILE
                 exportHelper.Importar(moDsExportaciones)
 

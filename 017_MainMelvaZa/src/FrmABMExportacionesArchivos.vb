@@ -87,7 +87,7 @@ Public Class FrmABMExportacionesArchivos
                 ' In Baja state the file is deleted without checking the panel or the query.
                 If Crud1.Estado = Estados.Baja Then
                     'Eliminación del archivo
-                    BW1.RunWorkerAsync(PROC_ARCHIVOS_ELIMINAR_ENTIDAD)
+                    If Not BW1.IsBusy Then BW1.RunWorkerAsync(PROC_ARCHIVOS_ELIMINAR_ENTIDAD)
                     Exit Sub
                 End If
 
@@ -98,9 +98,9 @@ Public Class FrmABMExportacionesArchivos
 
                 If BW1.IsBusy Then Exit Sub
                 ' SQLValidado becomes True only after a Procesar run whose query passed
-                ' ValidarSQLArchivo, or after Importar. A save therefore needs one of them since
-                ' the form opened.
-                If Not SQLValidado Then
+                ' ValidarSQLArchivo, or after Importar. A save therefore needs one of them for the
+                ' query text as it now stands.
+                If Not SQLValidado OrElse DP.items(EXPORTACIONES_ARCHIVOS_SQL.ToString).ValString <> SQLAnterior Then
                     FrmBase.MsgBox(MENSAJE_ALERTA_SQLARCHIVO & strErr, MsgBoxStyle.Critical, MENSAJE_TITULO_ALERTA, MENSAJE_TITULO_ERROR, String.Empty, 0, False)
                     Exit Sub
                 End If

@@ -456,7 +456,7 @@ Public Class FrmActualizarRapido
                                 If eDest.Seccion <> "" Then
                                     ' A report is e-mailed only after a successful save and only
                                     ' when the destination has an e-mail section.
-                                    EnviarListaPorMail(eDest.Seccion)
+                                    Me.Invoke(New Action(Of String)(AddressOf EnviarListaPorMail), eDest.Seccion)
                                 End If
                             Else
                                 resultFallo &= StockHelperRemoto.EN.Server & vbNewLine
@@ -1156,6 +1156,8 @@ Public Class FrmActualizarRapido
                     montoiva = (iva * fPrecNeto) / 100
                 ElseIf celdaEditada = "SelectBloq" Then
                     ' Selecting a blocked row keeps its existing IVA amount.
+                    montoiva = FuncionesComunes.NNDecimal(r.Cells("MontoIVA").Value)
+                Else
                     montoiva = FuncionesComunes.NNDecimal(r.Cells("MontoIVA").Value)
                 End If
             Else

@@ -26,6 +26,8 @@ Public Class FrmAjuste
         Me.ConfigurarControles()
         ' FP.Filtros is read only after ConfigurarControles has added the date items.
         Me.dtIndices = Me.ContableHelper.ConsultarIndices(Me.FP.Filtros)
+        Me.DGIndices.DSource = Me.dtIndices
+        Me.DGIndices.SetearGrilla()
     End Sub
 
     Protected Friend Sub FP_NecesitoComboBox(d As DataItem) Handles FP.ComboChange
@@ -34,8 +36,12 @@ Public Class FrmAjuste
                 ' New DateTime throws when a month is outside 1 to 12 or a year is outside 1 to
                 ' 9999, so every field must hold a usable value. Day 1 makes the dates compare by
                 ' month only.
-                fechaDsd = New DateTime(NNInt16(FP.Items("DESDEA").Valor), NNInt16(FP.Items("DESDEM").Valor), 1)
-                fechaHst = New DateTime(NNInt16(FP.Items("HASTAA").Valor), NNInt16(FP.Items("HASTAM").Valor), 1)
+                Try
+                    fechaDsd = New DateTime(NNInt16(FP.Items("DESDEA").Valor), NNInt16(FP.Items("DESDEM").Valor), 1)
+                    fechaHst = New DateTime(NNInt16(FP.Items("HASTAA").Valor), NNInt16(FP.Items("HASTAM").Valor), 1)
+                Catch ex As ArgumentOutOfRangeException
+                    Exit Sub
+                End Try
                 Me.ValidarFechas()
                 With DGIndices
                     .DSource = Me.ContableHelper.ConsultarIndices(Me.FP.Filtros)
@@ -119,7 +125,7 @@ Public Class FrmAjuste
             End While
 
         Catch ex As Exception
-
+            FrmBase.MsgBox(ex.Message, MsgBoxStyle.Critical, "Error", "REVISE", "")
         End Try
 
     End Sub

@@ -234,8 +234,8 @@ Public Class FrmArmadoPicking
             .Items.Add("NUMERO", "Numero", 20, "", Nothing).SoloLectura = True
             .Items.Add("NUMERO_PO", "CI", 10, "", Nothing).SoloLectura = True
             .Items.Add("ANULAR", "Anular", 10, "Tiny", Nothing).SoloLectura = True
-            .Items.Add("Descripcion_Estado", "Comprobante", 10, "", Nothing).SoloLectura = True
-            .Items.Add("COMPROBANTE", "Estado", 10, "", Nothing).SoloLectura = True
+            .Items.Add("Descripcion_Estado", "Estado", 10, "", Nothing).SoloLectura = True
+            .Items.Add("COMPROBANTE", "Comprobante", 10, "", Nothing).SoloLectura = True
             .Items.Add("CANTIDAD", "Articulos", 8, "", Nothing).SoloLectura = True
             .Items.Add("FECHA", "Fecha", 8, "", Nothing).SoloLectura = True
             .Items.Add("PICKEADO", "PICKs", 8, "", Nothing).SoloLectura = True

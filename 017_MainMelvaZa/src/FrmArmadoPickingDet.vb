@@ -238,11 +238,11 @@ Public Class FrmArmadoPickingDet
                 'Suma los articulos a Pickear
                 For Each row As DataRow In dtComprobantes.Rows
                     totArticulos += FuncionesComunes.NNDecimal(row(ConstantesCampos.TotArtNom))
-                    ' Rows that arrive with CantPicking = 1 count as selected. totAPickear stays
-                    ' at zero here and only changes through FilaChecked, so those rows' units are
-                    ' not added to it.
+                    ' Rows that arrive with CantPicking = 1 count as selected, and their units are
+                    ' added to totAPickear, matching what FilaChecked removes when they are unticked.
                     If FuncionesComunes.NNInt32(row(ConstantesCampos.CantPickingNom)) = 1 Then
                         totSeleccionados += 1
+                        totAPickear += FuncionesComunes.NNDecimal(row(ConstantesCampos.TotArtNom))
                     End If
                 Next
 
@@ -310,8 +310,8 @@ Public Class FrmArmadoPickingDet
             .PH = Ent.PH
             .Items.Clear()
             If Estado = ConstantesGenericas.EstadoConsultando Then
-                ' In review mode the close button is added disabled.
-                .Items.Add(ConstantesCampos.CerrarNom, ConstantesCampos.CerrarText, TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, Nothing, False, 0, 0, ConstantesGenericas.CadenaVacia, True, ConstantesGenericas.CadenaVacia, Nothing).Habilitado = False
+                ' In review mode only the close button is added.
+                .Items.Add(ConstantesCampos.CerrarNom, ConstantesCampos.CerrarText, TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, Nothing, False, 0, 0, ConstantesGenericas.CadenaVacia, True, ConstantesGenericas.CadenaVacia, Nothing)
             Else
                 .Items.Add(ConstantesCampos.GrabarNom, ConstantesCampos.ConfirmarPickNom, TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, Nothing, False, 0, 0, ConstantesGenericas.CadenaVacia, True, ConstantesGenericas.CadenaVacia, Nothing)
                 .Items.Add(ConstantesCampos.SalirNom, ConstantesCampos.SalirText, TiposDeControl.Boton, 0, True, Nothing, Nothing, Nothing, Nothing, False, 0, 0, ConstantesGenericas.CadenaVacia, True, ConstantesGenericas.CadenaVacia, Nothing)

@@ -54,7 +54,7 @@ Partial Public Class FrmArticulos
                                 ' This is the row's position in dtArt, and it is passed to the
                                 ' grid as a row index.
                                 NumFilaSel = dtArt.Rows.IndexOf(itemsfila(0))
-                                If NumFilaSel > 0 Then
+                                If NumFilaSel >= 0 Then
                                     Me.DGArt.SeleccionarFila(NumFilaSel)
                                     StockHelper.Art.CODIGO_ = NewCod
                                     StockHelper.Art.Validar()
@@ -207,11 +207,10 @@ Partial Public Class FrmArticulos
                             ' .Control and assigns values.
                             .ReCrearControles()
 
-                            For Each item In dictAtributos.Values
-                                ' Each row in the dictionary, including rows from
-                                ' dtAtributosXArticulo, must have an IdRubro column whose value
-                                ' matches an item name added above.
-                                Dim idAtributo As Integer = item("IdRubro")
+                            For Each idAtributo As Integer In dictAtributos.Keys
+                                ' Each row is read through its dictionary key, which is the
+                                ' item name added above.
+                                Dim item As DataRow = dictAtributos(idAtributo)
 
                                 If CInt(item("TipoControl")) = BaseForms.TiposDeControl.ComboBox Then
                                     DPAtr_NecesitoComboBox(CType(.items(CStr(idAtributo)).Control, KryptonComboBox), CStr(idAtributo))
@@ -259,7 +258,7 @@ Partial Public Class FrmArticulos
 
                             ' "NoII" marks a failed bulk load even though GraboOK carried the
                             ' success prefix.
-                            MsgBox(String.Format("{0}", IIf(GraboOK <> "NoII", "La carga masiva fue realizada con exito", "No se pudo realizar la carga masiva")), MsgBoxStyle.Information, rsArticulos, rsGestionComercial)
+                            MsgBox(String.Format("{0}", IIf(Not GraboOK.Contains("NoII"), "La carga masiva fue realizada con exito", "No se pudo realizar la carga masiva")), MsgBoxStyle.Information, rsArticulos, rsGestionComercial)
                             Me.Consultar()
                         End If
                         ' The CRUD state changes only on success. On failure the user stays in

@@ -92,7 +92,7 @@ Partial Class FrmArticulos
             .items.Add(ART_.CODMARCA, ART_.DSCODMARCA, TiposDeControl.Texto, 0, True, Nothing, GetType(String)).Grupo = GRP
             .items.Add(ART_.NRORIGEN, ART_.ORIGENES, TiposDeControl.Combo, 0, True, Nothing, GetType(Integer)).Grupo = GRP
             .items.Add(ART_.NRMARCA, ART_.MARCAS, TiposDeControl.Buscador, 0, False, Nothing, GetType(Integer)).Grupo = GRP
-            .items.Add(ART_.DSART, ART_.CORTO, TiposDeControl.Buscador, 0, False, Nothing, GetType(Integer)).Grupo = GRP
+            .items.Add(ART_.DSART, ART_.CORTO, TiposDeControl.Buscador, 0, False, Nothing, GetType(String)).Grupo = GRP
             .items.Add(ART_.NRESTADO, ART_.ESTADOS, TiposDeControl.Combo, 0, True, Nothing, GetType(Integer)).Grupo = GRP
             .items.Add(ART_.NRPROVEEDOR, ART_.PROVEEDORES, TiposDeControl.Buscador, 0, False, Nothing, GetType(Integer)).Grupo = GRP
             .items.Add(ART_.NRMENU, ART_.SUBRUBROS, TiposDeControl.Buscador, 0, False, Nothing, GetType(Integer)).Grupo = GRP

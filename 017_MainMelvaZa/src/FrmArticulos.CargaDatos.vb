@@ -19,6 +19,14 @@ Partial Public Class FrmArticulos
 
     Private Sub CargarFamilias()
         With navFamilias
+            If .Pages IsNot Nothing Then
+                For Each oldPage As KryptonPage In .Pages
+                    For Each oldCtl As System.Windows.Forms.Control In oldPage.Controls
+                        Dim oldGrid = TryCast(oldCtl, Grilla)
+                        If oldGrid IsNot Nothing Then Me.Crud1.GrillasEditables.Remove(oldGrid)
+                    Next
+                Next
+            End If
             .Pages?.Clear()
 
 
@@ -109,6 +117,7 @@ Partial Public Class FrmArticulos
                 .Pages.Add(onePage)
 
             Next
+            RemoveHandler .SelectedPageChanged, AddressOf navFamilias_SelectedPageChanged
             AddHandler .SelectedPageChanged, AddressOf navFamilias_SelectedPageChanged
         End With
     End Sub

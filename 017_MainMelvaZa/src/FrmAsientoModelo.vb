@@ -104,7 +104,7 @@ Public Class FrmAsientoModelo
                 Dim str = NNString(row.Cells(Campo).Value)
                 ' This rejects an account when everything from its ninth character onward equals
                 ' c0101. The account and its name are then cleared, and focus returns to the grid.
-                If str <> cString AndAlso
+                If str <> cString AndAlso str.Length >= 8 AndAlso
                 str.Substring(8) = c0101 Then
                     MsgBox(cMsgNoSeLeAplicanAsientosDeCierreEsteRubro, MsgBoxStyle.Exclamation, cTitSistema)
                     row.Cells(TB.Col.CUENTA).Value = cString
@@ -398,6 +398,7 @@ Public Class FrmAsientoModelo
 
                 End With
             Case Is = cAcAsAgregarAsientoModelo, cAcModifAsientoModelo
+                listaDetallesEliminados = New List(Of DataRow)
                 Dialog = New Dialogos
 
                 With Dialog

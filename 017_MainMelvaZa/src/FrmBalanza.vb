@@ -156,7 +156,7 @@ Public Class FrmBalanza
                 Dim idCta As Integer = DPDatos.items("CTACTE").ValInt32
                 If idCta <= 0 Then
                     bh = Sis.GetBuscadorHelperXTabla("OBRAS", "MAYOR DESC, NUMERO", Nothing,
-                                                     "NOMBRE",
+                                                     String.Empty,
                                                      500, String.Empty, String.Empty)
                 Else
                     ' With a client set, only that client's obras that are not annulled are
@@ -653,8 +653,11 @@ Public Class FrmBalanza
             If nroRemito > 0 Then
                 Pes.NUMREM_ = nroRemito
                 ' The remito is linked through a second Modificar. If that fails, the error is
-                ' only passed on to the manual audit log and is not shown to the user.
-                If Not Pes.Modificar(String.Empty, dts) Then errorVinculoRemito = dts
+                ' shown to the user and passed on to the manual audit log.
+                If Not Pes.Modificar(String.Empty, dts) Then
+                    errorVinculoRemito = dts
+                    FrmBase.MsgBox("NO SE PUDO VINCULAR EL REMITO AL PESAJE" & vbCrLf & dts, MsgBoxStyle.Critical, "ATENCIÓN", FuncionesComunes.gc_titulo, String.Empty, 0, False)
+                End If
             End If
         End If
 
@@ -704,7 +707,9 @@ Public Class FrmBalanza
 
         ' The caller treats a value above 0 as a created remito and anything else as not
         ' generated.
-        Return ocomp.Cab.NUMINT_
+        Dim nroGenerado As Integer = ocomp.Cab.NUMINT_
+        oFrm.Dispose()
+        Return nroGenerado
     End Function
 
     ''' <summary> Arma el texto de procedencia del peso (ROAD o MANUAL) con el numero de pesaje interno que se carga en la operacion. </summary>
@@ -741,7 +746,7 @@ Public Class FrmBalanza
             sb.AppendLine("OBRA: " & DescribirBuscador("NUMOBR"))
             sb.AppendLine("PRODUCTO: " & DescribirBuscador("CODART"))
             sb.AppendLine("OBSERVACIÓN INGRESADA: " & If(Pes.OBSERV_ = String.Empty, "SIN ASIGNAR", Pes.OBSERV_))
-            sb.AppendLine("LUGAR DE CARGA (DEPÓSITO): " & DescribirBuscador("LUGCAR") & " (NUMINT " & LugarCargaDef.ToString & ")")
+            sb.AppendLine("LUGAR DE CARGA (DEPÓSITO): " & DescribirBuscador("LUGCAR") & " (NUMINT " & Pes.LUGCAR_.ToString & ")")
             sb.AppendLine("PESO TARA: " & DescribirPeso(Pes.TARA_))
             sb.AppendLine("FECHA DE LA CARGA TARA: " & Pes.FECTAR_.ToString("yyyy-MM-dd"))
             sb.AppendLine("HORA DE LA CARGA TARA: " & Pes.HORTAR_.ToString("hh\:mm\:ss"))
@@ -841,6 +846,7 @@ Public Class FrmBalanza
         End With
 
         configurePrint.ShowDialog(Me)
+        configurePrint.Dispose()
     End Sub
 
 #End Region
@@ -908,7 +914,7 @@ Public Class FrmBalanza
         If idCta <= 0 Then Return False
 
         Dim oObr As New OBRAS(Ent)
-        oObr.Consultar(oObr.dt, "CUENTA = " & idCta.ToString)
+        oObr.Consultar(oObr.dt, "CUENTA = " & idCta.ToString & FiltroObraVigente())
         Return Not oObr.dt Is Nothing AndAlso oObr.dt.Rows.Count > 0
     End Function
 

@@ -60,7 +60,7 @@ Partial Class FrmBuscarConAtributos
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 404.0!))
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 42.64368!))
         Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 57.35632!))
-        Me.TableLayoutPanel1.Controls.Add(Me.navDatos, 3, 2)
+        Me.TableLayoutPanel1.Controls.Add(Me.navDatos, 2, 2)
         Me.TableLayoutPanel1.Controls.Add(Me.DPFiltros, 0, 0)
         Me.TableLayoutPanel1.Controls.Add(Me.DG, 1, 1)
         Me.TableLayoutPanel1.Controls.Add(Me.FPAtributos, 0, 2)

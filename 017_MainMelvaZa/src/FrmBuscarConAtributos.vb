@@ -54,6 +54,7 @@ Public Class FrmBuscarConAtributos : Inherits FrmBase
     Private ReadOnly ColorFiltroNormal As Color = Color.FromArgb(255, 230, 200)
     Private ReadOnly ColorFiltroDeshabilitado As Color = Color.FromArgb(220, 220, 220)
     Private SolapaActiva As String = S
+    Private consultaPendiente As Boolean = False
 
     Private Sub DG_DobleClick() Handles DG.DobleClick
         If cf IsNot Nothing Then
@@ -169,6 +170,10 @@ Public Class FrmBuscarConAtributos : Inherits FrmBase
             ' panel already built for a selected article stays as it is.
             If FPAtributos.Items Is Nothing OrElse FPAtributos.Items.Count = 0 Then
                 ActualizarFiltroAtributosDesdeFiltros()
+            End If
+            If BW1.IsBusy Then
+                consultaPendiente = True
+                Exit Sub
             End If
             BW1.RunWorkerAsync(CONSULTAR)
         Catch ex As Exception
@@ -518,6 +523,7 @@ Public Class FrmBuscarConAtributos : Inherits FrmBase
                 Case CONSULTAR
                     ' Runs on the worker thread. Dictionary.Add throws on a duplicate key, so each
                     ' key is removed before it is added again.
+                    dt = Nothing
                     Dim filtros = DPFiltros.Filtros()
                     If filtros.ContainsKey(Cns.Familia) Then
                         filtros.Remove(Cns.Familia)
@@ -605,6 +611,10 @@ Public Class FrmBuscarConAtributos : Inherits FrmBase
         Catch ex As Exception
             FrmBase.MsgBox(ex.Message, MsgBoxStyle.Information, "ATENCION!", "No se pudo consultar")
         End Try
+        If consultaPendiente AndAlso Not BW1.IsBusy Then
+            consultaPendiente = False
+            BW1.RunWorkerAsync(CONSULTAR)
+        End If
     End Sub
 
     Private Sub CargarFiltrosAtributos(Optional codart As String = S, Optional rubro As String = S,

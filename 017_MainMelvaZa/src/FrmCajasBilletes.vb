@@ -101,10 +101,14 @@ Public Class FrmCajasBilletes
         End Try
     End Sub
     Private Sub FP_ComboChange(ByVal d As DataItem) Handles FP.ComboChange
-        Select Case d.Nombre
-            Case "Moneda"
-                Consultar()
-        End Select
+        Try
+            Select Case d.Nombre
+                Case "Moneda"
+                    Consultar()
+            End Select
+        Catch ex As Exception
+            Excepciones.ProcesarExcepciones(ex)
+        End Try
     End Sub
     Private Sub DG_CeldaValidada(ByVal row As DataGridViewRow, ByVal Campo As String, ByRef e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DG.CeldaValidada
         Try
@@ -241,9 +245,9 @@ Public Class FrmCajasBilletes
                             ' one read wins.
                             If NNInt32(r("MONE_Id")) = NNInt32(rU("Caja")) Then
                                 r("Cant Billetes") = rU("Cant Billetes")
-                                ' Both operands go through NNInt32, so the subtotal is a
-                                ' whole-number product, e.g. 5 notes of 100 give 500.
-                                r("Subtotal") = NNInt32(r("Cant Billetes")) * NNInt32(r("Descripción"))
+                                ' The count times the A_REAL value, as in DG_ValidaCelda,
+                                ' e.g. 5 notes of 100 give 500.
+                                r("Subtotal") = NNDecimal(r("A_REAL")) * NNInt32(r("Cant Billetes"))
                             End If
                         Next
                     Next

@@ -61,6 +61,7 @@ Public Class FrmCajasDet
     ''' </summary>
     Private CanMal As Integer = 0
     Private CanOK As Integer = 0
+    Private dtCobrar As DataTable
 #Region "Inicializar Formulario"
     ''' <summary>
     ''' Order matters here. The helpers must exist and the filter panel and grids must be configured
@@ -264,6 +265,7 @@ Public Class FrmCajasDet
                         ' the confirmation shows what will be billed.
                         If MsgBox(Primitivas.TXT.GENERAR_COMPROS & DG.Pie, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Facturar") = MsgBoxResult.Yes Then
                             If BW1.IsBusy Then Exit Sub
+                            dtCobrar = tabla
                             BW1.RunWorkerAsync(NameOf(CobrarMasivo))
                         End If
                     Else
@@ -382,10 +384,10 @@ Public Class FrmCajasDet
             Case NameOf(ImprimirTraspaso)
                 dsTraspasos = TesoreriaHelper.ConsultarDatosReporteTraspaso(NumAsi, nroTurno, False)
             Case NameOf(CobrarMasivo)
-                ' This runs on the worker thread and reads the grid's selection at the moment the
-                ' worker starts. Changing the selection afterwards does not change which rows are
-                ' billed.
-                CobrarMasivo(DG.TablaFilasSeleccionadas, ComproREC, ComproREP)
+                ' This runs on the worker thread and uses the selection taken on the UI thread
+                ' before the worker started. Changing the selection afterwards does not change
+                ' which rows are billed.
+                CobrarMasivo(dtCobrar, ComproREC, ComproREP)
         End Select
     End Sub
 

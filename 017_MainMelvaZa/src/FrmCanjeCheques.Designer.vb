@@ -239,7 +239,7 @@ Partial Class FrmCanjeCheques
         Me.pagCheques.MinimumSize = New System.Drawing.Size(50, 50)
         Me.pagCheques.Name = "pagCheques"
         Me.pagCheques.Size = New System.Drawing.Size(697, 339)
-        Me.pagCheques.Text = "Titulo_mostrado"
+        Me.pagCheques.Text = "Cheques"
         Me.pagCheques.ToolTipTitle = "Page ToolTip"
         Me.pagCheques.UniqueName = "c31e38c1ed5746069c6c026cb8fa10b3"
         '

@@ -46,6 +46,7 @@ Public Class FrmCargaLoteSeriales
                 ar.ShowDialog()
                 If ar.FileName <> "" Then
                     dtSeriales = ComproStockHelper.LeerArchivo(ar.FileName, formato)
+                    DG.DSource = dtSeriales
 
                     If dtSeriales.Rows.Count = 0 Then
                         FrmBase.MsgBox("No hay Series Cargadas.", MsgBoxStyle.Information, Titulo, ExtendidoFull, "", 0, False)
@@ -67,7 +68,6 @@ Public Class FrmCargaLoteSeriales
                     ' with Cancel.
                     Me.DialogResult = DialogResult.OK
 
-                    dtSeriales.Rows.Clear()
                     Me.Close()
                 End If
         End Select

@@ -44,6 +44,7 @@ Partial Public Class FrmCobPag
         ' Configuration can run more than once, so the previous terminal helper is released before
         ' a new one is built.
         If PosNetHelper IsNot Nothing Then PosNetHelper.Dispose()
+        PosNetHelper = Nothing
 
         Try
 
@@ -55,6 +56,8 @@ Partial Public Class FrmCobPag
                 ' The default card is matched by exact description against the POSNet cards loaded
                 ' below. The first match gives its number.
                 If Ent.PH.MEMO1_.Trim <> gENTERPRISE Then Me.TarjetaPosnetPorDefecto = Ent.PH.MEMO1_.Trim
+            Else
+                Exit Sub
             End If
 
             If Not PosNetHelper.ProbarConexion() Then
@@ -150,7 +153,7 @@ Partial Public Class FrmCobPag
         ' Automatic discount or surcharge is kept only for collections with no specific account.
         ' In every other case both are zeroed before the totals panel is filled.
         If ComproConHelper.AplicaDtosORecargosAuto Then
-            If ComproConHelper.AplicaACuentaEspecifica Is gENTERPRISE AndAlso ComproConHelper.EsCobros Then
+            If ComproConHelper.AplicaACuentaEspecifica = gENTERPRISE AndAlso ComproConHelper.EsCobros Then
                 If ComproConHelper.ComproDescuento <> gENTERPRISE Then Me.DPDatos.items(nDESCUE).Valor(False) = ComproConHelper.Descuento
                 If ComproConHelper.ComproRecargo <> gENTERPRISE Then Me.DPDatos.items(nRECARG).Valor(False) = ComproConHelper.Recargo
             Else
@@ -408,9 +411,9 @@ Partial Public Class FrmCobPag
     End Sub
 
     ''' <summary>
-    ''' Returns True only when the last row of DtCup was either charged with an accepted
-    ''' authorisation or skipped, because the flag is reset for every coupon. With no coupons, no
-    ''' POSNet cards, or any exception, it returns False.
+    ''' Returns True only when every row of DtCup was either charged with an accepted
+    ''' authorisation or skipped. With no coupons, no POSNet cards, or any exception, it returns
+    ''' False.
     ''' </summary>
     Private Function CobrarLAPOS() As Boolean
 
@@ -419,10 +422,10 @@ Partial Public Class FrmCobPag
 
             Dim T As New TARJETAS(Ent)
 
-            Dim todosLosCupones As Boolean = False
+            Dim todosLosCupones As Boolean = Me.ComproConHelper.DtCup.Rows.Count > 0
             For Each f As DataRow In Me.ComproConHelper.DtCup.Rows
 
-                todosLosCupones = False
+                Dim cuponCobrado As Boolean = False
                 Dim impor As Decimal = NNDecimal(f(nIMCOTI))
                 ' Takes the first 12 characters of the number to be saved. A shorter number
                 ' throws, and the whole charge returns False.
@@ -438,7 +441,7 @@ Partial Public Class FrmCobPag
                 ' Coupons whose card has no code, merchant code or merchant name, or whose row id
                 ' is 0, count as done without being sent to the terminal.
                 If nombre = gENTERPRISE Or codComer = gENTERPRISE Or nomComer = gENTERPRISE Or nroCupon = 0 Then
-                    todosLosCupones = True
+                    cuponCobrado = True
                 ElseIf PosNetHelper.ProcesarVenta(impor, nroCpbte, nroCupon, nombre, "V", 0, codComer, nomComer, cuit, True) Then
                     Me.frmProgresPosNet = ProgressBox("Cobrando venta en LAPOS con " & T.DESCRI_ & ". Aguarde por favor...", kCANCELAR, gESTENTERPRISE)
                     ' Blocks until the box is closed. DatosRecibidos or ErroresRecibidos close it
@@ -448,7 +451,7 @@ Partial Public Class FrmCobPag
                     If frmProgresPosNet.DialogResult = DialogResult.OK Then
                         If Me.respuestaVtaTarjeta IsNot Nothing Then
                             If respuestaVtaTarjeta.codigoRespuesta = Comunes.FuncionesComunes.CodigosRespuestaPosNet.AutorizacionAceptada Then
-                                todosLosCupones = True
+                                cuponCobrado = True
 
                                 respuestaVtaTarjeta.idTarjeta = T.NUMERO_
                                 respuestaVtaTarjeta.montoCupon = impor
@@ -461,12 +464,16 @@ Partial Public Class FrmCobPag
                             End If
                         End If
                     End If
+                    frmProgresPosNet.Dispose()
+                    Me.frmProgresPosNet = Nothing
                 End If
+                If Not cuponCobrado Then todosLosCupones = False
             Next
 
             Return todosLosCupones
 
         Catch ex As Exception
+            BaseForms.Excepciones.MostrarError("Error al cobrar con LAPOS", ex)
             Return False
         End Try
 

@@ -65,9 +65,10 @@ Public Class FrmComportamientos
         Com.CODIGO_ = sCod
         FP.Items(CODIGO).Valor = sCod
 
-        If Com.Validar() Then AsignarDatos()
+        Dim Valido As Boolean = Com.Validar()
+        If Valido Then AsignarDatos()
 
-        CambiarEstado(True)
+        CambiarEstado(Valido)
         Me.Show()
         Me.Activate()
     End Sub

@@ -101,6 +101,8 @@ Public Class FrmConexion
                         m = New SylaVel.Entorno(FuncionesComunes.EMotores.Pervasive)
                     ElseIf DP.items("engine").ValString = "Firebird" Then
                         m = New SylaVel.Entorno(FuncionesComunes.EMotores.Firebird)
+                    ElseIf DP.items("engine").ValString = "PostgreSQL" Then
+                        m = New SylaVel.Entorno(FuncionesComunes.EMotores.PostgreSQL)
                     End If
 
                     If m.ActivarReplicacion(DP.items("ip").ValString, DP.items("db").ValString, DP.items("user").ValString, DP.items("pass").ValString, DP.items("port").ValInt32) Then

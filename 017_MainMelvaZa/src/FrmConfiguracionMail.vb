@@ -9,7 +9,7 @@ Imports MailUtils
 Public Class FrmConfiguracionMail
     ''' <summary>
     ''' Loaded from NUMER2_ of CORREO_OAUTH. If that parameter is missing it stays 0, so no token
-    ''' flow applies and the combo selects its entry with Numero 0.
+    ''' flow applies and no combo entry has that Numero.
     ''' </summary>
     Private svCorreo As Decimal
     Private conToken As Boolean = False
@@ -106,7 +106,7 @@ Public Class FrmConfiguracionMail
             Dim nombre As String = d.Nombre
             Select Case nombre
                 Case CMOAUT.SERVIDOR_OAUTH
-                    Dim servidorOAuth As New List(Of Object) From {New With {.Nombre = "Gmail", .Numero = 0}, New With {.Nombre = "Outlook - Office 365", .Numero = 1}, New With {.Nombre = "Hotmail - Live", .Numero = 2}, New With {.Nombre = "Yahoo", .Numero = 3}}
+                    Dim servidorOAuth As New List(Of Object) From {New With {.Nombre = "Gmail", .Numero = 1}, New With {.Nombre = "Outlook - Office 365", .Numero = 2}, New With {.Nombre = "Hotmail - Live", .Numero = 3}, New With {.Nombre = "Yahoo", .Numero = 4}}
                     cbo.DataSource = servidorOAuth
                     cbo.DisplayMember = "Nombre"
                     cbo.ValueMember = "Numero"

@@ -29,11 +29,17 @@ Partial Public Class FrmConfiguraciones
 
 
         If keyData = Keys.F5 Then
-            dtConfigPortal = Ent.Config.ObtenerConfigPortal()
-            dtConfigLocal = Ent.Config.ConsultarConfigSistema()
-            Me.DGDatosPortal.DSource = dtConfigPortal
+            Try
+                dtConfigPortal = Ent.Config.ObtenerConfigPortal()
+                dtConfigLocal = Ent.Config.ConsultarConfigSistema()
+                Me.DGDatosPortal.DSource = dtConfigPortal
+                Me.DGDatosLocales.DSource = dtConfigLocal
+            Catch ex As Exception
+                Excepciones.ProcesarExcepciones(ex)
+            End Try
         End If
 
+        Return MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
     Protected Friend Sub DGDatosPortal_CambioFilaSeleccionada(r As DataGridViewRow) Handles DGDatosPortal.CambioFilaSeleccionada
@@ -59,17 +65,19 @@ Partial Public Class FrmConfiguraciones
         VerDetalleConfig(Me.drConfigSel(DGDatosPortal.Db.tAdjunto))
     End Sub
 
-    Protected Friend Sub BTOpciones_HizoClick(d As DataItem) Handles BTOpcionesPortal.HizoClick
+    Protected Friend Sub BTOpciones_HizoClick(d As DataItem) Handles BTOpcionesPortal.HizoClick, BTOpcionesLocal.HizoClick
 
         Select Case d.Nombre
 
-            Case BT_EXPORTAR.Nombre, BT_IMPORTAR.Nombre
-
-            Case BT_ELIMINAR_LOCAL.Nombre
+            Case BT_EXPORTAR.Nombre
                 ExportarConfig()
 
-            Case BT_SINCRONIZAR.Nombre
+            Case BT_IMPORTAR.Nombre
                 ImportarConfig()
+
+            Case BT_ELIMINAR_LOCAL.Nombre
+
+            Case BT_SINCRONIZAR.Nombre
 
         End Select
 
@@ -190,8 +198,8 @@ Partial Public Class FrmConfiguraciones
             .Items.Add(DP_fecha, "Fecha", 14, "", GetType(Date)).SoloLectura = True
             .Items.Add(DP_hora, "Hora", 14, "", GetType(TimeSpan)).SoloLectura = True
             .Items.Add(DP_TipoConfig, "Grupo", 14, "", GetType(String)).SoloLectura = True
-            .Items.Add(DP_deviceId, "Device", 14, "", GetType(Date)).SoloLectura = True
-            .Items.Add(DP_userConfig, "User", 14, "", GetType(TimeSpan)).SoloLectura = True
+            .Items.Add(DP_deviceId, "Device", 14, "", GetType(String)).SoloLectura = True
+            .Items.Add(DP_userConfig, "User", 14, "", GetType(String)).SoloLectura = True
 
             .DSource = Me.dtConfigPortal
             .Titulo = Tablas.Config
@@ -383,6 +391,7 @@ Partial Public Class FrmConfiguraciones
                 .DGScrolleable = True
                 .DS = ds
 
+                .ItemsDG.Clear()
                 For Each dt As DataTable In ds.Tables
                     For Each col As DataColumn In dt.Columns
                         ' Tab groups each table's columns under its own tab in the preview.

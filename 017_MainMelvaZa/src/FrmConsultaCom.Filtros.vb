@@ -422,7 +422,9 @@ Partial Public Class FrmConsultaCom
                         FP.Items(Generales.TABLAS).Valor(False) = 0
 
                         FP_NecesitoComboBox(FP.Items(Generales.CODIGOTABLA), FP.Items(Generales.CODIGOTABLA).Control)
-                        Combo = FP.Controls.Find(Generales.MOTIVOS_CHECK, True)(0)
+                        Dim Encontrados = FP.Controls.Find(Generales.MOTIVOS_CHECK, True)
+                        If Encontrados.Length = 0 Then Exit Sub
+                        Combo = Encontrados(0)
 
                         If Combo Is Nothing Then Exit Sub
 

@@ -174,6 +174,8 @@ Partial Public Class FrmConsultaCom
 
 #End Region
 #Region "Grilla"
+    Private mFuenteTachada As Font
+
     Private Sub DG_CambioFilaSeleccionada(r As DataGridViewRow) Handles DG.CambioFilaSeleccionada
         Dim bPermitido As Boolean = False
         Dim bPermitidoSalir As Boolean = False
@@ -208,9 +210,13 @@ Partial Public Class FrmConsultaCom
                 If img IsNot Nothing Then
                     If img.Validar Then
                         If img.IMAGEN_ IsNot Nothing Then
+                            Dim fotoAnterior As Image = foto
+                            Dim streamAnterior As IO.Stream = mStream
                             mStream = New IO.MemoryStream(img.IMAGEN_)
                             foto = Image.FromStream(mStream)
                             PB.Image = foto
+                            If fotoAnterior IsNot Nothing Then fotoAnterior.Dispose()
+                            If streamAnterior IsNot Nothing Then streamAnterior.Dispose()
                         Else
                             PB.Image = My.Resources.sin_imagen
                         End If
@@ -226,7 +232,8 @@ Partial Public Class FrmConsultaCom
                     Dim newCellStyle As DataGridViewCellStyle = New DataGridViewCellStyle()
                     newCellStyle.BackColor = Color.FromArgb(200, 200, 200)
                     newCellStyle.ForeColor = Color.FromArgb(25, 25, 25)
-                    newCellStyle.Font = New Font(DG.Font.FontFamily, DG.Font.Size, FontStyle.Strikeout)
+                    If mFuenteTachada Is Nothing Then mFuenteTachada = New Font(DG.Font.FontFamily, DG.Font.Size, FontStyle.Strikeout)
+                    newCellStyle.Font = mFuenteTachada
                     r.DefaultCellStyle.ApplyStyle(newCellStyle)
                 End If
             End If
@@ -291,6 +298,8 @@ Partial Public Class FrmConsultaCom
                                 Dim imagenContratipo = FrmMainSabio.frmMain_.NombreImagen(ConTra.Codigo, ConTra.DescriCorta, IIf(ConTra.EsContable, Valores.CONTABLE, Valores.NO_CONTABLE).ToString, ConTra.Com.TIPO_, ConTra.Com.PRESUP_, ConTra.Com.SIGNO_)
                                 BTOpciones.SetImage(BTOpciones.Items("BOTON_" & Ni.ToString), FrmMainSabio.frmMain_.PoneImagen(imagenContratipo, FrmMainSabio.Tipo_Icono.Grande32))
                                 BTOpciones.Items("BOTON_" & Ni.ToString).Control.Visible = True
+                            Else
+                                BTOpciones.Items("BOTON_" & Ni.ToString).Control.Visible = False
                             End If
 
                         Else

@@ -271,12 +271,12 @@ Partial Public Class FrmConsultaCom
                                 End If
                                 If CNoCon.MovTran.NUMCHO_ <> .ItemsDP(Tags.Chofer).ValInt32 Then
                                     LogDatosViejos &= BR & "chofer: antes: " & CNoCon.MovTran.NUMCHO_ & DosPt
-                                    CNoCon.MovTran.NUMCHO_ = .ItemsDP(Tags.Chofer).ValInt16
+                                    CNoCon.MovTran.NUMCHO_ = .ItemsDP(Tags.Chofer).ValInt32
                                     LogDatosNuevos &= BR & "chofer: antes: " & CNoCon.MovTran.NUMCHO_ & DosPt
                                 End If
                                 If CNoCon.MovTran.NUMVEH_ <> .ItemsDP(Tags.Vehiculo).ValInt32 Then
                                     LogDatosViejos &= BR & "vehículo: antes: " & CNoCon.MovTran.NUMVEH_ & DosPt
-                                    CNoCon.MovTran.NUMVEH_ = .ItemsDP(Tags.Vehiculo).ValInt16
+                                    CNoCon.MovTran.NUMVEH_ = .ItemsDP(Tags.Vehiculo).ValInt32
                                     LogDatosNuevos &= BR & "vehículo: antes: " & CNoCon.MovTran.NUMVEH_ & DosPt
                                 End If
                             End If

@@ -156,6 +156,7 @@ Partial Public Class FrmConsultaCom
 
                     ' ajuCom is kept in a field because both worker steps and EndAsyncProcess work
                     ' on this same instance.
+                    If Me.BW1.IsBusy Then Exit Select
                     Me.ajuCom = New BE_Comprobantes.BEComproCon(Ent) With
                                {.Codigo = Me.ComproHelper.Codigo}
                     ajuCom.SetearDatos(Asi, "", True)

@@ -215,7 +215,7 @@ Partial Public Class FrmConsultaCom
                                     Else
                                         Msg = MsgBox("Usted está " & NNString(IIf(CCon.Cab.FECANU_ = Nothing, "ANULANDO", "DES-ANULANDO")) & " " &
                                                      NNString(IIf(TPgsCob = 0, "El Comprobante", "LA LIQUIDACIÓN")) & " : " & NEW_LINE &
-                                                     CStr(drow(Campo_LABEL_)) & " Nro. " & NNString(drow(Campo_NUMCOM)) &
+                                                     NNString(drow(Campo_LABEL_)) & " Nro. " & NNString(drow(Campo_NUMCOM)) &
                                                      " entre las fechas del " & Trim(CCon.Com.LABEL_) & " Nro. " & NNString(drow(Campo_NUMINT)) &
                                                      " por un valor de " & FormatCurrency(drow(Campo_TOTALES)) & NEW_LINE &
                                                      "de fecha " & Trim(NNString(drow(Campo_FECHAS))),

@@ -94,6 +94,7 @@ Partial Public Class FrmConsultaCom
                     PB.Image = .foto
 
                 End With
+                dls.Dispose()
 
             Else
                 SinPermiso(e_msg_NoTiene_permisos + Ent.UH.LastUCPermisos + e_msg_NoTiene_permisos_2)
@@ -117,8 +118,8 @@ Partial Public Class FrmConsultaCom
 
 
                 ' The service reply is appended to the text collected so far, and the field is
-                ' written only after the await, so a call that throws leaves textoRespuestaAPI as
-                ' it was.
+                ' written only after the await, so a call that throws keeps the collected text and
+                ' the error is appended to it.
                 texto = textoRespuestaAPI + Await Integ.SetPedidosAsync(Asi)
             Else
 
@@ -128,6 +129,7 @@ Partial Public Class FrmConsultaCom
 
             textoRespuestaAPI = texto
         Catch ex As Exception
+            textoRespuestaAPI += msgErrorREINTENTANDO + ex.Message
         Finally
             ' Procesando is cleared here whether the call succeeded or threw.
             Procesando = False

@@ -212,10 +212,10 @@ Public Class FrmConsultaListaPrecios
                      New KeyValuePair(Of Integer, String)(3, "Notas de Venta"),
                      New KeyValuePair(Of Integer, String)(4, "Facturas de Venta"),
                      New KeyValuePair(Of Integer, String)(5, "Notas de Crédito")}
-                ' ValueMember is "Value", so the selected value is the text, not the integer key.
+                ' ValueMember is "Key", so the selected value is the integer key, not the text.
                 cbo.DataSource = vtComprob
                 cbo.DisplayMember = "Value"
-                cbo.ValueMember = "Value"
+                cbo.ValueMember = "Key"
 
         End Select
     End Sub
@@ -615,7 +615,7 @@ Public Class FrmConsultaListaPrecios
 
             End With
         Catch ex As Exception
-
+            Excepciones.ProcesarExcepciones(ex)
         End Try
 
     End Sub
@@ -665,6 +665,8 @@ Public Class FrmConsultaListaPrecios
             ' the previous article's totals.
             totStock = 0
             totComp = 0
+            totDis = 0
+            totIng = 0
             Articu = New ARTICULOS(Ent) With {.CODIGO_ = NNString(DG.FilaSeleccionada("CODIGO_"))}
             If Articu.Validar Then
                 DP.items("OBSERV").Valor(False) = Articu.OBSERV_
@@ -765,7 +767,7 @@ Public Class FrmConsultaListaPrecios
                 ' The grouping column is added first so that it leads the column list.
                 If agrupado Then
                     If Dialog.DP.items("AGRUPADO").ValBoolean Then
-                        .Items.Add("PRECIO", "Rubro", 8, "").Grupo = "Rubro"
+                        .Items.Add("CATP", "Rubro", 8, "").Grupo = "Rubro"
                     Else
                         .Items.Add("RUBRODESCR", "Nombre de Categoria", 8, "").Grupo = "Nombre de Categoria"
                     End If

@@ -554,7 +554,7 @@ Public Class FrmConsultaMovimientosStock
 
             .Items.Add(cimFECHA, cFECHADESDE, TiposDeControl.Fecha, 0, True, Nothing, GetType(DateTime), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
 
-            .Items.Add(cimPRESUPUESTO, cimHASTA, TiposDeControl.Fecha, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
+            .Items.Add(cimPRESUPUESTO, cimHASTA, TiposDeControl.Fecha, 0, True, Nothing, GetType(DateTime), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
 
             .Items.Add(cimDEPOSITOS, cDEPOSITO, TiposDeControl.Buscador, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .Items.Add(cimNUMEROSE, cNROSERIE, TiposDeControl.TextBox, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)

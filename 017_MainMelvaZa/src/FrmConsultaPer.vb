@@ -84,8 +84,10 @@ Public Class FrmConsultaPer
                 ' Both export options need a non-empty result from the last query. With no query
                 ' or zero rows, they show a message instead.
                 If dtPercepciones IsNot Nothing AndAlso dtPercepciones.Rows.Count > 0 Then
-                    Cursor.Current = Cursors.WaitCursor
-                    BW1.RunWorkerAsync(EA_ExcelPercepciones)
+                    If Not BW1.IsBusy Then
+                        Cursor.Current = Cursors.WaitCursor
+                        BW1.RunWorkerAsync(EA_ExcelPercepciones)
+                    End If
                 Else
                     FrmBase.MsgBox(MSG000_NoHayInformacionAexportar, MsgBoxStyle.Information, Sistema.EMensajes.NombreAplicacion.GetDescripcion, TMEC.GetDescripcion, "")
                 End If

@@ -23,6 +23,7 @@ Public Class FrmConsultaPosnet
     Private WithEvents PosNetHelper As BEPosNet
     Private frmProgresPosNet As FrmMsgBox
     Private respuestaVtaTarjeta As RespuestaTransaccionPosNet
+    Private respuestaPosNetRecibida As Boolean
     Private filtros As Dictionary(Of String, Object)
 
     Private Sub FrmConsultaCAE_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -135,6 +136,7 @@ Public Class FrmConsultaPosnet
         ' previous helper is already disposed by then.
         If Ent.PH.Setear(Comunes.FuncionesComunes.NNString(filtros("pos"))) Then
             PosNetHelper = New BEPosNet(Ent.PH.TEXTO1_, Ent.PH.NUMER1_, Ent.PH.NUMER2_, Comunes.FuncionesComunes.NNInt32(Ent.PH.TEXTO2_))
+            respuestaPosNetRecibida = False
             BW1.RunWorkerAsync(key)
         End If
     End Sub
@@ -182,8 +184,8 @@ Public Class FrmConsultaPosnet
                 ' The terminal number is capped at 12 characters. A 14-character entry keeps its
                 ' first 12, and shorter entries pass unchanged.
                 Dim nro_terminal As String = Strings.Left(Comunes.FuncionesComunes.NNString(filtros("nro_terminal")), 12)
-                ' Read through NNInt16, then widened to Integer for the call.
-                Dim nro_comercio As Integer = Comunes.FuncionesComunes.NNInt16(filtros("nro_comercio"))
+                ' Read through NNInt32 as an Integer for the call.
+                Dim nro_comercio As Integer = Comunes.FuncionesComunes.NNInt32(filtros("nro_comercio"))
                 Dim nro_plan As String = Comunes.FuncionesComunes.NNString(filtros("plan"))
                 Dim cuotas As String = Comunes.FuncionesComunes.NNString(filtros("cuotas"))
                 Dim tipo_tarjeta As String = Comunes.FuncionesComunes.NNString(filtros("tipo_tarjeta"))
@@ -199,7 +201,7 @@ Public Class FrmConsultaPosnet
 
                 Dim importe As Decimal = Comunes.FuncionesComunes.NNDecimal(filtros("importe"))
                 Dim nro_terminal As String = Strings.Left(Comunes.FuncionesComunes.NNString(filtros("nro_terminal")), 12)
-                Dim nro_comercio As Integer = Comunes.FuncionesComunes.NNInt16(filtros("nro_comercio"))
+                Dim nro_comercio As Integer = Comunes.FuncionesComunes.NNInt32(filtros("nro_comercio"))
                 Dim nro_plan As String = Comunes.FuncionesComunes.NNString(filtros("plan"))
                 Dim cuotas As String = Comunes.FuncionesComunes.NNString(filtros("cuotas"))
                 Dim tipo_tarjeta As String = Comunes.FuncionesComunes.NNString(filtros("tipo_tarjeta"))
@@ -272,9 +274,12 @@ Public Class FrmConsultaPosnet
             ' The modal progress box blocks the form until DatosRecibidos closes it, when a sale
             ' or refund response arrives.
             Case "VENTA", "DEVOLUCION"
-                frmProgresPosNet = FrmBase.ProgressBox("Procesando cierre", "Espere", "INICIO")
-                frmProgresPosNet.DialogResult = DialogResult.Cancel
-                frmProgresPosNet.ShowDialog()
+                If Not respuestaPosNetRecibida Then
+                    frmProgresPosNet = FrmBase.ProgressBox("Procesando cierre", "Espere", "INICIO")
+                    frmProgresPosNet.DialogResult = DialogResult.Cancel
+                    frmProgresPosNet.ShowDialog()
+                    frmProgresPosNet = Nothing
+                End If
 
             ' Covers ULTIMATRX, ULTIMOCIERRE, CIERRELOTE and both reprints, whose text was set in
             ' RunAsyncProcess.
@@ -343,10 +348,14 @@ Public Class FrmConsultaPosnet
                     Me.Invoke(New Action(Sub() txtDatos.Text &= "Error en la transacción." & vbCrLf))
                 End If
                 ' This close is what ends the modal box opened in EndAsyncProcess. It is
-                ' marshalled to that dialog's own thread.
-                If Not frmProgresPosNet Is Nothing Then
-                    frmProgresPosNet.Invoke(New Action(Sub() frmProgresPosNet.Close()))
-                End If
+                ' marshalled to the form's UI thread, and a reply that arrives first keeps the box
+                ' from being opened.
+                Me.Invoke(New Action(Sub()
+                                         respuestaPosNetRecibida = True
+                                         If Not frmProgresPosNet Is Nothing Then
+                                             frmProgresPosNet.Close()
+                                         End If
+                                     End Sub))
         End Select
     End Sub
 

@@ -78,7 +78,7 @@ Public Class FrmConsultaRet
                     cbo.ValueMember = BE_Ventas.BETiposComprobante.CODIGO_
             End Select
         Catch ex As Exception
-
+            Excepciones.ProcesarExcepciones(ex, NUACO, NUACO, Nothing)
         End Try
 
     End Sub
@@ -114,7 +114,7 @@ Public Class FrmConsultaRet
                                 ' check.
                                 If myIntegracion.Codigo = NUACO Then
                                     FrmBase.MsgBox(mensajeContaIntegrar, MsgBoxStyle.Critical, NameApp, NameModulo, NUACO, 0)
-                                    Exit Sub
+                                    Exit Try
                                 End If
 
                                 ' Access is refused only when the user has neither the general
@@ -122,7 +122,7 @@ Public Class FrmConsultaRet
                                 ' this voucher code.
                                 If Not Me.Ent.UH.TienePermiso(NPermisoComprobantes) And Not Me.Ent.UH.TienePermiso("AbrirCB:" & myIntegracion.Codigo) Then
                                     FrmBase.SinPermiso(mensajeSinPermiso & Ent.UH.LastUCPermisos & msgNoPuede)
-                                    Exit Sub
+                                    Exit Try
                                 End If
 
                                 ' The first character of NTCo gives the voucher letter, and
@@ -261,12 +261,12 @@ Public Class FrmConsultaRet
                         .Items.Add(BIMR, T25286, 15, 4)
 
                         .Tipo = BaseForms.TiposDeGrillas.Grilla_de_datos_de_SQL
-                        ' In grid mode, the first total sums the NPOR column instead of BIMP.
+                        ' In grid mode, the totals are also the sums of BIMP and BIMR.
                         Me.totalBruto = 0
                         Me.totalRete = 0
                         If dtRetenciones.Rows.Count <> 0 Then
                             For Each r As DataRow In dtRetenciones.Rows
-                                Me.totalBruto += CDbl(NNDecimal(r.Item(NPOR)))
+                                Me.totalBruto += CDbl(NNDecimal(r.Item(BIMP)))
                                 Me.totalRete += CDbl(NNDecimal(r.Item(BIMR)))
                             Next
 

@@ -1262,11 +1262,11 @@ Public Class FrmCorteHistorico
     End Sub
 
     ''' <summary>
-    ''' Returns the first talonario with TIPO_ = 1. If none exists, it creates one numbered one
+    ''' Returns the first talonario with TIPO_ = 1 and BOCA_ = 1. If none exists, it creates one numbered one
     ''' above the current highest. Failure is signalled with 0.
     ''' </summary>
     Private Function TalonarioBoca1(ByVal ent As SylaVel.Entorno, ByVal hechos As List(Of String)) As Short
-        Dim dt As DataTable = ent.Query("SELECT t.NUMERO_ FROM TALONARIOS t WHERE t.TIPO_ = 1")
+        Dim dt As DataTable = ent.Query("SELECT t.NUMERO_ FROM TALONARIOS t WHERE t.TIPO_ = 1 AND t.BOCA_ = 1")
 
         If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
             Return NNInt16(dt.Rows(0)("NUMERO_"))
@@ -1597,7 +1597,10 @@ Public Class FrmCorteHistorico
             Case "CorteHisto"
                 If Not ValidarFechaCorte() Then Exit Sub
                 Try
-                    MH.PasarSaldosStock(EntOrigen, EntDestin_Prod, EntDestin_His, FP.Items("FechaCorteOrig").ValDateTime)
+                    Dim rep6 As String = MH.PasarSaldosStock(EntOrigen, EntDestin_Prod, EntDestin_His, FP.Items("FechaCorteOrig").ValDateTime)
+                    txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
+                    txt.Text &= rep6 & vbCrLf
+                    txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
                 Catch ex As Exception
                     txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
                     txt.Text &= "ERROR!!: " & ex.Message & vbCrLf

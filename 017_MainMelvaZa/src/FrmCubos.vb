@@ -90,8 +90,8 @@ Public Class FrmCubos
     Private Sub FP_Consultar(cp As Dictionary(Of String, Object)) Handles FP.Consultar
         ' The worker reads Filtros on its own thread, so it must be assigned before
         ' RunAsyncProcess starts. A request made while the worker is busy starts no query.
-        Filtros = cp
         If BW1.IsBusy <> True Then
+            Filtros = cp
             Cursor.Current = Cursors.WaitCursor
             BW1.RunWorkerAsync(DM.PROCESS_CONSULTAR)
         End If
@@ -204,7 +204,7 @@ Public Class FrmCubos
 
             End Select
         Catch ex As Exception
-
+            Call Excepciones.ProcesarExcepciones(ex, NULO, NULO)
         Finally
             Cursor.Current = Cursors.Default
         End Try
@@ -308,7 +308,9 @@ Public Class FrmCubos
 #Region "pivot"
     Private Sub InitCube()
         Me.PG.DataSource = Nothing
-
+        Me.PG.AggregateDescriptions.Clear()
+        Me.PG.ColumnGroupDescriptions.Clear()
+        Me.PG.RowGroupDescriptions.Clear()
     End Sub
     Private Sub CargaCubo()
         InitCube()

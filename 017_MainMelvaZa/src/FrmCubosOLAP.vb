@@ -110,7 +110,7 @@ Public Class FrmCubosOLAP
           .DisplayMember = CM_CD_TO
           .ValueMember = CM_CO_TO
           ' The view combo is enabled only when the chosen cube has at least one saved view.
-          FP.Habilitar(d, dTTom.Rows.Count > 0)
+          FP.Habilitar(d, dTTom.Rows.Count > 0 AndAlso Not ModoVista)
         End With
         If ModoVista _
         Then d.Valor = NroVista
@@ -312,6 +312,7 @@ Public Class FrmCubosOLAP
 
       End Select
     Catch ex As Exception
+      ProcesarExcepciones(ex)
     Finally
       Cursor.Current = Cursors.Default
     End Try
@@ -556,7 +557,7 @@ Public Class FrmCubosOLAP
       Dim MDI = .Measures.FindByDisplayName(DM)
       .PivotingLast(Hdn, TLayoutArea.laColumn)
       .PivotingLast(Hdu, TLayoutArea.laRow)
-      MDI.Visible = True
+      If MDI IsNot Nothing Then MDI.Visible = True
       .EndUpdate()
 
     End With

@@ -144,11 +144,12 @@ Public Class FrmDBCheck
                     Next
                 End If
             End If
-        Catch ex As Exception
-        Finally
-            ' The version is recorded even when a script throws.
+            ' The version is recorded only when every script ran.
             PEnt.GrabaVersionDeBase()
 
+        Catch ex As Exception
+            lst.SelectedIndex = lst.Items.Add(ex.Message)
+            txt.Text &= (ex.Message & vbCrLf)
         End Try
     End Sub
 

@@ -68,6 +68,12 @@ Public Class FrmDBComparer
 
     Private Sub FP_Consultar(ByVal cp As System.Collections.Generic.Dictionary(Of String, Object)) Handles FP.Consultar
 
+        If EntDestino IsNot Nothing Then
+            RemoveHandler EntDestino.EstructuraOutput, AddressOf EventosOutput
+            RemoveHandler EntDestino.EstructuraScript, AddressOf EventosScript
+            EntDestino.Dispose()
+        End If
+
         EntDestino = New Entorno(FuncionesComunes.EMotores.Firebird)
         EntDestino.EntornoUnico = True
         EntDestino.CopiarSesion(MEnt)
@@ -106,18 +112,24 @@ Public Class FrmDBComparer
         lst.Items.Clear()
 
         EntDestino.Conectar()
+        Dim ServDestino As String = EntDestino.Server
+        Dim BaseDestino As String = EntDestino.Base
+        Dim UserDestino As String = EntDestino.User
+        Dim PassDestino As String = EntDestino.Pass
+        Dim PortDestino As Integer = EntDestino.Port
+
         EntDestino.VerEstructura(ServMaestro, BaseMaestro, UserMaestro, PassMaestro, "Maestro", PortMaestro, esMaestro)
 
         ' Reparar is enabled only when the comparison queued at least one statement.
         ActivaBoton(DBUpdateScript.Count > 0)
 
-        ' From here on, EntDestino holds the reference connection values, and Reparar runs its DDL
+        ' From here on, EntDestino holds the destination connection values, and Reparar runs its DDL
         ' through this same object.
-        EntDestino.Server = ServMaestro
-        EntDestino.Base = BaseMaestro
-        EntDestino.User = UserMaestro
-        EntDestino.Pass = PassMaestro
-        EntDestino.Port = PortMaestro
+        EntDestino.Server = ServDestino
+        EntDestino.Base = BaseDestino
+        EntDestino.User = UserDestino
+        EntDestino.Pass = PassDestino
+        EntDestino.Port = PortDestino
 
     End Sub
 
@@ -203,16 +215,17 @@ Public Class FrmDBComparer
                     Next
                     MsgBox("Sincronizacíón completada.", vbInformation, "Destino", "Reparado!", "", 0, False)
                     ' The queue is cleared only after every statement ran. An exception skips
-                    ' this, keeping the queue, but the button below is still disabled.
+                    ' this, keeping the queue, and the button below stays enabled.
                     DBUpdateScript.Clear()
                 End If
             Else
                 MsgBox("El Destino esta OK!", vbInformation, "Destino", "Reparado!", "", 0, False)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, vbCritical, "Destino", "Error", "", 0, False)
         End Try
 
-        ActivaBoton(False)
+        ActivaBoton(DBUpdateScript.Count > 0)
 
     End Sub
 

@@ -197,7 +197,7 @@ Public Class FrmDetAsi
         ' Both lines take the unit from the first matching row, and fall back to unit 1 when
         ' nothing matches.
         If Tabla.Rows.Count > 0 Then
-            r.Item("UNINEG_") = Tabla.Rows(0).Item("UNINEG_")
+            r.Item("UNINEG_") = Tabla.Rows(0).Item("NUMER2_")
         Else
             r.Item("UNINEG_") = 1
         End If
@@ -213,7 +213,7 @@ Public Class FrmDetAsi
         r.Item("CONCEP_") = ""
         r.Item("COMNRO") = IIf(NumCaj > 0, NumMov, 0)
         If Tabla.Rows.Count > 0 Then
-            r.Item("UNINEG_") = Tabla.Rows(0).Item("UNINEG_")
+            r.Item("UNINEG_") = Tabla.Rows(0).Item("NUMER2_")
         Else
             r.Item("UNINEG_") = 1
         End If

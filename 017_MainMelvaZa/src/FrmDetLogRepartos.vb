@@ -200,6 +200,19 @@ Public Class FrmDetLogRepartos
             If veh.Count > 0 Then
                 For Each row As DataGridViewRow In DGPed.Seleccionados
                     Dim peso As Decimal = NNDecimal(row.Cells(cl.궔굧()).Value)
+                    Dim previo As Integer = NNInt32(row.Cells(cl.굩굯()).Value)
+                    If previo <> 0 Then
+                        ' An order already placed gives its weight back to its earlier vehicle
+                        ' before it is placed again.
+                        For Each rowprev As DataRow In StockHelper.DtVeh.Rows
+                            If NNInt32(rowprev(cl.굩굯())) = previo Then
+                                rowprev(cl.궐굱()) = NNDecimal(rowprev(cl.궐굱())) + peso
+                                rowprev(cl.굩궤()) = NNDecimal(rowprev(cl.굩궤())) - peso
+                                Exit For
+                            End If
+                        Next
+                        row.Cells(cl.굩굯()).Value = 0
+                    End If
                     For Each rowveh As DataRow In veh
                         Dim totv As Decimal = NNDecimal(rowveh(cl.궐굱()))
                         If totv >= peso Then

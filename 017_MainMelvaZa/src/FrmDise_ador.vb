@@ -163,7 +163,7 @@ Public Class FrmDiseñador : Inherits BaseForms.FrmBase
     Private Sub FPEntradas_NecesitoValorPorDefecto(d As BaseForms.DataItem) Handles FPEntradas.NecesitoValorPorDefecto
         If Not d.AceptaNulos Then
             For Each r As DataRow In dtEntradasExport.Rows
-                If d.AceptaNulos AndAlso d.Nombre = FuncionesComunes.NNString(r("NOMBRE_")) Then
+                If d.Nombre = FuncionesComunes.NNString(r("NOMBRE_")) Then
                     d.Valor = r("VALORDEFECTO_")
                 End If
             Next
@@ -321,7 +321,7 @@ Public Class FrmDiseñador : Inherits BaseForms.FrmBase
             {"CONFORMASDEPAGO_", conFormasDePago}
         }
         Dim desde As Integer = 0
-        Dim dtDES As DataTable = Ent.Query("SELECT DESDE_ FROM DESDEHASTAPAGINACION_")
+        Dim dtDES As DataTable = Ent.Query("SELECT DESDE_, HASTA_ FROM DESDEHASTAPAGINACION_")
         If dtDES IsNot Nothing AndAlso dtDES.Rows.Count > 0 Then
             desde = FuncionesComunes.NNInt32(dtDES.Rows(0).Item("DESDE_"))
             cpCtas.Add("DESDE_", FuncionesComunes.NNDateTime(dtDES.Rows(0).Item("HASTA_")).AddMonths(-3))

@@ -217,8 +217,8 @@ Public Class FrmDtos_Cob
                     With DP
 
                         With BTOpciones
-                            .Items(botones_e.BtnGuardar).Control.Enabled = True
-                            .Items(botones_e.BtnCancelar).Control.Enabled = True
+                            BTGeneral.Items(botones_e.BtnGuardar).Control.Enabled = True
+                            BTGeneral.Items(botones_e.BtnCancelar).Control.Enabled = True
                             .Items(botones_e.BtnImprimir).Control.Enabled = True
                         End With
 

@@ -354,7 +354,8 @@ Public Class FrmEtapas_Fac
 #Region "ABM"
 
     ''' <summary>
-    ''' Reloads the whole view on every call and resets the grid. The footer shows the row count.
+    ''' Reloads the view on every call, applying any assistant filter values, and resets the grid.
+    ''' The footer shows the row count.
     ''' </summary>
     Private Sub Consultar()
         Dim fromstr As String = "SELECT * FROM VETAPAS_VE "
@@ -366,7 +367,23 @@ Public Class FrmEtapas_Fac
             wherestr = wherestr & " AND FREXT_ =" & _FrmExt
         End If
 
-        dtEtapasFac = Ent.Query(fromstr)
+        Dim cpFT As New Dictionary(Of String, Object)
+        If diccionarioFT IsNot Nothing Then
+            If diccionarioFT.ContainsKey(gstr10_NUMERO_) AndAlso NNString(diccionarioFT(gstr10_NUMERO_)) <> gStrEmpty Then
+                wherestr = wherestr & " AND " & Gstr01_NUMERO_ & " = @FTNUMERO"
+                cpFT.Add("FTNUMERO", NNInt32(diccionarioFT(gstr10_NUMERO_)))
+            End If
+            If diccionarioFT.ContainsKey(gstr10_CODIGO_) AndAlso NNString(diccionarioFT(gstr10_CODIGO_)) <> gStrEmpty Then
+                wherestr = wherestr & " AND " & gStrCODIGO_ & " = @FTCODIGO"
+                cpFT.Add("FTCODIGO", NNInt32(diccionarioFT(gstr10_CODIGO_)))
+            End If
+        End If
+
+        If wherestr <> gStrEmpty Then
+            fromstr = fromstr & "WHERE 1=1" & wherestr
+        End If
+
+        dtEtapasFac = Ent.Query(fromstr, cpFT)
 
         With DG
             .Reset()

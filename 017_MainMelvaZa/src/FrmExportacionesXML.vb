@@ -57,8 +57,8 @@ Public Class FrmExportacionesXML
         data.Columns.Add(My.Resources.StringResources.FP_TipoInfAExportar_Key_Column_Name, GetType(String))
         data.Columns.Add(My.Resources.StringResources.FP_TipoInfAExportar_Key_Value_Name, GetType(Integer))
 
-        data.Rows.Add(New Object() {My.Resources.StringResources.FP_TipoInfAExportar_TDTL_Texto, 1})
-        data.Rows.Add(New Object() {My.Resources.StringResources.FP_TipoInfAExportar_AFIP_Texto, 2})
+        data.Rows.Add(New Object() {My.Resources.StringResources.FP_TipoInfAExportar_TDTL_Texto, 2})
+        data.Rows.Add(New Object() {My.Resources.StringResources.FP_TipoInfAExportar_AFIP_Texto, 1})
 
         Select Case d.Nombre
             Case My.Resources.StringResources.FP_TipoInfAExportar_AFIP
@@ -69,14 +69,17 @@ Public Class FrmExportacionesXML
     End Sub
 
     ''' <summary>
-    ''' Changing the report type rebuilds the grid columns at once, without running a query.
+    ''' Changing the report type rebuilds the grid columns at once, without running a query, unless
+    ''' a query is still running.
     ''' </summary>
     Private Sub FP_ComboChange(d As DataItem) Handles FP.ComboChange
         Try
             Select Case d.Nombre
                 Case My.Resources.StringResources.FP_TipoInfAExportar_AFIP
-                    DiccionarioFP = FP.Filtros
-                    ConfigurarGrilla()
+                    If Not BW1.IsBusy Then
+                        DiccionarioFP = FP.Filtros
+                        ConfigurarGrilla()
+                    End If
             End Select
         Catch ex As Exception
 
@@ -282,6 +285,7 @@ Public Class FrmExportacionesXML
         DGBusqueda.DSource = New DataTable()
         If Not BW1.IsBusy Then
             DiccionarioFP = FP.Filtros
+            ConfigurarGrilla()
             BW1.RunWorkerAsync(My.Resources.StringResources.BW1_Consultar_CurrentProcess)
         End If
     End Sub

@@ -180,7 +180,7 @@ Namespace My.Resources
         Friend Const FP_TipoInfAExportar_AFIP_Texto As String = "Informe AFIP"
         Friend Const FP_TipoInfAExportar_Key_Column_Name As String = "DESCRI_"
         Friend Const FP_TipoInfAExportar_Key_Value_Name As String = "NUMERO_"
-        Friend Const FP_TipoInfAExportar_TDTL_Texto As String = "Stock y ventas"
+        Friend Const FP_TipoInfAExportar_TDTL_Texto As String = "TDTL"
         Friend Const FP_Titulo As String = "Filtros"
         Friend Const FP_Titulo_TipoInfAExportar As String = "Informe a exportar"
         Friend Const Grupo_General As String = "General"

@@ -479,10 +479,11 @@ Public Class FrmFacMasiva
                                 Dim GenPrim = dtDatosExcel.Select(Environment.Strings.NumCLi1 & FuncionesComunes.NNString(tal(Environment.Strings.Letra)) & Environment.Strings.ComillaComa)
 
                                 If GenPrim.Count > 0 Then
-                                    ' Assumes one number per selected row. Example: next number
-                                    ' 120 and 5 rows give 120 to 124.
-                                    .items.Item(Environment.Strings.IntervaloNum1).Valor = GenPrim.Count + ComproHelper.Numero - 1
-                                    .items.Item(Environment.Strings.CabecerasFactu).Valor = GenPrim.Count
+                                    ' One number per invoiced account. Example: next number
+                                    ' 120 and 5 accounts give 120 to 124.
+                                    Dim cantCab = GenPrim.Select(Function(r) FuncionesComunes.NNInt32(r(Environment.Strings.NumeroInterno))).Distinct().Count()
+                                    .items.Item(Environment.Strings.IntervaloNum1).Valor = cantCab + ComproHelper.Numero - 1
+                                    .items.Item(Environment.Strings.CabecerasFactu).Valor = cantCab
                                 Else
                                     .items.Item(Environment.Strings.PrimerNumero).Valor = 0
                                     .items.Item(Environment.Strings.IntervaloNum1).Valor = 0
@@ -501,8 +502,9 @@ Public Class FrmFacMasiva
 
                                     Dim GenPrim2 = dtDatosExcel.Select(Environment.Strings.NumCLi1 & FuncionesComunes.NNString(tal(Environment.Strings.Letra)) & Environment.Strings.ComillaComa)
                                     If GenPrim2.Count > 0 Then
-                                        .items.Item(Environment.Strings.IntervaloNum2).Valor = GenPrim2.Count + ComproHelper.Numero - 1
-                                        .items.Item(Environment.Strings.CabecerasFactu2).Valor = GenPrim2.Count
+                                        Dim cantCab2 = GenPrim2.Select(Function(r) FuncionesComunes.NNInt32(r(Environment.Strings.NumeroInterno))).Distinct().Count()
+                                        .items.Item(Environment.Strings.IntervaloNum2).Valor = cantCab2 + ComproHelper.Numero - 1
+                                        .items.Item(Environment.Strings.CabecerasFactu2).Valor = cantCab2
                                     Else
                                         .items.Item(Environment.Strings.PrimerNumero2).Valor = 0
                                         .items.Item(Environment.Strings.IntervaloNum2).Valor = 0
@@ -544,6 +546,7 @@ Public Class FrmFacMasiva
         Catch ex As Exception
 
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            Me.Cursor = Cursors.Default
 
             FrmBase.MsgBox(Environment.Strings.Error_Al_Generar_Importacio & ex.Message, MsgBoxStyle.Critical)
 
@@ -573,7 +576,7 @@ Public Class FrmFacMasiva
             dtControl = ComproHelper.ControlarFacMasiva(UseCase, NombreArch)
             Dim control As DataRow
 
-            If dtControl IsNot Nothing And dtControl.Rows.Count > 0 Then
+            If dtControl IsNot Nothing AndAlso dtControl.Rows.Count > 0 Then
 
                 control = dtControl.Rows(0)
 
@@ -878,6 +881,7 @@ Public Class FrmFacMasiva
             End With
 
         Catch ex As Exception
+            FrmBase.MsgBox(ex.Message, MsgBoxStyle.Critical)
         End Try
 
 
@@ -1123,11 +1127,15 @@ Public Class FrmFacMasiva
 
                     LisPre = New LISTAPRECIOS(Ent) With {.NUMERO_ = FuncionesComunes.NNInt16(row(Environment.Strings.NumeroLista))}
 
-                    ' Exit Sub leaves the remaining rows unchecked and skips writing the OK and
-                    ' error totals.
+                    ' An invalid price list marks the row invalid, blocks Facturar and moves on
+                    ' to the next row.
                     If Not LisPre.Validar() Then
                         FrmBase.MsgBox(Environment.Strings.NoExisteLiPreci, MsgBoxStyle.Critical)
-                        Exit Sub
+                        BTOpciones.Items(Environment.Strings.Facturar).Control.Enabled = False
+                        row(Environment.Strings.MensajeError) = Environment.Strings.NoExisteLiPreci
+                        row(Environment.Strings.Valido) = 0
+                        CantidErr += 1
+                        Continue For
                     End If
 
 

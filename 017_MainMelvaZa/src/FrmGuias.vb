@@ -320,7 +320,7 @@ Public Class FrmGuias
                             ' values, and the reset and requery at the end are skipped.
                             Throw New Exception(clsLocal.AVISO_NoSePudoAgregar + Cancelar)
                         Else
-                            If MsgBox(clsLocal.AVISO_seguroImprimir, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, clsLocal.AVISO_Titulo, clsLocal.ERROR_Titulo, "", 0, False) = MsgBoxResult.Yes Then
+                            If Me.NumExp <> 0 AndAlso MsgBox(clsLocal.AVISO_seguroImprimir, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, clsLocal.AVISO_Titulo, clsLocal.ERROR_Titulo, "", 0, False) = MsgBoxResult.Yes Then
                                 ' The ticket option exists only when NumExp was nonzero while
                                 ' ConfigurarControles ran. The print runs before the grid is
                                 ' requeried below.
@@ -350,7 +350,7 @@ Public Class FrmGuias
 
                         Else
 
-                            If MsgBox(clsLocal.AVISO_seguroImprimir, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, clsLocal.AVISO_Titulo, clsLocal.ERROR_Titulo, "", 0, False) = MsgBoxResult.Yes Then
+                            If Me.NumExp <> 0 AndAlso MsgBox(clsLocal.AVISO_seguroImprimir, MsgBoxStyle.Question Or MsgBoxStyle.YesNo, clsLocal.AVISO_Titulo, clsLocal.ERROR_Titulo, "", 0, False) = MsgBoxResult.Yes Then
                                 Me.BTOpciones_HizoClick(Me.BTOpciones.Items(clsLocal.BOPCIONES_ImpresionCT_Ticket))
                             End If
 
@@ -363,8 +363,8 @@ Public Class FrmGuias
                             SinPermiso("") : Exit Sub
                         End If
                         obj.CASOUS_ = clsLocal.LOGS_Elimino
-                        obj.OBSERV_ = clsLocal.LOGS_ObservacionesElimino + Guia.DESCRI_ + "'"
                         Guia.Validar()
+                        obj.OBSERV_ = clsLocal.LOGS_ObservacionesElimino + Guia.DESCRI_ + "'"
                         ' DefaultButton2 makes No the default, so pressing Enter does not delete.
                         If MsgBox(clsLocal.AVISO_seguro, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, clsLocal.AVISO_Titulo, clsLocal.ERROR_Titulo, "", 0, False) = MsgBoxResult.Yes Then
 

@@ -222,7 +222,8 @@ Public Class FrmImagen
                         Estado = Modi
                         AlternarEdicion(True)
 
-                        imgOriginal = img
+                        imgOriginal = New IMAGENES(Ent) With {.NUMERO_ = img.NUMERO_}
+                        imgOriginal.Validar()
 
                     Else
                         MsgBox(Chr(78) & Chr(111) & Chr(32) & Chr(101) _
@@ -262,6 +263,7 @@ Public Class FrmImagen
                         If MsgBox(Chr(177), MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.No Then Exit Sub
 
                         Log.CASOUS_ = ucElim
+                        DatosViejos = String.Empty
 
                         Dim col As DataColumn
                         ' Old values of every column of the record go into the audit text before
@@ -284,6 +286,7 @@ Public Class FrmImagen
                         If CodArt = String.Empty And NumCta = 0 And Contable = 0 And NoCon = 0 Then
 
                             If Not img.Eliminar(String.Empty, False, edoImg, Log) Then
+                                MsgBox(edoImg, MsgBoxStyle.Critical)
                                 Exit Sub
                             Else
                                 MsgBox(Chr(76) & Chr(97) & Chr(32) _
@@ -545,9 +548,9 @@ Public Class FrmImagen
 
                         ' Zero-length files are skipped before any decoding is tried.
                         If fileInfo.Length > 0 AndAlso _
-                            (fileInfo.Extension.ToUpper = Chr(46) & Chr(106) & Chr(112) & Chr(103) Or _
-                            fileInfo.Extension.ToUpper = Chr(46) & Chr(106) & Chr(112) & Chr(101) & Chr(103) Or _
-                            fileInfo.Extension.ToUpper = Chr(46) & Chr(112) & Chr(110) & Chr(103)) Then
+                            (fileInfo.Extension.ToLower = Chr(46) & Chr(106) & Chr(112) & Chr(103) Or _
+                            fileInfo.Extension.ToLower = Chr(46) & Chr(106) & Chr(112) & Chr(101) & Chr(103) Or _
+                            fileInfo.Extension.ToLower = Chr(46) & Chr(112) & Chr(110) & Chr(103)) Then
                             Dim cod As String = fileInfo.Name
 
                             ' The code is the name before the last dot, cut to 20 characters.
@@ -564,10 +567,12 @@ Public Class FrmImagen
 
                             If .YaExiste Then
 
-                                foto = Image.FromFile(filePath)
+                                Dim fotoArchivo As Image = Image.FromFile(filePath)
+                                foto = fotoArchivo
 
                                 If foto IsNot Nothing Then
                                     CambiarResolucionImagen(foto, 70L)
+                                    fotoArchivo.Dispose()
                                     mStream = New MemoryStream
                                     foto.Save(mStream, ImageFormat.Jpeg)
 
@@ -582,8 +587,9 @@ Public Class FrmImagen
                                     End If
 
                                     ' NUMERO_ 0 makes the save create a new record. Me.img is
-                                    ' reused across iterations and must not be Nothing when the
-                                    ' loop starts.
+                                    ' reused across iterations and is created here when it is
+                                    ' Nothing.
+                                    If Me.img Is Nothing Then Me.img = New IMAGENES(Ent)
                                     Me.img.NUMERO_ = 0
                                     Me.img.TIPO_ = 3
                                     Me.img.NOMBRE_ = cod
@@ -633,13 +639,15 @@ Public Class FrmImagen
                         ' is inside the Try, so a row whose bytes cannot be decoded stops the
                         ' whole export.
                         mStream = New MemoryStream(NNByte(dr(Chr(73) & Chr(109) & Chr(97) & Chr(103) & Chr(101) & Chr(110) & Chr(95))))
+                        Dim fotoAnterior As Image = foto
                         foto = New Bitmap(mStream)
                         PB.Image = foto
+                        If fotoAnterior IsNot Nothing Then fotoAnterior.Dispose()
 
                         System.Windows.Forms.Application.DoEvents()
 
                         Try
-                            foto.Save(ruta & Chr(95) & NNString(dr(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69)) _
+                            foto.Save(ruta & Path.DirectorySeparatorChar & NNString(dr(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69)) _
                                ).Replace(Chr(47), String.Empty) & Chr(46) & Chr(106) & Chr(112) & Chr(103), ImageFormat.Jpeg)
 
                     Catch ex As Exception
@@ -733,9 +741,11 @@ Public Class FrmImagen
                                 & DatosViejos & Chr(61) & Chr(62) & Chr(10) _
                                 & DatosNuevos
 
-                    ' The modify goes ahead only when no image with this name is found (result 0).
-                    ' Otherwise the warning below is shown and nothing is written.
-                    If ComproHelper.ImgYaExiste(Me.img.NOMBRE_) = 0 Then
+                    ' The modify goes ahead only when no image with this name is found (result 0)
+                    ' or the match is this same record. Otherwise the warning below is shown and
+                    ' nothing is written.
+                    Dim imgConNombre As Int32 = ComproHelper.ImgYaExiste(Me.img.NOMBRE_)
+                    If imgConNombre = 0 OrElse imgConNombre = Me.img.NUMERO_ Then
 
                         If Not Me.img.Modificar(String.Empty, edoImg, Log) Then
                             MsgBox(Chr(111) & Chr(99) & Chr(117) _
@@ -774,8 +784,8 @@ Public Class FrmImagen
                     End If
 
                 ElseIf DP.items(Chr(67) & Chr(71) & Chr(73) & Chr(77) & Chr(80) & Chr(79)).ValString <> String.Empty _
-                    Or DP.items(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69)).ValString = String.Empty _
-                    Or DP.items(Chr(80) & Chr(65) & Chr(84) & Chr(79) & Chr(82) & Chr(73)).ValString = String.Empty Then
+                    AndAlso DP.items(Chr(78) & Chr(79) & Chr(77) & Chr(66) & Chr(82) & Chr(69)).ValString <> String.Empty _
+                    AndAlso DP.items(Chr(80) & Chr(65) & Chr(84) & Chr(79) & Chr(82) & Chr(73)).ValString <> String.Empty Then
 
                     'Insertando
                     Log.CASOUS_ = ucAlta
@@ -1629,6 +1639,7 @@ Public Class FrmImagen
         g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBicubic
         g.PixelOffsetMode = Drawing2D.PixelOffsetMode.HighQuality
         g.DrawImage(imgSource, New Rectangle(New Point(0, 0), ImageSize))
+        g.Dispose()
 
         ' Zero or a negative value skips encoding and returns the raw bitmap.
         If lCompression > 0 Then
@@ -1648,6 +1659,7 @@ Public Class FrmImagen
             ' An image made with FromStream needs its stream to stay open for as long as the image
             ' is used. mStream must not be closed or disposed while imgSource is alive.
             imgSource = Image.FromStream(mStream)
+            bmp.Dispose()
         Else
             imgSource = bmp
         End If
@@ -1681,8 +1693,10 @@ Public Class FrmImagen
 
                     ' Image.FromFile keeps the file locked for as long as that Image object is
                     ' alive.
-                    foto = Image.FromFile(nombArtFoto)
+                    Dim fotoArchivo As Image = Image.FromFile(nombArtFoto)
+                    foto = fotoArchivo
                     CambiarResolucionImagen(foto, 70L)
+                    fotoArchivo.Dispose()
                     foto.Save(mStream, ImageFormat.Jpeg)
 
                     ' The name is the file name without its last extension, so foto.v2.png gives
@@ -1760,8 +1774,10 @@ Public Class FrmImagen
                 If Me.img.IMAGEN_ IsNot Nothing Then
                     mStream = New MemoryStream(Me.img.IMAGEN_)
 
-                    foto = New Bitmap(mStream)
+                    Dim fotoArchivo As Image = New Bitmap(mStream)
+                    foto = fotoArchivo
                     CambiarResolucionImagen(foto, 70L)
+                    fotoArchivo.Dispose()
                     mStream = New MemoryStream
                     foto.Save(mStream, ImageFormat.Jpeg)
 

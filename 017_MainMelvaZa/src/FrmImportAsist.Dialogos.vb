@@ -316,7 +316,7 @@ Partial Public Class FrmImportAsist
                 .Items.Add("TIPO_IMP", "TIPO_IMP", 5, "", Nothing)
                 .Items.Add("NRO_IMP_", "NRO_IMP", 5, "", Nothing)
                 .Items.Add("FIL_INI_", "FIL_INI", 5, "", Nothing)
-                .Items.Add("FIN_FIN_", "FIN_FIN", 5, "", Nothing)
+                .Items.Add("FIL_FIN_", "FIL_FIN", 5, "", Nothing)
                 .Items.Add("COL_", "COL", 5, "", Nothing)
                 .Items.Add("HOJA_", "HOJA", 5, "", Nothing)
                 .Items.Add("CODIGO_", "CODIGO", 5, "", Nothing)

@@ -75,9 +75,11 @@ Partial Public Class FrmImportAsist
                     ' columns map to TEXTO_SIN_VALIDACION.
                     Dim tb As DataTable = CType(Sistema.GetTabla(NNString(drDetalleSelec(TABLAS)), Ent), DataTable)
                     Dim i As Integer = tb.Columns.IndexOf(sval)
-                    Dim s As String = tb.Columns(i).DataType.ToString.Replace("System.", VALIDACION_OK)
-                    If s = [STRING] Then s = TEXTO_SIN_VALIDACION
-                    row.Cells(TIPED).Value = s
+                    If i <> -1 Then
+                        Dim s As String = tb.Columns(i).DataType.ToString.Replace("System.", VALIDACION_OK)
+                        If s = [STRING] Then s = TEXTO_SIN_VALIDACION
+                        row.Cells(TIPED).Value = s
+                    End If
                 End If
             End If
 
@@ -192,7 +194,7 @@ Partial Public Class FrmImportAsist
         ' The panel options act as one choice: Find returns the first checked item, and work is
         ' done only when that item is the one that raised the event.
         Dim itemMarcado As DataItem = DPFormula.items.Find(Function(p) p.ValBoolean)
-        If itemMarcado.Nombre = d.Nombre AndAlso drCampoSelec IsNot Nothing Then
+        If itemMarcado IsNot Nothing AndAlso itemMarcado.Nombre = d.Nombre AndAlso drCampoSelec IsNot Nothing Then
             Select Case d.Nombre
                 Case INSERTAR_CAMPO
                     ' While the panel is being restored, the formula the field already has is kept

@@ -273,7 +273,8 @@ Public Class FrmImportaciones
             ImportOK = ImportacionesHelper.Importar(importacion.NUMERO_, archivoAImp, imp, msgResult, 0, continuarImportacion)
             continuarImportacion = False
           Catch ex As Exception
-            MostrarErrorImportacion("Error al intentar importar archivo", ex)
+            Dim exImp = ex
+            Invoke(New MethodInvoker(Sub() MostrarErrorImportacion("Error al intentar importar archivo", exImp)))
           End Try
         End If
 
@@ -358,6 +359,7 @@ Public Class FrmImportaciones
               r("MARCADO") = 1
               Cursor.Current = Cursors.WaitCursor
               BW1.RunWorkerAsync("ImportarArchivo")
+              Exit For
             End If
           Next
           Exit Select
@@ -382,14 +384,14 @@ Public Class FrmImportaciones
             Catch ex As Exception
               Throw ex
             End Try
-            If pathFiltrados IsNot Nothing AndAlso pathFiltrados.Count > 0 Then
-              ImportacionesHelper.EliminarCSVTemporal()
-            End If
           Else : ImportacionesHelper.EN.RollbackTransaccion()
             FrmBase.MsgBox("La importación será revertida!", MsgBoxStyle.Information, CAPTION_MSGBOX, CAPTION_TYPEMSGBOX, "", 0, False)
           End If
         End If
 
+        If pathFiltrados IsNot Nothing AndAlso pathFiltrados.Count > 0 Then
+          ImportacionesHelper.EliminarCSVTemporal()
+        End If
         LimpiarDatosForm()
         BTOpciones.Enabled = True
         BTGeneral.Items("SALIR").Control.Text = "Cerrar"
@@ -412,13 +414,13 @@ Public Class FrmImportaciones
     ' picked.
     If NomArchivoAbierto.ToUpper <> (archivo.NOMBRE_ & "." & archivo.TIPO_).ToUpper Then
       If archivo.TIPO_ <> "fdf" Then
-        openFileDialog.Filter = archivo.NOMBRE_ & " files (*." & archivo.TIPO_
+        openFileDialog.Filter = archivo.NOMBRE_ & " files (*." & archivo.TIPO_ & ")|*." & archivo.TIPO_
       Else
-        openFileDialog.Filter = "Campos Pdf files (*.fdf)"
+        openFileDialog.Filter = "Campos Pdf files (*.fdf)|*.fdf"
       End If
 
       openFileDialog.FilterIndex = 1
-      openFileDialog.InitialDirectory = System.IO.Path.GetFullPath(archivo.PATH_)
+      If Not String.IsNullOrEmpty(archivo.PATH_) Then openFileDialog.InitialDirectory = System.IO.Path.GetFullPath(archivo.PATH_)
       Dim x = openFileDialog.ShowDialog
       ' The buttons are restored here because Importar and Previsualizar disabled them before
       ' asking for the file.
@@ -433,7 +435,7 @@ Public Class FrmImportaciones
       ' SafeFileName keeps only the name without folders. It is compared later against NOMBRE_ and
       ' TIPO_.
       NomArchivoAbierto = openFileDialog.SafeFileName
-      archivoAImp.PATH_ = openFileDialog.FileName
+      archivo.PATH_ = openFileDialog.FileName
       FP.Items("ARCHIVOS").Valor(False) = openFileDialog.FileName
 
       resultado = True
@@ -907,10 +909,10 @@ Public Class FrmImportaciones
         ' imports nothing.
         If importacion.SISTEMA_ = 1 Then 'Predefinido
           Select Case importacion.TIPREP_
-            Case 0 : openFileDialog.Filter = "DBF files (*.dbf)"
-            Case 1 : openFileDialog.Filter = "CSV files (*.csv)"
-            Case 2 : openFileDialog.Filter = "Excel files (*.xlsx,*.xls)"
-            Case 3 : openFileDialog.Filter = "OpenEasy files (*.xml)"
+            Case 0 : openFileDialog.Filter = "DBF files (*.dbf)|*.dbf"
+            Case 1 : openFileDialog.Filter = "CSV files (*.csv)|*.csv"
+            Case 2 : openFileDialog.Filter = "Excel files (*.xlsx,*.xls)|*.xlsx;*.xls"
+            Case 3 : openFileDialog.Filter = "OpenEasy files (*.xml)|*.xml"
           End Select
           openFileDialog.FilterIndex = 1
           Dim dr = openFileDialog.ShowDialog
@@ -1043,7 +1045,9 @@ Public Class FrmImportaciones
 
             ' Clearing archivoAImp makes Importar and ObtenerPreviImportacion skip the worker when
             ' no file was chosen.
-            If Not PedirArchivoImp(archivo) Then
+            If PedirArchivoImp(archivo) Then
+              archivoAImp = archivo
+            ElseIf NomArchivoAbierto.ToUpper <> (archivo.NOMBRE_ & "." & archivo.TIPO_).ToUpper Then
               archivoAImp = Nothing
             End If
 

@@ -76,11 +76,12 @@ Public Class FrmImportacionesStockQuavivan
         Select Case ParamProceso
             Case "toCargarGrilla"
                 ' An empty or non-numeric filter yields 0 or less, which skips the query and
-                ' leaves dtFactura as it was.
+                ' clears dtFactura.
                 nroFactura = FuncionesComunes.NNInt32(FP.Filtros("Numero de Factura").ToString())
                 If (nroFactura > 0) Then
                     dtFactura = QuavivanHelper.ObtenerPendientesPorFactura(nroFactura)
                 Else
+                    dtFactura = Nothing
                     MsgBox("Debe ingresar el número de factura.", MsgBoxStyle.Exclamation, "Sabio")
                 End If
             Case "toGuardar"

@@ -125,7 +125,7 @@ Public Class FrmImportacionesXML
             .Enabled = False
 
             .Items.Add("btOpcion1", "Descargar Archivos", TiposDeControl.Boton).Grupo = "Comunes"
-            .Items.Add("btOpcion2", "Quitar de Lista", TiposDeControl.Boton).Grupo = "Comunes"
+            .Items.Add("btOpcion2", "Procesar Archivos", TiposDeControl.Boton).Grupo = "Comunes"
 
             .ReCrearControles()
         End With

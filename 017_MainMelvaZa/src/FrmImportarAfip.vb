@@ -44,7 +44,7 @@ Public Class FrmImportarAfip
     End Sub
 
     Private Sub FP_Consultar(cp As Dictionary(Of String, Object)) Handles FP.Consultar
-        If dtComprobantesAfip IsNot Nothing Then
+        If dtComprobantesAfip IsNot Nothing AndAlso dtComprobantesAfip.Columns.Count > 0 Then
             Consultar()
         Else
             MsgBox("Debe cargar el archivo csv de Afip", MsgBoxStyle.Information)
@@ -83,7 +83,7 @@ Public Class FrmImportarAfip
             If Campo = "FCV_ImporteTotal" Or Campo = "FCV_ImpNetoGrav" Or Campo = "FCV_ImpNetoNoGrav" Or Campo = "FCV_OtrosImp" Or Campo = "FCV_ExentosAAgregar" Or Campo = "Alicuota_VA" _
                 Or Campo = "FCV_ImpPercIIBBAgregadas" Then
                 ' Convert.ToDecimal turns Nothing into 0 but throws on DBNull or non-numeric text.
-                ' The empty Catch then leaves Diferencia at its previous value.
+                ' The Catch then clears Diferencia, and the import refuses rows without it.
                 Dim ImporteTotal As Decimal = Convert.ToDecimal(row.Cells("FCV_ImporteTotal").Value)
                 Dim ImpNetoGravado As Decimal = Convert.ToDecimal(row.Cells("FCV_ImpNetoGrav").Value)
                 Dim ImpNetoNoGravado As Decimal = Convert.ToDecimal(row.Cells("FCV_ImpNetoNoGrav").Value)
@@ -99,6 +99,7 @@ Public Class FrmImportarAfip
                 row.Cells("Diferencia").Value = CConHelper.CalcularDiferenciaMontosAfip(ImporteTotal, ImpNetoGravado, ImpNetoNoGravado, ImpIvaNoInsc, ImpIvaNoInscDesc, ImpOtrosImp, ImpPercIIBBTotal, ImpPercIIBBUsadas)
             End If
         Catch ex As Exception
+            row.Cells("Diferencia").Value = DBNull.Value
         End Try
     End Sub
 
@@ -136,6 +137,10 @@ Public Class FrmImportarAfip
 
             Case "BTImportar_Comprobante"
                 For Each fila As DataGridViewRow In DGBusqueda.FilasSeleccionadas
+                    If IsDBNull(fila.Cells("Diferencia").Value) Then
+                        MsgBox("Hay importes inválidos en los comprobantes seleccionados", MsgBoxStyle.Exclamation)
+                        Exit Sub
+                    End If
                     Dim diferencia As Double = Convert.ToDouble(fila.Cells("Diferencia").Value)
                     If diferencia <> 0 Then
                         ' A difference of 0.5 or more in either direction stops the whole import
@@ -158,8 +163,11 @@ Public Class FrmImportarAfip
                     End If
                 Next
                 ' The adjustment runs on the UI thread before the worker starts, because the
-                ' worker copies the selected rows' cell values and must see the adjusted amounts.
-                If Not BW1.IsBusy Then BW1.RunWorkerAsync("Cargar Comprobantes")
+                ' selected rows' cell values are copied next and must include the adjusted amounts.
+                If Not BW1.IsBusy Then
+                    dtComprobantesACargar = ConvertirADataTable(DGBusqueda.Seleccionados)
+                    BW1.RunWorkerAsync("Cargar Comprobantes")
+                End If
         End Select
     End Sub
 
@@ -213,10 +221,7 @@ Public Class FrmImportarAfip
             Case "Consultar"
                 dtComprobantesFiltrados = CConHelper.FiltrarComprobantesAfip(dtComprobantesAfip, DiccionarioFP)
             Case "Cargar Comprobantes"
-                dtComprobantesACargar = ConvertirADataTable(DGBusqueda.Seleccionados)
                 dtResultados = CConHelper.CargarComprobantesAfip(dtComprobantesACargar, dicPercepciones)
-                ' Resaltar las líneas correspondientes a dtResultados
-                ResaltarFilasCargadasConExito(DGBusqueda, dtResultados) 'lo que salio bien toda la fila en verde 
         End Select
 
 
@@ -235,18 +240,21 @@ Public Class FrmImportarAfip
             Case "Cargar Comprobantes"
                 DGResultados.DSource = dtResultados
                 DGResultados.SetearGrilla()
+                ' Resaltar las líneas correspondientes a dtResultados
+                If dtResultados IsNot Nothing Then ResaltarFilasCargadasConExito(DGBusqueda, dtResultados) 'lo que salio bien toda la fila en verde
         End Select
         ' The cursor is reset after every job, whatever its type.
         Cursor.Current = Cursors.Default
     End Sub
 
     ''' <summary>
-    ''' Returns the first grid row with that number, or Nothing. Cells with Nothing are skipped, and
-    ''' non-numeric text makes Convert.ToInt32 throw.
+    ''' Returns the first grid row with that number, or Nothing. Cells with Nothing, or whose number
+    ''' is not a whole Integer, are skipped.
     ''' </summary>
     Private Function BuscarFilaPorNroCompro(grid As Grilla, nroCompro As Integer) As DataGridViewRow
+        Dim nroFila As Integer
         For Each fila As DataGridViewRow In grid.Filas
-            If fila.Cells("FCV_CompNro").Value IsNot Nothing AndAlso Convert.ToInt32(fila.Cells("FCV_CompNro").Value) = nroCompro Then Return fila
+            If fila.Cells("FCV_CompNro").Value IsNot Nothing AndAlso Integer.TryParse(fila.Cells("FCV_CompNro").Value.ToString, nroFila) AndAlso nroFila = nroCompro Then Return fila
         Next
         Return Nothing
     End Function
@@ -261,7 +269,8 @@ Public Class FrmImportarAfip
                 If Integer.TryParse(resultadoRow("FCV_CompNro").ToString, nroComprobante) Then
                     ' Only the first row in dtComprobantesAfip with that number is marked. Rows
                     ' whose number is not a whole Integer are never matched.
-                    Dim dataRows As DataRow = dtComprobantesAfip.Rows.Cast(Of DataRow)().FirstOrDefault(Function(r) Convert.ToInt32(r("FCV_CompNro")) = nroComprobante)
+                    Dim nroFila As Integer
+                    Dim dataRows As DataRow = dtComprobantesAfip.Rows.Cast(Of DataRow)().FirstOrDefault(Function(r) Integer.TryParse(r("FCV_CompNro").ToString, nroFila) AndAlso nroFila = nroComprobante)
                     If dataRows IsNot Nothing Then
                         ' Resaltar la fila en el DataGridView
                         Dim filaGrid As DataGridViewRow = BuscarFilaPorNroCompro(grid, nroComprobante)
@@ -392,7 +401,7 @@ Public Class FrmImportarAfip
             .Height = 100
             .Titulo = 0
 
-            .Items.Add("Numero Comprobante", "NumeroComprobante", TiposDeControl.Fecha)
+            .Items.Add("Numero Comprobante", "NumeroComprobante", TiposDeControl.TextBox)
             .Items.Add("Proveedor", "Proveedor", TiposDeControl.TextBox).TipoControl = TiposDeControl.BuscadorTextBox
             .Items.Add("Fecha Desde", "FechaDesde", TiposDeControl.Fecha)
             .Items.Add("Tipo Comprobante", "TFC_Id", TiposDeControl.TextBox).TipoControl = TiposDeControl.BuscadorTextBox

@@ -65,8 +65,10 @@ Public Class FrmInformesAnmat
                 Dim tupla = AnmatHelper.GetConsultaStock(CInt(DiccionarioFP("PagDesde")), CInt(DiccionarioFP("CantxPag")))
                 If Not String.IsNullOrEmpty(AnmatHelper.stErrores) Then
                     MsgBox("Error: " + AnmatHelper.stErrores, MsgBoxStyle.Critical, "Sabio", "Error", "")
-                    ' Returning here leaves dtConsultaStock and cantPaginas as they were from the
-                    ' previous run, and EndAsyncProcess still binds them.
+                    ' Returning here leaves an empty table and no pages, which EndAsyncProcess
+                    ' then binds.
+                    Me.dtConsultaStock = New DataTable
+                    Me.cantPaginas = 0
                     Return
                 End If
                 Me.dtConsultaStock = tupla.Item1

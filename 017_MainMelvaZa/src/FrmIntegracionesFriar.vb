@@ -123,8 +123,8 @@ Public Class FrmIntegracionesFriar
                     .PH = Ent.PH
                     .Items.Clear()
 
-                    .Items.Add("Lista", "Lista", 5, "", Nothing)
-                    .Items.Add("Id", "Id", 15, "", Nothing)
+                    .Items.Add("IdLista", "IdLista", 5, "", Nothing)
+                    .Items.Add("Descripcion", "Descripcion", 15, "", Nothing)
                     .Items.Add("Producto", "Producto", 10, "", Nothing)
                     .Items.Add("Nombre", "Nombre", 20, "", Nothing)
                     .Items.Add("Precio", "Precio", 10, "", Nothing)
@@ -162,9 +162,9 @@ Public Class FrmIntegracionesFriar
                     .PH = Ent.PH
                     .Items.Clear()
 
-                    .Items.Add("Numero", "Numero", 10, "", Nothing)
+                    .Items.Add("Remito", "Remito", 10, "", Nothing)
                     .Items.Add("Fecha", "Fecha", 10, "", Nothing)
-                    .Items.Add("Linea", "Linea", 10, "", Nothing)
+                    .Items.Add("ID_Linea", "ID_Linea", 10, "", Nothing)
                     .Items.Add("Cantidad", "Cantidad", 10, "", Nothing)
                     .Items.Add("Producto", "Producto", 10, "", Nothing)
                     .Items.Add("Nombre", "Nombre", 20, "", Nothing)
@@ -259,8 +259,8 @@ Public Class FrmIntegracionesFriar
 
     ''' <summary>
     ''' Async Sub hands control back to RunAsyncProcess at its first Await, so the caller cannot
-    ''' await it and instead waits on Procesando. Exceptions are swallowed here, and the Finally
-    ''' clears the flag so the wait always ends.
+    ''' await it and instead waits on Procesando. An exception's message is added to texto, and the
+    ''' Finally clears the flag so the wait always ends.
     ''' </summary>
     Private Async Sub DoProcesar()
 
@@ -289,6 +289,7 @@ Public Class FrmIntegracionesFriar
                 texto += Await Integ.GetRemitosAsync(Me.Hasta)
             End If
         Catch ex As Exception
+            texto += ex.Message + vbCrLf
         Finally
             ' Actualizar el estado para indicar que el proceso ha terminado
             Procesando = False

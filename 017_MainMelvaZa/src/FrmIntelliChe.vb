@@ -15,6 +15,7 @@ Public Class FrmIntelliChe
     Dim dt As DataTable
     Dim report As Report
     Dim dsReport As DataSet
+    Dim mostrarVistaPrevia As Boolean
 
     Private Sub FrmIntelliCheq_Load(sender As Object, e As EventArgs) Handles Me.Load
         Sis = New Sistema(Ent)
@@ -153,8 +154,9 @@ Public Class FrmIntelliChe
             Case C_Diseño
                 GenReport(False)
             Case C_Previsualizar
+                ' The report is shown once the worker has loaded its data.
+                mostrarVistaPrevia = Not BW1.IsBusy
                 GenReport(False)
-                DC1.Report.Show()
             Case Is = C_Duplicar
                 ' The copy keeps every current field, layout included, and changes only the
                 ' number. A result of 0 from the input aborts it.
@@ -232,11 +234,18 @@ Public Class FrmIntelliChe
                 DC1.Report = report
                 DC1.Enabled = True
                 DC1.RefreshLayout()
+                If mostrarVistaPrevia Then
+                    mostrarVistaPrevia = False
+                    report.Show()
+                End If
 
         End Select
     End Sub
     Private Sub Consultar()
         DG.Reset()
+        Do While BW1.IsBusy
+            Application.DoEvents()
+        Loop
         BW1.RunWorkerAsync(Crud1.Estado)
     End Sub
 

@@ -80,7 +80,7 @@ Public Class FrmIntelliCom
                 Crud1.CambiarEstado(Estados.Consultando)
                 Consultar()
             Case Grbotoneras.Atras
-                If MsgBox("Genero los Registros del Modelo para los que faltan???", MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+                If MsgBox("Genero los Registros del Modelo para los que faltan???", MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     GenReportModelo()
                 End If
             Case Grbotoneras.Cancelar

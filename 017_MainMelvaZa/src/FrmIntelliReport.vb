@@ -104,15 +104,16 @@ Public Class FrmIntelliReport
                         End If
                     Next
 
-                    ' A single entrada object is reused for every parameter. NOMBRE_ is never
-                    ' cleared between blocks, so a text with no "nombre" pair keeps the name
-                    ' from the block before it. TABLAFO_ and CAMPFO_ are cleared only in the
+                    ' A single entrada object is reused for every parameter. NOMBRE_ is
+                    ' cleared at the start of each block, so a text with no "nombre" pair is
+                    ' saved with an empty name. TABLAFO_ and CAMPFO_ are cleared only in the
                     ' blocks that are not combos.
                     Dim ente As New ENTRADAEXPORTACIONES(Ent2)
                     ' A parameter is saved only when the caller supplied its text and the
                     ' query contains its key, for example "%DES".
                     If Texto1 <> "" And det.SQL_.Contains("%DES") Then
                         Dim Temps As String = Texto1
+                        ente.NOMBRE_ = ""
                         ' The text is read as "key;value" pairs, and only the value after
                         ' "nombre" is kept. The loop ends only once the calls inside it have
                         ' emptied Temps.
@@ -135,6 +136,7 @@ Public Class FrmIntelliReport
 
                     If Texto2 <> "" And det.SQL_.Contains("%HES") Then
                         Dim Temps As String = Texto2
+                        ente.NOMBRE_ = ""
                         Do Until Temps = ""
                             Dim n As String = ExtractValor(Temps, ";").ToLower
                             If n = "nombre" Then ente.NOMBRE_ = ExtractValor(Temps, ";")
@@ -152,6 +154,7 @@ Public Class FrmIntelliReport
 
                     If Numer1 <> "" And det.SQL_.Contains("%NU1") Then
                         Dim Temps As String = Numer1
+                        ente.NOMBRE_ = ""
                         Do Until Temps = ""
                             Dim n As String = ExtractValor(Temps, ";").ToLower
                             If n = "nombre" Then ente.NOMBRE_ = ExtractValor(Temps, ";")
@@ -169,6 +172,7 @@ Public Class FrmIntelliReport
 
                     If Numer2 <> "" And det.SQL_.Contains("%NU2") Then
                         Dim Temps As String = Numer2
+                        ente.NOMBRE_ = ""
                         Do Until Temps = ""
                             Dim n As String = ExtractValor(Temps, ";").ToLower
                             If n = "nombre" Then ente.NOMBRE_ = ExtractValor(Temps, ";")
@@ -186,6 +190,7 @@ Public Class FrmIntelliReport
 
                     If Asiste1 <> "" And det.SQL_.Contains("%AS1") Then
                         Dim Temps As String = Asiste1
+                        ente.NOMBRE_ = ""
                         ' Combo texts are groups separated by "/;", and each group is a
                         ' "key;value" pair. The "tabla" group must come before "campo",
                         ' because the field is resolved against the table already stored.
@@ -210,6 +215,7 @@ Public Class FrmIntelliReport
 
                     If Asiste2 <> "" And det.SQL_.Contains("%AS2") Then
                         Dim Temps As String = Asiste2
+                        ente.NOMBRE_ = ""
                         Do Until Temps = ""
                             Dim n As String = ExtractValor(Temps, "/;")
                             Dim m As String = ExtractValor(n, ";").ToLower
@@ -230,6 +236,7 @@ Public Class FrmIntelliReport
 
                     If Fecha1 <> "" And det.SQL_.Contains("%FE1") Then
                         Dim Temps As String = Fecha1
+                        ente.NOMBRE_ = ""
                         Do Until Temps = ""
                             Dim n As String = ExtractValor(Temps, ";").ToLower
                             If n = "nombre" Then ente.NOMBRE_ = ExtractValor(Temps, ";")
@@ -247,6 +254,7 @@ Public Class FrmIntelliReport
 
                     If Fecha2 <> "" And det.SQL_.Contains("%FE2") Then
                         Dim Temps As String = Fecha2
+                        ente.NOMBRE_ = ""
                         Do Until Temps = ""
                             Dim n As String = ExtractValor(Temps, ";").ToLower
                             If n = "nombre" Then ente.NOMBRE_ = ExtractValor(Temps, ";")
@@ -264,6 +272,7 @@ Public Class FrmIntelliReport
 
                     If Boole1 <> "" And det.SQL_.Contains("%BO1") Then
                         Dim Temps As String = Boole1
+                        ente.NOMBRE_ = ""
                         Do Until Temps = ""
                             Dim n As String = ExtractValor(Temps, ";").ToLower
                             If n = "nombre" Then ente.NOMBRE_ = ExtractValor(Temps, ";")
@@ -281,6 +290,7 @@ Public Class FrmIntelliReport
 
                     If Boole2 <> "" And det.SQL_.Contains("%BO2") Then
                         Dim Temps As String = Boole2
+                        ente.NOMBRE_ = ""
                         Do Until Temps = ""
                             Dim n As String = ExtractValor(Temps, ";").ToLower
                             If n = "nombre" Then ente.NOMBRE_ = ExtractValor(Temps, ";")
@@ -555,11 +565,11 @@ Public Class FrmIntelliReport
                                     ' Nothing and reading DataType throws.
                                     Dim typ As String = dt.Columns(nom).DataType.ToString
                                     Select Case typ
-                                        Case "System.Int16", "System.Int64", "System.Byte"
+                                        Case "System.Int16", "System.Int32", "System.Int64", "System.Byte"
                                             stc.HorzAlign = HorzAlign.Right
-                                        ' Int32, Double and Decimal get two decimals, while
-                                        ' Int16, Int64 and Byte are only right-aligned.
-                                        Case "System.Int32", "System.Double", "System.Decimal"
+                                        ' Double and Decimal get two decimals, while
+                                        ' Int16, Int32, Int64 and Byte are only right-aligned.
+                                        Case "System.Double", "System.Decimal"
                                             stc.HorzAlign = HorzAlign.Right
                                             Dim nf As New FastReport.Format.NumberFormat
                                             nf.DecimalDigits = 2

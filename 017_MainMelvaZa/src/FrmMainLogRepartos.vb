@@ -50,8 +50,8 @@ Public Class FrmMainLogRepartos
             .Items.Add(cNumero, cNumero, TiposDeControl.Numerico_sin_deci, 0, True, Nothing, Type.GetType("System.Int64"), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .Items.Add(cPersonal, cPersonal, TiposDeControl.Entero_con_buscador, 0, True, Nothing, Type.GetType("System.Int32"), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             ' The date filters are typed as DateTime although they are entered as short text.
-            .Items.Add(cFechaDesde, cFechaDesde, TiposDeControl.Texto_corto, 0, True, Nothing, Type.GetType("System.Datetime"), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
-            .Items.Add(cFechaHasta, cFechaHasta, TiposDeControl.Texto_corto, 0, True, Nothing, Type.GetType("System.Datetime"), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
+            .Items.Add(cFechaDesde, cFechaDesde, TiposDeControl.Texto_corto, 0, True, Nothing, Type.GetType("System.DateTime"), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
+            .Items.Add(cFechaHasta, cFechaHasta, TiposDeControl.Texto_corto, 0, True, Nothing, Type.GetType("System.DateTime"), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .Items.Add("Npapeleta", "Npapeleta", TiposDeControl.Texto_largo, 0, True, Nothing, Type.GetType("System.String"), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .Items.Add(cCuenta, cCuenta, TiposDeControl.Entero_con_buscador, 0, True, Nothing, Type.GetType("System.Int32"), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .Items.Add(cEquipo, cEquipo, TiposDeControl.Entero_con_buscador, 0, True, Nothing, Type.GetType("System.Int32"), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
@@ -122,6 +122,7 @@ Public Class FrmMainLogRepartos
                 ' The list reloads only when the detail form returns OK. A cancelled insert leaves
                 ' the grid as it was.
                 If NewFrm.DialogResult = DialogResult.OK Then Consultar()
+                NewFrm.Dispose()
             Case cDEL
                 If FilaActual IsNot Nothing Then
                     With FilaActual
@@ -149,12 +150,14 @@ Public Class FrmMainLogRepartos
                     Dim NewFrm = New FrmDetLogRepartos With {.Parametros = Parametros, .Estado_ = EstadoForm.Modificacion, .Id_ = NNInt32(FilaActual.Cells(cNumero).Value)}
                     NewFrm.ShowDialog()
                     If NewFrm.DialogResult = DialogResult.OK Then Consultar()
+                    NewFrm.Dispose()
                 End If
             Case cVer
                 If FilaActual IsNot Nothing Then
                     Dim NewFrm = New FrmDetLogRepartos With {.Parametros = Parametros, .Estado_ = EstadoForm.Consulta, .Id_ = NNInt32(FilaActual.Cells(cNumero).Value)}
                     ' View mode never changes data, so the grid is not reloaded afterwards.
                     NewFrm.ShowDialog()
+                    NewFrm.Dispose()
                 End If
         End Select
     End Sub

@@ -59,7 +59,6 @@ Partial Public Class FrmMainSabio
                 ' punctuation and then joining the words with underscores. For example, "Alta de
                 ' Clientes" becomes "Alta_Clientes".
                 sUrl = sUrl.Replace(" de ", " ")
-                sUrl = sUrl.Replace("DE ", " ")
                 sUrl = sUrl.Replace(" DE ", " ")
                 sUrl = sUrl.Replace(" Y ", " ")
                 sUrl = sUrl.Replace(" e ", " ")
@@ -123,6 +122,7 @@ Partial Public Class FrmMainSabio
                         If ModoDialogo Then
                             Frm.ShowDialog()
                             result = Frm.UseCaseLastPK
+                            Frm.Dispose()
                         Else
                             ListOfOpenForms.Add(Frm)
                             Frm.Show()
@@ -269,7 +269,7 @@ Partial Public Class FrmMainSabio
         ' Without a separator the button goes into the first triple holding fewer than three
         ' items. With a separator a new triple is always started.
         If ConSeparador = False Then
-            For Each tp As KryptonRibbonGroupTriple In g.Items
+            For Each tp As KryptonRibbonGroupTriple In g.Items.OfType(Of KryptonRibbonGroupTriple)()
                 If tp.Items.Count < 3 Then
                     m = tp
                     Exit For

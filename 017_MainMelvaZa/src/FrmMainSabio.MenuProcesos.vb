@@ -163,27 +163,32 @@ Partial Public Class FrmMainSabio
                 Dim frm As New FrmDBComparer
                 frm.MEnt = Me.Ent
                 frm.ShowDialog()
+                frm.Dispose()
             Case menusel = "Y" + t14
                 Dim frm As New FrmAsistente
                 frm.SinBotonesGenerales = True
                 frm.SeccionActiva = NNString(Me.listEmp.FilaSeleccionada(t1))
                 frm.ShowDialog()
+                frm.Dispose()
             Case menusel = "Y" + t15
                 Dim frm As New FrmMigrar
                 frm.SeccionActiva = NNString(Me.listEmp.FilaSeleccionada(t1))
                 frm.MEnt = Me.Ent
                 frm.ShowDialog()
+                frm.Dispose()
             Case menusel = "Y" + t19
                 Dim frm As New FrmCorteHistorico
                 frm.SeccionActiva = NNString(Me.listEmp.FilaSeleccionada(t1))
                 frm.MEnt = Me.Ent
 
                 frm.ShowDialog()
+                frm.Dispose()
             Case menusel = "Y" + t11
                 Dim frm = New frmMigrarPostgreSQL
                 frm.SeccionActiva = NNString(Me.listEmp.FilaSeleccionada(t1))
                 frm.MEnt = Me.Ent
                 frm.ShowDialog()
+                frm.Dispose()
             Case menusel = "Y" + t18
 
                 ' Both conditions are evaluated, because And does not short-circuit. Both must
@@ -305,9 +310,10 @@ Partial Public Class FrmMainSabio
                 sBody &= $"{t38}{sName.Substring(3)}{t39}{LeerValor(Ent.ArchXML, sName, t9, t10)}{t40}{LeerValor(Ent.ArchXML, sName, t6, t8)}{t41}{NNString(IIf(Me.Ent.Logueado, t24, t26))}{t42}{Me.Ent.ArchLog}{t43}{Me.Ent.ArchXML}{CHR13}"
                 sBody = sBody & CHR13 & ClsComputerInfo.GetSysInfo & CHR13
 
-                ' Result is overwritten by each send, so EndAsyncProcess sees only the outcome of
-                ' the last mail that was sent.
+                ' Result is overwritten by each send, but a failure of the main mail is restored
+                ' before leaving, so EndAsyncProcess reports it.
                 Result = SendMail(IIf(Me.Ent.Logueado, Me.Ent.PH, Nothing), sBody, , , , Asunto, Me.Ent.ArchLog, ms, t29)
+                Dim resPrincipal = Result
                 ' The extra log mails go out only when their files exist. The third one needs both
                 ' files.
                 If System.IO.File.Exists(LOCAL_PATH & t44) Then
@@ -319,6 +325,7 @@ Partial Public Class FrmMainSabio
                     ms = New System.IO.MemoryStream(System.IO.File.ReadAllBytes(LOCAL_PATH & t45))
                     Result = SendMail(IIf(Me.Ent.Logueado, Me.Ent.PH, Nothing), sBody, , , , Asunto & t16, LOCAL_PATH & t46, ms, t45)
                 End If
+                If resPrincipal <> t20 Then Result = resPrincipal
                 ' Leaves at once so nothing after the Select runs for this process.
                 Exit Sub
             Case C_Proc_Rest_SQL_SRV

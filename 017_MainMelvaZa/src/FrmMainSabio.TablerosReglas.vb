@@ -23,7 +23,7 @@ Partial Public Class FrmMainSabio
 
         dt = Ent.UH.ObtenerTableros
         Dim pag As KryptonPage = Nothing
-        If Not dt Is Nothing And dt.Rows.Count > 0 Then
+        If Not dt Is Nothing AndAlso dt.Rows.Count > 0 Then
             For Each row As DataRow In dt.Rows
                 Dim unico As String = NNString(row(eListadoParamelem.codigo_.ToString))
                 Dim nom As String = NNString(row(eListadoParamelem.nombre_.ToString))
@@ -166,7 +166,7 @@ Partial Public Class FrmMainSabio
                                                 If Not it.Tag Is Nothing Then
                                                     ' Matching is by the end of the Tag text, not by
                                                     ' equality.
-                                                    If it.Tag.ToString.EndsWith(uc) Then
+                                                    If uc <> esVAC AndAlso it.Tag.ToString.EndsWith(uc) Then
                                                         Me.AgregarBotonAlFlow(it.Tag, uc, it.Text, it.Image)
                                                         uc = esVAC
                                                         Exit For
@@ -177,7 +177,7 @@ Partial Public Class FrmMainSabio
                                     End If
 
                                     If Not btn.Tag Is Nothing Then
-                                        If btn.Tag.ToString.EndsWith(uc) Then
+                                        If uc <> esVAC AndAlso btn.Tag.ToString.EndsWith(uc) Then
                                             ' The label joins both text lines of the ribbon button
                                             ' with a space.
                                             Me.AgregarBotonAlFlow(btn.Tag, uc, btn.TextLine1 & esSpc & btn.TextLine2, btn.ImageLarge)
@@ -239,7 +239,7 @@ Partial Public Class FrmMainSabio
     Private Sub TreeReglas_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles treeReglas.NodeMouseDoubleClick
         If e.Node.Name = "RAIZ" Then
             Me.ArmoArbolDeReglas()
-        Else
+        ElseIf e.Node.Tag IsNot Nothing Then
             Dim UC As String = e.Node.Tag.ToString.Trim
             If UC <> esVAC Then
                 AbreForm(UC)

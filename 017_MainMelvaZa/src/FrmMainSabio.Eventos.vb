@@ -303,7 +303,7 @@ Partial Public Class FrmMainSabio
 
         ' Shows the selected connection's server and database read from the connection file.
         txtBase.Text = "[" & LeerValor(Ent.ArchXML, cod, E_Ini.Server, "") &
-            "] - [" & LeerValor(Ent.ArchXML, cod, E_Ini.BaseFDB, S_Vacio)
+            "] - [" & LeerValor(Ent.ArchXML, cod, E_Ini.BaseFDB, S_Vacio) & "]"
 
     End Sub
 
@@ -532,7 +532,11 @@ Partial Public Class FrmMainSabio
             End If
         Next
 
-        Await ctbl.ActualizarIndicadoresAsync(cfg, "", Ent.ArchLog, True)
+        Try
+            Await ctbl.ActualizarIndicadoresAsync(cfg, "", Ent.ArchLog, True)
+        Catch ex As Exception
+            ProcesarExcepciones(ex, Me.Name, S_Vacio, Nothing)
+        End Try
 
         For Each pag As Krypton.Navigator.KryptonPage In cellEmpresas.Pages
             If pag.Name.StartsWith(N_TabPanels) Then

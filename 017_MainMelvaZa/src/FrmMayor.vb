@@ -218,7 +218,7 @@ Public Class FrmMayor
     Protected Friend Overrides Sub BTOpciones_HizoClick(ByVal d As DataItem)
         Select Case d.Nombre
             Case "DETALLES_"
-                If Me.FP.Items("CUENTA_").Valor Is "" Then
+                If NNString(Me.FP.Items("CUENTA_").Valor) = "" Then
                     Exit Sub
                 End If
                 Dim det As New FrmDetAsi
@@ -469,7 +469,7 @@ Public Class FrmMayor
         Me.diccionarioFP = Me.FP.Filtros
         ' A query requested while the worker is busy is ignored.
         If BW1.IsBusy = False Then
-            If FuncionesComunes.NNString(FP.Items("CONASIEN_").Valor) <> "" And FuncionesComunes.NNString(FP.Items("CONCUENTA_").Valor) <> "" Or FuncionesComunes.NNString(FP.Items("CONASIEN_").Valor) = "" And FuncionesComunes.NNString(FP.Items("CONASIEN_").Valor) = "" Then
+            If FuncionesComunes.NNString(FP.Items("CONASIEN_").Valor) <> "" And FuncionesComunes.NNString(FP.Items("CONCUENTA_").Valor) <> "" Or FuncionesComunes.NNString(FP.Items("CONASIEN_").Valor) = "" And FuncionesComunes.NNString(FP.Items("CONCUENTA_").Valor) = "" Then
                 BW1.RunWorkerAsync("CONSULTAR_")
 
 
@@ -612,7 +612,7 @@ Public Class FrmMayor
 
         For Each filtro In FP.FiltrosAplicados
             If Not camposMostrar.Contains(filtro.Key) Then
-                lineas.Add("Filtro Aplicado: " & filtro.Key & If(filtro.Value <> "", " = ", "") & " : " & filtro.Value)
+                lineas.Add("Filtro Aplicado: " & filtro.Key & If(filtro.Value <> "", " = ", "") & filtro.Value)
             End If
         Next
 

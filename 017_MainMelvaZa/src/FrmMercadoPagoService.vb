@@ -310,20 +310,20 @@ Public Class FrmMercadoPagoService
             Case "CrearSucursal"
                 MercadoPagoHelper.CrearSucursal()
             Case "ModificarSucursal"
-                ' The old external id is cleared from every local branch before the provider is
-                ' asked to change it. If ModificarSucursal returns False, EndAsyncProcess throws
-                ' before any branch gets the id back, so the local link stays empty.
-                LimpiarReferenciasASucursalMP(elementoActualExternalId)
+                ' The old external id is cleared from every local branch only after the provider
+                ' has accepted the change. If ModificarSucursal returns False or throws, the local
+                ' link is kept as it was.
                 ' Name and external id are Nothing when they were not edited.
                 resultadoModificacion = MercadoPagoHelper.ModificarSucursal(elementoActualId, nuevoElementoExternalId, nuevoElementoName)
+                If resultadoModificacion Then LimpiarReferenciasASucursalMP(elementoActualExternalId)
             Case "ConsultarCajas"
                 dtCajas = MercadoPagoHelper.BuscarCajas(C_CADENAVACIA)
             Case "AgregarCaja"
                 MercadoPagoHelper.CrearCaja(nuevoElementoExternalId, nuevoElementoStoreExternalId, nuevoElementoName, False)
             Case "ModificarCaja"
-                LimpiarReferenciasACajaMP(elementoActualExternalId)
                 ' Store id and name are Nothing when they were not edited.
                 resultadoModificacion = MercadoPagoHelper.ModificarCaja(elementoActualId, nuevoElementoStoreExternalId, nuevoElementoName)
+                If resultadoModificacion Then LimpiarReferenciasACajaMP(elementoActualExternalId)
             Case "EliminarCaja"
                 MercadoPagoHelper.EliminarCaja(elementoActualId)
         End Select
@@ -699,15 +699,23 @@ Public Class FrmMercadoPagoService
         End With
 
         ' The image is downloaded synchronously on each row change, and the wait cursor covers the
-        ' delay. A download error leaves this handler before elementoActualId is updated.
-        Dim cliente As New WebClient()
-        Dim bytes As Byte() = cliente.DownloadData(jsonData("qr").ToString())
+        ' delay. A download error leaves the picture empty.
+        Dim imagen As System.Drawing.Image = Nothing
+        Try
+            Using cliente As New WebClient()
+                Dim bytes As Byte() = cliente.DownloadData(jsonData("qr").ToString())
 
-        ' The stream is not disposed here because Image.FromStream needs it kept open for as long
-        ' as the image is in use.
-        Dim ms As New MemoryStream(bytes)
-        Dim imagen = System.Drawing.Image.FromStream(ms)
+                ' The stream is not disposed here because Image.FromStream needs it kept open for as long
+                ' as the image is in use.
+                Dim ms As New MemoryStream(bytes)
+                imagen = System.Drawing.Image.FromStream(ms)
+            End Using
+        Catch ex As Exception
+            imagen = Nothing
+        End Try
+        Dim imagenAnterior = PB.Image
         PB.Image = imagen
+        If imagenAnterior IsNot Nothing Then imagenAnterior.Dispose()
 
         elementoActualId = dgCajas.FilaSeleccionada("ID").ToString()
         elementoActualExternalId = dgCajas.FilaSeleccionada("IDMEPA").ToString()

@@ -109,6 +109,7 @@ Public Class FrmMigrar
     Private Sub FP_Consultar(ByVal cp As System.Collections.Generic.Dictionary(Of String, Object)) Handles FP.Consultar
         Try
             Dim sec As String
+            ActivaBoton(False)
             Try
                 ' The output handlers append to these files, so they are cleared first. Otherwise
                 ' each run would add to the previous run's logs.
@@ -122,7 +123,7 @@ Public Class FrmMigrar
                 System.IO.File.Delete(Comunes.FuncionesComunes.LOCAL_PATH & CONSTtxtLogs)
 
             Catch ex As Exception
-
+                Throw
             End Try
 
 
@@ -212,10 +213,10 @@ Public Class FrmMigrar
                 ActivaBoton(True)
             Else
                 txt.Text &= vbNewLine & "ERROR en la creación de la base de destino." & vbNewLine & "Verifique el acceso al servidor e intente ejecutar otra vez..."
-                ActivaBoton(True)
+                ActivaBoton(False)
             End If
         Catch ex As Exception
-            ' Only the message is shown. The Ejecutar state is left as it was before this run.
+            ' Only the message is shown. Ejecutar stays disabled until a later run succeeds.
             txt.Text &= vbNewLine & " ERROR: " & ex.Message & vbNewLine
         End Try
 

@@ -477,6 +477,7 @@ Public Class FrmMonitoreoTran
 
         navPreciosGrillas.Pages.Clear()
         navLiquiFtpGrillas.Pages.Clear()
+        navPedidosFtpGrillas.Pages.Clear()
     End Sub
 
     Private Sub ConfigurarControles()
@@ -606,7 +607,7 @@ Public Class FrmMonitoreoTran
         With dpPreciosDetalleArchivo
             .Estado = EstadosPanel.Consulta
             .columnas = 2
-            .GrillaEnlazada = dgProdArchivosTran
+            .GrillaEnlazada = dgPreciosArchivosTran
             .items = ObtenerItemsDataPanelDetArchivosTransac()
             .ReCrearControles()
         End With
@@ -755,7 +756,7 @@ Public Class FrmMonitoreoTran
 
     Private Sub ObtenerListadoArchivosFtp()
         Try
-            dtArchivosFtp.Rows.Clear()
+            dtArchivosFtp = dtArchivosFtp.Clone()
 
             ' Listing needs a selected record with FTP data. Without one the grid stays empty.
             If archSel Is Nothing OrElse datosFtpArchivoSel Is Nothing Then Exit Sub
@@ -788,7 +789,7 @@ Public Class FrmMonitoreoTran
                 If String.IsNullOrEmpty(mHora.Value) Then Continue For
 
                 Dim arrayFields() As String = linea.Split(" "c)
-                Dim indiceHora As Integer = Array.FindIndex(arrayFields, Function(s) s = mHora.Value)
+                Dim indiceHora As Integer = Array.FindIndex(arrayFields, Function(s) s = mHora.Value.Substring(0, 5))
 
                 Dim nomArchivo As String = String.Empty
                 Dim fecha? As Date = Nothing
@@ -827,7 +828,7 @@ Public Class FrmMonitoreoTran
                     Dim drf As DataRow = dtArchivosFtp.NewRow
                     drf("Archivo") = nomArchivo
                     drf("TIMEST") = fecha
-                    drf("FECLIM") = mHora.Value
+                    drf("FECLIM") = TimeSpan.Parse(mHora.Value.Substring(0, 5), CultureInfo.InvariantCulture)
                     dtArchivosFtp.Rows.Add(drf)
                 End If
             Next
@@ -853,7 +854,7 @@ Public Class FrmMonitoreoTran
                 Case Comunes.FuncionesComunes.ETiposArchivoTransac.PRODUCTOS
                     dtArticulosProdFtp = Nothing
                     ftpHelper.DownloadFTP(archTemp, datosFtpArchivoSel, err)
-                    If IO.Path.GetExtension(Comunes.FuncionesComunes.NNString(drArchivoFtpSel("Archivo"))).ToUpper = ".csv" Then
+                    If IO.Path.GetExtension(Comunes.FuncionesComunes.NNString(drArchivoFtpSel("Archivo"))).ToUpper = ".CSV" Then
                         Using strm As System.IO.Stream = System.IO.File.OpenRead(archTemp)
                             ds = New DataSet()
                             ds.ReadXml(strm)
@@ -863,7 +864,7 @@ Public Class FrmMonitoreoTran
                     End If
                 Case Comunes.FuncionesComunes.ETiposArchivoTransac.PRECIOS_ARCHIV
                     xmlPreciosFtp = String.Empty
-                    If IO.Path.GetExtension(Comunes.FuncionesComunes.NNString(drArchivoFtpSel("Archivo"))).ToUpper = ".zip" Then
+                    If IO.Path.GetExtension(Comunes.FuncionesComunes.NNString(drArchivoFtpSel("Archivo"))).ToUpper = ".ZIP" Then
                         ' The encrypted download is saved with an .xml name and decrypted into a
                         ' .csv-named file. Only the decrypted copy is deleted here; archTemp is
                         ' deleted in EndAsyncProcess.
@@ -1007,7 +1008,7 @@ Public Class FrmMonitoreoTran
         If dtArchivosFtp IsNot Nothing AndAlso dtArchivosFtp.Rows.Count > 0 Then
             ' Sets a default selection so the ARCHIVO_FTP step started next for products and
             ' prices has a file without a user click.
-            drArchivoFtpSel = dtArchivosFtp.DefaultView.Table.Rows(0)
+            drArchivoFtpSel = dtArchivosFtp.DefaultView(0).Row
         Else
             drArchivoFtpSel = Nothing
         End If
@@ -1101,7 +1102,7 @@ Public Class FrmMonitoreoTran
                     r("MODULO_") = Comunes.FuncionesComunes.NNString(currentRow(0))
                     ' NOMCLI_ holds the item code; it is also the key for the description lookup
                     ' below.
-                    r("NOMCLI_") = Comunes.FuncionesComunes.NNInt16(currentRow(1))
+                    r("NOMCLI_") = Comunes.FuncionesComunes.NNString(currentRow(1))
                     r("CODGEN_") = Comunes.FuncionesComunes.NNDecimal(Comunes.FuncionesComunes.Val(currentRow(2)))
                     r("EQUIV1_") = Comunes.FuncionesComunes.NNDecimal(Comunes.FuncionesComunes.Val(currentRow(3)))
                     r("ALICUI_") = Comunes.FuncionesComunes.NNDecimal(Comunes.FuncionesComunes.Val(currentRow(4)))

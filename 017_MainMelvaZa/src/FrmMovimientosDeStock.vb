@@ -285,12 +285,14 @@ Public Class FrmMovimientosDeStock
     Protected Friend Sub DPOperacion_NecesitoValorPorDefecto(ByVal d As BaseForms.DataItem) Handles DPOperacion.NecesitoValorPorDefecto
         Select Case d.Nombre
             Case eCN.NROCOMP
-                ' The default number is always taken from the next number of the series selected
-                ' in TNROCOMP.
-                ComproStock.GetProximoNro(0, DPOperacion.items(eCN.TNROCOMP).ValInt16)
-                NroCom.PtoVta = ComproStock.PtoVta
-                NroCom.Numero = ComproStock.Numero
-                DPOperacion.items(eCN.NROCOMP).Valor(False) = NroCom.Numero
+                ' The default number is taken from the next number of the series selected
+                ' in TNROCOMP, when that series is shown.
+                If DPOperacion.items(eCN.TNROCOMP) IsNot Nothing Then
+                    ComproStock.GetProximoNro(0, DPOperacion.items(eCN.TNROCOMP).ValInt16)
+                    NroCom.PtoVta = ComproStock.PtoVta
+                    NroCom.Numero = ComproStock.Numero
+                    DPOperacion.items(eCN.NROCOMP).Valor(False) = NroCom.Numero
+                End If
 
         End Select
     End Sub
@@ -326,11 +328,11 @@ Public Class FrmMovimientosDeStock
 
             Case eCN.TNROCOMP
                 ' Runs only when the main document uses generated numbering. The next number is
-                ' requested through ComproStock for the selected series and shown in NROCOMP2.
+                ' requested through ComproStock.ContraCom for the selected series and shown in NROCOMP2.
                 If ComproStock.EsGenerado Then
-                    ComproStock.GetProximoNro(0, d.ValInt16)
-                    NroContraCom.PtoVta = ComproStock.PtoVta
-                    NroContraCom.Numero = ComproStock.Numero
+                    ComproStock.ContraCom.GetProximoNro(0, d.ValInt16)
+                    NroContraCom.PtoVta = ComproStock.ContraCom.PtoVta
+                    NroContraCom.Numero = ComproStock.ContraCom.Numero
                     DPContraComp.items(eCN.NROCOMP2).Valor(False) = NroContraCom.Numero
                 End If
         End Select
@@ -344,9 +346,9 @@ Public Class FrmMovimientosDeStock
     Protected Friend Sub DPContraComp_NecesitoValorPorDefecto(ByVal d As BaseForms.DataItem) Handles DPContraComp.NecesitoValorPorDefecto
         Select Case d.Nombre
             Case eCN.NROCOMP2
-                ComproStock.GetProximoNro(0, DPContraComp.items(eCN.TNROCOMP).ValInt16)
-                NroContraCom.PtoVta = ComproStock.PtoVta
-                NroContraCom.Numero = ComproStock.Numero
+                ComproStock.ContraCom.GetProximoNro(0, DPContraComp.items(eCN.TNROCOMP).ValInt16)
+                NroContraCom.PtoVta = ComproStock.ContraCom.PtoVta
+                NroContraCom.Numero = ComproStock.ContraCom.Numero
                 DPContraComp.items(eCN.NROCOMP2).Valor(False) = NroContraCom.Numero
 
         End Select
@@ -414,6 +416,8 @@ Public Class FrmMovimientosDeStock
         Select Case Campo
             Case eCArtMv.CODART
                 Dim s = ComproStock.Serial
+                ' Typed text starts with no serial; a line left unedited keeps its own serial.
+                s.NUMINT_ = If(row.Cells(Campo).IsInEditMode, 0, NNInt32(DGArt.GetDataRow(row)?.Item("NROSER_")))
                 ' Serial lookup applies only to documents with serial numbers and only when the
                 ' form title does not contain eSys.sNroCorre.
                 If ComproStock.ConNrosSerie AndAlso Not Me.Text.Contains(eSys.sNroCorre) Then
@@ -435,36 +439,38 @@ Public Class FrmMovimientosDeStock
                                 Exit Sub
                             End If
                         Else
-                            ' With several matches, the user is only informed. The stock check
-                            ' below still runs with whatever serial s currently holds.
+                            ' With several matches, the user is only informed and the stock
+                            ' check below is skipped.
                             MsgBox(eMsg.SerialMultiple, MsgBoxStyle.Information, eMsg.Aviso)
                         End If
-                        ' Checks stock of this article/serial/supplier in the origin deposit
-                        ' currently selected.
-                        dt = ComproStock.StockHelper.ConsultarStockSerialArticulo(s.CODART_, s.SERIAL_, s.PROVEE_, NNInt32(DPOperacion.items(eCN.DEPOSI).Valor))
-                        If dt.Rows.Count > 0 Then
-                            For Each dr As DataRow In dt.Rows
-                                ' Zero or negative stock is allowed only if the user answers Yes.
-                                ' Any other answer empties the cell and rejects it.
-                                If NNDecimal(dr.Item(eCStkSer.CANTID)) <= 0 Then
-                                    If MsgBox(eMsg.SerieNoDispo1 & NNString(DPOperacion.items(eCN.DEPOSI).Valor(False)) & eMsg.SerieNoDispo2, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, eMsg.Aviso) <> MsgBoxResult.Yes Then
-                                        Texto = vbNullString
-                                        e.Cancel = True
-                                        Exit Sub
+                        If s.NUMINT_ <> 0 Then
+                            ' Checks stock of this article/serial/supplier in the origin deposit
+                            ' currently selected.
+                            dt = ComproStock.StockHelper.ConsultarStockSerialArticulo(s.CODART_, s.SERIAL_, s.PROVEE_, NNInt32(DPOperacion.items(eCN.DEPOSI).Valor))
+                            If dt.Rows.Count > 0 Then
+                                For Each dr As DataRow In dt.Rows
+                                    ' Zero or negative stock is allowed only if the user answers Yes.
+                                    ' Any other answer empties the cell and rejects it.
+                                    If NNDecimal(dr.Item(eCStkSer.CANTID)) <= 0 Then
+                                        If MsgBox(eMsg.SerieNoDispo1 & NNString(DPOperacion.items(eCN.DEPOSI).Valor(False)) & eMsg.SerieNoDispo2, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, eMsg.Aviso) <> MsgBoxResult.Yes Then
+                                            Texto = vbNullString
+                                            e.Cancel = True
+                                            Exit Sub
+                                        End If
                                     End If
-                                End If
-                                ' Quantity above the total only warns, and the line is accepted.
-                                If NNDecimal(dr.Item(eCStkSer.CANTID)) > NNDecimal(dr.Item(eCStkSer.CANTTOT)) Then
-                                    MsgBox(eMsg.SerieError, MsgBoxStyle.Exclamation, eMsg.Aviso)
-                                End If
-                            Next
-                        Else
-                            ' No stock row for the serial in the origin deposit always rejects the
-                            ' cell.
-                            MsgBox(eMsg.SerieSinStock & NNString(DPOperacion.items(eCN.DEPOSI).Valor(False)), MsgBoxStyle.Exclamation, eMsg.Aviso)
-                            Texto = vbNullString
-                            e.Cancel = True
-                            Exit Sub
+                                    ' Quantity above the total only warns, and the line is accepted.
+                                    If NNDecimal(dr.Item(eCStkSer.CANTID)) > NNDecimal(dr.Item(eCStkSer.CANTTOT)) Then
+                                        MsgBox(eMsg.SerieError, MsgBoxStyle.Exclamation, eMsg.Aviso)
+                                    End If
+                                Next
+                            Else
+                                ' No stock row for the serial in the origin deposit always rejects the
+                                ' cell.
+                                MsgBox(eMsg.SerieSinStock & NNString(DPOperacion.items(eCN.DEPOSI).Valor(False)), MsgBoxStyle.Exclamation, eMsg.Aviso)
+                                Texto = vbNullString
+                                e.Cancel = True
+                                Exit Sub
+                            End If
                         End If
                     End If
                 End If
@@ -504,7 +510,7 @@ Public Class FrmMovimientosDeStock
             End Select
             CalcularTotales()
         Catch ex As Exception
-
+            ProcesarExcepciones(ex, vbNullString, vbNullString)
         Finally
             ' The flag is cleared even when an error occurs; otherwise every later edit would be
             ' ignored.
@@ -633,8 +639,8 @@ Public Class FrmMovimientosDeStock
                             If ri = MsgBoxResult.Yes And ComproStock.ContraCom.Reporte <> vbNullString Then
                                 ' ComproStock.Codigo is switched to the counter-document's code
                                 ' before SetTalonario. The report below is loaded from
-                                ' ComproStock, and ComproStock keeps this code after this method
-                                ' ends.
+                                ' ComproStock, and the original code is restored afterwards.
+                                Dim codOrig As String = ComproStock.Codigo
                                 ComproStock.Codigo = ComproStock.ContraCom.Codigo
                                 ComproStock.SetTalonario(vbNullString, 0)
                                 Dim r As New BaseForms.IntelliReport With {
@@ -647,6 +653,8 @@ Public Class FrmMovimientosDeStock
                                     }
                                 r.Rep.LoadFromString(ComproStock.Reporte)
                                 r.Ds = Sis.GetReportData(nroGrabado, ComproStock.Estilo, ComproStock.Com.TABLA_, ComproStock.Tipo, vbNullString)
+                                ComproStock.Codigo = codOrig
+                                ComproStock.SetTalonario(vbNullString, 0)
                                 If ComproStock.ContraCom.ConVistaPrevia Then
                                     r.Preview()
                                 Else
@@ -903,7 +911,7 @@ Public Class FrmMovimientosDeStock
 
     Private Function SetDatosMovimiento() As Boolean
         Try
-            talComp = DPOperacion.items(eCN.TNROCOMP).ValString
+            If DPOperacion.items(eCN.TNROCOMP) IsNot Nothing Then talComp = DPOperacion.items(eCN.TNROCOMP).ValString
             ' When there is a counter-document, origin and destination deposits must differ. They
             ' are compared as text values.
             If ComproStock.ContraCom.Codigo <> vbNullString _

@@ -86,7 +86,7 @@ Public Class FrmNegociaciones1
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                     ' For this argument, RunAsyncProcess matches no case. The report is built
                     ' entirely in EndAsyncProcess after the worker completes.
-                    BW1.RunWorkerAsync(GProcess_.ExportToexcel)
+                    If (Not Me.BW1.IsBusy) Then BW1.RunWorkerAsync(GProcess_.ExportToexcel)
                 End If
 
             Case Enumerados.botopc.Negoc_Eliminar.ToString

@@ -217,6 +217,7 @@ Partial Public Class FrmNoCon
 
                     ' The work's price list replaces the header's list before the list is
                     ' validated.
+                    Dim LisPreAnt = ComproNoConHelper.Cab.LISPRE_
                     ComproNoConHelper.Cab.LISPRE_ = obr.LISPRE_
                     ' En el Recalcular Precios se recargan los articulos y se recalculan
                     ComproNoConHelper.LisPre.NUMERO_ = obr.LISPRE_
@@ -228,6 +229,7 @@ Partial Public Class FrmNoCon
                         FrmBase.MsgBox(LISTA_RTA, MsgBoxStyle.Exclamation, TIT_ALERTA, ERRLECTURA)
                         d.Valor = NO
                         ComproNoConHelper.MovObra.NUMOBR_ = 0
+                        ComproNoConHelper.Cab.LISPRE_ = LisPreAnt
                     End If
                 End If
             End If

@@ -548,7 +548,9 @@ Partial Public Class FrmNoCon
                     .items(c.RETIVATot).Oculto = True
                     .items(c.NetoTotal).Oculto = True
                     .items(c.IIBBTot).Oculto = True
-                    .items(c.PorcDtoXPagoATermino).Oculto = True
+                    If ComproNoConHelper.MuestraDtosXPagoATermino Then
+                        .items(c.PorcDtoXPagoATermino).Oculto = True
+                    End If
 
                     .items.Add(c.TotalFinal, "Totales", TiposDeControl.BotonTotales, Nothing, True, Nothing,
                                Nothing,

@@ -14,6 +14,7 @@ Public Class FrmNovedades
     '----- PROPIEDADES -----'
     ReadOnly diccionarioFP As Dictionary(Of String, Object)
     Private dtNovedades As DataTable
+    Private ConsultaPendiente As Boolean
     ReadOnly LogDatosNuevos As String, LogDatosViejos As String
 
 
@@ -241,6 +242,10 @@ Public Class FrmNovedades
                     .Pie = "Cantidad de Registros: " & dtNovedades.Rows.Count
                     .SetearGrilla()
                 End With
+                If ConsultaPendiente AndAlso Not BW1.IsBusy Then
+                    ConsultaPendiente = False
+                    Consultar()
+                End If
         End Select
     End Sub
 
@@ -306,9 +311,13 @@ Public Class FrmNovedades
 
         DG.Reset()
 
-        dtNovedades = New DataTable
-        ' If the worker is already busy, this call starts no new query.
-        If Not BW1.IsBusy Then BW1.RunWorkerAsync("FullConsulta")
+        ' If the worker is already busy, the query runs again once the current one finishes.
+        If BW1.IsBusy Then
+            ConsultaPendiente = True
+        Else
+            dtNovedades = New DataTable
+            BW1.RunWorkerAsync("FullConsulta")
+        End If
     End Sub
     ''' <summary>
     ''' Any Estado other than Consulta, Nuevo or Modificar leaves the controls unchanged.

@@ -179,7 +179,12 @@ Partial Public Class FrmPrepara1
                     Dim FormularioControl As FrmPreparaControl = Nothing
                     Try
                         ' Lines whose value in this column is 4 are not sent to the checking form.
-                        DetProcesados = (From r In ComproStockHelper.StockHelper.DetPed Where Not NNInt32(r(eo.꽳꾸())) = 4).CopyToDataTable
+                        Dim filasAControlar = (From r In ComproStockHelper.StockHelper.DetPed Where Not NNInt32(r(eo.꽳꾸())) = 4).ToList()
+                        If filasAControlar.Count = 0 Then
+                            MsgBox(eo.꾐꽽(), MsgBoxStyle.Information, eo.꾢꾒(), eo.꾢꽻(), eo.꽭꿇(), 0, False)
+                            Exit Sub
+                        End If
+                        DetProcesados = filasAControlar.CopyToDataTable
 
                         ' Sending is toggled before the dialog opens. Every path that does not
                         ' start the worker toggles it back.

@@ -308,7 +308,7 @@ Partial Public Class FrmPrepara1
 
             End Select
         Catch ex As Exception
-
+            ProcesarExcepciones(ex)
         End Try
     End Sub
 
@@ -363,6 +363,8 @@ Partial Public Class FrmPrepara1
                                 Dim nimg = FrmMainSabio.frmMain_.NombreImagen(auxCom.Codigo, auxCom.DescriCorta, IIf(auxCom.EsContable, "CONTABLE", "").ToString, auxCom.Com.TIPO_, auxCom.Com.PRESUP_, auxCom.Com.SIGNO_)
                                 BTOpciones.SetImage(BTOpciones.Items("REGLACON" + i.ToString), FrmMainSabio.frmMain_.PoneImagen(nimg, FrmMainSabio.Tipo_Icono.Grande32))
                                 BTOpciones.Items("REGLACON" + i.ToString).Control.Visible = True
+                            Else
+                                BTOpciones.Items("REGLACON" + i.ToString).Control.Visible = False
                             End If
                         Else
                             BTOpciones.Items("REGLACON" + i.ToString).Control.Visible = False

@@ -106,6 +106,8 @@ Partial Public Class FrmPrepara1
 
         ' ApplyStyle copies only the properties set on myDefaultStyle. Properties left unset keep
         ' whatever the row already had.
+        ' A font equal to the row's own is dropped, so the row keeps the one it has.
+        If myDefaultStyle.Font.Equals(r.DefaultCellStyle.Font) Then myDefaultStyle.Font.Dispose() : myDefaultStyle.Font = Nothing
         r.DefaultCellStyle.ApplyStyle(myDefaultStyle)
 
     End Sub
@@ -292,6 +294,7 @@ Partial Public Class FrmPrepara1
             myDefaultStyle.Font = New Font(DGPedidos.Font.FontFamily, DGPedidos.Font.Size, FontStyle.Regular)
         End If
 
+        If myDefaultStyle.Font.Equals(r.DefaultCellStyle.Font) Then myDefaultStyle.Font.Dispose() : myDefaultStyle.Font = Nothing
         r.DefaultCellStyle.ApplyStyle(myDefaultStyle)
 
     End Sub
@@ -431,6 +434,9 @@ Partial Public Class FrmPrepara1
     End Sub
 
     Private Sub DGSer_CeldaValidada(row As DataGridViewRow, Campo As String, ByRef e As DataGridViewCellEventArgs) Handles DGSeriales.CeldaValidada
+        ' A new row has no DataRowView behind it, so the cast below would fail.
+        If row.IsNewRow Then Return
+
         Dim r As DataRow = CType(row.DataBoundItem, DataRowView).Row
 
         Select Case Campo

@@ -87,12 +87,13 @@ Partial Public Class FrmPrepara1
                     Else
                         'Si el serial no existe, controlo si el depósito tiene stock negativo.
                         If NNInt32(StockSeriales.Rows(0)("usastock")) = 1 Then
+                            Dim idSerialIngresado As Integer = NNInt32(StockSeriales.Rows(0)("serial"))
                             If Not StockSeriales Is Nothing Then
                                 StockSeriales.Dispose()
                                 StockSeriales = Nothing
                             End If
 
-                            StockSeriales = ComproStockHelper.StockHelper.ConsultarSaldoSerialArticulo(CodArt, NNInt32(drSerial("serial")))
+                            StockSeriales = ComproStockHelper.StockHelper.ConsultarSaldoSerialArticulo(CodArt, idSerialIngresado)
 
                             'Controlo el saldo del serial ingresado y buscado.
                             'Teniendo encuenta si es la tabla de ARTSERIAL o DET_MOV_ARTICULOS

@@ -313,6 +313,7 @@ Partial Public Class FrmPrepara1
                         ComproConHelper.Tit.MAIL_ = FrmBase.InputBox(eTexto.msg_prepPedidos_DirMail, eTextoGenerico.PorFavorCompleteElDato,
                                                                      ComproConHelper.Tit.MAIL_)
                         ComproConHelper.Tit.Modificar()
+                        ParaG = ComproConHelper.Tit.MAIL_
                     End If
                 End If
                 If ComproConHelper.EnviarCopiaAlVendedor Then
@@ -380,15 +381,15 @@ Partial Public Class FrmPrepara1
                 Dim prefiltros As New Dictionary(Of String, Object)
                 prefiltros.Add(eTablaPrepara.IdComp, Asi)
 
-                With New FrmExportaciones With {
+                Using frmExp As New FrmExportaciones With {
                     .NroExportacion = ComproConHelper.ReportePostGrabacion,
                     .Prefiltros = prefiltros,
                     .ImprimeDirecto = 1,
                     .CerrarAlFinalizar = If(ComproConHelper.ConVistaPrevia, 0, 1),
                     .Impresora = ComproConHelper.ImpresoraParaReportePostGrabacion
                 }
-                    .ShowDialog()
-                End With
+                    frmExp.ShowDialog()
+                End Using
 
                 FinPaso()
             End If

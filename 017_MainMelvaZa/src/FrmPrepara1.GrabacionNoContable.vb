@@ -229,6 +229,7 @@ Partial Public Class FrmPrepara1
                 d.Add(eo.comp_Asi, Asi)
                 Dim FE As New FrmExportaciones With {.NroExportacion = ComproNoConHelper.ReportePostGrabacion, .Prefiltros = d, .ImprimeDirecto = 1, .CerrarAlFinalizar = If(ComproNoConHelper.ConVistaPrevia, 0, 1), .Impresora = ComproNoConHelper.ImpresoraParaReportePostGrabacion}
                 FE.ShowDialog()
+                FE.Dispose()
                 FinPaso()
             End If
 
@@ -309,8 +310,9 @@ Partial Public Class FrmPrepara1
 
         Catch ex As Exception
             Excepciones.ProcesarExcepciones(ex, eo.BLANCO, eo.BLANCO)
+        Finally
+            Me.Cursor = Cursors.Default
         End Try
-        Me.Cursor = Cursors.Default
     End Sub
 
     Private Function ControlarDuplicado(Serial As String) As Boolean

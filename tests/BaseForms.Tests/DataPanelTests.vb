@@ -59,4 +59,37 @@ Public Class DataPanelTests
         End Using
     End Sub
 
+    ' An amount field gives back the negative, fractional value that it holds.
+    <Fact>
+    Public Sub UnImporteNegativoConDecimalesSeLeeIgual()
+        Dim dp As New DataPanel
+        dp.items.Add("SALDO", "Saldo", TiposDeControl.eMontos, 0, True)
+        Using v As New Ventana(dp)
+            dp.ReCrearControles()
+            dp.Estado = EstadosPanel.eEditable
+            dp.items("SALDO").Valor = -1.5
+            Assert.Equal(-1.5, CDbl(dp.items("SALDO").Valor))
+        End Using
+    End Sub
+
+    ' The password prompt places its one field after a name that no item carries: the field
+    ' still joins the panel and the prompt opens with it.
+    <Fact>
+    Public Sub LaClaveSePideEnSuPropioCampo()
+        Using f As New FrmPideClave
+            Dim campo As Control = Nothing
+            Dim reloj As New Timer With {.Interval = 200}
+            AddHandler reloj.Tick, Sub()
+                                       reloj.Stop()
+                                       campo = f.DP.items("Clave").Control
+                                       f.Close()
+                                   End Sub
+            reloj.Start()
+            f.Mostrar("1234")
+            reloj.Dispose()
+            Assert.IsAssignableFrom(Of TextBox)(campo)
+            Assert.Equal(DialogResult.Cancel, f.DialogResult)
+        End Using
+    End Sub
+
 End Class

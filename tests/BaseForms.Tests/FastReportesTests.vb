@@ -25,6 +25,9 @@ Public Class FastReportesTests
             Assert.Contains("Ferretería Norte", texto)
             Assert.Contains("Almacén Sur", texto)
             Assert.Contains("Clientes", texto)
+            ' The footer prints the totals of the Decimal and Int32 columns.
+            Assert.DoesNotContain("[Total", texto)
+            Assert.Contains(1820.5D.ToString("N2"), texto)
         Finally
             If IO.File.Exists(archivo) Then IO.File.Delete(archivo)
         End Try

@@ -211,6 +211,11 @@ Public Class PruebasMainSabio
             Esperar(Function() Application.OpenForms.OfType(Of BaseForms.FrmMsgBox)().Count = 0, 700)
             Dim mail As FrmConfiguracionMail = Application.OpenForms.OfType(Of FrmConfiguracionMail)().Single()
             Esperar(Function() CType(Miembro(mail, "DPConfig"), BaseForms.DataPanel).items.Count > 0)
+            ' Gmail carries the code of its token flow, 1; clearing the pick leaves no provider again.
+            Dim proveedor As Krypton.Toolkit.KryptonComboBox = CType(CType(Miembro(mail, "DP"), BaseForms.DataPanel).items("SERVIDOR_OAUTH").Control, Krypton.Toolkit.KryptonComboBox)
+            proveedor.SelectedIndex = proveedor.FindStringExact("Gmail")
+            Assert.Equal(1D, CDec(Miembro(mail, "svCorreo")))
+            proveedor.SelectedIndex = -1
             Dim opciones As BaseForms.Botonera = CType(Miembro(mail, "BTOpciones"), BaseForms.Botonera)
             Pulsar(opciones, "Modificar")
             Dim dpc As BaseForms.DataPanel = CType(Miembro(mail, "DPConfig"), BaseForms.DataPanel)

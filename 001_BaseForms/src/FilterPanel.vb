@@ -632,7 +632,7 @@ Public Class FilterPanel
     Public Sub Habilitar(ByVal d As DataItem, Optional habilita As Boolean = True)
         If d IsNot Nothing AndAlso d.Control IsNot Nothing Then
 
-            If d.Control IsNot Nothing Then d.Control.Enabled = habilita
+            d.Control.Enabled = habilita
             Dim c As Krypton.Toolkit.KryptonCheckBox = TryCast(d.Control.Parent.Controls.Find("Chk_" & d.Nombre, True).FirstOrDefault, Krypton.Toolkit.KryptonCheckBox)
             If c IsNot Nothing Then
                 c.Enabled = habilita

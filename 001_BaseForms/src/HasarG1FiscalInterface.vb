@@ -440,7 +440,12 @@ Public Class HasarG1FiscalInterface
     End Function
 
     Public Function CancelaComprobante() As Boolean Implements BE_Comprobantes.IFiscal.CancelaComprobante
-        Ofh.CancelarComprobante()
+        ' A controller that cannot cancel, such as a disconnected one, gives False.
+        Try
+            Ofh.CancelarComprobante()
+        Catch
+            Return False
+        End Try
 
         Return True
 
@@ -577,10 +582,7 @@ Public Class HasarG1FiscalInterface
         Catch ex As Exception
             CCon.Cab.OBSERV_ = a.am.뀟끪() & ex.Message
             RaiseEvent HayError(ex.Source, ex.Message)
-            Try
-                CancelaComprobante()
-            Catch
-            End Try
+            CancelaComprobante()
             FinConexion()
 
             Return False
@@ -627,10 +629,7 @@ Public Class HasarG1FiscalInterface
 
         Catch ex As Exception
             RaiseEvent HayError(ex.Source, ex.Message)
-            Try
-                CancelaComprobante()
-            Catch
-            End Try
+            CancelaComprobante()
             FinConexion()
 
             Return False

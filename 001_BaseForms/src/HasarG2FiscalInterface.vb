@@ -417,7 +417,12 @@ Handles Ofh.eventoComandoProcesado
   End Function
 
   Public Function CancelaComprobante() As Boolean Implements IFiscal.CancelaComprobante
-    Ofh.Cancelar()
+    ' A printer that cannot cancel, such as a disconnected one, gives False.
+    Try
+      Ofh.Cancelar()
+    Catch
+      Return False
+    End Try
     CancelaComprobante = True
   End Function
 
@@ -533,13 +538,10 @@ Handles Ofh.eventoComandoProcesado
     Catch ex As Exception
       ' Every failure above lands here. The message goes into OBSERV_ prefixed with
       ' "PrnFiscalHsr>", HayError is raised and the open document is cancelled. An exception
-      ' thrown by Cancelar inside this handler is ignored, so the caller gets the False result.
+      ' thrown by Cancelar makes CancelaComprobante give False, so the caller gets the False result.
       CCon.Cab.OBSERV_ = "PrnFiscalHsr>" + ex.Message
       RaiseEvent HayError(ex.Source, ex.Message)
-      Try
-        CancelaComprobante()
-      Catch
-      End Try
+      CancelaComprobante()
       FinConexion()
       ImprimeComprobante = False
     End Try

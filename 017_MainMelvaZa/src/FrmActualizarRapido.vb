@@ -1154,10 +1154,9 @@ Public Class FrmActualizarRapido
                     ' gives net 121 / 1.21 = 100 and an IVA amount of 21.
                     fPrecNeto = fTotalPrecio / ((iva / 100) + 1)
                     montoiva = (iva * fPrecNeto) / 100
-                ElseIf celdaEditada = "SelectBloq" Then
-                    ' Selecting a blocked row keeps its existing IVA amount.
-                    montoiva = FuncionesComunes.NNDecimal(r.Cells("MontoIVA").Value)
                 Else
+                    ' Selecting a blocked row, or a run with no edited cell, keeps its existing
+                    ' IVA amount.
                     montoiva = FuncionesComunes.NNDecimal(r.Cells("MontoIVA").Value)
                 End If
             Else

@@ -31,7 +31,7 @@ Partial Public Class FrmPrepara1
             .Items.Add("TIPOCOMPRO", "Tipo", TiposDeControl.TextoCorto, 0, True)
             .Items.Add("C", "Comprobante", TiposDeControl.TextoCorto, 0, True)
             .Items.Add("ESTADO", "Estado", TiposDeControl.TextoMedio, 0, True)
-            .Items.Add("NOMBREUSUARIO", "Usuario Asignado", TiposDeControl.FechaTextBox, 0, True)
+            .Items.Add("NOMBREUSUARIO", "Usuario Asignado", TiposDeControl.TextoMedio, 0, True)
             If Modo = 1 Then
                 .Items.Add("DESUSUARIO", "Usuario Actual", TiposDeControl.Combo, 0, False)
             Else
@@ -367,7 +367,7 @@ Partial Public Class FrmPrepara1
                     Next
                 End If
             End If
-            DGDetallePedidos.Pie = "Lineas (" & ComproStockHelper.StockHelper.DetPed.Rows.Count.ToString & ") -Cantidad:" & Cantidad.ToString & "-Pend:" & CantidadPendiente.ToString
+            DGDetallePedidos.Pie = "Lineas (" & If(ComproStockHelper.StockHelper.DetPed Is Nothing, 0, ComproStockHelper.StockHelper.DetPed.Rows.Count).ToString & ") -Cantidad:" & Cantidad.ToString & "-Pend:" & CantidadPendiente.ToString
             ' The "-Sin Articulo" part is added to the footer only when at least one such line
             ' exists.
             If LineasSinArt > 0 Then

@@ -95,6 +95,14 @@ Public Class FrmPrepara1ROWA
                 MyBase.Dispose()
         End Select
     End Sub
+    Private Sub FrmPrepara1ROWA_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        ' Reached by BTCerrar and by the window's X: robot messages stop and the connection closes.
+        If RowaHelper IsNot Nothing Then
+            RemoveHandler RowaHelper.StateChange, New BE_Stock.BE_ROWA.StateChangeEventHandler(AddressOf SS_StateChange)
+            RowaHelper.Dispose()
+        End If
+        If NeoHelper IsNot Nothing Then RemoveHandler NeoHelper.StateChange, New BE_Stock.BE_NEO.StateChangeEventHandler(AddressOf SS_StateChange)
+    End Sub
 
     Private Sub ConfigurarControles()
 

@@ -422,14 +422,19 @@ Public Class FrmPreparaControl
     ''' for that row. A lot is taken only when the lookup returns exactly one row.
     ''' </summary>
     Protected Friend Sub DGSer_CambioCelda(ByVal row As DataGridViewRow, ByVal Campo As String, ByRef e As DataGridViewCellEventArgs) Handles DGSer.CambioCelda
+        Dim dr As DataRow = Nothing
+        Dim articuloAnterior As Object = Nothing
+        Dim loteMarcado As Boolean = False
         Try
             'Protejo el cambio de celda para que es esté números de veces disparádose el evento cuando lo paso desde el buscador
             If row.IsNewRow Then Exit Sub
-            Dim dr As DataRow = CType(row.DataBoundItem, DataRowView).Row
+            dr = CType(row.DataBoundItem, DataRowView).Row
             Select Case Campo
                 Case "NRO_LOTE", "VTO_LOTE", "CANTIDAD"
                     If EsLineaConLote AndAlso NNString(dr("ARTICULO")) <> "LOTE" Then
+                        articuloAnterior = dr("ARTICULO")
                         dr("ARTICULO") = "LOTE"
+                        loteMarcado = True
                         dr("ID_RENGLON") = DGDetallePedidos.FilaSeleccionada("ID_REGLON")
                         Dim dtb As DataTable = ComproStockHelper.StockHelper.ConsultarLotesArticulo(CodArt, NNString(row.Cells(Campo).Value))
                         If dtb.Rows.Count = 1 Then
@@ -441,11 +446,14 @@ Public Class FrmPreparaControl
                             System.Windows.Forms.SendKeys.Send("{ esc }")
                         End If
                         dr("SERIAL") = NNCadena
+                        loteMarcado = False
                     End If
                     dr("CODIGO") = DGDetallePedidos.FilaSeleccionada("CODIGO")
                     dr("ID_RENGLON") = CtaCte
             End Select
         Catch ex As Exception
+            Excepciones.ProcesarExcepciones(ex, NNCadena, NNCadena, Nothing)
+            If loteMarcado AndAlso dr IsNot Nothing Then dr("ARTICULO") = articuloAnterior
         Finally
             cambiando_ = False
         End Try
@@ -702,8 +710,8 @@ Public Class FrmPreparaControl
                 If ListaBultos.Count > 1 Then
                     ListaBultos.RemoveAt(ListaBultos.Count - 1)
                     Dim lastBulto As Integer = ListaBultos.Max(Function(x) x.NUMERO)
-                    DP.items("BULTO_").Valor(True) = lastBulto
                     SetearDP()
+                    DP.items("BULTO_").Valor(True) = lastBulto
                     dtDetallePedidos.Columns.Remove(dtDetallePedidos.Columns("BULTO_" & (lastBulto + 1).ToString))
                     SetearGrillaPrincipal()
                 End If
@@ -730,8 +738,8 @@ Public Class FrmPreparaControl
 
     ''' <summary>
     ''' Runs on BW1's worker thread. The grids are rebuilt afterwards in EndAsyncProcess. On an
-    ''' exception the error is reported, and dtSeriales, GraboOK and result keep whatever they held
-    ''' before.
+    ''' exception the error is reported, GraboOK is False, and dtSeriales and result keep whatever
+    ''' they held before.
     ''' </summary>
     Protected Overrides Sub RunAsyncProcess(ByRef Worker As BackgroundWorker, ByVal e As DoWorkEventArgs)
         Try
@@ -745,7 +753,7 @@ Public Class FrmPreparaControl
                     End If
                     dtSeriales = ComproStockHelper.StockHelper.ConsultarSerialesArticulo(1, "PREPARAR", idCabecera, Reglon)
                 Case "GRABAR_SERIALES"
-
+                    GraboOK = False
                     GraboOK = ComproStockHelper.StockHelper.GrabarSerialesVenta(dtSeriales, 0, 0, EsLineaConLote)
                 Case "GRABAR"
                     result = ComproStockHelper.StockHelper.GrabarBultos(dtDetallePedidos)
@@ -1552,8 +1560,10 @@ Public Class FrmPreparaControl
 
         If Estado = Estados.Interfaz_Usuario Then
             Me.DGSer.TomarFoco(True)
-            ' Needs dtSeriales with at least one row.
-            Me.SerialAnterior = Me.dtSeriales.Rows(0)("SERIAL").ToString
+            ' Taken from the first row of dtSeriales when it has one.
+            If Me.dtSeriales IsNot Nothing AndAlso Me.dtSeriales.Rows.Count > 0 Then
+                Me.SerialAnterior = Me.dtSeriales.Rows(0)("SERIAL").ToString
+            End If
         End If
     End Sub
 

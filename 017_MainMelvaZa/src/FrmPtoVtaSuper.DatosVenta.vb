@@ -37,7 +37,7 @@ Partial Public Class FrmPtoVtaSuper
             lblArticuloDescri.ForeColor = Color.Black
             lblArticuloDescri.Text = NNString(drArticuloPickeado("ARTDES_"))
             lblArticuloCodigo.Text = NNString(drArticuloPickeado("CODIGO_"))
-            lblArticuloStock.Text = stockArt.ToString("XX,XX")
+            lblArticuloStock.Text = stockArt.ToString("N2")
             lblArticuloPreUni.Text = FormatCurrency(NNDecimal(drArticuloPickeado("PREUNI_")), 2)
             lblArticuloCantidad.Text = NNString(drArticuloPickeado("CANTID_"))
             ' While querying, the price label shows the unit price instead of the line total,
@@ -100,15 +100,15 @@ Partial Public Class FrmPtoVtaSuper
             End If
             ActualizarTurnoCaja()
 
-            Dim turnoAnterior = tesoreriaHelper.ConsultarTurnoAnterior(comproConHelper.Caja.NUMERO_, comproConHelper.TurnoCaja)
-            ' If there is no previous shift, salIni keeps its prior value.
-            If turnoAnterior IsNot Nothing Then salIni = turnoAnterior.CMONE1_
-
             'La caja tiene que corresponder a la sucursal que estoy pickeando (Sino los retornos y notas de credito me joden, el saldo informado no queda en la sucursal correcta)
             If comproConHelper.Caja Is Nothing OrElse comproConHelper.Caja.NUMERO_ = Cero Then
                 FrmBase.MsgBox("No tenes una caja asignada valida, no valida ningun comprobante del Punto de Venta", MsgBoxStyle.Information)
                 Exit Sub
             End If
+
+            Dim turnoAnterior = tesoreriaHelper.ConsultarTurnoAnterior(comproConHelper.Caja.NUMERO_, comproConHelper.TurnoCaja)
+            ' If there is no previous shift, salIni keeps its prior value.
+            If turnoAnterior IsNot Nothing Then salIni = turnoAnterior.CMONE1_
 
             ' A missing permission only shows a message here; the form stays open.
             If ControlarCaja() Then
@@ -283,7 +283,8 @@ Partial Public Class FrmPtoVtaSuper
         lblArticuloDescri.Text = "NADA PICKEADO"
         lblArticuloCodigo.Text = String.Empty
         lblArticuloPreUni.Text = FormatCurrency(0, 2)
-        lblArticuloCantidad.Text = "XX,XX"
+        lblArticuloStock.Text = "XX,XX"
+        lblArticuloCantidad.Text = String.Empty
         lblArticuloPrecio.Text = FormatCurrency(0, 2)
         lblItemsCantidad.Text = NNString(comproConHelper.DtDet.Rows.Count)
         txtCodigoArt.Text = String.Empty
@@ -399,7 +400,9 @@ Partial Public Class FrmPtoVtaSuper
             lblInfoConsultandoArticulo.ForeColor = Color.Green
             ' The waiting text is drawn 8 points larger and bold. The saved text, color and font
             ' restore it on hide.
+            Dim fuenteAnterior As Font = lblInfoConsultandoArticulo.Font
             lblInfoConsultandoArticulo.Font = New Font(fontInfo.FontFamily, fontInfo.Size + 8, FontStyle.Bold)
+            If fuenteAnterior IsNot fontInfo Then fuenteAnterior.Dispose()
         Else
             ' Needs a prior call with True, because that call creates stopWatch and this branch
             ' sets it back to Nothing.
@@ -407,7 +410,9 @@ Partial Public Class FrmPtoVtaSuper
             stopWatch = Nothing
             lblInfoConsultandoArticulo.Text = textoInfo
             lblInfoConsultandoArticulo.ForeColor = colorInfo
+            Dim fuenteConsulta As Font = lblInfoConsultandoArticulo.Font
             lblInfoConsultandoArticulo.Font = fontInfo
+            If fuenteConsulta IsNot fontInfo Then fuenteConsulta.Dispose()
         End If
 
 

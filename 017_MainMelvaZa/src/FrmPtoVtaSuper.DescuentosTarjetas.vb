@@ -20,10 +20,10 @@ Partial Public Class FrmPtoVtaSuper
         ' an item cannot take its own discount.
         boolNoTocar = drArticuloSeleccionado Is Nothing OrElse drArticuloSeleccionado.RowState <> DataRowState.Added
 
-        ' With general discounts disallowed and no editable item, the dialog would have no fields,
-        ' so it is not opened.
+        ' With general discounts disallowed and no item section to show, the dialog would have no
+        ' fields, so it is not opened.
         If Not comproConHelper.PermiteDtosGenerales Then
-            If boolNoTocar Then
+            If boolNoTocar OrElse Not comproConHelper.ValidaMaximaBonificacion Then
                 FrmBase.MsgBox(boton.eo.꿠꾥, MsgBoxStyle.Information, boton.eo.꾢꾒, boton.eo.꾢꽻, boton.eo.꽭꿇, 0, False)
                 Exit Sub
             End If

@@ -319,9 +319,10 @@ Partial Public Class FrmPtoVtaSuper
     ''' </summary>
     Private Function ControlarFiscal(Optional ByRef errores As String = "") As Boolean
         Cursor.Current = Cursors.WaitCursor
+        Dim f As Form = Nothing
         Try
             If comproConHelper.EsGenerado AndAlso comproConHelper.EsFiscal Then
-                Dim f = ProgressBox("Validando cuenta...", "Por favor, espere un momento.")
+                f = ProgressBox("Validando cuenta...", "Por favor, espere un momento.")
                 f.Show(Me)
                 f.Refresh()
                 If comproConHelper.DriverFiscal Is Nothing Then
@@ -350,7 +351,11 @@ Partial Public Class FrmPtoVtaSuper
                 lblEstadoImpresora.ForeColor = Color.Black
             End If
         Catch ex As Exception
+            If f IsNot Nothing Then f.Close()
             ProcesarExcepciones(ex)
+            errores = ex.Message
+            Cursor.Current = Cursors.Default
+            Return False
         End Try
         Cursor.Current = Cursors.Default
         Return True

@@ -53,9 +53,10 @@ Public Class FrmReglas
         Select Case d.Nombre
             Case FP.Var.CheckMostrarComoLista
                 Try
-                    ' Exceptions from re-filtering after toggling the list checkbox are dropped.
+                    ' Exceptions from re-filtering after toggling the list checkbox are reported.
                     FP.Filtrar()
                 Catch ex As Exception
+                    Excepciones.ProcesarExcepciones(ex)
                 End Try
         End Select
     End Sub
@@ -292,7 +293,7 @@ Public Class FrmReglas
 
 #Region "Metodos Heredados"
     Public Sub MostrarReglas(ByRef dt As DataTable, Optional ByVal pIDComproRegla As Integer = 0, Optional ByVal pConStk As Boolean = False, Optional ByVal pValidaStk As Boolean = False, Optional ByVal pConEtapas As Integer = 0, Optional ByVal bSoloPreparados As Boolean = False, Optional ByVal TodoDePecho As Boolean = False, Optional ByVal ConCenCos_ As Boolean = False)
-        ' Any exception reaching this Try is dropped, so the caller gets no error and only sees
+        ' Any exception reaching this Try is reported here; the caller then only sees
         ' DialogResult, dtReg and OrigenesMarcados.
         Try
             ' These fields must be set before ArmoGrilla, which reads them to choose columns and
@@ -401,6 +402,7 @@ Public Class FrmReglas
             Me.ShowDialog()
 
         Catch ex As Exception
+            Excepciones.ProcesarExcepciones(ex)
         End Try
     End Sub
 
@@ -693,8 +695,8 @@ Public Class FrmReglas
 
         For Each dr As DataRow In dt.Rows
             ' Only rows with a non-zero amount count. Cant is a count of lines, not units, and PP
-            ' is the sum of pending times amount. Example: rows with pending 10 and amount 4 and
-            ' with pending 5 and amount 5 give Suma 9, Cantidad 2, PromedioPonderado 65.
+            ' is the average of pending weighted by amount. Example: rows with pending 10 and amount 4 and
+            ' with pending 5 and amount 5 give Suma 9, Cantidad 2, PromedioPonderado 65 / 9.
             If NNDecimal(dr(FN.FactAEntregar)) <> 0 Then
                 Monto += NNDecimal(dr(FN.FactAEntregar))
                 Cant += 1
@@ -703,6 +705,7 @@ Public Class FrmReglas
         Next
         DP.items(FP.Var.Suma).Valor = Monto
         DP.items(FP.Var.Cantidad).Valor = Cant
+        If Monto <> 0 Then PP = PP / Monto
         DP.items(FP.Var.PromedioPonderado).Valor = PP
     End Sub
 

@@ -72,8 +72,8 @@ Public Class FrmSegComArt
 
                     dt = ContabilidadHelper.ConsultarTiposRetencion()
 
-                    ' Any exception in this method is caught and ignored, so a failed lookup
-                    ' leaves the combo unbound with no message.
+                    ' Any exception in this method goes to the common handler, which logs it; a
+                    ' failed lookup leaves the combo unbound.
                     cbo.DataSource = dt
                     cbo.DisplayMember = eo.꽫꿡
                     cbo.ValueMember = eo.꽫꿠
@@ -92,6 +92,8 @@ Public Class FrmSegComArt
             End Select
 
         Catch ex As Exception
+
+            Excepciones.ProcesarExcepciones(ex, eo.꽭꿇, eo.꽭꿇)
 
         End Try
 

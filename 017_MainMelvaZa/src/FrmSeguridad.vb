@@ -237,7 +237,9 @@ Public Class FrmSeguridad : Inherits FrmBase
                 ' shown.
                 If HayCambios() Then
                     Grabar()
-                    MsgBox("Los cambios han sido guardados.", MsgBoxStyle.Information, "ATENCION")
+                    If Not HayCambios() Then
+                        MsgBox("Los cambios han sido guardados.", MsgBoxStyle.Information, "ATENCION")
+                    End If
                 End If
             Case "Salir"
                 ' In edit mode this button reads CANCELAR. It returns to read mode, and the grid

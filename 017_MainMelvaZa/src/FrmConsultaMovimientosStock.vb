@@ -65,7 +65,7 @@ Public Class FrmConsultaMovimientosStock
 #Region "FP"
 
     Private Sub FP_Consultar(cp As Dictionary(Of String, Object)) Handles FP.Consultar
-        Consultar()
+        If Not BW1.IsBusy Then Consultar()
     End Sub
 
     Private Sub FP_NecesitoBuscadorHelper(d As DataItem, ByRef bh As IBuscadorHelper) Handles FP.NecesitoBuscadorHelper

@@ -125,7 +125,8 @@ Public Class FrmGuias
 
     ''' <summary>
     ''' The filters are copied here on the UI thread, so the worker never touches FP. RunWorkerAsync
-    ''' raises InvalidOperationException if a query is still running.
+    ''' raises InvalidOperationException if a query is still running, so FP_Consultar calls this
+    ''' only when BW1 is idle.
     ''' </summary>
     Private Sub Consultar()
         DG.Reset()
@@ -135,7 +136,7 @@ Public Class FrmGuias
     End Sub
 
     Private Sub FP_Consultar(cp As System.Collections.Generic.Dictionary(Of String, Object)) Handles FP.Consultar
-        Consultar()
+        If Not BW1.IsBusy Then Consultar()
     End Sub
 
     Private Sub FP_NecesitoBuscadorHelper(d As BaseForms.DataItem, ByRef bh As Comunes.IBuscadorHelper) Handles FP.NecesitoBuscadorHelper

@@ -106,7 +106,7 @@ Public Class FrmMainLogRepartos
     End Sub
 
     Private Sub FP_Consultar(ByVal cp As System.Collections.Generic.Dictionary(Of String, Object)) Handles FP.Consultar
-        Consultar()
+        If Not BW1.IsBusy Then Consultar()
     End Sub
 
 #End Region

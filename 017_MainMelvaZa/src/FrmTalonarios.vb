@@ -18,7 +18,7 @@ Public Class FrmTalonarios
 
     Private Sub FP_Consultar(cp As Dictionary(Of String, Object)) Handles FP.Consultar
 
-        Call Consultar()
+        If Not BW1.IsBusy Then Call Consultar()
 
     End Sub
     Private Sub FP_NecesitoBuscadorHelper(d As DataItem, ByRef bh As IBuscadorHelper) Handles FP.NecesitoBuscadorHelper
@@ -338,8 +338,6 @@ Public Class FrmTalonarios
 
             .items.Add(ImpresoraEnLaNube, cNulo, TiposDeControl.cuc_Grilla, 0, True, Nothing, Nothing, Nothing, Nothing, False, 0, 0, cNulo, True, cNulo, Nothing).Grupo = cAFIP
 
-            .items.Add(ImpresoraEnLaNube, cNulo, TiposDeControl.cuc_Grilla, 0, True, Nothing, Nothing, Nothing, Nothing, False, 0, 0, cNulo, True, cNulo, Nothing).Grupo = cAFIP
-
             .ReCrearControles()
 
         End With
@@ -370,8 +368,8 @@ Public Class FrmTalonarios
         CCon.Codigo = FP.Items(cEmpresa).ValString
         VerTodos = FP.Items(cTodos).ValBoolean
 
-        ' BackgroundWorker.RunWorkerAsync throws InvalidOperationException if a run is already in
-        ' progress.
+        ' BackgroundWorker.RunWorkerAsync throws InvalidOperationException while a run is in
+        ' progress, so FP_Consultar calls this only when BW1 is idle.
         BW1.RunWorkerAsync(cCONSULTAR)
 
     End Sub

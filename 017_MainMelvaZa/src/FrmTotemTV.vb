@@ -196,7 +196,7 @@ Public Class frmTotemTV
                     style.Alignment = DataGridViewContentAlignment.MiddleCenter
                     style.WrapMode = DataGridViewTriState.True
 
-                    ' A new synthesizer is created on every refresh.
+                    ' A new synthesizer is created on every refresh and disposed after its calls.
                     Dim synthesizer As New SpeechSynthesizer()
                     synthesizer.Rate = -1 ' (-10 is the slowest, 10 is the fastest.  The default is 0.)
                     synthesizer.Volume = 100 ' Between 0 and 100
@@ -251,6 +251,7 @@ Public Class frmTotemTV
                         .DG.AutoResizeRows()
                         Application.DoEvents()
                     Next
+                    synthesizer.Dispose()
 
                     If .DG.Rows.Count > 0 Then .DG.SelectedRows(0).DefaultCellStyle.ApplyStyle(styleResaltar)
 

@@ -349,7 +349,7 @@ Partial Public Class FrmVenCom
                     .ItemsDG.Add(RAZSOC, FECHA_, 15, , GetType(DateTime)).Tab = HISTORICO_VENTAS_CLIENTE_
                     .ItemsDG.Add(LISTAPRECIOS, LISTAPRECIOS, 20).Tab = HISTORICO_VENTAS_CLIENTE_
                     .ItemsDG.Add("CANT___", CANT_, 15, "N2").Tab = HISTORICO_VENTAS_CLIENTE_
-                    .ItemsDG.Add(IU_DESDE, IMPORTE_, 15, "C2").Tab = HISTORICO_VENTAS_CLIENTE_
+                    .ItemsDG.Add(IMPORTE_, IMPORTE_, 15, "C2").Tab = HISTORICO_VENTAS_CLIENTE_
                     .ItemsDG.Add("DATO___", "Dato", 10, "N2").Tab = HISTORICO_VENTAS_CLIENTE_
 
                     .ItemsDG.Add(IMPORTE_, IMPORTE_, 20).Tab = STKCOMPROARTFEC

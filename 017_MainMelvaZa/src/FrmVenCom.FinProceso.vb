@@ -88,12 +88,12 @@ Partial Public Class FrmVenCom
                         If ComproConHelper.EnviarSoloCopiaAlVendedor Then
                             strMail = ""
                         Else
-                            strMail = ComproConHelper.Tit.MAIL_
                             ' A typed-in address is saved to the account record.
                             If Not ComproConHelper.Tit.MAIL_.Contains("@") AndAlso Not ComproConHelper.NoPreguntaSiEnviaMail Then
                                 ComproConHelper.Tit.MAIL_ = InputBox("Ingresar mail para envíar:", "Falta mail", ComproConHelper.Tit.MAIL_)
                                 ComproConHelper.Tit.Modificar()
                             End If
+                            strMail = ComproConHelper.Tit.MAIL_
                         End If
                         If ComproConHelper.EnviarCopiaAlVendedor Then
                             Dim oV As New VENDEDORES(Ent) With {.NUMERO_ = ComproConHelper.Cta.VENDED_}
@@ -180,7 +180,7 @@ Partial Public Class FrmVenCom
                         If True = plog(s).ToUpper.Contains("ERROR DE CONEXION CON A.F.I.P") Or True = plog(s).ToUpper.Contains("GATEWAY") Or True = plog(s).ToUpper.Contains("EXCEPTION") Or True = plog(s).ToLower.Contains("timeout") Then
                             ' A date compatibility error keeps its own text without the
                             ' authorization prefix.
-                            If Not strErr.Contains("ERROR DE COMPATIBILIDAD EN LAS FECHAS") Then
+                            If Not strErr.Contains("ERROR DE COMPATIBILIDAD EN LAS FECHAS") AndAlso Not strErr.StartsWith("Posible autorización rechazada por:") AndAlso Not strErr.StartsWith("NO SE REGISTRA AUTORIZACION PARA EL COMPROBANTE POR:") Then
                                 If ComproConHelper.TieneCAE Then
                                     strErr = "Posible autorización rechazada por:" & strErr
                                 Else

@@ -28,6 +28,7 @@ Partial Public Class FrmVenCom
             Else ' si no existe
                 MsgBox(a.eo.꿏꾱() & UseCase, MsgBoxStyle.Information, Informacion)
                 Me.Close()
+                Exit Sub
             End If
             ' The same USECASE object is reused. Each permission code is looked up and created
             ' only if missing, and any failed Agregar leaves Load early, which also skips the
@@ -250,13 +251,13 @@ Partial Public Class FrmVenCom
                                 End If
                             End If
 
-                            ' dr keeps only the last answer, because each later question
-                            ' overwrites the earlier one.
+                            ' A later question is asked only while the earlier answers were
+                            ' Yes, so a refusal is kept.
                             If Me.ComproConHelper.Cab.EFECTI_ <> 0 And Me.ComproConHelper.Cab.TARCRE_ + Me.ComproConHelper.Cab.TARDEB_ <> 0 Then
                                 dr = FrmBase.MsgBox(a.eo.꿟꿋() & Me.ComproConHelper.Cab.EFECTI_.ToString & a.eo.꿟꾓() & (Me.ComproConHelper.Cab.TARCRE_ + Me.ComproConHelper.Cab.TARDEB_).ToString, MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, Informacion)
                             End If
 
-                            If Me.ComproConHelper.Cta.NUMINT_ <> Me.ComproConHelper.Tit.NUMINT_ Then
+                            If dr = MsgBoxResult.Yes AndAlso Me.ComproConHelper.Cta.NUMINT_ <> Me.ComproConHelper.Tit.NUMINT_ Then
                                 dr = FrmBase.MsgBox(a.eo.꿟꾳() & Me.ComproConHelper.Tit.NOMBRE_ & a.eo.꿟꽣() & Me.ComproConHelper.Cta.NOMBRE_ & a.eo.꿟꾃(), MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, Informacion)
                             End If
 

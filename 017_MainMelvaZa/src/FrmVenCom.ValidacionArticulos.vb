@@ -88,9 +88,11 @@ Partial Public Class FrmVenCom
                 If Not ComproConHelper.EsPresupuesto Then
                     cbo.DataSource = Ent.PH.GetParms(eo.꽯꾙())
                 Else
-                    ' This filters the parameter rows for budgets. CopyToDataTable throws
-                    ' InvalidOperationException when no row matches.
-                    cbo.DataSource = Ent.PH.GetParms(eo.꽯꾙()).Select(eo.꿟꾬()).CopyToDataTable()
+                    ' This filters the parameter rows for budgets. When no row matches, an empty
+                    ' copy of the table is used.
+                    Dim tParms = Ent.PH.GetParms(eo.꽯꾙())
+                    Dim filas = tParms.Select(eo.꿟꾬())
+                    cbo.DataSource = If(filas.Length > 0, filas.CopyToDataTable(), tParms.Clone())
                 End If
                 cbo.DisplayMember = eo.꿍꽲()
                 cbo.ValueMember = eo.꿍꽲()

@@ -210,9 +210,10 @@ Partial Public Class FrmVenCom
             For k = DGArt.Seleccionados.Count - 1 To 0 Step -1
                 Dim f = DGArt.GetDataRow(DGArt.Seleccionados(k))
                 If f IsNot DGArt.GetDataRow(DGArt.DG.CurrentRow) Then
-                    ' i adds up the quantities of the folded rows. For example, quantities 2 and 3
-                    ' give i = 5, which is later written to the current row's price fields.
-                    i = i + NNDecimal(f(eo.Cantidad))
+                    ' i adds up the net amounts of the folded rows. For example, net prices 10 and
+                    ' 20 with quantities 2 and 3 give i = 80, which is later written to the current
+                    ' row's price fields.
+                    i = i + NNDecimal(f(eo.PrecioNeto)) * NNDecimal(f(eo.Cantidad))
                     f(eo.PrecioNeto) = 0
                     f(eo.PrecioFinalExtraido) = 0
                     ' Rows whose code equals CodArtSobreFac are only flagged as summarised. The

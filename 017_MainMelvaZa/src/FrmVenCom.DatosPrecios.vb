@@ -217,6 +217,9 @@ Partial Public Class FrmVenCom
                     ComproConHelper.LIS.NUMERO_ = lista
                     ComproConHelper.LIS.Validar()
                     r("LIS_") = lista
+                ElseIf ComproConHelper.MuestraListas AndAlso ListaOriginal > 0 AndAlso ComproConHelper.LIS.NUMERO_ <> ListaOriginal Then
+                    ComproConHelper.LIS.NUMERO_ = ListaOriginal
+                    ComproConHelper.LIS.Validar()
                 End If
                 SetArticulo(r)
                 ' Written again after SetArticulo(r), so the row ends with the delivery note's

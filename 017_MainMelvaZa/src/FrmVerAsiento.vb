@@ -136,7 +136,7 @@ Public Class FrmVerAsiento
             If Ent.UH.TienePermiso(TransaccionesPermiso.ModificarAsiento) Then
 
                 ' When the setting is read, editing opens only if BOOLE1_ is False; when it cannot
-                ' be read, the editor opens and the grid is queried again afterwards.
+                ' be read, the editor opens anyway. Either way the grid is queried again afterwards.
                 If Ent.PH.Setear(AsientosManuales) Then
                     If Not Ent.PH.BOOLE1_ Then
                         Dim f As New FrmDetAsientos With {
@@ -144,6 +144,7 @@ Public Class FrmVerAsiento
                             .NumAsi = NumAsi
                         }
                         f.ShowDialog()
+                        Consultar()
                     End If
                 Else
                     Dim f As New FrmDetAsientos With {
@@ -175,7 +176,7 @@ Public Class FrmVerAsiento
                     .Items.Clear()
                     .Items.Add(FLD_Fecha.Name, FLD_Fecha.Caption, 6)
                     .Items.Add(FLD_Cuenta.Name, FLD_Cuenta.Caption, 16)
-                    .Items.Add(FLD_NomCuenta.Name, FLD_Cuenta.Caption, 30)
+                    .Items.Add(FLD_NomCuenta.Name, FLD_NomCuenta.Caption, 30)
                     .Items.Add(FLD_Debe.Name, FLD_Debe.Caption, 12, Grilla.FORMATO_DECIMALESSINCERO)
                     .Items.Add(FLD_Haber.Name, FLD_Haber.Caption, 12, Grilla.FORMATO_DECIMALESSINCERO)
                     .Items.Add(FLD_ID.Name, FLD_Marca.Caption, 20)

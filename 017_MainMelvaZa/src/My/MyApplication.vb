@@ -9,8 +9,8 @@ Namespace My
             With My.Application.Log.DefaultFileLogWriter
                 .BaseFileName = My.Resources.LogFileBaseName
                 .Location = Microsoft.VisualBasic.Logging.LogFileLocation.LocalUserApplicationDirectory
-                ' Measured in bytes, so each log file is capped at about 2 KB.
-                .MaxFileSize = 2048
+                ' Measured in bytes; this is the platform default of about 5 MB per log file.
+                .MaxFileSize = 5000000
                 .IncludeHostName = True
                 .Name = My.Resources.LogFileTraceListenerName
                 .TraceOutputOptions = TraceOptions.None

@@ -46,10 +46,10 @@ Partial Class frmChatIA
         '
         'Panel1
         '
+        Me.Panel1.Controls.Add(Me.lstHistorial)
         Me.Panel1.Controls.Add(Me.pnlEstado)
         Me.Panel1.Controls.Add(Me.pnlBotones)
         Me.Panel1.Controls.Add(Me.pnlMensaje)
-        Me.Panel1.Controls.Add(Me.lstHistorial)
         Me.Panel1.Controls.Add(Me.lblHistorial)
         Me.Panel1.Controls.Add(Me.pnlConfig)
         '

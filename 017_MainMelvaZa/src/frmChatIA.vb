@@ -41,9 +41,9 @@ Public Class frmChatIA
         ' box. SuppressKeyPress keeps the Enter from being typed into the text.
         If e.KeyCode = Keys.Return AndAlso Not e.Shift Then
             e.SuppressKeyPress = True
-            If Not String.IsNullOrWhiteSpace(txtMensaje.Text) Then
-                ' The handler is called directly, so btnEnviar.Enabled does not gate this path.
-                ' Only the checks inside btnEnviar_Click apply.
+            If Not String.IsNullOrWhiteSpace(txtMensaje.Text) AndAlso btnEnviar.Enabled Then
+                ' The handler is called directly, so btnEnviar.Enabled is checked here, and then
+                ' the checks inside btnEnviar_Click apply.
                 btnEnviar_Click(sender, e)
             End If
         End If
@@ -291,7 +291,7 @@ Public Class frmChatIA
                             If respuestaElement.TryGetProperty(av.Sistema_SabioIA_PropiedadContenido, contenidoElement) Then
                                 ' GetString returns Nothing for a JSON null and throws for any
                                 ' other non-string value.
-                                Dim contenidoRespuesta As String = contenidoElement.GetString()
+                                Dim contenidoRespuesta As String = If(contenidoElement.GetString(), av.GeneralVacio)
 
                                 ' Mostrar respuesta formateada en el chat
                                 AgregarMensaje(av.Sistema_SabioIA_SistemaNombre, contenidoRespuesta)

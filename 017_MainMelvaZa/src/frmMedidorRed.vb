@@ -448,10 +448,10 @@ Partial Public Class frmMedidorRed
 					ultimaImagen = lector.GetInt32(0)
 					LeerImagen(lector)
 				End While
-				' No row above ultimaImagen. If none was ever read, the table has no images and
-				' reading stops for the whole run. Otherwise the next batch starts over from the
-				' beginning.
-				If leidas = 0 Then
+				' No row above ultimaImagen, and the run was not stopped during the batch. If none
+				' was ever read, the table has no images and reading stops for the whole run.
+				' Otherwise the next batch starts over from the beginning.
+				If leidas = 0 AndAlso SigueMidiendo() Then
 					' no hay más imágenes
 					If ultimaImagen = 0 Then tablaImagenes = False
 					ultimaImagen = 0
@@ -712,7 +712,7 @@ Partial Public Class frmMedidorRed
 
 			If tablaImagenes Then
 				resultado.AppendLine($"Imágenes: {cantidadImagenes} leídas con {megasImagenes:N1} mb, {velocidadImagenes:N1} mb/s.")
-			Else
+			ElseIf tablaImagenes.HasValue Then
 				resultado.AppendLine("Imágenes: sin tabla o sin imágenes en la base actual.")
 			End If
 

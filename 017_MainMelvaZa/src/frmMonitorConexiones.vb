@@ -164,7 +164,7 @@ Public Class frmMonitorConexiones
         For Each row As DataRow In dt.Rows
             Dim esMiEquipo = String.Equals(NNString(row(My.Resources.Resources.frmMonitorConexiones_)).Trim, Environment.MachineName, StringComparison.OrdinalIgnoreCase)
             If esMiEquipo Then propias += 1
-            If NNInt32(row(My.Resources.Resources.frmMonitorConexiones_)) = miPid Then huerfanas += 1
+            If esMiEquipo AndAlso NNInt32(row(My.Resources.Resources.frmMonitorConexiones_)) = miPid Then huerfanas += 1
         Next
 
         ' Clears the red colour that Refrescar sets while a query is late.
@@ -204,7 +204,7 @@ Public Class frmMonitorConexiones
             ' not green.
             If NNString(rowView(My.Resources.Resources.frmMonitorConexiones_)) = My.Resources.Resources.frmMonitorConexiones_ Then
                 row.DefaultCellStyle.BackColor = Color.LightSteelBlue
-            ElseIf NNInt32(rowView(My.Resources.Resources.frmMonitorConexiones_)) = miPid Then
+            ElseIf NNInt32(rowView(My.Resources.Resources.frmMonitorConexiones_)) = miPid AndAlso String.Equals(NNString(rowView(My.Resources.Resources.frmMonitorConexiones_)).Trim, Environment.MachineName, StringComparison.OrdinalIgnoreCase) Then
                 row.DefaultCellStyle.BackColor = Color.PaleGreen
             End If
         Next

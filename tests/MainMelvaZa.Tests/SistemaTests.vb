@@ -122,7 +122,8 @@ Partial Public Class PruebasMainSabio
 
     ''' <summary>
     ''' The AI chat (root user with an X) connects to the service at the URL typed, and a message
-    ''' gets its answer: the stand-in stubs/ChatIAServer, which scripts/test.sh starts.
+    ''' gets its answer: the stand-in stubs/ChatIAServer, which scripts/test.sh starts. Enter while
+    ''' that send runs sends nothing.
     ''' </summary>
     <Fact>
     Public Sub ChatIAConectaYRespondeUnMensaje()
@@ -137,8 +138,11 @@ Partial Public Class PruebasMainSabio
             Esperar(Function() campo("btnEnviar").Enabled)
             campo("txtMensaje").Text = "Saldo de la caja"
             CType(campo("btnEnviar"), Button).PerformClick()
+            campo("txtMensaje").Text = "Saldo del banco"
+            Llamar(chat, "txtMensaje_KeyDown", campo("txtMensaje"), New KeyEventArgs(Keys.Return))
             Esperar(Function() campo("lstHistorial").Text.Contains("Mensaje recibido:" & vbLf & "Saldo de la caja"))
             Assert.Contains("Mensaje recibido:" & vbLf & "Saldo de la caja", campo("lstHistorial").Text)
+            Assert.Equal("Saldo del banco", campo("txtMensaje").Text)
             chat.Close()
         End Using
         t.Stop()

@@ -382,7 +382,7 @@ Partial Public Class Grilla
                         ' Only visible string columns take part in the filter.
                         If Not _item.Oculto AndAlso
                            dt.Columns(_item.Nombre).DataType Is Type.GetType(lString) Then
-                            vSFiltro += _item.Nombre & lFiltroLike & EscaparLike(txtFiltro.Trim) & ""
+                            vSFiltro += _item.Nombre & lFiltroLike & SylaVel.ParametrosHelper.EscaparLike(txtFiltro.Trim) & ""
                         End If
                     Next
 
@@ -400,21 +400,6 @@ Partial Public Class Grilla
         End Try
 
     End Sub
-
-    Private Function EscaparLike(valor As String) As String
-        Dim sb As New System.Text.StringBuilder()
-        For Each c As Char In valor
-            Select Case c
-                Case "'"c
-                    sb.Append("''")
-                Case "["c, "]"c, "%"c, "*"c
-                    sb.Append("[").Append(c).Append("]")
-                Case Else
-                    sb.Append(c)
-            End Select
-        Next
-        Return sb.ToString()
-    End Function
 
     Public Function Buscar(TextoABuscar As String, Optional Columna As String = "") As Boolean
         Dim vRetorno As Boolean = False

@@ -208,7 +208,7 @@ namespace SylaVel
             return (valor ?? string.Empty).Replace("'", "''");
         }
 
-        private static string EscaparLike(string valor)
+        public static string EscaparLike(string valor)
         {
             StringBuilder sb = new StringBuilder();
 

@@ -2202,11 +2202,9 @@ Public Class BEImportaciones
                         'Salto las filas hasta la cabecera inclusive
                         If NNBoolean(archivo.CONCAB_) Then
                             If filaCab = 0 Then filaCab = 1
-                            If filaCab <> 0 Then
-                                For index As Integer = 0 To filaCab - 1
-                                    tfp.ReadFields()
-                                Next
-                            End If
+                            For index As Integer = 0 To filaCab - 1
+                                tfp.ReadFields()
+                            Next
                         End If
 
                         Dim cantSaltarComentarios As Integer = 0

@@ -162,7 +162,7 @@ Public Class frmMonitorConexiones
         Dim propias = 0
         Dim huerfanas = 0
         For Each row As DataRow In dt.Rows
-            Dim esMiEquipo = String.Equals(NNString(row(My.Resources.Resources.frmMonitorConexiones_)).Trim, Environment.MachineName, StringComparison.OrdinalIgnoreCase)
+            Dim esMiEquipo = EsDeEsteEquipo(row)
             If esMiEquipo Then propias += 1
             If esMiEquipo AndAlso NNInt32(row(My.Resources.Resources.frmMonitorConexiones_)) = miPid Then huerfanas += 1
         Next
@@ -195,6 +195,11 @@ Public Class frmMonitorConexiones
         PintarFilas()
     End Sub
 
+    ''' <summary>Indica si la fila es de una conexión de este equipo</summary>
+    Private Shared Function EsDeEsteEquipo(ByVal row As DataRow) As Boolean
+        Return String.Equals(NNString(row(My.Resources.Resources.frmMonitorConexiones_)).Trim, Environment.MachineName, StringComparison.OrdinalIgnoreCase)
+    End Function
+
     ''' <summary>Resalta las filas según su estado y las que pertenecen a este proceso</summary>
     Private Sub PintarFilas()
         For Each row As DataGridViewRow In grid.Rows
@@ -204,7 +209,7 @@ Public Class frmMonitorConexiones
             ' not green.
             If NNString(rowView(My.Resources.Resources.frmMonitorConexiones_)) = My.Resources.Resources.frmMonitorConexiones_ Then
                 row.DefaultCellStyle.BackColor = Color.LightSteelBlue
-            ElseIf NNInt32(rowView(My.Resources.Resources.frmMonitorConexiones_)) = miPid AndAlso String.Equals(NNString(rowView(My.Resources.Resources.frmMonitorConexiones_)).Trim, Environment.MachineName, StringComparison.OrdinalIgnoreCase) Then
+            ElseIf NNInt32(rowView(My.Resources.Resources.frmMonitorConexiones_)) = miPid AndAlso EsDeEsteEquipo(rowView.Row) Then
                 row.DefaultCellStyle.BackColor = Color.PaleGreen
             End If
         Next

@@ -1964,8 +1964,8 @@ Public Class BEImportaciones
                                         det.NUMERO_ = 0
                                         det.NUMIMP_ = impNueva.NUMERO_
                                         For Each ra As DataRow In dtArchivos.Rows
-                                            Dim nun As String = NNString(ra(CAMPNUARC_BASE))
-                                            If (nun <> E_vacio) AndAlso NNInt32(nun) = NNInt32(rd(CAMPNUARC)) Then
+                                            Dim numArchivoViejo As String = NNString(ra(CAMPNUARC_BASE))
+                                            If (numArchivoViejo <> E_vacio) AndAlso NNInt32(numArchivoViejo) = NNInt32(rd(CAMPNUARC)) Then
                                                 det.NUMARC_ = NNInt32(ra(CAMPNUMERO))
                                             End If
                                         Next

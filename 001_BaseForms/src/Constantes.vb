@@ -1,6 +1,6 @@
 Namespace BaseForms
 
-' Names and holders that the controls and forms of this part use and that the part does not hold.
+' Names and holders that the controls and forms use.
 ' A name that spells its text holds that text; one that does not tell its text holds String.Empty.
 
 Partial Class DataPanel

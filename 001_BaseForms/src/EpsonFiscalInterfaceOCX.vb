@@ -215,7 +215,7 @@ Public Class EpsonFiscalInterfaceOCX
         For Each Status1B As Char In Status1
             stsB.Append(Convert.ToString(Convert.ToInt32(Status1B, 16), 2).PadLeft(4, "0"))
         Next
-        Dim aci As String = CONT0
+        Dim estadoFiscal As String = CONT0
 
         Dim FS As String = stsB.ToString
         ' Each hex digit of FiscalStatus becomes four bits, most significant first, so Substring
@@ -223,39 +223,39 @@ Public Class EpsonFiscalInterfaceOCX
         ' first two bits "10" select EST_FIN_PAPEL. FiscalStatus needs at least four hex digits,
         ' or the Substring(12, 4) call further down throws ArgumentOutOfRangeException.
         Select Case FS.Substring(0, 2)
-            Case "00" : aci = EST_OK
-            Case "01" : aci = EST_CERRADO
-            Case "10" : aci = EST_FIN_PAPEL
-            Case "11" : aci = EST_INICIO_TKM
+            Case "00" : estadoFiscal = EST_OK
+            Case "01" : estadoFiscal = EST_CERRADO
+            Case "10" : estadoFiscal = EST_FIN_PAPEL
+            Case "11" : estadoFiscal = EST_INICIO_TKM
         End Select
 
-        If FS.Substring(3, 1) = "1" Then aci += EST_ERR1_SI Else aci += EST_ERR1_NO
+        If FS.Substring(3, 1) = "1" Then estadoFiscal += EST_ERR1_SI Else estadoFiscal += EST_ERR1_NO
         Select Case FS.Substring(4, 2)
-            Case "00" : aci += EST_ERR2_NO
-            Case "01" : aci += EST_ERR2_CMDO_DESC
-            Case "10" : aci += EST_ERR2_CMDO_NOEX
-            Case "11" : aci += EST_ERR2_DATO_INV
+            Case "00" : estadoFiscal += EST_ERR2_NO
+            Case "01" : estadoFiscal += EST_ERR2_CMDO_DESC
+            Case "10" : estadoFiscal += EST_ERR2_CMDO_NOEX
+            Case "11" : estadoFiscal += EST_ERR2_DATO_INV
         End Select
-        If FS.Substring(8, 1) = "1" Then aci += EST_ERR7_SI Else aci += EST_ERR7_NO
+        If FS.Substring(8, 1) = "1" Then estadoFiscal += EST_ERR7_SI Else estadoFiscal += EST_ERR7_NO
         Select Case FS.Substring(9, 3)
             Case "000" ' no se informa
-            Case "010" : aci += EST_ERR8_010
-            Case "011" : aci += EST_ERR8_011
-            Case "100" : aci += EST_ERR8_100
-            Case "101" : aci += EST_ERR8_101
+            Case "010" : estadoFiscal += EST_ERR8_010
+            Case "011" : estadoFiscal += EST_ERR8_011
+            Case "100" : estadoFiscal += EST_ERR8_100
+            Case "101" : estadoFiscal += EST_ERR8_101
         End Select
 
         ' Only the low four bits can mark the fiscal side as not ready. Codes not listed, such as
         ' "1000", add no text and leave the result True.
         Select Case FS.Substring(12, 4)
-            Case "0000" : aci += EST_IO_ERR0000
-            Case "0001" : aci += EST_IO_ERR_DESC : EstaLista = False
-            Case "0010" : aci += EST_IO_ERR0010 : EstaLista = False
-            Case "0011" : aci += EST_IO_ERR0011 : EstaLista = False
-            Case "0100" : aci += EST_IO_ERR0100 : EstaLista = False
-            Case "0101" : aci += EST_IO_ERR0101 : EstaLista = False
-            Case "0110" : aci += EST_IO_ERR0110 : EstaLista = False
-            Case "0111", "1001", "1010" : aci += EST_IO_ERR0111 : EstaLista = False
+            Case "0000" : estadoFiscal += EST_IO_ERR0000
+            Case "0001" : estadoFiscal += EST_IO_ERR_DESC : EstaLista = False
+            Case "0010" : estadoFiscal += EST_IO_ERR0010 : EstaLista = False
+            Case "0011" : estadoFiscal += EST_IO_ERR0011 : EstaLista = False
+            Case "0100" : estadoFiscal += EST_IO_ERR0100 : EstaLista = False
+            Case "0101" : estadoFiscal += EST_IO_ERR0101 : EstaLista = False
+            Case "0110" : estadoFiscal += EST_IO_ERR0110 : EstaLista = False
+            Case "0111", "1001", "1010" : estadoFiscal += EST_IO_ERR0111 : EstaLista = False
         End Select
 
         ' Printer Status 
@@ -265,29 +265,29 @@ Public Class EpsonFiscalInterfaceOCX
         For Each staPrnB As Char In staPrn
             sbPrn.Append(Convert.ToString(Convert.ToInt32(staPrnB, 16), 2).PadLeft(4, "0"))
         Next
-        Dim aim As String = CONT0
+        Dim estadoImpresora As String = CONT0
         FS = sbPrn.ToString
         ' Only the first two printer bits can make the printer not ready. Bits 2 and 3 change the
         ' message only, and the later bits just append EST_PRN_OK5.
-        If FS.Substring(0, 1) = "1" Then aim = EST_PRN_OK Else aim = EST_PRN_ERR1 : EstaLista = False
-        If FS.Substring(1, 1) = "1" Then aim += EST_PRN_OK2 Else aim += EST_PRN_ERR2 : EstaLista = False
-        If FS.Substring(2, 1) = "1" Then aim += EST_PRN_OK3 Else aim += EST_PRN_ERR3
-        If FS.Substring(3, 1) = "1" Then aim += EST_PRN_OK4 Else aim += EST_PRN_ERR4
-        If FS.Substring(7, 2) <> "00" Then aim += EST_PRN_OK5
-        If FS.Substring(9, 1) = "1" Then aim += EST_PRN_OK5
-        If FS.Substring(10, 1) = "1" Then aim += EST_PRN_OK5
-        If FS.Substring(11, 1) = "1" Then aim += EST_PRN_OK5
-        If FS.Substring(12, 2) <> "00" Then aim += EST_PRN_OK5
-        If FS.Substring(14, 2) <> "00" Then aim += EST_PRN_OK5
+        If FS.Substring(0, 1) = "1" Then estadoImpresora = EST_PRN_OK Else estadoImpresora = EST_PRN_ERR1 : EstaLista = False
+        If FS.Substring(1, 1) = "1" Then estadoImpresora += EST_PRN_OK2 Else estadoImpresora += EST_PRN_ERR2 : EstaLista = False
+        If FS.Substring(2, 1) = "1" Then estadoImpresora += EST_PRN_OK3 Else estadoImpresora += EST_PRN_ERR3
+        If FS.Substring(3, 1) = "1" Then estadoImpresora += EST_PRN_OK4 Else estadoImpresora += EST_PRN_ERR4
+        If FS.Substring(7, 2) <> "00" Then estadoImpresora += EST_PRN_OK5
+        If FS.Substring(9, 1) = "1" Then estadoImpresora += EST_PRN_OK5
+        If FS.Substring(10, 1) = "1" Then estadoImpresora += EST_PRN_OK5
+        If FS.Substring(11, 1) = "1" Then estadoImpresora += EST_PRN_OK5
+        If FS.Substring(12, 2) <> "00" Then estadoImpresora += EST_PRN_OK5
+        If FS.Substring(14, 2) <> "00" Then estadoImpresora += EST_PRN_OK5
 
         ' Both messages go out together, as warnings when ready and as errors when not, so a
         ' listener sees the fiscal and printer text as one pair.
         If EstaLista Then
-            RaiseEvent HayAviso(Status1, aci)
-            RaiseEvent HayAviso(staPrn, aim)
+            RaiseEvent HayAviso(Status1, estadoFiscal)
+            RaiseEvent HayAviso(staPrn, estadoImpresora)
         Else
-            RaiseEvent HayError(Status1, aci)
-            RaiseEvent HayError(staPrn, aim)
+            RaiseEvent HayError(Status1, estadoFiscal)
+            RaiseEvent HayError(staPrn, estadoImpresora)
         End If
 
         Return EstaLista
@@ -315,13 +315,13 @@ Public Class EpsonFiscalInterfaceOCX
     End Function
 
     Private Function ObtenerSubtotal(ByVal subtotal_bruto As Boolean) As Decimal
-        Dim stt As String = Nothing
+        Dim subtotal As String = Nothing
         If (Not CCon.EsConsumidorFinal) Or (CCon.Com.ETIQUE_ = FACTURA_PRESUPUESTO) Or (CCon.Com.ETIQUE_ = VTOS_CORRIENTES) Then
-            EF.GetInvoiceSubtotal(BRUTO, stt)
+            EF.GetInvoiceSubtotal(BRUTO, subtotal)
         Else
-            EF.GetTicketSubtotal(BRUTO, stt)
+            EF.GetTicketSubtotal(BRUTO, subtotal)
         End If
-        Return NNDecimal(stt)
+        Return NNDecimal(subtotal)
     End Function
 
     Function SubtotalNeto() As Decimal Implements IFiscal.SubtotalNeto

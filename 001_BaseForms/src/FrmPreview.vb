@@ -452,10 +452,10 @@ Public Class FrmPreview
             ' Semicolons become commas so both separators split the same way.
             destinos = destinos.Replace(";", ",")
             'genero un arreglo con la separacion de cada uno
-            Dim array = destinos.Split(","c)
+            Dim listaDestinos = destinos.Split(","c)
             'por cada uno envio el mail
-            If array.Length > 0 Then
-                For Each dest In array
+            If listaDestinos.Length > 0 Then
+                For Each dest In listaDestinos
                     email.Address = dest
                     email.SendEmail(rep)
                 Next

@@ -186,7 +186,7 @@ Handles Ofh.eventoComandoProcesado
     ' NroCompro returns -1 for any type other than the five it lists. GetIDComprobante returns -1
     ' when the letter is neither A nor B. CCon must be set before this is called.
     n = NroCompro(Me.GetIDComprobante(), Me.CCon.Codigo & " " & Me.CCon.Letra)
-    Dim ee As HasarImpresoraFiscalRG3561.RespuestaConsultarEstado = Ofh.ConsultarEstado()
+    Dim estadoFiscal As HasarImpresoraFiscalRG3561.RespuestaConsultarEstado = Ofh.ConsultarEstado()
     NumeroActual = n
   End Function
 
@@ -447,7 +447,7 @@ Handles Ofh.eventoComandoProcesado
 
       'verifico que la impresora fiscalhasar este lista
       If Not InicioComprobante() Then
-        Throw New Exception("Error en beginComprobante " + Chr(13) + CCon.Cab.COMPRO_ + "-" + CCon.Cab.NROCOM_)
+        Throw New Exception("Error en beginComprobante " + vbCr + CCon.Cab.COMPRO_ + "-" + CCon.Cab.NROCOM_)
       End If
 
       ' Items, tributes, discounts, payments and the close run only when the printer reports
@@ -474,7 +474,7 @@ Handles Ofh.eventoComandoProcesado
           If Not ImprimeItem(c) Then
             CCon.CancelarCabeceraFiscal = NumeroActual()
             'sino se imprime algun item, anulamos todo el comprobante
-            Throw New Exception("Error al imprimir el item" + Chr(13) + NNString(c.Item("DETALL")))
+            Throw New Exception("Error al imprimir el item" + vbCr + NNString(c.Item("DETALL")))
           End If
         Next
 

@@ -3106,43 +3106,43 @@ namespace BE_Contabilidad
                 {
                     ind.SetProperty(row);
                     KPIs.NUMINT_ = ObtenerUltimoProcesoExitoso(ind.NUMERO_);
-                    bool flag1 = false;
+                    bool debeProcesar = false;
                     // With no prior successful run, the indicator is processed regardless of its
                     // frequency.
                     if (KPIs.NUMINT_ == 0 || !KPIs.Validar())
                     {
-                        flag1 = true;
+                        debeProcesar = true;
                     }
                     else
                     {
                         switch ((FrecuenciasDeIndicadores)NNInt32(ind.FRECUE_))
                         {
                             case FrecuenciasDeIndicadores.CadaHora:
-                                flag1 = true;
+                                debeProcesar = true;
                                 break;
                             case FrecuenciasDeIndicadores.CadaDia:
                                 if (date > KPIs.FECHA_)
                                 {
-                                    flag1 = true;
+                                    debeProcesar = true;
                                 }
                                 break;
                             case FrecuenciasDeIndicadores.CadaSemana:
                                 // Weeks start on Monday. A new year always triggers a run.
                                 if (date.Year > KPIs.FECHA_.Year || System.Globalization.CultureInfo.CurrentUICulture.Calendar.GetWeekOfYear(date, System.Globalization.CalendarWeekRule.FirstDay, DayOfWeek.Monday) > System.Globalization.CultureInfo.CurrentUICulture.Calendar.GetWeekOfYear(KPIs.FECHA_, System.Globalization.CalendarWeekRule.FirstDay, DayOfWeek.Monday))
                                 {
-                                    flag1 = true;
+                                    debeProcesar = true;
                                 }
                                 break;
                             case FrecuenciasDeIndicadores.CadaMes:
                                 // A new year or a later month triggers a run.
                                 if (date.Year > KPIs.FECHA_.Year || date.Month > KPIs.FECHA_.Month)
                                 {
-                                    flag1 = true;
+                                    debeProcesar = true;
                                 }
                                 break;
                         }
                     }
-                    if (flag1 | HacerTodoAhora)
+                    if (debeProcesar | HacerTodoAhora)
                     {
                         string warnMsg;
                         // NUMINT_ 0 lets the insert assign a new number. The series rows below

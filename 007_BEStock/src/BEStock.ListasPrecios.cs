@@ -430,7 +430,7 @@ namespace BE_Stock
                     if (FijaCosto)
                     {
                         _ValBon = Math.Round((CosRep / 100m) * PorBon, 4);
-                        if (CosRep != (decimal)0)
+                        if (CosRep != 0)
                         {
                             PorUti = Math.Round((PreLis / (CosRep - _ValBon) - 1m) * 100m, 6);
                         }

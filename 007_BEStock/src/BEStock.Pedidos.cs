@@ -241,13 +241,13 @@ namespace BE_Stock
                         if (!cp.ContainsKey("BUSCARSECUENCIA")) sFiltro = sFiltro + " AND " + s + " = @" + s;
                         break;
                     case "SUCURSAL":
-                        var array0 = cp[s].ToString();
-                        if (!string.IsNullOrEmpty(array0))
+                        var sucursales = cp[s].ToString();
+                        if (!string.IsNullOrEmpty(sucursales))
                         {
                             sFiltro += " AND SUC_SOL IN ( ";
-                            while (!string.IsNullOrEmpty(array0))
+                            while (!string.IsNullOrEmpty(sucursales))
                             {
-                                sFiltro = sFiltro + " " + FuncionesComunes.ExtractValor(ref array0) + " , ";
+                                sFiltro = sFiltro + " " + FuncionesComunes.ExtractValor(ref sucursales) + " , ";
                             }
                             sFiltro = FuncionesComunes.Left(sFiltro, FuncionesComunes.Len(sFiltro) - 3) + " ) ";
                         }
@@ -259,35 +259,35 @@ namespace BE_Stock
                         sFiltro = sFiltro + " AND S.NROSER = @" + s + "";
                         break;
                     case "FACTURA":
-                        var array1 = cp[s].ToString().Split(',');
-                        var s2 = SQLPreparadas.condicionInicial;
-                        foreach (var item in array1)
+                        var facturas = cp[s].ToString().Split(',');
+                        var listaFacturas = SQLPreparadas.condicionInicial;
+                        foreach (var item in facturas)
                         {
                             if (!string.IsNullOrEmpty(item.Trim()))
                             {
-                                s2 = s2 + FuncionesComunes.SQLTexto(item) + ",";
+                                listaFacturas = listaFacturas + FuncionesComunes.SQLTexto(item) + ",";
                             }
                         }
 
-                        if (!string.IsNullOrEmpty(s2))
+                        if (!string.IsNullOrEmpty(listaFacturas))
                         {
-                            s2 = " (" + s2.Remove(s2.LastIndexOf(",")) + " )";
+                            listaFacturas = " (" + listaFacturas.Remove(listaFacturas.LastIndexOf(",")) + " )";
                         }
 
-                        sFiltro = sFiltro + " AND CASE WHEN COALESCE(A.NROFAC,0) = 0 THEN P.NUMFAC ELSE A.NROFAC END IN " + s2;
+                        sFiltro = sFiltro + " AND CASE WHEN COALESCE(A.NROFAC,0) = 0 THEN P.NUMFAC ELSE A.NROFAC END IN " + listaFacturas;
                         break;
                     case "SERIE":
-                        var array2 = cp[s].ToString().Split(';');
-                        var s3 = " AND ( ";
-                        foreach (var item in array2)
+                        var series = cp[s].ToString().Split(';');
+                        var condSeries = " AND ( ";
+                        foreach (var item in series)
                         {
                             if (int.TryParse(item.Trim(), out int nroSerie))
                             {
-                                s3 = s3 + " S.NROSER = " + nroSerie + " OR ";
+                                condSeries = condSeries + " S.NROSER = " + nroSerie + " OR ";
                             }
                         }
-                        s3 = s3.Substring(0, s3.Length-4) + " ) ";
-                        sFiltro = sFiltro + " " + s3;
+                        condSeries = condSeries.Substring(0, condSeries.Length-4) + " ) ";
+                        sFiltro = sFiltro + " " + condSeries;
                         break;
                 }
             }

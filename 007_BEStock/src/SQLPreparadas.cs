@@ -1,4 +1,4 @@
-// Accessor of this part's hidden SQL string table: the table is not in the repository, so every entry compiles and returns String.Empty (no plain text).
+// Accessor of this part's hidden SQL string table: the table is not in the repository, so every entry returns String.Empty.
 namespace BE_Stock
 {
     internal static class SQLPreparadas

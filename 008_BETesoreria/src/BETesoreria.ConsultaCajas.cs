@@ -157,11 +157,11 @@ namespace BE_Tesoreria
                 {
                     // ARQUEO_ records whether the transfer came with a cash count: 1 with a count,
                     // 0 without.
-                    MovCajas.ARQUEO_ = (short)1;
+                    MovCajas.ARQUEO_ = 1;
                 }
                 else
                 {
-                    MovCajas.ARQUEO_ = (short)0;
+                    MovCajas.ARQUEO_ = 0;
                 }
 
                 // The shift keeps both halves of the split. The plain fields hold the first

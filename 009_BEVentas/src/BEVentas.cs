@@ -1061,18 +1061,18 @@ namespace BE_Ventas
                 }
                 else if(cadena == Literals.끮뀪()) {
                     string xstrDias = Comunes.FuncionesComunes.NNString(cp[cadena]).Trim();
-                    string str = Comunes.FuncionesComunes.ExtractValor(ref xstrDias, Literals.뀦()).Trim();
-                    while(!string.IsNullOrEmpty(str)) {
-                        strWhere = strWhere + Literals.끮뀦() + str.Replace("'", "''") + Literals.뀻끯();
-                        str = Comunes.FuncionesComunes.ExtractValor(ref xstrDias, Literals.뀦()).Trim();
+                    string dia = Comunes.FuncionesComunes.ExtractValor(ref xstrDias, Literals.뀦()).Trim();
+                    while(!string.IsNullOrEmpty(dia)) {
+                        strWhere = strWhere + Literals.끮뀦() + dia.Replace("'", "''") + Literals.뀻끯();
+                        dia = Comunes.FuncionesComunes.ExtractValor(ref xstrDias, Literals.뀦()).Trim();
                     }
                 }
                 else if(cadena == Literals.끮끅()) {
                     string xstrDia = Comunes.FuncionesComunes.NNString(cp[cadena]).Trim();
-                    string str1 = Comunes.FuncionesComunes.ExtractValor(ref xstrDia, Literals.뀦()).Trim();
-                    while(!string.IsNullOrEmpty(str1)) {
-                        strWhere = strWhere + Literals.끮뀯() + str1.Replace("'", "''") + Literals.뀻끯();
-                        str1 = Comunes.FuncionesComunes.ExtractValor(ref xstrDia, Literals.뀦()).Trim();    
+                    string dia = Comunes.FuncionesComunes.ExtractValor(ref xstrDia, Literals.뀦()).Trim();
+                    while(!string.IsNullOrEmpty(dia)) {
+                        strWhere = strWhere + Literals.끮뀯() + dia.Replace("'", "''") + Literals.뀻끯();
+                        dia = Comunes.FuncionesComunes.ExtractValor(ref xstrDia, Literals.뀦()).Trim();    
                     }
                 }
             }

@@ -61,13 +61,13 @@ namespace BE_Comprobantes
             ((Tabla)forpagos).dt.Rows.Clear();
             // Cash (code 1) is offered only while a cash-register shift is open. Without an open
             // shift, the only row in the default case is code 2.
-            bool flag = TesoreriaHelper.ObtenerTurnoCajaAbierta(0, true) != 0;
+            bool hayTurnoAbierto = TesoreriaHelper.ObtenerTurnoCajaAbierta(0, true) != 0;
             switch ((ForPagos)Com.FORPAG_)
             {
                 // This payment type is cash only. If no shift is open, the returned table is
                 // empty.
                 case ForPagos.ContadoSoloEfectivo:
-                    if (flag)
+                    if (hayTurnoAbierto)
                     {
                         DataRow row1 = ((Tabla)forpagos).dt.NewRow();
                         row1["Código"] = 1;
@@ -86,7 +86,7 @@ namespace BE_Comprobantes
                 // Every other payment type offers cash when a shift is open, and always offers the
                 // other payment methods.
                 default:
-                    if (flag)
+                    if (hayTurnoAbierto)
                     {
                         DataRow row3 = ((Tabla)forpagos).dt.NewRow();
                         row3["Código"] = 1;

@@ -156,7 +156,7 @@ namespace BE_Comprobantes
         #endregion
 
         #region Consultas de los medios de pago (DtEfe, DtPer, DtCup, DtCheP, DtChe3, DtTran, DtRetDin, DtRetDet, DtDtos, DtCuentasCon)
-        // The code's own queries of the payment details, which no file holds: each returns String.Empty (no plain text in their place).
+        // The code's own queries of the payment details, which no file holds: each returns String.Empty.
 
         private string EFE() { return string.Empty; }
         private string PER(ToStringArrayOrNot forma = ToStringArrayOrNot.Not) { return string.Empty; }

@@ -201,11 +201,11 @@ namespace BE_Comprobantes
         dtAfip.Columns.Add(this.EN.CHARLARGO("el1715"));
         foreach (DataRow fila in dtAfip.Rows)
         {
-          string str = fila[this.EN.CHARLARGO("el1716")].ToString();
+          string codTipoCom = fila[this.EN.CHARLARGO("el1716")].ToString();
           DataRow[] dataRows = new DataRow[0];
           // Only rows whose code matches an entry in the reference table are enriched; a row with
           // no match keeps DBNull in every added column, and only the first match is used.
-          dataRows = dtTiposCom.Select(this.EN.CHARLARGO("el1717") + str + this.EN.CHARLARGO("el1718"));
+          dataRows = dtTiposCom.Select(this.EN.CHARLARGO("el1717") + codTipoCom + this.EN.CHARLARGO("el1718"));
           if (dataRows.Length != 0)
           {
             DataRow tipoCom = dataRows[0];
@@ -228,8 +228,8 @@ namespace BE_Comprobantes
         row[this.EN.CHARLARGO("el1709")] = tipoCom[this.EN.CHARLARGO("el1721")].ToString();
         row[this.EN.CHARLARGO("el1710")] = tipoCom[this.EN.CHARLARGO("el1710")].ToString();
         this.EN.AddParameter(this.EN.CHARLARGO("el1722"), FuncionesComunes.NNInt16(row[this.EN.CHARLARGO("el1723")]));
-        string str1 = FuncionesComunes.NNString(row[this.EN.CHARLARGO("el1724")]).Replace(this.EN.CHARLARGO("el1725"), this.EN.CHARLARGO("el1726"));
-        this.EN.AddParameter(this.EN.CHARLARGO("el1727"), str1);
+        string claveCuenta = FuncionesComunes.NNString(row[this.EN.CHARLARGO("el1724")]).Replace(this.EN.CHARLARGO("el1725"), this.EN.CHARLARGO("el1726"));
+        this.EN.AddParameter(this.EN.CHARLARGO("el1727"), claveCuenta);
         int number = this.EN.DB.GetNumber(this.EN.CHARLARGO("el1728"));
         row[this.EN.CHARLARGO("el1711")] = number;
         decimal ingGrav = FuncionesComunes.NNDecimal(row[this.EN.CHARLARGO("el1729")]);
@@ -247,11 +247,11 @@ namespace BE_Comprobantes
         row[this.EN.CHARLARGO("el1707")] = new Decimal(0, 0, 0, false, 2);
         row[this.EN.CHARLARGO("el1713")] = new Decimal(0, 0, 0, false, 2);
         this.EN.DB.AddParameter<object>(this.EN.CHARLARGO("el1735"), row[this.EN.CHARLARGO("el1716")], null);
-        this.EN.DB.AddParameter<string>(this.EN.CHARLARGO("el1736"), str1, null);
+        this.EN.DB.AddParameter<string>(this.EN.CHARLARGO("el1736"), claveCuenta, null);
         // The number is left-padded with zeros to eight characters before the lookup, so "123" is
         // compared as "00000123"; a longer value is left as it is.
-        string str2 = row[this.EN.CHARLARGO("el1737")].ToString().PadLeft(8, '0');
-        this.EN.DB.AddParameter<string>(this.EN.CHARLARGO("el1738"), str2, null);
+        string nroComprobante = row[this.EN.CHARLARGO("el1737")].ToString().PadLeft(8, '0');
+        this.EN.DB.AddParameter<string>(this.EN.CHARLARGO("el1738"), nroComprobante, null);
         string sSql = this.EN.CHARLARGO("el1739");
         // The flag column is set only when the lookup returns a row; otherwise it stays DBNull,
         // not false.
@@ -265,7 +265,7 @@ namespace BE_Comprobantes
       }
     }
 
-    private void LlenarDtDesdeCsv(string filePath, DataTable dataTable)
+    private void LlenarDtDesdeCsv(string filePath, DataTable dtAfip)
     {
       try
       {
@@ -355,19 +355,19 @@ namespace BE_Comprobantes
             csvReader.ReadHeader();
             while (csvReader.Read())
             {
-              DataRow row = dataTable.NewRow();
-              foreach (KeyValuePair<string, string> keyValuePair in columnMappings)
+              DataRow row = dtAfip.NewRow();
+              foreach (KeyValuePair<string, string> mapeo in columnMappings)
               {
-                string key = keyValuePair.Key;
-                string columna = keyValuePair.Value;
+                string key = mapeo.Key;
+                string columna = mapeo.Value;
                 // Each mapped header is looked up on every record; an empty field gets a typed
                 // default (0 for decimals, the minimum date, or an empty string) so no mapped
                 // column is left DBNull.
                 if (!string.IsNullOrEmpty(csvReader.GetField(key)))
                 {
-                  if (dataTable.Columns[columna].DataType == typeof (Decimal))
+                  if (dtAfip.Columns[columna].DataType == typeof (Decimal))
                     row[columna] = this.ConvertToDecimal(csvReader.GetField(key));
-                  else if (dataTable.Columns[columna].DataType == typeof (DateTime))
+                  else if (dtAfip.Columns[columna].DataType == typeof (DateTime))
                   {
                     // The CSV date text is parsed with one fixed pattern under the invariant
                     // culture; a value in any other layout throws and aborts the whole file, since
@@ -380,14 +380,14 @@ namespace BE_Comprobantes
                   else
                     row[columna] = csvReader.GetField(key);
                 }
-                else if (dataTable.Columns[columna].DataType == typeof (Decimal))
+                else if (dtAfip.Columns[columna].DataType == typeof (Decimal))
                   row[columna] = 0M;
-                else if (dataTable.Columns[columna].DataType == typeof (DateTime))
+                else if (dtAfip.Columns[columna].DataType == typeof (DateTime))
                   row[columna] = DateTime.MinValue.ToString(this.EN.CHARLARGO("el1760"));
                 else
                   row[columna] = string.Empty;
               }
-              dataTable.Rows.Add(row);
+              dtAfip.Rows.Add(row);
             }
           }
         }
@@ -409,25 +409,25 @@ namespace BE_Comprobantes
 
     private DataTable CrearColumnasDtAfip()
     {
-      DataTable dataTable = new DataTable();
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1720"), typeof (DateTime));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1716"));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1179"));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1177"));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1737"));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1178"));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1723"));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1724"));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1180"));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1176"));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1181"));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1729"), typeof (Decimal));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1730"), typeof (Decimal));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1731"), typeof (Decimal));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1732"), typeof (Decimal));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1757"), typeof (Decimal));
-      dataTable.Columns.Add(this.EN.CHARLARGO("el1734"), typeof (Decimal));
-      return dataTable;
+      DataTable dtAfip = new DataTable();
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1720"), typeof (DateTime));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1716"));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1179"));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1177"));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1737"));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1178"));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1723"));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1724"));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1180"));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1176"));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1181"));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1729"), typeof (Decimal));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1730"), typeof (Decimal));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1731"), typeof (Decimal));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1732"), typeof (Decimal));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1757"), typeof (Decimal));
+      dtAfip.Columns.Add(this.EN.CHARLARGO("el1734"), typeof (Decimal));
+      return dtAfip;
     }
 
     public Decimal CalcularDiferenciaMontosAfip(Decimal ingGrav, Decimal inGrIm, Decimal ingNoGrav, Decimal impExe, Decimal otrosTributos, Decimal iva, Decimal impTot, Decimal percep = 0)
@@ -457,14 +457,14 @@ namespace BE_Comprobantes
         }
         if (filtros != null && filtros.ContainsKey(this.EN.CHARLARGO("el1763")))
         {
-          string str = filtros[this.EN.CHARLARGO("el1763")].ToString();
-          if (row[this.EN.CHARLARGO("el1724")].ToString() != str)
+          string valorFiltro = filtros[this.EN.CHARLARGO("el1763")].ToString();
+          if (row[this.EN.CHARLARGO("el1724")].ToString() != valorFiltro)
             continue;
         }
         if (filtros != null && filtros.ContainsKey(this.EN.CHARLARGO("el1716")))
         {
-          string str = filtros[this.EN.CHARLARGO("el1716")].ToString();
-          if (row[this.EN.CHARLARGO("el1716")].ToString() != str)
+          string valorFiltro = filtros[this.EN.CHARLARGO("el1716")].ToString();
+          if (row[this.EN.CHARLARGO("el1716")].ToString() != valorFiltro)
             continue;
         }
         table.ImportRow(row);
@@ -489,9 +489,9 @@ namespace BE_Comprobantes
           compro.Numero = FuncionesComunes.NNInt32(c[this.EN.CHARLARGO("el1737")]);
           compro.Letra = FuncionesComunes.NNString(c[this.EN.CHARLARGO("el1710")]);
           Decimal neto = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1729")]);
-          Decimal num2 = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1707")]);
+          Decimal importeArt3 = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1707")]);
           Decimal iva = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1757")]);
-          Decimal num4 = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1712")]);
+          Decimal diferencia = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1712")]);
           Decimal otrosTributos = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1732")]);
           Decimal impExe = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1731")]);
           Decimal ingNoGrav = FuncionesComunes.NNDecimal(c[this.EN.CHARLARGO("el1730")]);
@@ -527,8 +527,8 @@ namespace BE_Comprobantes
           // that line is posted with a zero rate.
           if (neto != 0M)
             compro.AddArt(articulo1, 1M, neto, iva > 0M ? alicuota : 0M, 0M, "", 0M, 0, 0M, 0M, "");
-          if (num2 != 0M)
-            compro.AddArt(articulo3, 1M, num2, alicuota, 0M, "", 0M, 0, 0M, 0M, "");
+          if (importeArt3 != 0M)
+            compro.AddArt(articulo3, 1M, importeArt3, alicuota, 0M, "", 0M, 0, 0M, 0M, "");
           if (noGravado != 0M)
             compro.AddArt(articulo2, 1M, noGravado, 0M, 0M, "", 0M, 0, 0M, 0M, "");
           if (otrosTributos != 0M)
@@ -537,13 +537,13 @@ namespace BE_Comprobantes
           // nested dictionary, or whose amount is not positive, are skipped.
           if (dicPercepciones != null && dicPercepciones.ContainsKey(compro.Numero.ToString()))
           {
-            foreach (KeyValuePair<string, object> keyValuePair in dicPercepciones[compro.Numero.ToString()])
+            foreach (KeyValuePair<string, object> percepcion in dicPercepciones[compro.Numero.ToString()])
             {
-              string ctaCon = keyValuePair.Key;
-              if (keyValuePair.Value is Dictionary<string, object> dictionary)
+              string ctaCon = percepcion.Key;
+              if (percepcion.Value is Dictionary<string, object> datosPercepcion)
               {
-                string descri = dictionary.ContainsKey(this.EN.CHARLARGO("el1769")) ? dictionary[this.EN.CHARLARGO("el1769")].ToString() : string.Empty;
-                Decimal importe = dictionary.ContainsKey(this.EN.CHARLARGO("el1770")) ? Convert.ToDecimal(dictionary[this.EN.CHARLARGO("el1770")]) : 0M;
+                string descri = datosPercepcion.ContainsKey(this.EN.CHARLARGO("el1769")) ? datosPercepcion[this.EN.CHARLARGO("el1769")].ToString() : string.Empty;
+                Decimal importe = datosPercepcion.ContainsKey(this.EN.CHARLARGO("el1770")) ? Convert.ToDecimal(datosPercepcion[this.EN.CHARLARGO("el1770")]) : 0M;
                 if (importe > 0M)
                   compro.AddArt(art5, 1M, importe, 0M, 0M, descri, 0M, 0, 0M, 0M, ctaCon);
               }

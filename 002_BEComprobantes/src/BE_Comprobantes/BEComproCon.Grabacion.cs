@@ -9,7 +9,7 @@ namespace BE_Comprobantes
         public bool GrabarRechazoCheque(BEComproCon ComproHelperCom, ref string strErr)
         {
             strErr = string.Empty;
-            bool flag;
+            bool grabado;
             try
             {
                 this.EN.DB.InicioTransaccion();
@@ -38,7 +38,7 @@ namespace BE_Comprobantes
                 }
                 this.RechazarCheque3ro();
                 this.EN.DB.FinTransaccion();
-                flag = true;
+                grabado = true;
             }
             catch (Exception ex)
             {
@@ -46,19 +46,19 @@ namespace BE_Comprobantes
                 strErr = ex.Message;
                 return false;
             }
-            return flag;
+            return grabado;
         }
 
         public bool GrabarRechazoChequePropio()
         {
-            string empty = string.Empty;
-            return this.GrabarRechazoChequePropio(ref empty);
+            string strErr = string.Empty;
+            return this.GrabarRechazoChequePropio(ref strErr);
         }
 
         public bool GrabarRechazoChequePropio(ref string strErr)
         {
             strErr = string.Empty;
-            bool flag;
+            bool grabado;
             try
             {
                 this.EN.DB.InicioTransaccion();
@@ -76,7 +76,7 @@ namespace BE_Comprobantes
                 }
                 this.RechazarChequePropio();
                 this.EN.DB.FinTransaccion();
-                flag = true;
+                grabado = true;
             }
             catch (Exception ex)
             {
@@ -84,29 +84,29 @@ namespace BE_Comprobantes
                 strErr = ex.Message;
                 return false;
             }
-            return flag;
+            return grabado;
         }
 
         public short GetCenCosDefault()
         {
             string sql = "SELECT NUMERO_ FROM CENTROS_COSTO WHERE CODEMP_ = @PARAMETER";
             this.EN.DB.AddParameter("@PARAMETER", this.Com.CODIGO_, null);
-            short num = Comunes.FuncionesComunes.NNInt16(this.EN.GetNumber(sql));
-            if (num == 0)
+            short cenCos = Comunes.FuncionesComunes.NNInt16(this.EN.GetNumber(sql));
+            if (cenCos == 0)
             {
-                num = 1;
+                cenCos = 1;
             }
-            return num;
+            return cenCos;
         }
 
         public short GetCenCos(string sCod)
         {
             string sql = "SELECT CENCOS_ FROM EMPRESAS WHERE CODIGO_ = @CODIGO_";
             this.EN.DB.AddParameter("@CODIGO_", sCod, null);
-            short num = 0;
+            short cenCos = 0;
             if (!this.CenCosDelAuto)
             {
-                num = Comunes.FuncionesComunes.NNInt16(this.EN.GetNumber(sql));
+                cenCos = Comunes.FuncionesComunes.NNInt16(this.EN.GetNumber(sql));
             }
             else
             {
@@ -118,12 +118,12 @@ namespace BE_Comprobantes
                 };
                 if (autoasiento.Validar())
                 {
-                    num = autoasiento.CENCOS_;
+                    cenCos = autoasiento.CENCOS_;
                 }
             }
-            this.CEN.NUMERO_ = num;
+            this.CEN.NUMERO_ = cenCos;
             this.CEN.Validar();
-            return num;
+            return cenCos;
         }
 
         public short GetCenCos()
@@ -145,15 +145,15 @@ namespace BE_Comprobantes
                 {
                     throw new Exception("No se encontró parámetro de Límites de Fecha de Comprobante");
                 }
-                DateTime? dateTime = fec;
-                DateTime fECHA_ = this.EN.PH.FECHA1_;
-                if (dateTime != null && dateTime.GetValueOrDefault() < fECHA_)
+                DateTime? fecCopia = fec;
+                DateTime fechaLimite = this.EN.PH.FECHA1_;
+                if (fecCopia != null && fecCopia.GetValueOrDefault() < fechaLimite)
                 {
                     fec = new DateTime?(this.EN.PH.FECHA1_);
                 }
-                dateTime = fec;
-                fECHA_ = this.EN.PH.FECHA2_;
-                if (dateTime != null && dateTime.GetValueOrDefault() > fECHA_)
+                fecCopia = fec;
+                fechaLimite = this.EN.PH.FECHA2_;
+                if (fecCopia != null && fecCopia.GetValueOrDefault() > fechaLimite)
                 {
                     fec = new DateTime?(this.EN.PH.FECHA2_);
                 }
@@ -167,10 +167,10 @@ namespace BE_Comprobantes
             {
                 return true;
             }
-            string text = tiposPermitidos;
-            while (!string.IsNullOrEmpty(text))
+            string tiposRestantes = tiposPermitidos;
+            while (!string.IsNullOrEmpty(tiposRestantes))
             {
-                if (Comunes.FuncionesComunes.Val(Comunes.FuncionesComunes.ExtractValor(ref text, ",")) == tipoProd)
+                if (Comunes.FuncionesComunes.Val(Comunes.FuncionesComunes.ExtractValor(ref tiposRestantes, ",")) == tipoProd)
                 {
                     return true;
                 }
@@ -188,10 +188,10 @@ namespace BE_Comprobantes
             {
                 return false;
             }
-            string text = tiposPermitidos;
-            while (!string.IsNullOrEmpty(text))
+            string tiposRestantes = tiposPermitidos;
+            while (!string.IsNullOrEmpty(tiposRestantes))
             {
-                if (Comunes.FuncionesComunes.Val(Comunes.FuncionesComunes.ExtractValor(ref text, ",")) == idImpuesto)
+                if (Comunes.FuncionesComunes.Val(Comunes.FuncionesComunes.ExtractValor(ref tiposRestantes, ",")) == idImpuesto)
                 {
                     return true;
                 }
@@ -205,13 +205,13 @@ namespace BE_Comprobantes
             {
                 return false;
             }
-            string[] array = excluidos.Split(new char[]
+            string[] regimenesExcluidos = excluidos.Split(new char[]
             {
                 ','
             });
-            for (int i = 0; i < array.Length; i++)
+            for (int i = 0; i < regimenesExcluidos.Length; i++)
             {
-                if (this.Tit.REGIVA_ == Comunes.FuncionesComunes.NNInt16(array[i]))
+                if (this.Tit.REGIVA_ == Comunes.FuncionesComunes.NNInt16(regimenesExcluidos[i]))
                 {
                     return true;
                 }
@@ -221,8 +221,8 @@ namespace BE_Comprobantes
 
         public int Grabar()
         {
-            string empty = string.Empty;
-            return this.Grabar(ref empty);
+            string strErr = string.Empty;
+            return this.Grabar(ref strErr);
         }
 
         public int Grabar(ref string strErr)
@@ -334,12 +334,12 @@ namespace BE_Comprobantes
                         this.DriverFiscal.HayAviso += this.HayErrorFiscal;
                         this.DriverFiscal.HayError -= this.HayErrorFiscal;
                         this.DriverFiscal.HayError += this.HayErrorFiscal;
-                        bool flag = this.EN.PH.Setear("CAJ") && this.EN.PH.BOOLE1_ && this.Cab.FORPAG_ > (short)1;
-                        if ((!flag || !this.EN.PH.BOOLE2_) && !this.DriverFiscal.ImprimeComprobante())
+                        bool noFiscalPrevio = this.EN.PH.Setear("CAJ") && this.EN.PH.BOOLE1_ && this.Cab.FORPAG_ > 1;
+                        if ((!noFiscalPrevio || !this.EN.PH.BOOLE2_) && !this.DriverFiscal.ImprimeComprobante())
                         {
                             throw new Exception("Problemas al querer imprimir el comprobante en el controlador fiscal");
                         }
-                        if (flag && !this.DriverFiscal.ImprimeComprobanteNoFiscal())
+                        if (noFiscalPrevio && !this.DriverFiscal.ImprimeComprobanteNoFiscal())
                         {
                             throw new Exception("Problemas al querer imprimir el comprobante no fiscal de forma previa en el controlador fiscal");
                         }
@@ -349,12 +349,12 @@ namespace BE_Comprobantes
                         bool boole = this.EN.PH.BOOLE2_;
                         string descri = this.EN.PH.DESCRI_;
                         this.EN.AddParameter("NROINT_ASI", this.Asi.NUMERO_);
-                        bool flag2 = this.EN.Execute(this.EN.PH.MEMO1_);
-                        if (!flag2 && boole)
+                        bool ejecutado = this.EN.Execute(this.EN.PH.MEMO1_);
+                        if (!ejecutado && boole)
                         {
                             throw new Exception("Error genérico " + descri + " " + strErr);
                         }
-                        if (!flag2)
+                        if (!ejecutado)
                         {
                             this.EN.GrabarLog(this.UseCase, "Error genérico " + descri + "... " + strErr, this.Cab.ASIENT_, "");
                         }
@@ -452,8 +452,8 @@ namespace BE_Comprobantes
                     this.CAEHelper.Modo = ModosCAE.Produccion;
                 }
                 this.CAEHelper.Servicio = ServiciosCAE.wslsp;
-                string text = this.CAEHelper.GetCodCompro(base.Codigo, this.Letra).ToString();
-                if (string.IsNullOrEmpty(text))
+                string codAfip = this.CAEHelper.GetCodCompro(base.Codigo, this.Letra).ToString();
+                if (string.IsNullOrEmpty(codAfip))
                 {
                     tex = string.Concat(new string[]
                     {
@@ -466,13 +466,13 @@ namespace BE_Comprobantes
                     });
                     return false;
                 }
-                string text2 = this.CAEHelper.WSLSP_ConsultaCompro(this.PtoVta, this.Numero, Comunes.FuncionesComunes.NNInt16(text));
-                if (text2.StartsWith("(ERROR)"))
+                string consultaLsp = this.CAEHelper.WSLSP_ConsultaCompro(this.PtoVta, this.Numero, Comunes.FuncionesComunes.NNInt16(codAfip));
+                if (consultaLsp.StartsWith("(ERROR)"))
                 {
-                    tex = tex + " " + text2;
+                    tex = tex + " " + consultaLsp;
                     return false;
                 }
-                if (text == "131" || this.EsLiquidacionDePOLLO)
+                if (codAfip == "131" || this.EsLiquidacionDePOLLO)
                 {
                     return this.CAEHelper.SePuedeAjustarLSPAvicola(ref tex);
                 }
@@ -495,12 +495,12 @@ namespace BE_Comprobantes
                 {
                     throw new Exception("El helper de AFIP es inválido para llamar al método AjustarLiquidacionACero. Avise a Sistemas.");
                 }
-                string text = this.CAEHelper.GetCodCompro(base.Codigo, this.Letra).ToString();
-                if (string.IsNullOrEmpty(text))
+                string codAfip = this.CAEHelper.GetCodCompro(base.Codigo, this.Letra).ToString();
+                if (string.IsNullOrEmpty(codAfip))
                 {
                     throw new Exception("El comprobante de AFIP no fue encontrado: " + base.Codigo + " " + this.Letra + " ");
                 }
-                if (text == "131" || this.EsLiquidacionDePOLLO)
+                if (codAfip == "131" || this.EsLiquidacionDePOLLO)
                 {
                     if (!this.CAEHelper.WSLSP_SendAjusteDeCreditoAvicola())
                     {
@@ -553,15 +553,15 @@ namespace BE_Comprobantes
                 this.EN.DB.InicioTransaccion();
                 DETCANCELATORIOS detcancelatorios = new DETCANCELATORIOS(this.EN);
                 DETAPLICACIONES detaplicaciones = new DETAPLICACIONES(this.EN);
-                DataTable dataTable = new DataTable();
+                DataTable dtDetCancelatorios = new DataTable();
                 string strFiltro = "WHERE COALESCE(NROINT_CAN,0) = " + Comunes.FuncionesComunes.NNString(cancelatorios.NUMINT_);
-                detcancelatorios.Consultar(dataTable, strFiltro);
-                if (dataTable != null && dataTable.Rows.Count > 0)
+                detcancelatorios.Consultar(dtDetCancelatorios, strFiltro);
+                if (dtDetCancelatorios != null && dtDetCancelatorios.Rows.Count > 0)
                 {
-                    foreach (object obj in dataTable.Rows)
+                    foreach (object objDetalle in dtDetCancelatorios.Rows)
                     {
-                        DataRow dataRow = (DataRow)obj;
-                        detcancelatorios.SetProperty(dataRow);
+                        DataRow drDetalle = (DataRow)objDetalle;
+                        detcancelatorios.SetProperty(drDetalle);
                         if (!detcancelatorios.Validar())
                         {
                             throw new Exception("Eliminación de detalle de cancelatorio inválida");
@@ -570,23 +570,23 @@ namespace BE_Comprobantes
                         {
                             throw new Exception("No se pudo eliminar el detalle de cancelatorios");
                         }
-                        string text = "WHERE ORIGEN_ = " + Comunes.FuncionesComunes.NNString(detcancelatorios.ORIGEN_) + " AND DESTIN_ = " + Comunes.FuncionesComunes.NNString(detcancelatorios.DESTIN_);
-                        if (!detaplicaciones.Eliminar(text))
+                        string filtroAplicacion = "WHERE ORIGEN_ = " + Comunes.FuncionesComunes.NNString(detcancelatorios.ORIGEN_) + " AND DESTIN_ = " + Comunes.FuncionesComunes.NNString(detcancelatorios.DESTIN_);
+                        if (!detaplicaciones.Eliminar(filtroAplicacion))
                         {
                             throw new Exception("No se pudo eliminar el detalle de la aplicación");
                         }
                     }
                 }
                 ASIXCANCELATORIOS asixcancelatorios = new ASIXCANCELATORIOS(this.EN);
-                DataTable dataTable2 = new DataTable();
+                DataTable dtAsientos = new DataTable();
                 strFiltro = "WHERE COALESCE(NROINT_CAN, 0) = " + Comunes.FuncionesComunes.NNString(cancelatorios.NUMINT_);
-                asixcancelatorios.Consultar(dataTable2, strFiltro);
-                if (dataTable2 != null && dataTable2.Rows.Count > 0)
+                asixcancelatorios.Consultar(dtAsientos, strFiltro);
+                if (dtAsientos != null && dtAsientos.Rows.Count > 0)
                 {
-                    foreach (object obj2 in dataTable2.Rows)
+                    foreach (object objAsiento in dtAsientos.Rows)
                     {
-                        DataRow dataRow2 = (DataRow)obj2;
-                        asixcancelatorios.SetProperty(dataRow2);
+                        DataRow drAsiento = (DataRow)objAsiento;
+                        asixcancelatorios.SetProperty(drAsiento);
                         if (!asixcancelatorios.Validar())
                         {
                             throw new Exception("No se pudo eliminar la cabecera de asiento de cancelatorios");
@@ -596,7 +596,7 @@ namespace BE_Comprobantes
                             throw new Exception("No se pudo eliminar asiento de cancelatorios");
                         }
                         BE_Contabilidad.BEContabilidad becontabilidad = new BE_Contabilidad.BEContabilidad(this.EN);
-                        becontabilidad.Asi.NUMERO_ = Comunes.FuncionesComunes.NNInt32(dataRow2["NROINT_ASI"]);
+                        becontabilidad.Asi.NUMERO_ = Comunes.FuncionesComunes.NNInt32(drAsiento["NROINT_ASI"]);
                         if (!becontabilidad.Asi.Validar())
                         {
                             throw new Exception("No se pudo conectar con el asiento para eliminar");
@@ -664,31 +664,31 @@ namespace BE_Comprobantes
                 {
                     NUMINT_ = cancelatorios.NUMINT_
                 };
-                DataRow[] array = this.DtApli(0, 0, 0, 0, null).Select("SALORI_ >= 0", "NUMERO_");
-                DataRow[] array2 = this.DtApli(0, 0, 0, 0, null).Select("SALDES_ >= 0", "NUMERO_");
-                decimal num = 0m;
-                decimal num2 = 0m;
-                foreach (DataRow dataRow in array2)
+                DataRow[] filasSalOri = this.DtApli(0, 0, 0, 0, null).Select("SALORI_ >= 0", "NUMERO_");
+                DataRow[] filasSalDes = this.DtApli(0, 0, 0, 0, null).Select("SALDES_ >= 0", "NUMERO_");
+                decimal saldoOrigen = 0m;
+                decimal saldoDestino = 0m;
+                foreach (DataRow drOrigen in filasSalDes)
                 {
-                    detaplicaciones.ORIGEN_ = Comunes.FuncionesComunes.NNInt32(dataRow["NUMERO_"]);
-                    foreach (DataRow dataRow2 in array)
+                    detaplicaciones.ORIGEN_ = Comunes.FuncionesComunes.NNInt32(drOrigen["NUMERO_"]);
+                    foreach (DataRow drDestino in filasSalOri)
                     {
-                        num = Comunes.FuncionesComunes.NNDecimal(dataRow["SALDO_"]);
-                        num2 = Comunes.FuncionesComunes.NNDecimal(dataRow2["SALDO_"]);
-                        if (num2 > 0m)
+                        saldoOrigen = Comunes.FuncionesComunes.NNDecimal(drOrigen["SALDO_"]);
+                        saldoDestino = Comunes.FuncionesComunes.NNDecimal(drDestino["SALDO_"]);
+                        if (saldoDestino > 0m)
                         {
-                            detaplicaciones.DESTIN_ = Comunes.FuncionesComunes.NNInt32(dataRow2["NUMERO_"]);
-                            if (num >= num2)
+                            detaplicaciones.DESTIN_ = Comunes.FuncionesComunes.NNInt32(drDestino["NUMERO_"]);
+                            if (saldoOrigen >= saldoDestino)
                             {
-                                dataRow["SALDO_"] = Comunes.FuncionesComunes.NNDecimal(dataRow["SALDO_"]) - num2;
-                                dataRow2["SALDO_"] = 0;
-                                detaplicaciones.MONTO_ = num2;
+                                drOrigen["SALDO_"] = Comunes.FuncionesComunes.NNDecimal(drOrigen["SALDO_"]) - saldoDestino;
+                                drDestino["SALDO_"] = 0;
+                                detaplicaciones.MONTO_ = saldoDestino;
                             }
                             else
                             {
-                                dataRow2["SALDO_"] = Comunes.FuncionesComunes.NNDecimal(dataRow2["SALDO_"]) - num;
-                                dataRow["SALDO_"] = 0;
-                                detaplicaciones.MONTO_ = num;
+                                drDestino["SALDO_"] = Comunes.FuncionesComunes.NNDecimal(drDestino["SALDO_"]) - saldoOrigen;
+                                drOrigen["SALDO_"] = 0;
+                                detaplicaciones.MONTO_ = saldoOrigen;
                             }
                             if (!detaplicaciones.Agregar(true, ref strErr))
                             {
@@ -700,7 +700,7 @@ namespace BE_Comprobantes
                             {
                                 throw new Exception("Error Generando Detaplicaciones: " + strErr);
                             }
-                            if (Comunes.FuncionesComunes.NNDecimal(dataRow["SALDO_"]) == 0m)
+                            if (Comunes.FuncionesComunes.NNDecimal(drOrigen["SALDO_"]) == 0m)
                             {
                                 break;
                             }

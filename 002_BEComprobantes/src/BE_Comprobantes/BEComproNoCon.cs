@@ -3093,24 +3093,24 @@ namespace BE_Comprobantes
                     if (File.Exists(ArchToken))
                     {
                         strRespuesta = File.ReadAllText(ArchToken);
-                        JObject obj2 = JObject.Parse(strRespuesta);
-                        DateTime fechaToken = (DateTime)obj2[Textos.CampoFecha()];
+                        JObject jsonToken = JObject.Parse(strRespuesta);
+                        DateTime fechaToken = (DateTime)jsonToken[Textos.CampoFecha()];
                         //Antes de preguntar sobre el token preguntar sobre si esta caducado
                         if (((DateTime.Now - fechaToken).TotalHours) < 24)
                         {
-                            MiToken.Token = obj2[Textos.CampoToken()].ToString();
+                            MiToken.Token = jsonToken[Textos.CampoToken()].ToString();
                         }
                     }
 
                     if (string.IsNullOrEmpty(MiToken.Token))
                     {
-                        var obj3 = new StringContent(config.Usuario, Encoding.UTF8, Textos.TipoContenido());
-                        HttpResponseMessage response = await cli.PostAsync(config.UrlService + "password", obj3);
+                        var contenido = new StringContent(config.Usuario, Encoding.UTF8, Textos.TipoContenido());
+                        HttpResponseMessage response = await cli.PostAsync(config.UrlService + "password", contenido);
                         if (response.IsSuccessStatusCode)
                         {
                             strRespuesta = await response.Content.ReadAsStringAsync();
-                            JObject obj2 = JObject.Parse(strRespuesta);
-                            MiToken.Token = obj2[Textos.CampoTokenRespuesta()].ToString();
+                            JObject jsonToken = JObject.Parse(strRespuesta);
+                            MiToken.Token = jsonToken[Textos.CampoTokenRespuesta()].ToString();
                             MiToken.Fecha = DateTime.Now;
 
                             File.WriteAllText(ArchToken, JsonConvert.SerializeObject(MiToken));
@@ -3172,23 +3172,23 @@ namespace BE_Comprobantes
                     if (File.Exists(ArchToken))
                     {
                         strRespuesta = File.ReadAllText(ArchToken);
-                        JObject obj2 = JObject.Parse(strRespuesta);
-                        DateTime fechaToken = (DateTime)obj2[Textos.CampoFecha()];
+                        JObject jsonToken = JObject.Parse(strRespuesta);
+                        DateTime fechaToken = (DateTime)jsonToken[Textos.CampoFecha()];
                         //Antes de preguntar sobre el token preguntar sobre si esta caducado
                         if (((DateTime.Now - fechaToken).TotalHours) < 24)
                         {
-                            MiToken.Token = obj2[Textos.CampoToken()].ToString();
+                            MiToken.Token = jsonToken[Textos.CampoToken()].ToString();
                         }
                     }
                     if (string.IsNullOrEmpty(MiToken.Token))
                     {
-                        var obj3 = new StringContent(config.Usuario, Encoding.UTF8, Textos.TipoContenido());
-                        HttpResponseMessage response = await cli.PostAsync(config.UrlService + "password", obj3);
+                        var contenido = new StringContent(config.Usuario, Encoding.UTF8, Textos.TipoContenido());
+                        HttpResponseMessage response = await cli.PostAsync(config.UrlService + "password", contenido);
                         if (response.IsSuccessStatusCode)
                         {
                             strRespuesta = await response.Content.ReadAsStringAsync();
-                            JObject obj2 = JObject.Parse(strRespuesta);
-                            MiToken.Token = obj2[Textos.CampoTokenRespuesta()].ToString();
+                            JObject jsonToken = JObject.Parse(strRespuesta);
+                            MiToken.Token = jsonToken[Textos.CampoTokenRespuesta()].ToString();
                             MiToken.Fecha = DateTime.Now;
 
                             File.WriteAllText(ArchToken, JsonConvert.SerializeObject(MiToken));
@@ -3199,8 +3199,8 @@ namespace BE_Comprobantes
                         //Agregar el token a la solicitud en el header
                         cli.DefaultRequestHeaders.Add("token", MiToken.Token);
 
-                        var obj3 = new StringContent(postEstado, Encoding.UTF8, Textos.TipoContenido());
-                        HttpResponseMessage response = await cli.PostAsync(config.UrlService + "confirmarventaweb", obj3);
+                        var contenido = new StringContent(postEstado, Encoding.UTF8, Textos.TipoContenido());
+                        HttpResponseMessage response = await cli.PostAsync(config.UrlService + "confirmarventaweb", contenido);
                         if (response.IsSuccessStatusCode)
                         {
                             strRespuesta = await response.Content.ReadAsStringAsync();

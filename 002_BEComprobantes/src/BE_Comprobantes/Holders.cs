@@ -1,4 +1,4 @@
-// Accessor table for strings the code keeps hidden: each member compiles and holds String.Empty (no plain text in their place); numeric members hold 0.
+// Accessor table for strings the code keeps hidden: each member holds String.Empty; numeric members hold 0.
 // Members that stand as case labels of one switch hold distinct control characters instead, so that the switch compiles; they are no text and match no key.
 namespace BE_Comprobantes
 {

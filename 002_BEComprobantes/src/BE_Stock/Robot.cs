@@ -1,4 +1,4 @@
-// Texts and query pieces of the NEO robot link that no file holds: each member compiles and holds String.Empty (no plain text in their place).
+// Texts and query pieces of the NEO robot link that no file holds: each member holds String.Empty.
 namespace BE_Stock.Arti
 {
     internal static class Robot

@@ -1,4 +1,4 @@
-// Accessor of this part's hidden string table: the table is not in the repository, so every entry compiles and returns String.Empty (no decoder).
+// Accessor of this part's hidden string table: the table is not in the repository, so every entry returns String.Empty.
 namespace App.Resources
 {
     internal static class StringTable

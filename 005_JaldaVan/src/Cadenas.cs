@@ -1,4 +1,4 @@
-// Accessor table for strings the code keeps hidden: each accessor compiles and returns String.Empty (no plain text in their place).
+// Accessor table for strings the code keeps hidden: each accessor returns String.Empty.
 using System;
 
 namespace JaldaVan

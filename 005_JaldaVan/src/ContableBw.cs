@@ -1077,7 +1077,7 @@ namespace JaldaVan
                         CHEQUES3Cls.TRANID_ = CHEQUES3Cls.NUMINT_;
                         CHEQUES3Cls.TRANDE_ = AsientosCls.ASIDEP_;
                         CHEQUES3Cls.NUMINT_ = 0;
-                        if (MOVCHEQUES3Cls.ESTADO_ == 8)
+                        if (MOVCHEQUES3Cls.ESTADO_ == (short)EEstadosCheques.ecCancelado)
                         {
                             ENr.DB.ClearAllParameters();
                             ENr.DB.AddParameter(ENr.DB.ParamPrefix()+"DEPOSI", AsientosCls.ASIDEP_);
@@ -1540,7 +1540,7 @@ namespace JaldaVan
                 EN.DB.AddParameter(EN.DB.ParamPrefix()+"ASIENTO", MOVCONTABLESCls.ASIENT_);
                 // For detail type 4, every source entry applied here with FORPAG_ 1 is switched to
                 // 2 before the applications are deleted, so this order must be kept.
-                if (COMPROBANTESCls.DETALL_ == (Int16)4)
+                if (COMPROBANTESCls.DETALL_ == 4)
                 {
                     MOVCONTABLES AuxCls = new MOVCONTABLES(EN);
                     EN.DB.Query("ASIPLIPORASI", dtCaj);
@@ -1553,7 +1553,7 @@ namespace JaldaVan
                             {
                                 if (AuxCls.FORPAG_ == 1)
                                 {
-                                    AuxCls.FORPAG_ = (Int16)2;
+                                    AuxCls.FORPAG_ = 2;
                                     if (!AuxCls.Modificar())
                                     {
                                         throw new Exception("Error al Modificar Moviemiento Contable");
@@ -1727,7 +1727,7 @@ namespace JaldaVan
                 string Sentencia;
                 // Cheque and coupon vouchers (types 4 and 5), and card payments, also release
                 // their cash, bank and coupon links. They require a void date.
-                if ((COMPROBANTESCls.TIPO_ == (short)4 || COMPROBANTESCls.TIPO_ == (short)5 || (MOVCONTABLESCls.FORPAG_ == 1 && MOVCONTABLESCls.TARCRE_ > 0)))
+                if ((COMPROBANTESCls.TIPO_ == 4 || COMPROBANTESCls.TIPO_ == 5 || (MOVCONTABLESCls.FORPAG_ == 1 && MOVCONTABLESCls.TARCRE_ > 0)))
                 {
                     if (MOVCONTABLESCls.FECANU_ == default(DateTime))
                     {
@@ -1866,7 +1866,7 @@ namespace JaldaVan
                                 {
                                     if (AuxCls.FORPAG_ == 1)
                                     {
-                                        AuxCls.FORPAG_ = (Int16)2;
+                                        AuxCls.FORPAG_ = 2;
                                         if (!AuxCls.Modificar())
                                         {
                                             throw new Exception("Error al Modificar Moviemiento Contable");
@@ -1895,7 +1895,7 @@ namespace JaldaVan
                 {
                     throw new Exception("Error al Eliminar de la Tabla DETALLE DE IVA y TRIBUTOS");
                 }
-                if (COMPROBANTESCls.TIPO_ == (short)1 && !COMPROBANTESCls.AFESTK_)
+                if (COMPROBANTESCls.TIPO_ == 1 && !COMPROBANTESCls.AFESTK_)
                 {
                     EN.DB.AddParameter(EN.DB.ParamPrefix()+"ASIENTO", MOVCONTABLESCls.ASIENT_);
                     DataTable dtCompSeriales = new DataTable();

@@ -1975,7 +1975,7 @@ namespace JaldaVan
                                 }
 
                             }
-                            string local = "";
+                            string mensajeLog = "";
                             // The file is renamed to .PRO only when nothing was inserted and at
                             // least one Grabar result was non-zero. In every other case it is
                             // logged as an error and stays in place.
@@ -1984,18 +1984,18 @@ namespace JaldaVan
                                 config.DatosFtp.Url = config.DatosFtp.UrlInicial + item;
                                 ftpHelper.RenameFTP(archivoImportado.ToUpper().Replace(".PPE", ".PRO"), config.DatosFtp);
 
-                                local = "Se cargaron " + comproRepetidos.ToString() + " de archivo " + archivoImportado;
-                                Comunes.FuncionesComunes.WriteServiceLog(archLogImport_, local + "\r\n", false);
-                                if (!archTransacHelper.CrearLogArchivo(archTransacNumreg, Comunes.FuncionesComunes.EEstadosArchivoTransac.Realizado, local, ref archTransacLog))
+                                mensajeLog = "Se cargaron " + comproRepetidos.ToString() + " de archivo " + archivoImportado;
+                                Comunes.FuncionesComunes.WriteServiceLog(archLogImport_, mensajeLog + "\r\n", false);
+                                if (!archTransacHelper.CrearLogArchivo(archTransacNumreg, Comunes.FuncionesComunes.EEstadosArchivoTransac.Realizado, mensajeLog, ref archTransacLog))
                                 {
                                     Comunes.FuncionesComunes.WriteServiceLog(archLogImport_, archTransacLog + "\r\n", false);
                                 }
                             }
                             else
                             {
-                                local = "Comprobantes no entrados " + insertados.ToString() + " de archivo " + archivoImportado;
-                                Comunes.FuncionesComunes.WriteServiceLog(archLogImport_, local + "\r\n", false);
-                                if (!archTransacHelper.CrearLogArchivo(archTransacNumreg, Comunes.FuncionesComunes.EEstadosArchivoTransac.Error, local, ref archTransacLog))
+                                mensajeLog = "Comprobantes no entrados " + insertados.ToString() + " de archivo " + archivoImportado;
+                                Comunes.FuncionesComunes.WriteServiceLog(archLogImport_, mensajeLog + "\r\n", false);
+                                if (!archTransacHelper.CrearLogArchivo(archTransacNumreg, Comunes.FuncionesComunes.EEstadosArchivoTransac.Error, mensajeLog, ref archTransacLog))
                                 {
                                     Comunes.FuncionesComunes.WriteServiceLog(archLogImport_, archTransacLog + "\r\n", false);
                                 }
@@ -2005,9 +2005,9 @@ namespace JaldaVan
                         }
                         catch (Exception Exception)
                         {
-                            string local = "Error al cargar comprobante " + comprobante.Codigo + " de " + archivoImportado + ": " + Exception.Message + "\r\n";
-                            Comunes.FuncionesComunes.WriteServiceLog(archLogImport_, local + "\r\n", false);
-                            if (!archTransacHelper.CrearLogArchivo(archTransacNumreg, Comunes.FuncionesComunes.EEstadosArchivoTransac.Error, local, ref archTransacLog))
+                            string mensajeLog = "Error al cargar comprobante " + comprobante.Codigo + " de " + archivoImportado + ": " + Exception.Message + "\r\n";
+                            Comunes.FuncionesComunes.WriteServiceLog(archLogImport_, mensajeLog + "\r\n", false);
+                            if (!archTransacHelper.CrearLogArchivo(archTransacNumreg, Comunes.FuncionesComunes.EEstadosArchivoTransac.Error, mensajeLog, ref archTransacLog))
                             {
                                 Comunes.FuncionesComunes.WriteServiceLog(archLogImport_, archTransacLog + "\r\n", false);
                             }

@@ -170,8 +170,8 @@ namespace JaldaVan
                             EN.DB.ClearAllParameters();
                             EN.DB.AddParameter("@nAsiento_", mov.ASIENT_);
                             // A missing row yields 0 through COALESCE rather than null.
-                            var str2056 = @"SELECT COALESCE((SELECT TOP(1) Conce FROM pages..PH WHERE Compt = 9999 AND Until >= @nAsiento_), 0)";
-                            regDetail.Concepto = FuncionesComunes.NNInt16(EN.DB.GetNumber(str2056));
+                            var sqlConcepto = @"SELECT COALESCE((SELECT TOP(1) Conce FROM pages..PH WHERE Compt = 9999 AND Until >= @nAsiento_), 0)";
+                            regDetail.Concepto = FuncionesComunes.NNInt16(EN.DB.GetNumber(sqlConcepto));
                             // 0 means no concept was configured for this entry, so 1 is used as
                             // the default.
                             if (regDetail.Concepto == 0)

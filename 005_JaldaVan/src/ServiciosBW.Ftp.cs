@@ -175,36 +175,36 @@ namespace JaldaVan
         /// </summary>
         public decimal DarTasa(Int32 Amoneda, Int32 ARespec, DateTime Afecha = default(DateTime))
         {
-            decimal DarTasaRet;
+            decimal tasa;
             try
             {
                 Ent.DB.ClearAllParameters();
                 Ent.DB.AddParameter("MYMONEDA", Amoneda);
                 Ent.DB.AddParameter("MYRESPEC", ARespec);
                 Ent.DB.AddParameter("AFECHA", FuncionesComunes.IIf(Afecha == default(DateTime), Ent.DB.FechaServer(), Afecha));
-                DarTasaRet = Ent.DB.GetDecimal(STR_DarTasa);
+                tasa = Ent.DB.GetDecimal(STR_DarTasa);
                 // When no direct rate is found, the reverse rate is read and inverted. For
                 // example, a reverse rate of 4 gives 1 / 4 = 0.25.
-                if (DarTasaRet == (decimal)0)
+                if (tasa == 0)
                 {
-                    DarTasaRet = Ent.DB.GetDecimal(STR_DarTasa1);
-                    if (DarTasaRet != (decimal)0)
+                    tasa = Ent.DB.GetDecimal(STR_DarTasa1);
+                    if (tasa != 0)
                     {
-                        DarTasaRet = (decimal)1 / DarTasaRet;
+                        tasa = 1 / tasa;
                     }
                 }
                 // A currency against itself, with code 1 on both sides, counts as 1 when no rate
                 // is stored.
-                if (DarTasaRet == (decimal)0 && Amoneda == 1 && ARespec == 1)
+                if (tasa == 0 && Amoneda == 1 && ARespec == 1)
                 {
-                    DarTasaRet = (decimal)1;
+                    tasa = 1;
                 }
             }
             catch (Exception)
             {
-                DarTasaRet = (decimal)0;
+                tasa = 0;
             }
-            return DarTasaRet;
+            return tasa;
         }
         /// <summary>
         /// Fills one item detail line from an XML node and saves it. It throws if the item code is
@@ -228,7 +228,7 @@ namespace JaldaVan
             // 35. A rate of 0 gives a price of 0.
             decimal stasa = DarTasa(art.MONEDA_, 1);
             DetMov.DESCRI_ = Comunes.FuncionesComunes.NNString(nodo.SelectSingleNode(TAG_DESCRIPCION).InnerText);
-            DetMov.DESCUE_ = (decimal)0;
+            DetMov.DESCUE_ = 0;
             DetMov.IVA_ = Comunes.FuncionesComunes.NNDecimal(Comunes.FuncionesComunes.Val(nodo.SelectSingleNode(TAG_IVA).InnerText));
             DetMov.PREUNI_ = Math.Round(Comunes.FuncionesComunes.NNDecimal(Comunes.FuncionesComunes.Val(nodo.SelectSingleNode(TAG_PRECIO).InnerText)) * stasa, 6);
             DetMov.CTRASI_ = DetMov.ASIENT_;
@@ -239,9 +239,9 @@ namespace JaldaVan
             DetMov.NRODES_ = "";
             DetMov.NOIMPR_ = 1;
             DetMov.COSREP_ = art.COSREP_;
-            DetMov.PRESEN_ = (decimal)0;
+            DetMov.PRESEN_ = 0;
             DetMov.IMPINT_ = art.IMPINT_;
-            DetMov.COMISI_ = (decimal)0;
+            DetMov.COMISI_ = 0;
             DetMov.LISPRE_ = Lista;
             string sErrParcial = "";
             if (!DetMov.Agregar(true, ref sErrParcial))

@@ -54,7 +54,7 @@ namespace JaldaVan
         #endregion
 
         #region Textos ocultos
-        // Accessor table for strings the code keeps hidden: each one compiles and holds String.Empty (no plain text in their place).
+        // Accessor table for strings the code keeps hidden: each one holds String.Empty.
         private static readonly string STR_DarTasa = String.Empty;
         private static readonly string STR_DarTasa1 = String.Empty;
         private static readonly string STR_DiscriminaIV = String.Empty;

@@ -27,25 +27,25 @@ public partial class FAE_MEDIAS : SylaVel.Tabla
 		// from the current field values; rows added earlier are dropped.
 		Rows.Clear();
 		DataRow r = NewRow();
-		r[name1    ] = NUMERO_;		
-		r[name2    ] = FAENA_;		
-		r[name3    ] = TROPA_;		
-		r[name4    ] = CORREL_;		
-		r[name5    ] = GARRON_;		
-		r[name6    ] = KILOS_;		
+		r[NUMERO_C    ] = NUMERO_;		
+		r[FAENA_C    ] = FAENA_;		
+		r[TROPA_C    ] = TROPA_;		
+		r[CORREL_C    ] = CORREL_;		
+		r[GARRON_C    ] = GARRON_;		
+		r[KILOS_C    ] = KILOS_;		
 		// The text is cut to the column's MaxLength of 2 before assignment, since a longer string
 		// would be rejected by the column.
-		r[name7    ] = Comunes.FuncionesComunes.Left(TIPIFI_, 2);		
-		r[name8    ] = Comunes.FuncionesComunes.Left(CLASE_, 1);		
-		r[name9    ] = GORDUR_;		
-		r[name10   ] = Comunes.FuncionesComunes.Left(DC_, 10);		
-		r[name11   ] = KGDECO_;		
-		r[name12   ] = Comunes.FuncionesComunes.Left(DESTIN_, 1);		
-		r[name13   ] = PREKG_;		
-		r[name14   ] = SUBTOT_;		
-		r[name15   ] = FLETE_;		
-		r[name16   ] = COSCUA_;		
-		r[name17   ] = TOTAL_;		
+		r[TIPIFI_C    ] = Comunes.FuncionesComunes.Left(TIPIFI_, 2);		
+		r[CLASE_C    ] = Comunes.FuncionesComunes.Left(CLASE_, 1);		
+		r[GORDUR_C    ] = GORDUR_;		
+		r[DC_C   ] = Comunes.FuncionesComunes.Left(DC_, 10);		
+		r[KGDECO_C   ] = KGDECO_;		
+		r[DESTIN_C   ] = Comunes.FuncionesComunes.Left(DESTIN_, 1);		
+		r[PREKG_C   ] = PREKG_;		
+		r[SUBTOT_C   ] = SUBTOT_;		
+		r[FLETE_C   ] = FLETE_;		
+		r[COSCUA_C   ] = COSCUA_;		
+		r[TOTAL_C   ] = TOTAL_;		
 
 		Rows.Add(r);
 	}
@@ -60,23 +60,23 @@ public partial class FAE_MEDIAS : SylaVel.Tabla
 			if (r == null ) r = Rows[0];
 			// The NN helpers turn database nulls into typed values, so nullable columns come back
 			// as plain values and a null can no longer be told apart from them.
-			NUMERO_ = Comunes.FuncionesComunes.NNInt32(r[name1    ]);
-			FAENA_ = Comunes.FuncionesComunes.NNInt32(r[name2    ]);
-			TROPA_ = Comunes.FuncionesComunes.NNInt32(r[name3    ]);
-			CORREL_ = Comunes.FuncionesComunes.NNInt32(r[name4    ]);
-			GARRON_ = Comunes.FuncionesComunes.NNInt32(r[name5    ]);
-			KILOS_ = Comunes.FuncionesComunes.NNDecimal(r[name6    ]);
-			TIPIFI_ = Comunes.FuncionesComunes.NNString(r[name7    ]);
-			CLASE_ = Comunes.FuncionesComunes.NNString(r[name8    ]);
-			GORDUR_ = Comunes.FuncionesComunes.NNInt16(r[name9    ]);
-			DC_ = Comunes.FuncionesComunes.NNString(r[name10   ]);
-			KGDECO_ = Comunes.FuncionesComunes.NNDecimal(r[name11   ]);
-			DESTIN_ = Comunes.FuncionesComunes.NNString(r[name12   ]);
-			PREKG_ = Comunes.FuncionesComunes.NNDecimal(r[name13   ]);
-			SUBTOT_ = Comunes.FuncionesComunes.NNDecimal(r[name14   ]);
-			FLETE_ = Comunes.FuncionesComunes.NNDecimal(r[name15   ]);
-			COSCUA_ = Comunes.FuncionesComunes.NNDecimal(r[name16   ]);
-			TOTAL_ = Comunes.FuncionesComunes.NNDecimal(r[name17   ]);
+			NUMERO_ = Comunes.FuncionesComunes.NNInt32(r[NUMERO_C    ]);
+			FAENA_ = Comunes.FuncionesComunes.NNInt32(r[FAENA_C    ]);
+			TROPA_ = Comunes.FuncionesComunes.NNInt32(r[TROPA_C    ]);
+			CORREL_ = Comunes.FuncionesComunes.NNInt32(r[CORREL_C    ]);
+			GARRON_ = Comunes.FuncionesComunes.NNInt32(r[GARRON_C    ]);
+			KILOS_ = Comunes.FuncionesComunes.NNDecimal(r[KILOS_C    ]);
+			TIPIFI_ = Comunes.FuncionesComunes.NNString(r[TIPIFI_C    ]);
+			CLASE_ = Comunes.FuncionesComunes.NNString(r[CLASE_C    ]);
+			GORDUR_ = Comunes.FuncionesComunes.NNInt16(r[GORDUR_C    ]);
+			DC_ = Comunes.FuncionesComunes.NNString(r[DC_C   ]);
+			KGDECO_ = Comunes.FuncionesComunes.NNDecimal(r[KGDECO_C   ]);
+			DESTIN_ = Comunes.FuncionesComunes.NNString(r[DESTIN_C   ]);
+			PREKG_ = Comunes.FuncionesComunes.NNDecimal(r[PREKG_C   ]);
+			SUBTOT_ = Comunes.FuncionesComunes.NNDecimal(r[SUBTOT_C   ]);
+			FLETE_ = Comunes.FuncionesComunes.NNDecimal(r[FLETE_C   ]);
+			COSCUA_ = Comunes.FuncionesComunes.NNDecimal(r[COSCUA_C   ]);
+			TOTAL_ = Comunes.FuncionesComunes.NNDecimal(r[TOTAL_C   ]);
 
 		}
 		catch (System.Exception)
@@ -94,69 +94,69 @@ public partial class FAE_MEDIAS : SylaVel.Tabla
 	private void Nueva()
 	{
 
-		TableName = name2000;
+		TableName = NOMBRE_TABLA;
 		DataColumn dc;
-		dc = Columns.Add(name1    , Type.GetType(name50000));
-		dc.Caption = name2001;
+		dc = Columns.Add(NUMERO_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = NUMERO_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name2    , Type.GetType(name50000));
-		dc.Caption = name2002;
+		dc = Columns.Add(FAENA_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = FAENA_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name3    , Type.GetType(name50000));
-		dc.Caption = name2003;
-		dc = Columns.Add(name4    , Type.GetType(name50000));
-		dc.Caption = name2004;
+		dc = Columns.Add(TROPA_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = TROPA_Caps;
+		dc = Columns.Add(CORREL_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = CORREL_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name5    , Type.GetType(name50000));
-		dc.Caption = name2005;
-		dc = Columns.Add(name6    , Type.GetType(name50001));
-		dc.Caption = name2006;
+		dc = Columns.Add(GARRON_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = GARRON_Caps;
+		dc = Columns.Add(KILOS_C    , Type.GetType(TIPO_DECIMAL));
+		dc.Caption = KILOS_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name7    , Type.GetType(name50002));
-		dc.Caption = name2007;
+		dc = Columns.Add(TIPIFI_C    , Type.GetType(TIPO_STRING));
+		dc.Caption = TIPIFI_Caps;
 		// This MaxLength and the Left length in SetTable must stay equal, or writes will throw or
 		// cut the text differently.
 		dc.MaxLength = 2;
 		// Text fields start empty rather than null so SetTable has a value to write before any row
 		// has been loaded.
 		TIPIFI_ = string.Empty;
-		dc = Columns.Add(name8    , Type.GetType(name50002));
-		dc.Caption = name2008;
+		dc = Columns.Add(CLASE_C    , Type.GetType(TIPO_STRING));
+		dc.Caption = CLASE_Caps;
 		dc.MaxLength = 1;
 		CLASE_ = string.Empty;
-		dc = Columns.Add(name9    , Type.GetType(name50003));
-		dc.Caption = name2009;
-		dc = Columns.Add(name10   , Type.GetType(name50002));
-		dc.Caption = name2010;
+		dc = Columns.Add(GORDUR_C    , Type.GetType(TIPO_INT16));
+		dc.Caption = GORDUR_Caps;
+		dc = Columns.Add(DC_C   , Type.GetType(TIPO_STRING));
+		dc.Caption = DC_Caps;
 		dc.MaxLength = 10;
 		DC_ = string.Empty;
-		dc = Columns.Add(name11   , Type.GetType(name50001));
-		dc.Caption = name2011;
-		dc = Columns.Add(name12   , Type.GetType(name50002));
-		dc.Caption = name2012;
+		dc = Columns.Add(KGDECO_C   , Type.GetType(TIPO_DECIMAL));
+		dc.Caption = KGDECO_Caps;
+		dc = Columns.Add(DESTIN_C   , Type.GetType(TIPO_STRING));
+		dc.Caption = DESTIN_Caps;
 		dc.MaxLength = 1;
 		DESTIN_ = string.Empty;
 		// Set after the string default, so a record built and saved without a destination still
 		// passes the not-null check with an empty string.
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name13   , Type.GetType(name50001));
-		dc.Caption = name2013;
-		dc = Columns.Add(name14   , Type.GetType(name50001));
-		dc.Caption = name2014;
-		dc = Columns.Add(name15   , Type.GetType(name50001));
-		dc.Caption = name2015;
-		dc = Columns.Add(name16   , Type.GetType(name50001));
-		dc.Caption = name2016;
-		dc = Columns.Add(name17   , Type.GetType(name50001));
-		dc.Caption = name2017;
+		dc = Columns.Add(PREKG_C   , Type.GetType(TIPO_DECIMAL));
+		dc.Caption = PREKG_Caps;
+		dc = Columns.Add(SUBTOT_C   , Type.GetType(TIPO_DECIMAL));
+		dc.Caption = SUBTOT_Caps;
+		dc = Columns.Add(FLETE_C   , Type.GetType(TIPO_DECIMAL));
+		dc.Caption = FLETE_Caps;
+		dc = Columns.Add(COSCUA_C   , Type.GetType(TIPO_DECIMAL));
+		dc.Caption = COSCUA_Caps;
+		dc = Columns.Add(TOTAL_C   , Type.GetType(TIPO_DECIMAL));
+		dc.Caption = TOTAL_Caps;
 		DataColumn[] dcColP = new DataColumn[1];
-		dcColP[0] = Columns[name1    ];
+		dcColP[0] = Columns[NUMERO_C    ];
 		// A single-column key on the first field; adding a second row with the same number throws
 		// a constraint error.
 		PrimaryKey = dcColP;
 		// These extended properties tie the columns to other tables through the first column's
 		// name; the key strings must match what reads them.
-		Columns[name2    ].ExtendedProperties.Add(name2018, name1);
-		Columns[name3    ].ExtendedProperties.Add(name2019, name1);
+		Columns[FAENA_C    ].ExtendedProperties.Add(name2018, NUMERO_C);
+		Columns[TROPA_C    ].ExtendedProperties.Add(name2019, NUMERO_C);
 	}
 }

@@ -25,23 +25,23 @@ public partial class FAE_PARAM : SylaVel.Tabla
 		// record.
 		Rows.Clear();
 		DataRow r = NewRow();
-		r[name1    ] = NUMERO_;		
-		r[name2    ] = VIGDES_;		
-		r[name3    ] = Comunes.FuncionesComunes.Left(MODCOM_, 1);		
+		r[NUMERO_C    ] = NUMERO_;		
+		r[VIGDES_C    ] = VIGDES_;		
+		r[MODCOM_C    ] = Comunes.FuncionesComunes.Left(MODCOM_, 1);		
 		// Passing int.MaxValue keeps the whole string; it matches the unlimited MaxLength set on
 		// these columns.
-		r[name4    ] = Comunes.FuncionesComunes.Left(PARTIP_, int.MaxValue);		
-		r[name5    ] = Comunes.FuncionesComunes.Left(PARPIE_, int.MaxValue);		
-		r[name6    ] = FLEBAS_;		
-		r[name7    ] = FLEKM_;		
-		r[name8    ] = KMS_;		
-		r[name9    ] = Comunes.FuncionesComunes.Left(PARMO_, int.MaxValue);		
-		r[name10   ] = TARCUA_;		
-		r[name11   ] = Comunes.FuncionesComunes.Left(BASCUA_, 1);		
-		r[name12   ] = TCUSD_;		
-		r[name13   ] = Comunes.FuncionesComunes.Left(OBSERV_, int.MaxValue);		
-		r[name14   ] = USUCAR_;		
-		r[name15   ] = FECCAR_;		
+		r[PARTIP_C    ] = Comunes.FuncionesComunes.Left(PARTIP_, int.MaxValue);		
+		r[PARPIE_C    ] = Comunes.FuncionesComunes.Left(PARPIE_, int.MaxValue);		
+		r[FLEBAS_C    ] = FLEBAS_;		
+		r[FLEKM_C    ] = FLEKM_;		
+		r[KMS_C    ] = KMS_;		
+		r[PARMO_C    ] = Comunes.FuncionesComunes.Left(PARMO_, int.MaxValue);		
+		r[TARCUA_C   ] = TARCUA_;		
+		r[BASCUA_C   ] = Comunes.FuncionesComunes.Left(BASCUA_, 1);		
+		r[TCUSD_C   ] = TCUSD_;		
+		r[OBSERV_C   ] = Comunes.FuncionesComunes.Left(OBSERV_, int.MaxValue);		
+		r[USUCAR_C   ] = USUCAR_;		
+		r[FECCAR_C   ] = FECCAR_;		
 
 		Rows.Add(r);
 	}
@@ -54,23 +54,23 @@ public partial class FAE_PARAM : SylaVel.Tabla
 			// A null argument means read the first row, which must exist; otherwise the exception
 			// is caught and the fields keep their values.
 			if (r == null ) r = Rows[0];
-			NUMERO_ = Comunes.FuncionesComunes.NNInt32(r[name1    ]);
+			NUMERO_ = Comunes.FuncionesComunes.NNInt32(r[NUMERO_C    ]);
 			// Dates pass through the NN helper like the other fields, so a null value in a date
 			// column does not stop the rest of the row from being read.
-			VIGDES_ = Comunes.FuncionesComunes.NNDateTime(r[name2    ]);
-			MODCOM_ = Comunes.FuncionesComunes.NNString(r[name3    ]);
-			PARTIP_ = Comunes.FuncionesComunes.NNString(r[name4    ]);
-			PARPIE_ = Comunes.FuncionesComunes.NNString(r[name5    ]);
-			FLEBAS_ = Comunes.FuncionesComunes.NNDecimal(r[name6    ]);
-			FLEKM_ = Comunes.FuncionesComunes.NNDecimal(r[name7    ]);
-			KMS_ = Comunes.FuncionesComunes.NNDecimal(r[name8    ]);
-			PARMO_ = Comunes.FuncionesComunes.NNString(r[name9    ]);
-			TARCUA_ = Comunes.FuncionesComunes.NNDecimal(r[name10   ]);
-			BASCUA_ = Comunes.FuncionesComunes.NNString(r[name11   ]);
-			TCUSD_ = Comunes.FuncionesComunes.NNDecimal(r[name12   ]);
-			OBSERV_ = Comunes.FuncionesComunes.NNString(r[name13   ]);
-			USUCAR_ = Comunes.FuncionesComunes.NNInt16(r[name14   ]);
-			FECCAR_ = Comunes.FuncionesComunes.NNDateTime(r[name15   ]);
+			VIGDES_ = Comunes.FuncionesComunes.NNDateTime(r[VIGDES_C    ]);
+			MODCOM_ = Comunes.FuncionesComunes.NNString(r[MODCOM_C    ]);
+			PARTIP_ = Comunes.FuncionesComunes.NNString(r[PARTIP_C    ]);
+			PARPIE_ = Comunes.FuncionesComunes.NNString(r[PARPIE_C    ]);
+			FLEBAS_ = Comunes.FuncionesComunes.NNDecimal(r[FLEBAS_C    ]);
+			FLEKM_ = Comunes.FuncionesComunes.NNDecimal(r[FLEKM_C    ]);
+			KMS_ = Comunes.FuncionesComunes.NNDecimal(r[KMS_C    ]);
+			PARMO_ = Comunes.FuncionesComunes.NNString(r[PARMO_C    ]);
+			TARCUA_ = Comunes.FuncionesComunes.NNDecimal(r[TARCUA_C   ]);
+			BASCUA_ = Comunes.FuncionesComunes.NNString(r[BASCUA_C   ]);
+			TCUSD_ = Comunes.FuncionesComunes.NNDecimal(r[TCUSD_C   ]);
+			OBSERV_ = Comunes.FuncionesComunes.NNString(r[OBSERV_C   ]);
+			USUCAR_ = Comunes.FuncionesComunes.NNInt16(r[USUCAR_C   ]);
+			FECCAR_ = Comunes.FuncionesComunes.NNDateTime(r[FECCAR_C   ]);
 
 		}
 		catch (System.Exception)
@@ -86,65 +86,65 @@ public partial class FAE_PARAM : SylaVel.Tabla
 	private void Nueva()
 	{
 
-		TableName = name2020;
+		TableName = NOMBRE_TABLA;
 		DataColumn dc;
-		dc = Columns.Add(name1    , Type.GetType(name50000));
-		dc.Caption = name2001;
+		dc = Columns.Add(NUMERO_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = NUMERO_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name2    , Type.GetType(name50004));
-		dc.Caption = name2021;
+		dc = Columns.Add(VIGDES_C    , Type.GetType(TIPO_DATETIME));
+		dc.Caption = VIGDES_Caps;
 		// This date column and the creation date below refuse nulls, so a DateTime left at its
 		// default is stored rather than rejected.
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name3    , Type.GetType(name50002));
-		dc.Caption = name2022;
+		dc = Columns.Add(MODCOM_C    , Type.GetType(TIPO_STRING));
+		dc.Caption = MODCOM_Caps;
 		dc.MaxLength = 1;
 		MODCOM_ = string.Empty;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name4    , Type.GetType(name50002));
-		dc.Caption = name2023;
+		dc = Columns.Add(PARTIP_C    , Type.GetType(TIPO_STRING));
+		dc.Caption = PARTIP_Caps;
 		// A string column's MaxLength of int.MaxValue sets no practical limit and must stay in
 		// step with the Left call in SetTable.
 		dc.MaxLength = int.MaxValue;
 		PARTIP_ = string.Empty;
-		dc = Columns.Add(name5    , Type.GetType(name50002));
-		dc.Caption = name2024;
+		dc = Columns.Add(PARPIE_C    , Type.GetType(TIPO_STRING));
+		dc.Caption = PARPIE_Caps;
 		dc.MaxLength = int.MaxValue;
 		PARPIE_ = string.Empty;
-		dc = Columns.Add(name6    , Type.GetType(name50001));
-		dc.Caption = name2025;
-		dc = Columns.Add(name7    , Type.GetType(name50001));
-		dc.Caption = name2026;
-		dc = Columns.Add(name8    , Type.GetType(name50001));
-		dc.Caption = name2027;
-		dc = Columns.Add(name9    , Type.GetType(name50002));
-		dc.Caption = name2028;
+		dc = Columns.Add(FLEBAS_C    , Type.GetType(TIPO_DECIMAL));
+		dc.Caption = FLEBAS_Caps;
+		dc = Columns.Add(FLEKM_C    , Type.GetType(TIPO_DECIMAL));
+		dc.Caption = FLEKM_Caps;
+		dc = Columns.Add(KMS_C    , Type.GetType(TIPO_DECIMAL));
+		dc.Caption = KMS_Caps;
+		dc = Columns.Add(PARMO_C    , Type.GetType(TIPO_STRING));
+		dc.Caption = PARMO_Caps;
 		dc.MaxLength = int.MaxValue;
 		PARMO_ = string.Empty;
-		dc = Columns.Add(name10   , Type.GetType(name50001));
-		dc.Caption = name2029;
-		dc = Columns.Add(name11   , Type.GetType(name50002));
-		dc.Caption = name2030;
+		dc = Columns.Add(TARCUA_C   , Type.GetType(TIPO_DECIMAL));
+		dc.Caption = TARCUA_Caps;
+		dc = Columns.Add(BASCUA_C   , Type.GetType(TIPO_STRING));
+		dc.Caption = BASCUA_Caps;
 		dc.MaxLength = 1;
 		BASCUA_ = string.Empty;
 		// One-character code that may not be null; the empty default set just above lets a new
 		// record pass this check.
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name12   , Type.GetType(name50001));
-		dc.Caption = name2031;
-		dc = Columns.Add(name13   , Type.GetType(name50002));
-		dc.Caption = name2032;
+		dc = Columns.Add(TCUSD_C   , Type.GetType(TIPO_DECIMAL));
+		dc.Caption = TCUSD_Caps;
+		dc = Columns.Add(OBSERV_C   , Type.GetType(TIPO_STRING));
+		dc.Caption = OBSERV_Caps;
 		dc.MaxLength = int.MaxValue;
 		OBSERV_ = string.Empty;
-		dc = Columns.Add(name14   , Type.GetType(name50003));
-		dc.Caption = name2033;
-		dc = Columns.Add(name15   , Type.GetType(name50004));
-		dc.Caption = name2034;
+		dc = Columns.Add(USUCAR_C   , Type.GetType(TIPO_INT16));
+		dc.Caption = USUCAR_Caps;
+		dc = Columns.Add(FECCAR_C   , Type.GetType(TIPO_DATETIME));
+		dc.Caption = FECCAR_Caps;
 		dc.AllowDBNull = false;
 		DataColumn[] dcColP = new DataColumn[1];
-		dcColP[0] = Columns[name1    ];
+		dcColP[0] = Columns[NUMERO_C    ];
 		PrimaryKey = dcColP;
 		// The loading-user column is linked to another table through the first column's name.
-		Columns[name14   ].ExtendedProperties.Add(name2035, name1);
+		Columns[USUCAR_C   ].ExtendedProperties.Add(name2035, NUMERO_C);
 	}
 }

@@ -26,24 +26,24 @@ public partial class FAE_PEDIDOS : SylaVel.Tabla
 		// NUMERO_.
 		Rows.Clear();
 		DataRow r = NewRow();
-		r[name1    ] = NUMERO_;		
-		r[name2    ] = PLANFA_;		
-		r[name3    ] = DEPOSI_;		
-		r[name4    ] = MEDENT_;		
-		r[name5    ] = CUARTE_;		
-		r[name6    ] = COSTIL_;		
-		r[name7    ] = PULPAS_;		
-		r[name8    ] = CARECH_;		
-		r[name9    ] = CARESH_;		
-		r[name10   ] = MEDTOT_;		
+		r[NUMERO_C    ] = NUMERO_;		
+		r[PLANFA_C    ] = PLANFA_;		
+		r[DEPOSI_C    ] = DEPOSI_;		
+		r[MEDENT_C    ] = MEDENT_;		
+		r[CUARTE_C    ] = CUARTE_;		
+		r[COSTIL_C    ] = COSTIL_;		
+		r[PULPAS_C    ] = PULPAS_;		
+		r[CARECH_C    ] = CARECH_;		
+		r[CARESH_C    ] = CARESH_;		
+		r[MEDTOT_C   ] = MEDTOT_;		
 		// Both one-character flags are cut to one character before storing, matching their
 		// MaxLength.
-		r[name11   ] = Comunes.FuncionesComunes.Left(PROMAN_, 1);		
-		r[name12   ] = USUCAR_;		
-		r[name13   ] = FECCAR_;		
-		r[name14   ] = USUMOD_;		
-		r[name15   ] = FECMOD_;		
-		r[name16   ] = Comunes.FuncionesComunes.Left(ESVIRT_, 1);		
+		r[PROMAN_C   ] = Comunes.FuncionesComunes.Left(PROMAN_, 1);		
+		r[USUCAR_C   ] = USUCAR_;		
+		r[FECCAR_C   ] = FECCAR_;		
+		r[USUMOD_C   ] = USUMOD_;		
+		r[FECMOD_C   ] = FECMOD_;		
+		r[ESVIRT_C   ] = Comunes.FuncionesComunes.Left(ESVIRT_, 1);		
 
 		Rows.Add(r);
 	}
@@ -56,25 +56,25 @@ public partial class FAE_PEDIDOS : SylaVel.Tabla
 			// Reads the first row when none is given; an empty table makes that lookup throw, and
 			// the catch leaves the fields untouched.
 			if (r == null ) r = Rows[0];
-			NUMERO_ = Comunes.FuncionesComunes.NNInt32(r[name1    ]);
-			PLANFA_ = Comunes.FuncionesComunes.NNInt32(r[name2    ]);
+			NUMERO_ = Comunes.FuncionesComunes.NNInt32(r[NUMERO_C    ]);
+			PLANFA_ = Comunes.FuncionesComunes.NNInt32(r[PLANFA_C    ]);
 			// The warehouse column is Int16 in the schema, so the value is read back as a short.
-			DEPOSI_ = Comunes.FuncionesComunes.NNInt16(r[name3    ]);
-			MEDENT_ = Comunes.FuncionesComunes.NNInt32(r[name4    ]);
-			CUARTE_ = Comunes.FuncionesComunes.NNInt32(r[name5    ]);
-			COSTIL_ = Comunes.FuncionesComunes.NNInt32(r[name6    ]);
-			PULPAS_ = Comunes.FuncionesComunes.NNInt32(r[name7    ]);
-			CARECH_ = Comunes.FuncionesComunes.NNInt32(r[name8    ]);
-			CARESH_ = Comunes.FuncionesComunes.NNInt32(r[name9    ]);
+			DEPOSI_ = Comunes.FuncionesComunes.NNInt16(r[DEPOSI_C    ]);
+			MEDENT_ = Comunes.FuncionesComunes.NNInt32(r[MEDENT_C    ]);
+			CUARTE_ = Comunes.FuncionesComunes.NNInt32(r[CUARTE_C    ]);
+			COSTIL_ = Comunes.FuncionesComunes.NNInt32(r[COSTIL_C    ]);
+			PULPAS_ = Comunes.FuncionesComunes.NNInt32(r[PULPAS_C    ]);
+			CARECH_ = Comunes.FuncionesComunes.NNInt32(r[CARECH_C    ]);
+			CARESH_ = Comunes.FuncionesComunes.NNInt32(r[CARESH_C    ]);
 			// Each count is read on its own; this total column is not worked out from the others
 			// here.
-			MEDTOT_ = Comunes.FuncionesComunes.NNInt32(r[name10   ]);
-			PROMAN_ = Comunes.FuncionesComunes.NNString(r[name11   ]);
-			USUCAR_ = Comunes.FuncionesComunes.NNInt16(r[name12   ]);
-			FECCAR_ = Comunes.FuncionesComunes.NNDateTime(r[name13   ]);
-			USUMOD_ = Comunes.FuncionesComunes.NNInt16(r[name14   ]);
-			FECMOD_ = Comunes.FuncionesComunes.NNDateTime(r[name15   ]);
-			ESVIRT_ = Comunes.FuncionesComunes.NNString(r[name16   ]);
+			MEDTOT_ = Comunes.FuncionesComunes.NNInt32(r[MEDTOT_C   ]);
+			PROMAN_ = Comunes.FuncionesComunes.NNString(r[PROMAN_C   ]);
+			USUCAR_ = Comunes.FuncionesComunes.NNInt16(r[USUCAR_C   ]);
+			FECCAR_ = Comunes.FuncionesComunes.NNDateTime(r[FECCAR_C   ]);
+			USUMOD_ = Comunes.FuncionesComunes.NNInt16(r[USUMOD_C   ]);
+			FECMOD_ = Comunes.FuncionesComunes.NNDateTime(r[FECMOD_C   ]);
+			ESVIRT_ = Comunes.FuncionesComunes.NNString(r[ESVIRT_C   ]);
 
 		}
 		catch (System.Exception)
@@ -90,70 +90,70 @@ public partial class FAE_PEDIDOS : SylaVel.Tabla
 	private void Nueva()
 	{
 
-		TableName = name2036;
+		TableName = NOMBRE_TABLA;
 		DataColumn dc;
-		dc = Columns.Add(name1    , Type.GetType(name50000));
-		dc.Caption = name2001;
+		dc = Columns.Add(NUMERO_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = NUMERO_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name2    , Type.GetType(name50000));
-		dc.Caption = name2037;
+		dc = Columns.Add(PLANFA_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = PLANFA_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name3    , Type.GetType(name50003));
-		dc.Caption = name2038;
+		dc = Columns.Add(DEPOSI_C    , Type.GetType(TIPO_INT16));
+		dc.Caption = DEPOSI_Caps;
 		// Every count column refuses null, so numeric defaults of zero are written when no value
 		// is set.
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name4    , Type.GetType(name50000));
-		dc.Caption = name2039;
+		dc = Columns.Add(MEDENT_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = MEDENT_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name5    , Type.GetType(name50000));
-		dc.Caption = name2040;
+		dc = Columns.Add(CUARTE_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = CUARTE_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name6    , Type.GetType(name50000));
-		dc.Caption = name2041;
+		dc = Columns.Add(COSTIL_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = COSTIL_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name7    , Type.GetType(name50000));
-		dc.Caption = name2042;
+		dc = Columns.Add(PULPAS_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = PULPAS_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name8    , Type.GetType(name50000));
-		dc.Caption = name2043;
+		dc = Columns.Add(CARECH_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = CARECH_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name9    , Type.GetType(name50000));
-		dc.Caption = name2044;
+		dc = Columns.Add(CARESH_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = CARESH_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name10   , Type.GetType(name50000));
-		dc.Caption = name2045;
+		dc = Columns.Add(MEDTOT_C   , Type.GetType(TIPO_INT32));
+		dc.Caption = MEDTOT_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name11   , Type.GetType(name50002));
-		dc.Caption = name2046;
+		dc = Columns.Add(PROMAN_C   , Type.GetType(TIPO_STRING));
+		dc.Caption = PROMAN_Caps;
 		dc.MaxLength = 1;
 		PROMAN_ = string.Empty;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name12   , Type.GetType(name50003));
-		dc.Caption = name2033;
-		dc = Columns.Add(name13   , Type.GetType(name50004));
-		dc.Caption = name2034;
+		dc = Columns.Add(USUCAR_C   , Type.GetType(TIPO_INT16));
+		dc.Caption = USUCAR_Caps;
+		dc = Columns.Add(FECCAR_C   , Type.GetType(TIPO_DATETIME));
+		dc.Caption = FECCAR_Caps;
 		dc.AllowDBNull = false;
 		// Modification user and date allow null, unlike the loading user and date, which SetTable
 		// still fills from the fields.
-		dc = Columns.Add(name14   , Type.GetType(name50003));
-		dc.Caption = name2047;
-		dc = Columns.Add(name15   , Type.GetType(name50004));
-		dc.Caption = name2048;
-		dc = Columns.Add(name16   , Type.GetType(name50002));
-		dc.Caption = name2049;
+		dc = Columns.Add(USUMOD_C   , Type.GetType(TIPO_INT16));
+		dc.Caption = USUMOD_Caps;
+		dc = Columns.Add(FECMOD_C   , Type.GetType(TIPO_DATETIME));
+		dc.Caption = FECMOD_Caps;
+		dc = Columns.Add(ESVIRT_C   , Type.GetType(TIPO_STRING));
+		dc.Caption = ESVIRT_Caps;
 		dc.MaxLength = 1;
 		ESVIRT_ = string.Empty;
 		// Set after the empty default so a new record meets the not-null rule with an empty flag.
 		dc.AllowDBNull = false;
 		DataColumn[] dcColP = new DataColumn[1];
-		dcColP[0] = Columns[name1    ];
+		dcColP[0] = Columns[NUMERO_C    ];
 		PrimaryKey = dcColP;
 		// These properties link the warehouse, plan and both user columns to other tables by the
 		// first column's name.
-		Columns[name3    ].ExtendedProperties.Add(name2050, name1);
-		Columns[name2    ].ExtendedProperties.Add(name2051, name1);
-		Columns[name12   ].ExtendedProperties.Add(name2035, name1);
-		Columns[name14   ].ExtendedProperties.Add(name2035, name1);
+		Columns[DEPOSI_C    ].ExtendedProperties.Add(name2050, NUMERO_C);
+		Columns[PLANFA_C    ].ExtendedProperties.Add(name2051, NUMERO_C);
+		Columns[USUCAR_C   ].ExtendedProperties.Add(name2035, NUMERO_C);
+		Columns[USUMOD_C   ].ExtendedProperties.Add(name2035, NUMERO_C);
 	}
 }

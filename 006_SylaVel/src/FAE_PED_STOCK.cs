@@ -17,16 +17,16 @@ public partial class FAE_PED_STOCK : SylaVel.Tabla
 		// The single row is rebuilt from the fields each time; any earlier rows are lost.
 		Rows.Clear();
 		DataRow r = NewRow();
-		r[name1    ] = NUMERO_;		
-		r[name2    ] = SEMANA_;		
-		r[name3    ] = DEPOSI_;		
+		r[NUMERO_C    ] = NUMERO_;		
+		r[SEMANA_C    ] = SEMANA_;		
+		r[DEPOSI_C    ] = DEPOSI_;		
 		// The item code is cut to 20 characters to match the column's MaxLength, avoiding a length
 		// error.
-		r[name4    ] = Comunes.FuncionesComunes.Left(ARTICU_, 20);		
-		r[name5    ] = CANTID_;		
-		r[name6    ] = DIAENT_;		
-		r[name7    ] = USUCAR_;		
-		r[name8    ] = FECCAR_;		
+		r[ARTICU_C    ] = Comunes.FuncionesComunes.Left(ARTICU_, 20);		
+		r[CANTID_C    ] = CANTID_;		
+		r[DIAENT_C    ] = DIAENT_;		
+		r[USUCAR_C    ] = USUCAR_;		
+		r[FECCAR_C    ] = FECCAR_;		
 
 		Rows.Add(r);
 	}
@@ -39,14 +39,14 @@ public partial class FAE_PED_STOCK : SylaVel.Tabla
 			// Without a row argument the first row is read; if none exists the exception is caught
 			// and nothing changes.
 			if (r == null ) r = Rows[0];
-			NUMERO_ = Comunes.FuncionesComunes.NNInt32(r[name1    ]);
-			SEMANA_ = Comunes.FuncionesComunes.NNInt32(r[name2    ]);
-			DEPOSI_ = Comunes.FuncionesComunes.NNInt16(r[name3    ]);
-			ARTICU_ = Comunes.FuncionesComunes.NNString(r[name4    ]);
-			CANTID_ = Comunes.FuncionesComunes.NNInt32(r[name5    ]);
-			DIAENT_ = Comunes.FuncionesComunes.NNInt16(r[name6    ]);
-			USUCAR_ = Comunes.FuncionesComunes.NNInt16(r[name7    ]);
-			FECCAR_ = Comunes.FuncionesComunes.NNDateTime(r[name8    ]);
+			NUMERO_ = Comunes.FuncionesComunes.NNInt32(r[NUMERO_C    ]);
+			SEMANA_ = Comunes.FuncionesComunes.NNInt32(r[SEMANA_C    ]);
+			DEPOSI_ = Comunes.FuncionesComunes.NNInt16(r[DEPOSI_C    ]);
+			ARTICU_ = Comunes.FuncionesComunes.NNString(r[ARTICU_C    ]);
+			CANTID_ = Comunes.FuncionesComunes.NNInt32(r[CANTID_C    ]);
+			DIAENT_ = Comunes.FuncionesComunes.NNInt16(r[DIAENT_C    ]);
+			USUCAR_ = Comunes.FuncionesComunes.NNInt16(r[USUCAR_C    ]);
+			FECCAR_ = Comunes.FuncionesComunes.NNDateTime(r[FECCAR_C    ]);
 
 		}
 		catch (System.Exception)
@@ -62,43 +62,43 @@ public partial class FAE_PED_STOCK : SylaVel.Tabla
 	private void Nueva()
 	{
 
-		TableName = name2053;
+		TableName = NOMBRE_TABLA;
 		DataColumn dc;
-		dc = Columns.Add(name1    , Type.GetType(name50000));
-		dc.Caption = name2001;
+		dc = Columns.Add(NUMERO_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = NUMERO_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name2    , Type.GetType(name50000));
-		dc.Caption = name2054;
+		dc = Columns.Add(SEMANA_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = SEMANA_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name3    , Type.GetType(name50003));
-		dc.Caption = name2038;
+		dc = Columns.Add(DEPOSI_C    , Type.GetType(TIPO_INT16));
+		dc.Caption = DEPOSI_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name4    , Type.GetType(name50002));
-		dc.Caption = name2055;
+		dc = Columns.Add(ARTICU_C    , Type.GetType(TIPO_STRING));
+		dc.Caption = ARTICU_Caps;
 		dc.MaxLength = 20;
 		ARTICU_ = string.Empty;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name5    , Type.GetType(name50000));
-		dc.Caption = name2056;
+		dc = Columns.Add(CANTID_C    , Type.GetType(TIPO_INT32));
+		dc.Caption = CANTID_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name6    , Type.GetType(name50003));
-		dc.Caption = name2057;
+		dc = Columns.Add(DIAENT_C    , Type.GetType(TIPO_INT16));
+		dc.Caption = DIAENT_Caps;
 		dc.AllowDBNull = false;
-		dc = Columns.Add(name7    , Type.GetType(name50003));
-		dc.Caption = name2033;
-		dc = Columns.Add(name8    , Type.GetType(name50004));
-		dc.Caption = name2034;
+		dc = Columns.Add(USUCAR_C    , Type.GetType(TIPO_INT16));
+		dc.Caption = USUCAR_Caps;
+		dc = Columns.Add(FECCAR_C    , Type.GetType(TIPO_DATETIME));
+		dc.Caption = FECCAR_Caps;
 		dc.AllowDBNull = false;
 		DataColumn[] dcColP = new DataColumn[1];
-		dcColP[0] = Columns[name1    ];
+		dcColP[0] = Columns[NUMERO_C    ];
 		// Only the first column is the key, so two rows with the same number clash even when their
 		// week, warehouse or item differ.
 		PrimaryKey = dcColP;
 		// Unlike the other links, this item column's property value is a separate name rather than
 		// the first column's name.
-		Columns[name4    ].ExtendedProperties.Add(name2059, name2062);
-		Columns[name3    ].ExtendedProperties.Add(name2050, name1);
-		Columns[name2    ].ExtendedProperties.Add(name2060, name1);
-		Columns[name7    ].ExtendedProperties.Add(name2035, name1);
+		Columns[ARTICU_C    ].ExtendedProperties.Add(name2059, name2062);
+		Columns[DEPOSI_C    ].ExtendedProperties.Add(name2050, NUMERO_C);
+		Columns[SEMANA_C    ].ExtendedProperties.Add(name2060, NUMERO_C);
+		Columns[USUCAR_C    ].ExtendedProperties.Add(name2035, NUMERO_C);
 	}
 }

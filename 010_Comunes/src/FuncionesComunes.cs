@@ -537,7 +537,7 @@ namespace Comunes
         public static string ImporteEnLetras(double nImporte)
         {
 
-            string functionReturnValue = "";
+            string sRes = "";
 
             string num;
             string[] unidades = new string[10];
@@ -586,7 +586,7 @@ namespace Comunes
                 // position; index 0 is only padding. For example, 1234.5 becomes
                 // "0000001234.50". Amounts of a billion or more are not written out correctly.
                 num = nImporte.ToString("0000000000.00");
-                functionReturnValue = "";
+                sRes = "";
 
                 bool flagMillones = false;
                 bool flagMiles = false;
@@ -599,12 +599,12 @@ namespace Comunes
                 {
                     flagMillones = true;
                     u = Convert.ToInt16(num.Substring(2, 1));
-                    functionReturnValue = functionReturnValue + centenas[d];
+                    sRes = sRes + centenas[d];
                     // "cien" takes "to" only when a tens or units digit follows it, which turns
                     // 100 into "cien" and 101 into "ciento uno".
                     if (d == 1 & (u != 0 | num.Substring(3, 1) != "0"))
-                        functionReturnValue = functionReturnValue + "to";
-                    functionReturnValue = functionReturnValue + " ";
+                        sRes = sRes + "to";
+                    sRes = sRes + " ";
                 }
                 d = Convert.ToInt16(num.Substring(2, 1));
                 if (d > 0)
@@ -617,32 +617,32 @@ namespace Comunes
                     // skips them.
                     if (d >= 3 | u == 0)
                     {
-                        functionReturnValue = functionReturnValue + decenas[d];
+                        sRes = sRes + decenas[d];
                     }
                     else if (d == 1)
                     {
                         if (u <= 5)
                         {
-                            functionReturnValue = functionReturnValue + dieces[u];
+                            sRes = sRes + dieces[u];
                         }
                         else
                         {
-                            functionReturnValue = functionReturnValue + "dieci" + unidades[u];
+                            sRes = sRes + "dieci" + unidades[u];
                         }
                     }
                     else if (d == 2)
                     {
-                        functionReturnValue = functionReturnValue + "veinti" + unidades[u];
+                        sRes = sRes + "veinti" + unidades[u];
                     }
                     // Only tens of 30 or more are joined to a following unit with " y ", as in
                     // "treinta y dos".
                     if (d >= 3 & u > 0)
                     {
-                        functionReturnValue = functionReturnValue + " y ";
+                        sRes = sRes + " y ";
                     }
                     else
                     {
-                        functionReturnValue = functionReturnValue + " ";
+                        sRes = sRes + " ";
                     }
                 }
                 d = Convert.ToInt16(num.Substring(3, 1));
@@ -653,19 +653,19 @@ namespace Comunes
                     // When the tens digit is 1 or 2, the unit has already been written inside the
                     // tens word, so it is not appended again.
                     if (u < 1 | u > 2)
-                        functionReturnValue = functionReturnValue + unidades[d];
+                        sRes = sRes + unidades[d];
                     if (d == 1 & u == 0)
-                        functionReturnValue = functionReturnValue.Substring(0, functionReturnValue.Length - 1);
+                        sRes = sRes.Substring(0, sRes.Length - 1);
                     if (u < 1 | u > 2)
-                        functionReturnValue = functionReturnValue + " ";
+                        sRes = sRes + " ";
                 }
                 if (flagMillones)
                 {
                     if (num.Substring(1, 3) == "1")
                     {
-                        functionReturnValue = functionReturnValue + "millón ";
+                        sRes = sRes + "millón ";
                     }
-                    else { functionReturnValue = functionReturnValue + "millones "; }
+                    else { sRes = sRes + "millones "; }
                 }
 
                 flagMiles = false;
@@ -674,10 +674,10 @@ namespace Comunes
                 {
                     flagMiles = true;
                     u = Convert.ToInt16(num.Substring(5, 1));
-                    functionReturnValue = functionReturnValue + centenas[d];
+                    sRes = sRes + centenas[d];
                     if (d == 1 & (u != 0 | num.Substring(6, 1) != "0"))
-                        functionReturnValue = functionReturnValue + "to";
-                    functionReturnValue = functionReturnValue + " ";
+                        sRes = sRes + "to";
+                    sRes = sRes + " ";
                 }
                 d = Convert.ToInt16(num.Substring(5, 1));
                 if (d > 0)
@@ -686,30 +686,30 @@ namespace Comunes
                     u = Convert.ToInt16(num.Substring(6, 1));
                     if (d >= 3 | u == 0)
                     {
-                        functionReturnValue = functionReturnValue + decenas[d];
+                        sRes = sRes + decenas[d];
                     }
                     else if (d == 1)
                     {
                         if (u <= 5)
                         {
-                            functionReturnValue = functionReturnValue + dieces[u];
+                            sRes = sRes + dieces[u];
                         }
                         else
                         {
-                            functionReturnValue = functionReturnValue + "dieci" + unidades[u];
+                            sRes = sRes + "dieci" + unidades[u];
                         }
                     }
                     else if (d == 2)
                     {
-                        functionReturnValue = functionReturnValue + "veinti" + unidades[u];
+                        sRes = sRes + "veinti" + unidades[u];
                     }
                     if (d >= 3 & u > 0)
                     {
-                        functionReturnValue = functionReturnValue + " y ";
+                        sRes = sRes + " y ";
                     }
                     else
                     {
-                        functionReturnValue = functionReturnValue + " ";
+                        sRes = sRes + " ";
                     }
                 }
                 d = Convert.ToInt16(num.Substring(6, 1));
@@ -718,25 +718,25 @@ namespace Comunes
                     flagMiles = true;
                     u = Convert.ToInt16(num.Substring(5, 1));
                     if (u < 1 | u > 2)
-                        functionReturnValue = functionReturnValue + unidades[d];
+                        sRes = sRes + unidades[d];
                     if (d == 1 & u == 0)
-                        functionReturnValue = functionReturnValue.Substring(0, functionReturnValue.Length - 1);
+                        sRes = sRes.Substring(0, sRes.Length - 1);
                     if (u < 1 | u > 2)
-                        functionReturnValue = functionReturnValue + " ";
+                        sRes = sRes + " ";
                 }
                 // "mil" is appended once for the whole thousands group, after its hundreds, tens
                 // and units.
-                if (flagMiles) functionReturnValue = functionReturnValue + "mil ";
+                if (flagMiles) sRes = sRes + "mil ";
 
                 d = Convert.ToInt16(num.Substring(7, 1));
                 if (d > 0)
                 {
                     flagMiles = true;
                     u = Convert.ToInt16(num.Substring(8, 1));
-                    functionReturnValue = functionReturnValue + centenas[d];
+                    sRes = sRes + centenas[d];
                     if (d == 1 & (u != 0 | num.Substring(9, 1) != "0"))
-                        functionReturnValue = functionReturnValue + "to";
-                    functionReturnValue = functionReturnValue + " ";
+                        sRes = sRes + "to";
+                    sRes = sRes + " ";
                 }
                 d = Convert.ToInt16(num.Substring(8, 1));
                 if (d > 0)
@@ -745,30 +745,30 @@ namespace Comunes
                     u = Convert.ToInt16(num.Substring(9, 1));
                     if (d >= 3 | u == 0)
                     {
-                        functionReturnValue = functionReturnValue + decenas[d];
+                        sRes = sRes + decenas[d];
                     }
                     else if (d == 1)
                     {
                         if (u <= 5)
                         {
-                            functionReturnValue = functionReturnValue + dieces[u];
+                            sRes = sRes + dieces[u];
                         }
                         else
                         {
-                            functionReturnValue = functionReturnValue + "dieci" + unidades[u];
+                            sRes = sRes + "dieci" + unidades[u];
                         }
                     }
                     else if (d == 2)
                     {
-                        functionReturnValue = functionReturnValue + "veinti" + unidades[u];
+                        sRes = sRes + "veinti" + unidades[u];
                     }
                     if (d >= 3 & u > 0)
                     {
-                        functionReturnValue = functionReturnValue + " y ";
+                        sRes = sRes + " y ";
                     }
                     else
                     {
-                        functionReturnValue = functionReturnValue + " ";
+                        sRes = sRes + " ";
                     }
                 }
                 d = Convert.ToInt16(num.Substring(9, 1));
@@ -777,26 +777,26 @@ namespace Comunes
                     flagMiles = true;
                     u = Convert.ToInt16(num.Substring(8, 1));
                     if (u < 1 | u > 2)
-                        functionReturnValue = functionReturnValue + unidades[d] + " ";
+                        sRes = sRes + unidades[d] + " ";
                 }
 
                 // The whole integer part compares equal to "0" only in this one case; then the
                 // text is replaced by "cero ".
                 if (num.Substring(1, 9) == "0")
                 {
-                    functionReturnValue = "cero ";
+                    sRes = "cero ";
                 }
 
                 // The cents are appended as two digits over 100, taken from the end of the
                 // formatted text.
-                functionReturnValue = functionReturnValue + "con " + Convert.ToInt16(num.Substring(num.Length - 2)).ToString("00") + "/100.-";
+                sRes = sRes + "con " + Convert.ToInt16(num.Substring(num.Length - 2)).ToString("00") + "/100.-";
             }
             catch (Exception)
             {
-                functionReturnValue = "Error.";
+                sRes = "Error.";
             }
 
-            return functionReturnValue;
+            return sRes;
 
         }
 
@@ -1010,21 +1010,21 @@ namespace Comunes
         public static string SQLTexto(string Texto)
         {
 
-            string functionReturnValue = "";
+            string sRes = "";
             if (Texto.Trim() != "")
             {
                 Texto = Texto.Replace("'", "''");
                 Texto = Texto.Trim();
 
-                functionReturnValue = "'" + Texto + "'";
+                sRes = "'" + Texto + "'";
 
             }
             else
             {
-                functionReturnValue = "NULL";
+                sRes = "NULL";
             }
 
-            return functionReturnValue;
+            return sRes;
 
         }
 
@@ -1041,35 +1041,35 @@ namespace Comunes
         public static string SQLFecha(DateTime Fecha)
         {
 
-            string functionReturnValue = "";
+            string sRes = "";
             // DateTime.MinValue is used as the "no date" marker and is written as NULL. The time
             // of day is dropped.
             if (Fecha != DateTime.MinValue)
             {
-                functionReturnValue = "'" + Fecha.ToString("yyyy-MM-dd").Trim() + "'";
+                sRes = "'" + Fecha.ToString("yyyy-MM-dd").Trim() + "'";
             }
             else
             {
-                functionReturnValue = "NULL";
+                sRes = "NULL";
             }
-            return functionReturnValue;
+            return sRes;
 
         }
 
         public static string SQLHora(DateTime Hora)
         {
 
-            string functionReturnValue = "";
+            string sRes = "";
             // DateTime.MinValue becomes NULL; otherwise only the time part is written.
             if (Hora != DateTime.MinValue)
             {
-                functionReturnValue = "'" + Hora.ToString("HH:mm:ss").Trim() + "'";
+                sRes = "'" + Hora.ToString("HH:mm:ss").Trim() + "'";
             }
             else
             {
-                functionReturnValue = "NULL";
+                sRes = "NULL";
             }
-            return functionReturnValue;
+            return sRes;
 
         }
 
@@ -1081,20 +1081,20 @@ namespace Comunes
         public static string SQLValor(object valor, Type tipo)
         {
 
-            string functionReturnValue = "";
+            string sRes = "";
             switch (tipo.ToString())
             {
                 case "System.String":
-                    functionReturnValue = SQLTexto(NNString(valor));
+                    sRes = SQLTexto(NNString(valor));
                     break;
                 case "System.DateTime":
-                    functionReturnValue = SQLFecha(NNDateTime(valor));
+                    sRes = SQLFecha(NNDateTime(valor));
                     break;
                 default:
-                    functionReturnValue = SQLNumero(NNDouble(valor));
+                    sRes = SQLNumero(NNDouble(valor));
                     break;
             }
-            return functionReturnValue;
+            return sRes;
 
         }
 

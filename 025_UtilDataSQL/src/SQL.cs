@@ -645,8 +645,7 @@ namespace UtilData.SQL
                 strErr = StringTable.TXT203() + ex.Message.Split('.')[1].Split(',')[0] + StringTable.TXT238();
             }
 
-            var ex2 = new Exception(strErr, ex);
-            throw ex2;
+            throw new Exception(strErr, ex);
         }
         #endregion
 
@@ -870,8 +869,7 @@ namespace UtilData.SQL
             }
 
             strErr = StringTable.TXT196();
-            var ex2 = new Exception(strErr) { Source = StringTable.TXT164() };
-            throw ex2;
+            throw new Exception(strErr) { Source = StringTable.TXT164() };
         }
 
 

@@ -1,4 +1,4 @@
-// Stands in for this assembly's hidden string table: each accessor compiles and returns an empty string (no text of its own).
+// Accessors of this assembly's hidden string table: each returns an empty string.
 namespace Resources
 {
     internal static class StringTable

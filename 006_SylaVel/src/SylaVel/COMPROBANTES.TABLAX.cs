@@ -1,4 +1,4 @@
-// The operation text that BEComproCon.CsvAfip (002) logs for a cancelled voucher: no file holds it, so it holds String.Empty (no plain text in its place).
+// The operation text that BEComproCon.CsvAfip (002) logs for a cancelled voucher: no file holds it, so it holds String.Empty.
 namespace SylaVel
 {
     public partial class COMPROBANTES

@@ -1,4 +1,4 @@
-// Names of columns, tables, types and captions that the table classes read: written plainly from the table classes.
+// Names of columns, tables, types and captions that the table classes read.
 using System;
 
 namespace Comunes

@@ -1,4 +1,4 @@
-// Names of the columns under which the export inputs screen reads them: written plainly from the table class.
+// Names of the columns under which the export inputs screen reads them.
 namespace SylaVel
 {
     public partial class ENTRADAEXPORTACIONES

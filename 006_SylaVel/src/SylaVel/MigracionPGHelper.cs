@@ -69,10 +69,10 @@ namespace SylaVel
                 ENOri.DB.CancelarHilo = false;
                 ENDes.Conectar();
 
-                // i counts progress within the current step and is reset before each step. i2 is
+                // i counts progress within the current step and is reset before each step. taskIndex is
                 // the next free slot in the tasks array.
                 var i = 0;
-                var i2 = 0;
+                var taskIndex = 0;
                 string SQL = null;
 
                 string rta = string.Empty;
@@ -308,13 +308,13 @@ namespace SylaVel
                                 // body, so each lambda captures its own instance and not one
                                 // shared variable.
                                 if (bPasaDominios)
-                                    tasks[i2] = Task.Run(() => PasaTablaAFB4(tname_Ori, EntOrigen, EntNuevo));
+                                    tasks[taskIndex] = Task.Run(() => PasaTablaAFB4(tname_Ori, EntOrigen, EntNuevo));
                                 else
-                                    tasks[i2] = Task.Run(() => PasaTablaAFB4PorBloque(tname_Ori, EntOrigen, EntNuevo));
+                                    tasks[taskIndex] = Task.Run(() => PasaTablaAFB4PorBloque(tname_Ori, EntOrigen, EntNuevo));
 
-                                // i2 picks the next task slot. With more than 7 large-table
+                                // taskIndex picks the next task slot. With more than 7 large-table
                                 // entries, the slot index would run past the array.
-                                i2 = i2 + 1;
+                                taskIndex = taskIndex + 1;
                                 break;
                             default:
                                 // Other tables are copied inline on the shared connections. Their
@@ -908,7 +908,7 @@ namespace SylaVel
                 ENDes.Conectar();
 
                 var i = 0;
-                var i2 = 0;
+                var taskIndex = 0;
                 string SQL = null;
 
                 string rta = string.Empty;
@@ -1115,8 +1115,8 @@ namespace SylaVel
                                 EntNuevo.Conectar();
 
                                 // dsOri is shared by every task and only read there.
-                                tasks[i2] = Task.Run(() => PasaTablaAPostgreSQL(dsOri, tname_Ori, EntOrigen, EntNuevo));
-                                i2 = i2 + 1;
+                                tasks[taskIndex] = Task.Run(() => PasaTablaAPostgreSQL(dsOri, tname_Ori, EntOrigen, EntNuevo));
+                                taskIndex = taskIndex + 1;
                                 break;
                             default:
                                 rta = PasaTablaAPostgreSQL(dsOri, tname_Ori, ENOri, ENDes);

@@ -1,4 +1,4 @@
-// Table names read through SylaVel.TABLAS outside the table classes (002 BEComproCon.CsvAfip, 017 FrmABMExportacionesArchivos): written plainly.
+// Table names read through SylaVel.TABLAS outside the table classes (002 BEComproCon.CsvAfip, 017 FrmABMExportacionesArchivos).
 namespace SylaVel
 {
     public static class TABLAS

@@ -12,9 +12,7 @@ namespace Wisej.Hybrid
             // Waits for the device reply; its Data is expected to be a JSON array of AppAction.
             DeviceResponse response = Device.PostModalMessage("appActions", "get");
 
-            dynamic s = Newtonsoft.Json.JsonConvert.DeserializeObject<AppAction[]>(response.Data);
-
-            return s;
+            return Newtonsoft.Json.JsonConvert.DeserializeObject<AppAction[]>(response.Data);
         }
 
         public void Set(AppAction[] appActions)

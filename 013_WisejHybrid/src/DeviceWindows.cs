@@ -116,9 +116,7 @@ namespace Wisej.Hybrid
             var result = Device.PostModalMessage("windows", "getWindows");
             // If the device replies with null data the deserializer returns null, so callers can
             // receive null instead of an empty array.
-            var ids = Newtonsoft.Json.JsonConvert.DeserializeObject<string[]>(result.Data);
-
-            return ids;
+            return Newtonsoft.Json.JsonConvert.DeserializeObject<string[]>(result.Data);
         }
 
         /// <summary>

@@ -66,9 +66,9 @@ public class DataItems : ObservableCollection<DataItem>
     {
         if (sender != null)
         {
-            Wisej.Web.Control obj;
-            obj = (Wisej.Web.Control) sender;
-            findControl = obj.Name;
+            Wisej.Web.Control control;
+            control = (Wisej.Web.Control) sender;
+            findControl = control.Name;
             return this[findControl];
         }
         else

@@ -932,9 +932,8 @@ public class FastReportes
         GroupHeaderBand mrGrupo = new GroupHeaderBand();
         mrGrupo.Name = "CabeceraGrupo";
         mrGrupo.Height = Units.Centimeters * 1.5f;
-        GroupHeaderBand gr1 = mrGrupo;
-        gr1.CreateUniqueName();
-        gr1.CanGrow = true;
+        mrGrupo.CreateUniqueName();
+        mrGrupo.CanGrow = true;
         string oWGrupos = "";
         // The group condition joins every grouped column as text, for example
         // [dt.Zona] + "|" + [dt.Cliente]. A row starts a new group when that joined text
@@ -946,10 +945,10 @@ public class FastReportes
                 oWGrupos = oWGrupos + (oWGrupos == "" ? "" : " + \"|\" + ") + "[dt." + mrDr.Nombre + "]";
             }
         }
-        gr1.Condition = oWGrupos;
+        mrGrupo.Condition = oWGrupos;
         // Groups are sorted ascending by the same joined expression.
-        gr1.SortOrder = FastReport.SortOrder.Ascending;
-        page1.Bands.Add(gr1);
+        mrGrupo.SortOrder = FastReport.SortOrder.Ascending;
+        page1.Bands.Add(mrGrupo);
 
 
         FastReport.DataHeaderBand mrBandTitulo = new FastReport.DataHeaderBand();
@@ -1000,7 +999,7 @@ public class FastReportes
         }
 
         mrData.Sort.Add(sor);
-        gr1.AddChild(mrData);
+        mrGrupo.AddChild(mrData);
 
         var oWTotal = 0m;
         var oWColumna = 0m;
@@ -1043,7 +1042,7 @@ public class FastReportes
                 {
                     mrTemp.Font = new System.Drawing.Font("Arial", FontSize + 3, FontStyle.Bold);
                     mrTemp.HorzAlign = HorzAlign.Center;
-                    mrTemp.Parent = gr1;
+                    mrTemp.Parent = mrGrupo;
                     mrTemp.Bounds = new System.Drawing.RectangleF(Units.Centimeters * (float)oWTote2, Units.Centimeters * 0.5f, Units.Centimeters * 3, Units.Centimeters * 1);
                     // Group labels are placed one after another, 3 cm apart, on their own counter,
                     // independent of the detail column positions.
@@ -1098,7 +1097,7 @@ public class FastReportes
                 else
                 {
 
-                    mrTemp2.Parent = gr1;
+                    mrTemp2.Parent = mrGrupo;
                     // The group value is offset by oWTotal, which is the width taken so far by
                     // detail columns, plus 0.5 cm, and it gets a fixed 10 cm width.
                     mrTemp2.Bounds = new System.Drawing.RectangleF(Units.Centimeters * (float)oWTotal + Units.Centimeters * 0.5f, Units.Centimeters * 0.5f, Units.Centimeters * 10, Units.Centimeters * 1);
@@ -1340,8 +1339,7 @@ public class FastReportes
                     // The expression field carries "CONSUBTOTAL" as a marker for items flagged
                     // SubTotal, and is empty otherwise.
                     mrTemp.Expression = Comunes.FuncionesComunes.NNString(Comunes.FuncionesComunes.IIf(Items.FirstOrDefault(woDr => (woDr.Nombre.ToString().ToLower() ?? "") == (wszColumnName.ToLower() ?? "")).SubTotal, "CONSUBTOTAL", ""));
-                    var mrTemp1 = mrTemp;
-                    mrCol.Columns.Add(mrTemp1);
+                    mrCol.Columns.Add(mrTemp);
                 }
                 else
                 {

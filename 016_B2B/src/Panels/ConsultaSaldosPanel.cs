@@ -141,7 +141,7 @@ namespace B2B.Panels
                         switch ((TiposDeArchivo)det.TIPO_)
                         {
                             case TiposDeArchivo.TxtAnchoFijo:
-                                if (tipoBase != 1)
+                                if (tipoBase != (int)TiposDeArchivo.TxtAnchoFijo)
                                 {
                                     MessageBox.Show("Todos los archivos deben ser del mismo tipo para ser combinados.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error);
                                     continue;
@@ -156,7 +156,7 @@ namespace B2B.Panels
                                 txtExportados.Add(System.IO.Path.Combine(FuncionesComunes.LOCAL_PATH, rutaSalida));
                                 break;
                             case TiposDeArchivo.Csv:
-                                if (tipoBase != 2)
+                                if (tipoBase != (int)TiposDeArchivo.Csv)
                                 {
                                     MessageBox.Show("Todos los archivos deben ser del mismo tipo para ser combinados.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error);
                                     continue;
@@ -285,7 +285,7 @@ namespace B2B.Panels
             {
                 Dictionary<string, string> head = null;
                 StringBuilder sb = new StringBuilder();
-                string[] array = new string[field_names.Length];
+                string[] camposFila = new string[field_names.Length];
                 if (useHeadColumn)
                 {
                     // Without column names, the header comes from the members of the first DataRow
@@ -332,7 +332,7 @@ namespace B2B.Panels
                                 {
                                     formatoCampo = "dd/MM/yyyy";
                                 }
-                                array[i] = dateValue.ToString(formatoCampo);
+                                camposFila[i] = dateValue.ToString(formatoCampo);
                                 break;
 
                             case nameof(Double):
@@ -344,7 +344,7 @@ namespace B2B.Panels
                                     // decimals, so 3.5 becomes "03.50".
                                     formatoCampo = "{0:00.00}";
                                 }
-                                array[i] = string.Format(CultureInfo.InvariantCulture, formatoCampo, doubleValue);
+                                camposFila[i] = string.Format(CultureInfo.InvariantCulture, formatoCampo, doubleValue);
                                 break;
 
                             default:
@@ -353,11 +353,11 @@ namespace B2B.Panels
                                 s = s.Replace(separator, " ");
                                 s = s.Replace("\r", " ");
                                 s = s.Replace("\n", " ");
-                                array[i] = s;
+                                camposFila[i] = s;
                                 break;
                         }
                     }
-                    sb.AppendLine(string.Join(separator, array));
+                    sb.AppendLine(string.Join(separator, camposFila));
                     nroRegistro++;
                 }
                 var buffer = Encoding.UTF8.GetBytes(sb.ToString());
@@ -897,8 +897,7 @@ namespace B2B.Panels
             Dictionary<string, object> DiccionarioFiltros = new Dictionary<string, object>();
             DiccionarioFiltros.Add("ctacte", DPFiltros.Items[nameof(TABLATIPOCUENTA_ENUM.CUENTA)].ValInt32);
             DiccionarioFiltros.Add("vended", 0);
-            var ds1 = Expo.ConsultarDatos(NroExportacion, DiccionarioFiltros);
-            var ds = ds1;
+            var ds = Expo.ConsultarDatos(NroExportacion, DiccionarioFiltros);
             EXPORTACIONES expo = new EXPORTACIONES(EnvironmentHelper.Ent)
             {
                 NUMERO_ = NroExportacion
@@ -1060,7 +1059,7 @@ namespace B2B.Panels
 
             // An account value that is missing or not numeric gives 0.
             int.TryParse(DiccionarioFP[TABLATIPOCUENTA_ENUM.CUENTA.ToString()].ToString(), out Int32 cliente);
-            dtCuentas = CtaCteHelper.ConsultarMovCtas(DiccionarioFP, (int)cliente, true);
+            dtCuentas = CtaCteHelper.ConsultarMovCtas(DiccionarioFP, cliente, true);
             DG.DSource = dtCuentas;
             DG.SetearGrilla();
 

@@ -1,7 +1,7 @@
 namespace B2B.Panels
 {
     /// <summary>
-    /// Names of the balance filters (nameof(TABLATIPOCUENTA_ENUM.CUENTA) is "CUENTA"): written plainly from their use.
+    /// Names of the balance filters (nameof(TABLATIPOCUENTA_ENUM.CUENTA) is "CUENTA").
     /// </summary>
     public enum TABLATIPOCUENTA_ENUM
     {

@@ -338,12 +338,12 @@ Partial Class FrmArticulos
         With btABM
             ' These two command bar buttons are added to the hidden group and flagged Oculto, so
             ' they are not visible.
-            Dim nno = .Items.Add(ART_.NRARTOCULTO, ART_.DSNRARTOCULTO, TiposDeControl.Boton)
-            nno.Grupo = GRPOculto
-            nno.Oculto = True
-            Dim nno1 = .Items.Add(ART_.CCSARTOCULTO, ART_.DSCCSARTOCULTO, TiposDeControl.Boton)
-            nno1.Grupo = GRPOculto
-            nno1.Oculto = True
+            Dim botonOculto1 = .Items.Add(ART_.NRARTOCULTO, ART_.DSNRARTOCULTO, TiposDeControl.Boton)
+            botonOculto1.Grupo = GRPOculto
+            botonOculto1.Oculto = True
+            Dim botonOculto2 = .Items.Add(ART_.CCSARTOCULTO, ART_.DSCCSARTOCULTO, TiposDeControl.Boton)
+            botonOculto2.Grupo = GRPOculto
+            botonOculto2.Oculto = True
             ' The command bar controls are rebuilt so the two new buttons are included.
             .ReCrearControles()
         End With

@@ -249,9 +249,9 @@ Public Class FrmAsientoModelo
                     Rnew(TB.Col.CENTRODECOSTOS) = row(TB.Col.CENTRODECOSTOS)
                     ' The cost centre name is looked up once per line from the stored cost centre
                     ' number, so a template with ten lines makes ten lookups.
-                    Dim ccc As New CENTROS_COSTO(Ent) With {.NUMERO_ = NNInt16(Rnew.Item(TB.Col.CENTRODECOSTOS))}
-                    ccc.Validar()
-                    Rnew(TB.Col.CENTROCOSTO) = ccc.NOMBRE_
+                    Dim centroCostos As New CENTROS_COSTO(Ent) With {.NUMERO_ = NNInt16(Rnew.Item(TB.Col.CENTRODECOSTOS))}
+                    centroCostos.Validar()
+                    Rnew(TB.Col.CENTROCOSTO) = centroCostos.NOMBRE_
 
                     ' TIPO stores the side as a code. cParaDebeHaber maps to Debe and
                     ' cParaHaberDebe to Haber. Any other value leaves both flags false.

@@ -828,8 +828,8 @@ Public Class FrmBalanza
             Exit Sub
         End If
 
-        Dim psf As New System.Collections.Generic.Dictionary(Of String, Object)
-        psf.Add("PESAJES_NUMINT", Pes.NUMINT_)
+        Dim prefiltros As New System.Collections.Generic.Dictionary(Of String, Object)
+        prefiltros.Add("PESAJES_NUMINT", Pes.NUMINT_)
 
         ' Si en la configuracion hay una impresora elegida, se toma ese nombre (que puede ser local o una compartida de red \\servidor\impresora).
         Dim imprimeDirecto As Boolean = PuertoTicket.Trim <> String.Empty
@@ -837,7 +837,7 @@ Public Class FrmBalanza
         Dim configurePrint As New FrmExportaciones
         With configurePrint
             .NroExportacion = NroTicket
-            .Prefiltros = psf
+            .Prefiltros = prefiltros
             .ImprimeDirecto = imprimeDirecto
             ' With a configured printer the export window prints straight to it and closes when
             ' done.

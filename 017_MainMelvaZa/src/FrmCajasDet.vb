@@ -340,18 +340,18 @@ Public Class FrmCajasDet
             End If
             ' The "today" marker, the client-voucher flag and the Asiento filter are kept out of
             ' the report's filter header.
-            Dim cee = FP.FiltrosAplicados
-            If cee.ContainsKey(NameOf(eFechas.Hoy)) Then
-                cee.Remove(NameOf(eFechas.Hoy))
+            Dim filtrosReporte = FP.FiltrosAplicados
+            If filtrosReporte.ContainsKey(NameOf(eFechas.Hoy)) Then
+                filtrosReporte.Remove(NameOf(eFechas.Hoy))
             End If
-            If cee.ContainsKey(Primitivas.TXT.CPT_COMPCLI) Then
-                cee.Remove(Primitivas.TXT.CPT_COMPCLI)
+            If filtrosReporte.ContainsKey(Primitivas.TXT.CPT_COMPCLI) Then
+                filtrosReporte.Remove(Primitivas.TXT.CPT_COMPCLI)
             End If
-            If cee.ContainsKey(NameOf(FP.Asiento)) Then
-                cee.Remove(NameOf(FP.Asiento))
+            If filtrosReporte.ContainsKey(NameOf(FP.Asiento)) Then
+                filtrosReporte.Remove(NameOf(FP.Asiento))
 
             End If
-            FastReportes1.Filtros = cee
+            FastReportes1.Filtros = filtrosReporte
             For Each dtBase As DataRow In Dt.Rows
                 Deta.NUMERO_ = NNInt32(dtBase(NameOf(eC.NUMERO_)))
                 If Deta.Validar Then
@@ -421,15 +421,15 @@ Public Class FrmCajasDet
             ' row's balance in full against PVENFacturas.
             drapli(NameOf(COMPROAPLIC.IMPORTE_)) = NNDecimal(row(NameOf(MOVCOBOS.SALDO_)))
             BEComproCon1.DtApli.Rows.Add(drapli)
-            Dim ss As String = ""
+            Dim mensaje As String = ""
             ' Grabar returning 0 counts as a failure. Any other value counts as success.
-            If BEComproCon1.Grabar(ss) = 0 Then
+            If BEComproCon1.Grabar(mensaje) = 0 Then
                 CanMal += 1
             Else
                 CanOK += 1
             End If
             ' The message is appended for every row, successful or not, with one line each.
-            strErr += ss + vbCrLf
+            strErr += mensaje + vbCrLf
 
         Next
     End Sub

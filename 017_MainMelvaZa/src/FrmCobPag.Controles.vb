@@ -153,7 +153,7 @@ Partial Public Class FrmCobPag
         End With
 
         ' Enter in the cash grid goes through its editing control.
-        AddHandler CType(DGEfe.DG, DataGridView).EditingControlShowing, AddressOf DGEfe_EditingControlShowing
+        AddHandler DGEfe.DG.EditingControlShowing, AddressOf DGEfe_EditingControlShowing
         If ModoLiqTar AndAlso Not SoloLectura Then AgregarBotonesCupones()
         If Not SoloLectura Then ConfigurarPosNet()
 

@@ -20,7 +20,7 @@ Partial Public Class FrmCobPag
             Try
                 ' Enter in the cheque column of a grid with a single row cancels the edit. Errors,
                 ' for example when there is no current cell, are ignored.
-                If DirectCast(DGEfe.DG, DataGridView).Rows.Count = 1 AndAlso DirectCast(DGEfe.DG, DataGridView).CurrentCell.OwningColumn.Name = nCHEQUE Then
+                If DGEfe.DG.Rows.Count = 1 AndAlso DGEfe.DG.CurrentCell.OwningColumn.Name = nCHEQUE Then
                     SendKeys.Send("{ESC}")
                 End If
             Catch ex As Exception
@@ -80,7 +80,7 @@ Partial Public Class FrmCobPag
             Next
             ' The column is shown only after the connection test passed and at least one POSNet
             ' card exists.
-            CType(DGTar.DG, DataGridView).Columns(nCO).Visible = True
+            DGTar.DG.Columns(nCO).Visible = True
             Me.HayTarjetasPosnet = True
         Catch ex As Exception
             BaseForms.Excepciones.MostrarError("Error al configurar POSNet", ex)

@@ -206,10 +206,10 @@ Partial Public Class FrmConsultaCom
                                     ' Collections and payment orders for this NUMINT_ are
                                     ' summed, and any nonzero total relabels the prompt as the
                                     ' settlement rather than the voucher.
-                                    Dim Sq As String = SQL_COMCON_PAGOSCOB & SQLNumero(NNInt64(drow(Campo_NUMINT))) & SQL_COMCON_COBRANZAS
-                                    Dim TPgsCob As Decimal = Ent.GetDecimal(Sq)
-                                    Sq = SQL_COMCON_PAGOSCOB & SQLNumero(NNInt64(drow(Campo_NUMINT))) & SQL_COMCON_ORDENPAGO
-                                    TPgsCob += Ent.GetDecimal(Sq)
+                                    Dim sql As String = SQL_COMCON_PAGOSCOB & SQLNumero(NNInt64(drow(Campo_NUMINT))) & SQL_COMCON_COBRANZAS
+                                    Dim TPgsCob As Decimal = Ent.GetDecimal(sql)
+                                    sql = SQL_COMCON_PAGOSCOB & SQLNumero(NNInt64(drow(Campo_NUMINT))) & SQL_COMCON_ORDENPAGO
+                                    TPgsCob += Ent.GetDecimal(sql)
                                     If Silencioso Then
                                         Msg = MsgBoxResult.Yes 'Anular sin preguntar
                                     Else

@@ -75,11 +75,11 @@ Partial Public Class FrmConsultaCom
                 Compro.CODIGO_ = NNString(Fila(e_tipo))
                 Compro.Validar()
 
-                Dim dls As New FrmImagen
+                Dim formImagen As New FrmImagen
 
-                dls.Text = msgEnvioImagen + NNString(Fila(e_tipo)) + tLista + NNString(Fila(e_Nombre))
+                formImagen.Text = msgEnvioImagen + NNString(Fila(e_tipo)) + tLista + NNString(Fila(e_Nombre))
 
-                With dls
+                With formImagen
                     ' e_id_cont is passed as either Contable or NoCon depending on TABLA_, never
                     ' as both.
                     If Compro.TABLA_ = tTTC Then
@@ -94,7 +94,7 @@ Partial Public Class FrmConsultaCom
                     PB.Image = .foto
 
                 End With
-                dls.Dispose()
+                formImagen.Dispose()
 
             Else
                 SinPermiso(e_msg_NoTiene_permisos + Ent.UH.LastUCPermisos + e_msg_NoTiene_permisos_2)

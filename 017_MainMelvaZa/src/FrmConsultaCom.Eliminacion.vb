@@ -104,9 +104,9 @@ Partial Public Class FrmConsultaCom
                                 ' This instance is never loaded. It only serves to call
                                 ' EliminarCancelatorio with the row's id.
                                 CCon = New BE_Comprobantes.BEComproCon(Ent)
-                                Dim OPA As New CANCELATORIOS(Ent)
-                                OPA.NUMINT_ = Comunes.NNInt32(dr(Tablas.eo.꾊꿝))
-                                If OPA.Validar Then
+                                Dim cancelatorio As New CANCELATORIOS(Ent)
+                                cancelatorio.NUMINT_ = Comunes.NNInt32(dr(Tablas.eo.꾊꿝))
+                                If cancelatorio.Validar Then
                                     If BaseForms.FrmBase.MsgBox(Tablas.eo.꽵꾳 & Comunes.NNString(dr(Tablas.eo.꿏꿆)) & Tablas.eo.꽵꿁 _
                                     & Comunes.NNString(dr(Tablas.eo.꾢꾂)) & Tablas.eo.꽲꾫 _
                                     & Comunes.Trim(ComproHelper.Com.LABEL_) & Tablas.eo.꿕꾹 _
@@ -119,14 +119,14 @@ Partial Public Class FrmConsultaCom
                                         ' leaves no log.
                                         Logs = New LOGS(Ent)
                                         Logs.CASOUS_ = Tablas.eo.꽵꽥
-                                        Logs.PKNUME_ = OPA.NUMINT_
+                                        Logs.PKNUME_ = cancelatorio.NUMINT_
                                         Logs.USUARI_ = Ent.Usuario.NUMERO_
                                         Logs.OBSERV_ = Compro.LABEL_ & Tablas.eo.꾔 & Comunes.NNString(dr(Tablas.eo.꾹꿖 _
                                             )) & Tablas.eo.꽻꾦 & Comunes.NNString(dr(Tablas.eo.꿏꽴))
                                         ' The date comes from Ent.FechaServer rather than the
                                         ' local clock.
                                         Logs.FECHA_ = Ent.FechaServer
-                                        If CCon.EliminarCancelatorio(OPA.NUMINT_) Then
+                                        If CCon.EliminarCancelatorio(cancelatorio.NUMINT_) Then
                                             Logs.Agregar()
                                             Consultar()
                                         Else

@@ -71,7 +71,7 @@ Public Class FrmConsultaMovimientosStock
     Private Sub FP_NecesitoBuscadorHelper(d As DataItem, ByRef bh As IBuscadorHelper) Handles FP.NecesitoBuscadorHelper
         Select Case d.Nombre
 
-            Case cimELCLIENTE
+            Case cimFILTROARTICULO
                 ' This item uses the article finder, and codigo_ preselects it in
                 ' FP_NecesitoValorPorDefecto.
                 bh = Sis.GetBusHelperArt(False, True, Nothing, False, 0, False, False, 0, 0, False, True, 0, False, False)
@@ -109,7 +109,7 @@ Public Class FrmConsultaMovimientosStock
 
     Private Sub FP_NecesitoComboBox(d As DataItem, ByRef cbo As KryptonComboBox) Handles FP.NecesitoComboBox
         Select Case d.Nombre
-            Case cimBOOLESTADO
+            Case cimTIPOMOV
                 Dim l As New List(Of KeyValuePair(Of Integer, String))
                 l.Add(New KeyValuePair(Of Integer, String)(0, "Ventas y Compras"))
                 l.Add(New KeyValuePair(Of Integer, String)(1, "Ventas"))
@@ -186,7 +186,7 @@ Public Class FrmConsultaMovimientosStock
 
     Private Sub FP_NecesitoValorPorDefecto(d As DataItem) Handles FP.NecesitoValorPorDefecto
         Select Case d.Nombre
-            Case cimELCLIENTE
+            Case cimFILTROARTICULO
                 If Not String.IsNullOrEmpty(codigo_) Then
                     ' Marks the item as well as setting its value, so the preset counts as a
                     ' restrictive filter and Load's query runs without the confirmation prompt.
@@ -203,7 +203,7 @@ Public Class FrmConsultaMovimientosStock
 
     Private Sub FP_NecesitoRecargarEnLeave(DataItem As DataItem) Handles FP.NecesitoRecargarEnLeave
         Select Case DataItem.Nombre
-            Case cimBOOLESTADO
+            Case cimTIPOMOV
                 Dim RecargaNroPresupuesto = contaPresu And Ent.UH.TienePermiso(PERMISOS.PRESUP_ESVTACON)
         End Select
     End Sub
@@ -373,7 +373,7 @@ Public Class FrmConsultaMovimientosStock
             Case SubProcesos.VERDETALLECOMPRO
                 ConsultarDetalleComprobante()
             Case SubProcesos.IMPRIMIR
-                Dim llevaImporteValuado = CType(Me.FP.Items(cmbMovimientos), DataItem).ValInt32 <> 0
+                Dim llevaImporteValuado = Me.FP.Items(cmbMovimientos).ValInt32 <> 0
                 Dim includeListaPrecio = DiccionarioFP.ContainsKey(cimLISTAPRECIOS)
                 Dim includeSerial = conNroSer AndAlso DiccionarioFP.ContainsKey(cimSERIAL) AndAlso NNBoolean(DiccionarioFP.Item(cimSERIAL))
 
@@ -470,16 +470,16 @@ Public Class FrmConsultaMovimientosStock
     End Sub
 
     ''' <summary>
-    ''' Report title. The cimPRESUPUESTO item is a Fecha control captioned cimHASTA, so it supplies
+    ''' Report title. The cimFECHAHASTA item is a Fecha control captioned cimHASTA, so it supplies
     ''' the end date.
     ''' </summary>
     Private Function TituloImpresion(ByVal valuar As Boolean) As String
         Dim r As String
         Dim c = MOVIMIENTOSENTRE
-        Dim tf = DiccionarioFP.ContainsKey(cimFECHA)
-        Dim tfh = DiccionarioFP.ContainsKey(cimPRESUPUESTO)
-        If tf Then c &= DESDE & NNDateTime(DiccionarioFP.Item(cimFECHA)).ToShortDateString
-        If tfh Then c &= HASTA & NNDateTime(DiccionarioFP.Item(cimPRESUPUESTO)).ToShortDateString
+        Dim conDesde = DiccionarioFP.ContainsKey(cimFECHADESDE)
+        Dim conHasta = DiccionarioFP.ContainsKey(cimFECHAHASTA)
+        If conDesde Then c &= DESDE & NNDateTime(DiccionarioFP.Item(cimFECHADESDE)).ToShortDateString
+        If conHasta Then c &= HASTA & NNDateTime(DiccionarioFP.Item(cimFECHAHASTA)).ToShortDateString
         If Not valuar Then
             r = c
         Else
@@ -487,7 +487,7 @@ Public Class FrmConsultaMovimientosStock
             If FP.Items(cmbMovimientos).ValInt32 = 5 Then
                 ' The valuation date is the end date only when an end date is filtered and the
                 ' detail check is on. Otherwise it is today.
-                Dim d As Date = If(tfh AndAlso DiccionarioFP.ContainsKey(cimVERDETALLADO) AndAlso NNBoolean(DiccionarioFP.Item(cimVERDETALLADO)), NNDateTime(DiccionarioFP.Item(cimPRESUPUESTO)).Date, Date.Today)
+                Dim d As Date = If(conHasta AndAlso DiccionarioFP.ContainsKey(cimVERDETALLADO) AndAlso NNBoolean(DiccionarioFP.Item(cimVERDETALLADO)), NNDateTime(DiccionarioFP.Item(cimFECHAHASTA)).Date, Date.Today)
                 t &= COMA & TextoCombo(cimLISTAPRECIOS) & INVENTARIOS & d.ToShortDateString
             End If
             r = c & vbNewLine & t
@@ -546,22 +546,22 @@ Public Class FrmConsultaMovimientosStock
             .PH = Ent.PH
             .Height = 220
 
-            .Items.Add(cimELCLIENTE, cimARTICULO, TiposDeControl.Buscador, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
+            .Items.Add(cimFILTROARTICULO, cimARTICULO, TiposDeControl.Buscador, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
 
             '---------------------------------------------------------------------------------------
             .Items.Add(cimARTICULO2, cimDETALLE, TiposDeControl.TextBox, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             '---------------------------------------------------------------------------------------
 
-            .Items.Add(cimFECHA, cFECHADESDE, TiposDeControl.Fecha, 0, True, Nothing, GetType(DateTime), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
+            .Items.Add(cimFECHADESDE, cFECHADESDE, TiposDeControl.Fecha, 0, True, Nothing, GetType(DateTime), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
 
-            .Items.Add(cimPRESUPUESTO, cimHASTA, TiposDeControl.Fecha, 0, True, Nothing, GetType(DateTime), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
+            .Items.Add(cimFECHAHASTA, cimHASTA, TiposDeControl.Fecha, 0, True, Nothing, GetType(DateTime), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
 
             .Items.Add(cimDEPOSITOS, cDEPOSITO, TiposDeControl.Buscador, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .Items.Add(cimNUMEROSE, cNROSERIE, TiposDeControl.TextBox, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .Items.Add(cimNUMCOMPROBANTE, cCOMPROBANTE, TiposDeControl.Buscador, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .Items.Add(cimCODIGOCAJA, cCAJA, TiposDeControl.Buscador, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .Items.Add(cimSUCURSAL, cSUCURSAL, TiposDeControl.Buscador, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
-            .Items.Add(cimBOOLESTADO, cESTADO, TiposDeControl.Combo, 0, False, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
+            .Items.Add(cimTIPOMOV, cESTADO, TiposDeControl.Combo, 0, False, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .Items.Add(cmbPRESUPUESTO, cPRESUPUESTO, TiposDeControl.Combo, 0, False, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .Items.Add(cmbCUENTACONTABLE, cimCUENTA, TiposDeControl.Buscador, 0, True, Nothing, Nothing, Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             .Items.Add(cimPUNTODEVENTA, cPUNTODEVENTA, TiposDeControl.Combo, 0, True, Nothing, GetType(DateTime), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
@@ -668,10 +668,10 @@ Public Class FrmConsultaMovimientosStock
     ''' serial and the combos do not avoid the prompt.
     ''' </summary>
     Private Function HayFiltroRestrictivo() As Boolean
-        Return FP.Items(cimELCLIENTE).Marcado _
+        Return FP.Items(cimFILTROARTICULO).Marcado _
             OrElse FP.Items(cimARTICULO2).Marcado _
-            OrElse FP.Items(cimFECHA).Marcado _
-            OrElse FP.Items(cimPRESUPUESTO).Marcado _
+            OrElse FP.Items(cimFECHADESDE).Marcado _
+            OrElse FP.Items(cimFECHAHASTA).Marcado _
             OrElse FP.Items(cimDEPOSITOS).Marcado _
             OrElse FP.Items(cimCLIENTE).Marcado _
             OrElse FP.Items(cimPROVEEDOR).Marcado _
@@ -751,7 +751,7 @@ Public Class FrmConsultaMovimientosStock
     Public Sub MostrarDetalleMovimientos(codigo As String, Optional NroSer As String = "", Optional ByVal Ubicar As Integer = 0)
         Me.Show()
 
-        FP.Items(cimELCLIENTE).Valor(True) = codigo : FP.Items(cimELCLIENTE).Marcado = True : FP.Tildar(FP.Items(cimELCLIENTE), True)
+        FP.Items(cimFILTROARTICULO).Valor(True) = codigo : FP.Items(cimFILTROARTICULO).Marcado = True : FP.Tildar(FP.Items(cimFILTROARTICULO), True)
         If NroSer <> "" Then
             FP.Items(cimNUMEROSE).Valor(True) = NroSer
             FP.Items(cimNUMEROSE).Marcado = True

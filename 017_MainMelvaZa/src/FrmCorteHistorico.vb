@@ -108,8 +108,7 @@ Public Class FrmCorteHistorico
         Select Case d.Nombre
             Case "Seccion"
                 cbo.Items.Clear()
-                Dim dt As DataTable = Comunes.FuncionesComunes.LeerSeccionesDT(MEnt.ArchXML, "SeccionMigrar_", "SeccionMigrar")
-                cbo.DataSource = dt
+                cbo.DataSource = Comunes.FuncionesComunes.LeerSeccionesDT(MEnt.ArchXML, "SeccionMigrar_", "SeccionMigrar")
                 cbo.DisplayMember = "Descripcion"
                 cbo.ValueMember = "Clave"
         End Select
@@ -467,7 +466,7 @@ Public Class FrmCorteHistorico
             cs.CODIGO_ = codStk
             If cs.Validar Then
                 If Not cs.AFESTK_ Then errores.Add("Stock: " & codStk & " no está marcado como comprobante de Stock")
-                If cs.TIPO_ <> 3 Then errores.Add("Stock: " & codStk & " TIPO_ (Mov Stock) debe ser = 3")
+                If cs.TIPO_ <> Comunes.FuncionesComunes.ETipo.tcStock Then errores.Add("Stock: " & codStk & " TIPO_ (Mov Stock) debe ser = 3")
             End If
         End If
 
@@ -1092,7 +1091,7 @@ Public Class FrmCorteHistorico
 
             c.CODIGO_ = codigo
             c.DESCRI_ = "MODIF.STOCK.CTROLX"
-            c.TIPO_ = 3
+            c.TIPO_ = Comunes.FuncionesComunes.ETipo.tcStock
             c.AFESAL_ = False
             c.SIGNO_ = "+"
             c.AFESTK_ = True
@@ -1127,8 +1126,8 @@ Public Class FrmCorteHistorico
                 c.AFESTK_ = True
                 cambiosStk = True
             End If
-            If c.TIPO_ <> 3 Then
-                c.TIPO_ = 3
+            If c.TIPO_ <> Comunes.FuncionesComunes.ETipo.tcStock Then
+                c.TIPO_ = Comunes.FuncionesComunes.ETipo.tcStock
                 cambiosStk = True
             End If
             If c.TIPNUM_ <> 2 Then
@@ -1564,20 +1563,20 @@ Public Class FrmCorteHistorico
                         Exit Sub
                     End If
 
-                    Dim rc6 As String = MH.PasarSaldosCtasCtes(EntOrigen, EntDestin_Prod, EntDestin_His, FP.Items("FechaCorteOrig").ValDateTime)
+                    Dim resultadoCtasCtes As String = MH.PasarSaldosCtasCtes(EntOrigen, EntDestin_Prod, EntDestin_His, FP.Items("FechaCorteOrig").ValDateTime)
                     txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
-                    txt.Text &= rc6 & vbCrLf
+                    txt.Text &= resultadoCtasCtes & vbCrLf
                     txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
-                    If Not CortePasoOk(rc6) Then
+                    If Not CortePasoOk(resultadoCtasCtes) Then
                         txt.Text &= "PASO 6 ENTORTADO: MigrarBasePorBloque" & vbCrLf
                         Exit Sub
                     End If
 
-                    Dim rc7 As String = MH.PasarSaldosBancos(EntOrigen, EntDestin_Prod, EntDestin_His, FP.Items("FechaCorteOrig").ValDateTime)
+                    Dim resultadoBancos As String = MH.PasarSaldosBancos(EntOrigen, EntDestin_Prod, EntDestin_His, FP.Items("FechaCorteOrig").ValDateTime)
                     txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
-                    txt.Text &= rc7 & vbCrLf
+                    txt.Text &= resultadoBancos & vbCrLf
                     txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
-                    If Not CortePasoOk(rc7) Then
+                    If Not CortePasoOk(resultadoBancos) Then
                         txt.Text &= "PASO 7 ENTORTADO: MigrarBasePorBloque" & vbCrLf
                         Exit Sub
 
@@ -1597,9 +1596,9 @@ Public Class FrmCorteHistorico
             Case "CorteHisto"
                 If Not ValidarFechaCorte() Then Exit Sub
                 Try
-                    Dim rep6 As String = MH.PasarSaldosStock(EntOrigen, EntDestin_Prod, EntDestin_His, FP.Items("FechaCorteOrig").ValDateTime)
+                    Dim resultadoStock As String = MH.PasarSaldosStock(EntOrigen, EntDestin_Prod, EntDestin_His, FP.Items("FechaCorteOrig").ValDateTime)
                     txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
-                    txt.Text &= rep6 & vbCrLf
+                    txt.Text &= resultadoStock & vbCrLf
                     txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
                 Catch ex As Exception
                     txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
@@ -1611,9 +1610,9 @@ Public Class FrmCorteHistorico
             Case "CorteProd"
                 If Not ValidarFechaCorte() Then Exit Sub
                 Try
-                    Dim rep7 As String = MH.PasarSaldosCtasCtes(EntOrigen, EntDestin_Prod, EntDestin_His, FP.Items("FechaCorteOrig").ValDateTime)
+                    Dim resultadoCtasCtes As String = MH.PasarSaldosCtasCtes(EntOrigen, EntDestin_Prod, EntDestin_His, FP.Items("FechaCorteOrig").ValDateTime)
                     txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
-                    txt.Text &= rep7 & vbCrLf
+                    txt.Text &= resultadoCtasCtes & vbCrLf
                     txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
 
                 Catch ex As Exception
@@ -1626,9 +1625,9 @@ Public Class FrmCorteHistorico
             Case "CorteSaldosAdic"
                 If Not ValidarFechaCorte() Then Exit Sub
                 Try
-                    Dim rep8 As String = MH.PasarSaldosBancos(EntOrigen, EntDestin_Prod, EntDestin_His, FP.Items("FechaCorteOrig").ValDateTime)
+                    Dim resultadoBancos As String = MH.PasarSaldosBancos(EntOrigen, EntDestin_Prod, EntDestin_His, FP.Items("FechaCorteOrig").ValDateTime)
                     txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
-                    txt.Text &= rep8 & vbCrLf
+                    txt.Text &= resultadoBancos & vbCrLf
                     txt.Text &= Space(50).Replace(" ", "-") & vbCrLf
 
                 Catch ex As Exception

@@ -234,8 +234,8 @@ Public Class FrmCubosOLAP
             FR.Items.Clear()
 
             'Para crear la primer columna usamos la 1ra columna de fecha encontrada y la 1ra columna numerica
-            Dim sc1 = vacio
-            Dim sc2 = vacio
+            Dim colFecha = vacio
+            Dim colValor = vacio
             ' Each date column starts a new pair, and every following non-date column is paired
             ' with it, grouped by that column. Columns Fecha, A, B give (Fecha, A) in group A and
             ' (Fecha, B) in group B. Columns before the first date column are skipped, and with no
@@ -243,16 +243,16 @@ Public Class FrmCubosOLAP
             For Each column As DataColumn In (FR.dv.Table.Columns())
               If column.DataType Is Type.GetType(TipoColumnaFecha) _
               Then
-                sc1 = column.ColumnName
-                sc2 = vacio
+                colFecha = column.ColumnName
+                colValor = vacio
               End If
               If column.DataType IsNot Type.GetType(TipoColumnaFecha) _
-              Then sc2 = column.ColumnName
-              If sc1 <> vacio And sc2 <> vacio Then
+              Then colValor = column.ColumnName
+              If colFecha <> vacio And colValor <> vacio Then
 
-                Dim G = sc2
-                FR.Items.Add(sc1, sc1, 30, vacio, Nothing).Grupo = G
-                FR.Items.Add(sc2, sc2, 10, vacio, Nothing).Grupo = G
+                Dim G = colValor
+                FR.Items.Add(colFecha, colFecha, 30, vacio, Nothing).Grupo = G
+                FR.Items.Add(colValor, colValor, 10, vacio, Nothing).Grupo = G
 
               End If
             Next
@@ -281,21 +281,21 @@ Public Class FrmCubosOLAP
             FR.Items.Clear()
 
             'Para crear la primer columna usamos la 1ra columna de fecha encontrada y la 1ra columna numerica
-            Dim sc1 = vacio
-            Dim sc2 = vacio
+            Dim colFecha = vacio
+            Dim colValor = vacio
             For Each column As DataColumn In (FR.dv.Table.Columns())
               If column.DataType Is Type.GetType(TipoColumnaFecha) _
               Then
-                sc1 = column.ColumnName
-                sc2 = vacio
+                colFecha = column.ColumnName
+                colValor = vacio
               End If
               If column.DataType IsNot Type.GetType(TipoColumnaFecha) _
-              Then sc2 = column.ColumnName
-              If sc1 <> vacio And sc2 <> vacio Then
+              Then colValor = column.ColumnName
+              If colFecha <> vacio And colValor <> vacio Then
 
-                Dim G = sc2
-                FR.Items.Add(sc1, sc1, 30, vacio, Nothing).Grupo = G
-                FR.Items.Add(sc2, sc2, 10, vacio, Nothing).Grupo = G
+                Dim G = colValor
+                FR.Items.Add(colFecha, colFecha, 30, vacio, Nothing).Grupo = G
+                FR.Items.Add(colValor, colValor, 10, vacio, Nothing).Grupo = G
                 Exit For
 
               End If

@@ -383,7 +383,7 @@ Public Class FrmMovimientosDeStock
                 Case eCArtMv.CODART
                     ' AndAlso ensures BOOLE1_ is read only after Setear succeeded. vtaNA is false
                     ' when the parameter is missing.
-                    Dim vtaNA As Boolean = Ent.PH.Setear(ePH.VTANOARTINEX) AndAlso CBool(Ent.PH.BOOLE1_)
+                    Dim vtaNA As Boolean = Ent.PH.Setear(ePH.VTANOARTINEX) AndAlso Ent.PH.BOOLE1_
                     Dim deptoAFiltrar As Int32 = 0
                     ' The deposit filter stays 0 unless the document shows deposits, in which case
                     ' the origin deposit from DPOperacion is used.

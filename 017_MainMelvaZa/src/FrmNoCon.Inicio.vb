@@ -94,7 +94,7 @@ Partial Public Class FrmNoCon
             AddHandler DGArt.NecesitoBuscadorHelper, AddressOf DGArt_NecesitoBuscadorHelper
             AddHandler DGArt.NecesitoComboBox, AddressOf DGArt_NecesitoComboBox
             AddHandler DGArt.ValidaCelda, AddressOf DGArt_ValidaCelda
-            AddHandler CType(DGArt.DG, DataGridView).RowPrePaint, AddressOf DGArt_RowPrePaint
+            AddHandler DGArt.DG.RowPrePaint, AddressOf DGArt_RowPrePaint
 
             ConfigurarDataPanels()
             ConfigurarGrillaArticulos()
@@ -312,7 +312,7 @@ Partial Public Class FrmNoCon
         Dim uni As Integer
         If Not cacheUniVta.TryGetValue(key, uni) Then
             Dim articulo As New ARTICULOS(Ent) With {.CODIGO_ = key}
-            uni = If(articulo.Validar, CInt(articulo.UNIVTA_), 1)
+            uni = If(articulo.Validar, articulo.UNIVTA_, 1)
             If uni <= 0 Then uni = 1
             cacheUniVta(key) = uni
         End If

@@ -53,17 +53,17 @@ Partial Public Class FrmPrepara1
             If Not idsEnFacturacion.Contains(NNInt32(rReg(eo.ArticuloId))) Then
 
                 If NNDecimal(rReg(eo.Pendiente)) > 0 Then
-                    Dim koArti = NNString(rReg(eo.ArticuloCodigo))
+                    Dim codigoArticulo = NNString(rReg(eo.ArticuloCodigo))
 
                     'Chequear si esta marcado como muestra
-                    If Not EsMuestra.ContainsKey(koArti) Then
-                        Dim artiMuestra = New ARTICULOS(Ent3) With {.CODIGO_ = koArti}
+                    If Not EsMuestra.ContainsKey(codigoArticulo) Then
+                        Dim artiMuestra = New ARTICULOS(Ent3) With {.CODIGO_ = codigoArticulo}
                         ' An article that fails Validar is treated like a sample and skipped. The
                         ' result is cached per code, so each article is looked up once.
-                        EsMuestra.Add(koArti, artiMuestra.Validar = False OrElse artiMuestra.MUESTK_)
+                        EsMuestra.Add(codigoArticulo, artiMuestra.Validar = False OrElse artiMuestra.MUESTK_)
                     End If
 
-                    If EsMuestra.Item(koArti) = False Then
+                    If EsMuestra.Item(codigoArticulo) = False Then
                         Dim rx = dtFac.NewRow
                         ' Only columns present in both tables are copied. The remaining columns
                         ' keep the NewRow defaults.

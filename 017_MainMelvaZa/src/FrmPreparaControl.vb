@@ -1592,12 +1592,12 @@ Public Class FrmPreparaControl
         Next
 
 
-        Dim faltansCons As Decimal = totarticulos - totP
+        Dim faltantes As Decimal = totarticulos - totP
 
         ' Totals: PEDIDO 12, REMITIDO 10 and 7 in boxes give "Empacado 12 de 10 unidades. En
         ' bultos 7. Faltan 3".
-        Dim pigr As String = "Empacado " & totA.ToString & " de " & totarticulos.ToString & " unidades. En bultos " & totP.ToString & ". Faltan " & faltansCons.ToString
-        Me.DGDetallePedidos.Pie = pigr
+        Dim textoPie As String = "Empacado " & totA.ToString & " de " & totarticulos.ToString & " unidades. En bultos " & totP.ToString & ". Faltan " & faltantes.ToString
+        Me.DGDetallePedidos.Pie = textoPie
 
 
         For Each r As DataGridViewRow In Me.DGDetallePedidos.DG.Rows

@@ -116,8 +116,7 @@ Partial Public Class FrmPtoVtaSuper
                 Return True
             Else
                 'Vamos a buscar los equipos que permitan PtoVta
-                Dim AB = _Qr10
-                Equi.dt = Ent.Query(AB)
+                Equi.dt = Ent.Query(_Qr10)
                 Return Equi.dt.Rows.Count > 0
             End If
         End Get

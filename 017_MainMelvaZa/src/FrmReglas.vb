@@ -378,7 +378,7 @@ Public Class FrmReglas
             With Me.BTGeneral
                 .PH = Ent.PH
                 .Items.Clear()
-                .Tipo = 30
+                .Tipo = TiposDeBotoneras.eAceptarCancelar
                 .ReCrearControles()
             End With
 
@@ -528,15 +528,15 @@ Public Class FrmReglas
                     Next
                 End If
                 If ConEtapas Then
-                    Dim etp0 As New DataGridViewCellStyle
-                    With etp0
+                    Dim estiloEtapa As New DataGridViewCellStyle
+                    With estiloEtapa
                         .BackColor = Color.FromArgb(200, 180, 180)
                         .ForeColor = Color.FromArgb(15, 15, 15)
                         .Font = New Font(DG.Font.FontFamily, DG.Font.Size, FontStyle.Regular)
                     End With
                     ' In list mode the whole stage column is tinted; the grouped branch styles
                     ' each cell instead.
-                    CType(.DG, DataGridView).Columns(FN.FactEntEtapa1 & ConEtapas.ToString).DefaultCellStyle.ApplyStyle(etp0)
+                    .DG.Columns(FN.FactEntEtapa1 & ConEtapas.ToString).DefaultCellStyle.ApplyStyle(estiloEtapa)
 
                 End If
             End With
@@ -648,15 +648,15 @@ Public Class FrmReglas
                     Next
                 End If
                 If ConEtapas Then
-                    Dim etp0 As New DataGridViewCellStyle
-                    With etp0
+                    Dim estiloEtapa As New DataGridViewCellStyle
+                    With estiloEtapa
                         .BackColor = Color.FromArgb(230, 180, 180)
                         .ForeColor = Color.FromArgb(15, 15, 15)
                         .Font = New Font(DG.Font.FontFamily, DG.Font.Size, FontStyle.Regular)
                     End With
 
                     For Each r As DataGridViewRow In .Filas
-                        r.Cells(FN.FactEntEtapa1 & ConEtapas.ToString).Style = etp0
+                        r.Cells(FN.FactEntEtapa1 & ConEtapas.ToString).Style = estiloEtapa
                     Next
 
                 End If

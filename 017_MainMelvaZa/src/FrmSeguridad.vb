@@ -258,7 +258,7 @@ Public Class FrmSeguridad : Inherits FrmBase
             Case "Grabar"
                 ' The dialog's table, with its CHK marks, is saved for the group selected in
                 ' DGGrupos, and then the member list is reloaded.
-                Dim Tb As DataTable = DirectCast(DirectCast(Dialogos1.DG.DSource, Object), DataTable)
+                Dim Tb As DataTable = DirectCast(Dialogos1.DG.DSource, DataTable)
                 NumGru = NNInt32(DGGrupos.FilaSeleccionada("NUMERO_"))
                 Sis.ModificarUsuariosGrupo(NumGru, Tb)
                 With DGUsuGrupos
@@ -549,7 +549,7 @@ Public Class FrmSeguridad : Inherits FrmBase
     Private Function HayCambios() As Boolean
         Dim Tb As DataTable = DGPermisos.GetDataTableFromOutlook
         If Tb.Rows.Count > 0 Then
-            Dim dtgPermis As DataTable = DirectCast(DGPermisos.DSource, Object)
+            Dim dtgPermis As DataTable = DGPermisos.DSource
             Dim dtnPermis As DataTable = DGPermisos.GetDataTableFromOutlook
 
             If dtgPermis IsNot Nothing And dtnPermis.Columns.Count > 0 Then

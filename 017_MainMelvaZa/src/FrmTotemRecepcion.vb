@@ -35,28 +35,28 @@ Public Class FrmTotemRecepcion
 
     End Sub
     Sub ArmoBotonesEstaticosDNI()
-        Dim iMida = 0
+        Dim tamanioFuente = 0
         ' Screens narrower than 1600 get 25-point keypad text, and wider screens get 35-point
         ' text.
         If AnchoPantalla < 1600 Then
-            iMida = 25
+            tamanioFuente = 25
         Else
-            iMida = 35
+            tamanioFuente = 35
         End If
-        btnAceptar.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
-        btnBorrar.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
-        btnVolverDNI.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
+        btnAceptar.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
+        btnBorrar.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
+        btnVolverDNI.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
 
-        btn0.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
-        btn1.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
-        btn2.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
-        btn3.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
-        btn4.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
-        btn5.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
-        btn6.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
-        btn7.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
-        btn8.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
-        btn9.StateCommon.Content.ShortText.Font = New Font("Segoe UI", iMida, FontStyle.Bold)
+        btn0.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
+        btn1.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
+        btn2.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
+        btn3.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
+        btn4.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
+        btn5.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
+        btn6.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
+        btn7.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
+        btn8.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
+        btn9.StateCommon.Content.ShortText.Font = New Font("Segoe UI", tamanioFuente, FontStyle.Bold)
 
     End Sub
     Sub ArmoBotonesMotivos()

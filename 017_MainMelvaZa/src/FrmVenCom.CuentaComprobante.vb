@@ -116,11 +116,11 @@ Partial Public Class FrmVenCom
 
                     End If
 
-                    Dim densu As Integer = ComproConHelper.GetMaxDiasVencidos(ComproConHelper.NroCtaCte, bcodig)
+                    Dim maxDiasVencidos As Integer = ComproConHelper.GetMaxDiasVencidos(ComproConHelper.NroCtaCte, bcodig)
                     ' The warning fires only past the threshold. With bcant = 60, an account 75
                     ' days overdue warns and one 60 days overdue does not.
-                    If densu > bcant Then
-                        FrmBase.MsgBox($"{C_DIAS_VENCIDOS}{densu}{C_COMILLAS_SIMPLES}", MsgBoxStyle.Critical, TITULO_MSG, C_RC & C_RC, C_CADENA_NULA, 0, False)
+                    If maxDiasVencidos > bcant Then
+                        FrmBase.MsgBox($"{C_DIAS_VENCIDOS}{maxDiasVencidos}{C_COMILLAS_SIMPLES}", MsgBoxStyle.Critical, TITULO_MSG, C_RC & C_RC, C_CADENA_NULA, 0, False)
                         ' A password is asked only when one is configured. Cancelling clears the
                         ' account and leaves the handler, so the price list, rules, credit check
                         ' and series reload are all skipped.

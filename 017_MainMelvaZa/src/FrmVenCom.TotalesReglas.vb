@@ -12,7 +12,7 @@ Partial Public Class FrmVenCom
 	Inherits FrmBase
 
     Private Sub CalcularTotales()
-        Dim Difefe As Decimal
+        Dim diferenciaEfectivo As Decimal
         Dim Tot As String
         ' Guards against a nested call while a calculation is running. Finally clears the flag, so
         ' an exception does not block later recalculations.
@@ -162,8 +162,8 @@ Partial Public Class FrmVenCom
             ' This is the amount not yet covered by any payment form. The same footer is shown on
             ' the cash, card and transfer grids. For example, a total of 1000 with 600 cash and
             ' 300 card leaves 100.
-            Difefe = ComproConHelper.Cab.TOTAL_ - ComproConHelper.Cab.EFECTI_ - ComproConHelper.Cab.TARCRE_ - ComproConHelper.Cab.TARDEB_ - ComproConHelper.Cab.TRANFE_
-            Tot = "Diferencia Efectivo: " & FormatCurrency(Difefe)
+            diferenciaEfectivo = ComproConHelper.Cab.TOTAL_ - ComproConHelper.Cab.EFECTI_ - ComproConHelper.Cab.TARCRE_ - ComproConHelper.Cab.TARDEB_ - ComproConHelper.Cab.TRANFE_
+            Tot = "Diferencia Efectivo: " & FormatCurrency(diferenciaEfectivo)
             Me.DGEfe.Pie = Tot
             Me.DGTar.Pie = Tot
             Me.DGTranfe.Pie = Tot

@@ -4,7 +4,7 @@ Partial Public Class FrmConsultaMovimientosStock
 
     ' Names of the filters: the dictionary that ConsultarMovimientosStock reads has these keys.
     Private Const cimFILTROARTICULO As String = "ARTICULO"
-    Private Const cimARTICULO2 As String = "DETALLE"
+    Private Const cimFILTRODETALLE As String = "DETALLE"
     Private Const cimFECHADESDE As String = "FECHADESDE"
     Private Const cimFECHAHASTA As String = "FECHAHASTA"
     Private Const cimDEPOSITOS As String = "DEPOSITO"
@@ -56,7 +56,7 @@ Partial Public Class FrmConsultaMovimientosStock
     Private Const cimARTICULO1 As String = "Artículo"
     Private Const cDETALLE As String = "Detalle"
     Private Const cimTCOMPRO As String = "Tipo de comprobante"
-    Private Const cimSISTEMA As String = "Nro. de serie"
+    Private Const cimNROSERIE As String = "Nro. de serie"
     Private Const cimCANTIDAD As String = "Cant."
     Private Const cCANTIDAD As String = "Cantidad"
     Private Const cCANTIDADREAL As String = "Cantidad"

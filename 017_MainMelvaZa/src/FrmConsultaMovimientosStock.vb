@@ -549,7 +549,7 @@ Public Class FrmConsultaMovimientosStock
             .Items.Add(cimFILTROARTICULO, cimARTICULO, TiposDeControl.Buscador, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
 
             '---------------------------------------------------------------------------------------
-            .Items.Add(cimARTICULO2, cimDETALLE, TiposDeControl.TextBox, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
+            .Items.Add(cimFILTRODETALLE, cimDETALLE, TiposDeControl.TextBox, 0, True, Nothing, GetType(Int32), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
             '---------------------------------------------------------------------------------------
 
             .Items.Add(cimFECHADESDE, cFECHADESDE, TiposDeControl.Fecha, 0, True, Nothing, GetType(DateTime), Nothing, Nothing, False, 0, 0, "", True, "", Nothing)
@@ -610,7 +610,7 @@ Public Class FrmConsultaMovimientosStock
 
             ' Serial, CANT and price start in the grid so EndAsyncProcess can show or hide them
             ' per query without rebuilding columns.
-            .Items.Add(tDSDC.NUMSERIE, cimSISTEMA, 10, "", Nothing)
+            .Items.Add(tDSDC.NUMSERIE, cimNROSERIE, 10, "", Nothing)
             .Items.Add(tD.CANT, cimCANTIDAD, 5, "", Nothing)
 
             .Items.Add(tDSDC.CANTIDADREAL, cCANTIDAD, 8, "", Nothing)
@@ -669,7 +669,7 @@ Public Class FrmConsultaMovimientosStock
     ''' </summary>
     Private Function HayFiltroRestrictivo() As Boolean
         Return FP.Items(cimFILTROARTICULO).Marcado _
-            OrElse FP.Items(cimARTICULO2).Marcado _
+            OrElse FP.Items(cimFILTRODETALLE).Marcado _
             OrElse FP.Items(cimFECHADESDE).Marcado _
             OrElse FP.Items(cimFECHAHASTA).Marcado _
             OrElse FP.Items(cimDEPOSITOS).Marcado _

@@ -315,7 +315,7 @@ Partial Public Class CAE
                     Next
                 End If
                 If Modo = ModosCAE.Homologacion Then
-                    Res = FEServ.FECompUltimoAutorizado(FEAuth, 1, PtoVta)
+                    Res = FEServ.FECompUltimoAutorizado(FEAuth, PtoVta, 1)
 
 
                     ITCAE &= NNString(Fila("CIE")) & " - Letra: " & NNString(Fila("Letra")) & " - Comprobante: " & Res.CbteNro.ToString & ""

@@ -387,10 +387,6 @@ Public Class Dialogos
         AddHandler Me.Frm.DP.NecesitoValorPorDefecto, AddressOf DP_NecesitoValorPorDefecto
         AddHandler Me.Frm.DP.HizoCheck, AddressOf DP_HizoCheck
 
-        AddHandler Me.Frm.FP.NecesitoBuscadorHelper, AddressOf FP_NecesitoBuscadorHelper
-        AddHandler Me.Frm.FP.Consultar, AddressOf FP_Consultar
-        AddHandler Me.Frm.KeyDown, AddressOf FrmKeyDown
-
         Me.BTOpciones = Me.Frm.BTOpciones
 
         With Me.BTOpciones

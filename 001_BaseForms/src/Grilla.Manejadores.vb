@@ -303,6 +303,8 @@ Partial Public Class Grilla
         If CargandoDatos_ Then Exit Sub
         If PaintingE.RowIndex = -1 AndAlso PaintingE.ColumnIndex > -1 Then
             If DG.Columns(PaintingE.ColumnIndex).ReadOnly = False Then
+                ' The header is painted as usual first, and the icon is drawn over it.
+                PaintingE.Paint(PaintingE.CellBounds, DataGridViewPaintParts.All)
 
                 ' Every editable column needs an entry in Items, because this line reads its
                 ' TipoControl with no Nothing check.
@@ -314,8 +316,7 @@ Partial Public Class Grilla
                                                     PaintingE.CellBounds.X +
                                                     PaintingE.CellBounds.Width - 16 - 4,
                                                     PaintingE.CellBounds.Y + 2, 16, 16))
-                    ' Handled tells the grid not to paint this header itself, so only what is
-                    ' drawn here appears.
+                    ' Handled keeps the grid from painting this header again over the icon.
                     PaintingE.Handled = True
                 Else
                     PaintingE.Graphics.DrawImage(My.Resources.hand16_orange,

@@ -276,6 +276,7 @@ Public Class HasarG1FiscalInterface
                 Ofh.Transporte = FiscalPrinterLib.TiposDeTransporte.PUERTO_SERIE
                 Ofh.AutodetectarControlador()
                 Ofh.AutodetectarModelo()
+                Ofh.Comenzar()
                 resultadoAutodetect = True
             End If
 

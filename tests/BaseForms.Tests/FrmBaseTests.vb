@@ -24,4 +24,18 @@ Public Class FrmBaseTests
         End Using
     End Sub
 
+    ' A filter dialog's query closes the dialog and hands its filters to the host once.
+    <Fact>
+    Public Sub ElDialogoDeFiltrosPasaLaConsultaUnaSolaVez()
+        Dim d As New Dialogos With {.Tipo = TiposDeDialogos.FilterPanel}
+        d.ItemsFP.Add("NOMBRE", "Nombre")
+        Dim consultas As Integer = 0
+        AddHandler d.FP_ConsultarEvent, Sub(cp) consultas += 1
+        d.Mostrar("Filtros", 0, 0, ModoDialog.Form)
+        Application.DoEvents()
+        d.ItemsFP("NOMBRE").Control.Text = "Ana"
+        d.FP.Filtrar()
+        Assert.Equal(1, consultas)
+    End Sub
+
 End Class

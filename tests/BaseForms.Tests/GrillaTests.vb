@@ -76,4 +76,22 @@ Public Class GrillaTests
         End Using
     End Sub
 
+    ' An editable column's header keeps the grid's own painting (background, caption) under the
+    ' orange icon that marks it.
+    <Fact>
+    Public Sub PintaLaCabeceraDeUnaColumnaEditableDebajoDeSuIcono()
+        Dim g = NuevaGrilla()
+        g.Tipo = TiposDeGrillas.eEditable
+        Using v As New Ventana(g)
+            g.DSource = Pagina(1, 3)
+            g.SetearGrilla()
+            g.DG.BackgroundColor = Drawing.Color.Red
+            Dim celda = g.DG.GetCellDisplayRectangle(1, -1, False)
+            Using bmp As New Drawing.Bitmap(g.DG.Width, g.DG.Height)
+                g.DG.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, g.DG.Width, g.DG.Height))
+                Assert.NotEqual(Drawing.Color.Red.ToArgb, bmp.GetPixel(celda.X + 3, celda.Y + celda.Height \ 2).ToArgb)
+            End Using
+        End Using
+    End Sub
+
 End Class

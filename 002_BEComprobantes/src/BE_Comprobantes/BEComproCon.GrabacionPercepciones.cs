@@ -49,6 +49,8 @@ namespace BE_Comprobantes
                         this.EN.DB.ClearAllParameters();
                         this.EN.DB.AddParameter("DETREM", FC.NNInt32(dr["ATIREM"]));
                         this.EN.DB.AddParameter("ASIENT", FC.NNInt32(dr["ATIDEU"]));
+                        this.EN.DB.AddParameter("REGLON", FC.NNInt16(dr["ATIREG"]));
+                        this.EN.DB.AddParameter("MONTO", DBNull.Value);
                         this.EN.DB.AddParameter("COMLIQ", Asi.NUMERO_);
                         if (!this.EN.DB.Execute(sSQL, false, ref sError))
                             throw new Exception("Se produjo un error al agregar el detalle por monto de descuento " + FC.NNInt32(dr["ATIDEU"]).ToString() + " del comprobante " + Asi.NUMERO_.ToString() + ". --> " + sError);

@@ -308,6 +308,8 @@ namespace BE_Comprobantes
                 string SaleUpdate = "UPDATE movventa SET VENDED_=@PVENDE,ASIENT_=@PASIEN WHERE TIPOCO = @PTIPOC AND NUMERO_ = @PNUMER";
                 EN.AddParameter("@PVENDE", MV.VENDED_);
                 EN.AddParameter("@PASIEN", MV.ASIENT_);
+                EN.AddParameter("@PTIPOC", Codigo);
+                EN.AddParameter("@PNUMER", Numero);
                 if (!EN.DB.Execute(SaleUpdate, true, ref strErr))
                 {
                     throw new Exception("Error al intentar actualizar cabecera vendedor." + strErr);

@@ -42,7 +42,7 @@ namespace BE_Comprobantes
 			WSFE_FECompTotXRequestAsync();
 
 			//Puede ser que en un solo Registro Informativo se necesiten mandar REGIS INFORMATIVOS de distintos PTO VTA y TIPO COMPRO ya que en un solo WebMethod no se puede
-			var grupos = Comprobantes.Where(c => c.estado == ((short)ESTADO_CAEA.Informado).ToString()).GroupBy(c => new { c.ptovta, c.tipcom});
+			var grupos = Comprobantes.Where(c => c.estado != ((short)ESTADO_CAEA.Informado).ToString()).GroupBy(c => new { c.ptovta, c.tipcom});
 			foreach (var grupo in grupos)
 			{
 				// Splits each point-of-sale/type group into batches of at most MaxRegCAEA entries
@@ -84,7 +84,7 @@ namespace BE_Comprobantes
 
 							var Deta = new FECAEADetRequest();
 							// Characters 5 to 12 of NROCOM_ are taken as the invoice number; the
-							// reply is matched against characters 8 to 15 of nrocom, so both
+							// reply is matched against the same characters of nrocom, so both
 							// layouts must stay consistent or accepted entries will not be found.
 							Deta.CbteDesde = Convert.ToInt64(FuncionesComunes.Mid(_CMCon.NROCOM_, 5, 8));
 							Deta.CbteHasta = Convert.ToInt64(FuncionesComunes.Mid(_CMCon.NROCOM_, 5, 8));
@@ -338,7 +338,7 @@ namespace BE_Comprobantes
 						{
 							// Matching is by CbteDesde only, which is unique within a batch
 							// because the batch shares one point of sale and one type.
-							var Comprobante = lote.FirstOrDefault(c => Convert.ToInt64(FuncionesComunes.Mid(c.nrocom, 8, 8)) == detResp.CbteDesde);
+							var Comprobante = lote.FirstOrDefault(c => Convert.ToInt64(FuncionesComunes.Mid(c.nrocom, 5, 8)) == detResp.CbteDesde);
 
 							//Verifico que no sea NUlo porque puede suceder que los webservices afip siguen aprobando un comprobante aun luego de vencido.
 							//Not Null quiere decir que existe un comprobante que AFIP aprobó y todavía no no se encuentra vencido en nuestro sistema
@@ -358,9 +358,9 @@ namespace BE_Comprobantes
 									var cae_x_mc = new CAEA_X_MOVCONTABLES(this.EN) { PERIODO_ = Comprobante.periodo, ORDEN_ = FuncionesComunes.NNInt16(Comprobante.orden), ASIENT_ = Comprobante.asient };
 									if (cae_x_mc.Validar())
 									{
-										// Accepted entries keep the Informado state, the same
-										// state used to select them, so calling again resends
-										// them.
+										// Accepted entries take the Informado state, which the
+										// selection leaves out, so a later call does not send
+										// them again.
 										cae_x_mc.ESTADO_ = (short)ESTADO_CAEA.Informado; //El registro informativo fue aceptado por AFIP
 										cae_x_mc.OBSERV_ = detResp.Resultado + ".";
 										if (detResp.Observaciones != null)
@@ -403,7 +403,7 @@ namespace BE_Comprobantes
 							//procesamiento de los comprobantes rechazados
 							foreach (var detResp in result.FeDetResp)
 							{
-								var Comprobante = lote.FirstOrDefault(c => Convert.ToInt64(FuncionesComunes.Mid(c.nrocom, 8, 8)) == detResp.CbteDesde);
+								var Comprobante = lote.FirstOrDefault(c => Convert.ToInt64(FuncionesComunes.Mid(c.nrocom, 5, 8)) == detResp.CbteDesde);
 								if (Comprobante != null)
 								{
 									var cae_x_mc = new CAEA_X_MOVCONTABLES(this.EN) { PERIODO_ = Comprobante.periodo, ORDEN_ = FuncionesComunes.NNInt16(Comprobante.orden), ASIENT_ = Comprobante.asient };

@@ -32,13 +32,12 @@ namespace JaldaVan
                                 EncriptarCadena(FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_Pass))))
             };
 
-            // The certificate and URL settings are read from the "WSLSP" section, while the
-            // database settings and the CUIT come from the general section. This export query also
-            // takes its service URL from that WSLSP section.
+            // The certificate settings are read from the "WSLSP" section, while the database
+            // settings, the CUIT and the export service URL come from the general section.
             string certificadoAlias = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertAlias));
             string certificadoKeyFile = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertKeyfile));
             string certificadoPath = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_CertPath));
-            string urlFile = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("WSLSP", "", FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile));
+            string urlFile = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_URLFile));
             string Cuit = LeerValorServicio(sPath, Tarea, FuncionesComunes.sConstruyeSeccionIni("", "", FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT), FuncionesComunes.sValorInicialIni(FuncionesComunes.ecConsultaCAE.ecConsulta_EmpCUIT));
 
             try

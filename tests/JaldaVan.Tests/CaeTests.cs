@@ -44,6 +44,37 @@ namespace JaldaVan.Tests
         }
 
         /// <summary>
+        /// The export voucher query with the livestock service set apart (WSLSPURLFile) asks the
+        /// export service (URLFile) of the AFIP stand-in for a voucher that it granted, under a CUIT
+        /// of the test's own, and shows the voucher's date that the service answers.
+        /// </summary>
+        [Fact]
+        public void ConsultaDeExportacionPreguntaAlServicioDeExportacion()
+        {
+            string d = Lugar.Temporal(), cuit = "30" + new Random().Next(10000000, 99999999) + "1", fecha = DateTime.Today.ToString("yyyyMMdd");
+            string wsaa = "http://127.0.0.1:8180/ws/services/LoginCms", pfx = Path.Combine(Lugar.Raiz, "stubs/AfipServer/certs/client.pfx");
+            var srv = new ServiciosBW();
+            string ajustes = Lugar.Ajustes(d, "CAE", "Server", "127.0.0.1", "DB", Lugar.Fuente, "Port", "3050",
+                "User", Lugar.Usuario, "Pass", srv.EncriptarCadena(Lugar.Clave), "EmpCUIT", cuit,
+                "WSLSPCertKeyfile", "wslsp", "WSLSPCertAlias", wsaa, "WSLSPCertPath", pfx,
+                "WSLSPURLFile", "http://127.0.0.1:8180/wslsp/LspService", "URLFile", "http://127.0.0.1:8180/wsfexv1/service.asmx");
+            var ticket = new ServiciosEncriptados.LoginTicket();
+            ticket.ObtenerLoginTicketResponse("wsfex", wsaa, pfx, false, cuit, "");
+            // The export client is a SOAP proxy of JaldaVan (System.Web.Services), reached late-bound.
+            dynamic fex = Activator.CreateInstance(typeof(ServiciosBW).Assembly.GetType("WSFEXv1.Service"));
+            fex.Url = "http://127.0.0.1:8180/wsfexv1/service.asmx";
+            fex.FEXAuthorize(
+                new WSFEXv1.ClsFEXAuthRequest { Token = ticket.Token, Sign = ticket.Sign, Cuit = long.Parse(cuit) },
+                new WSFEXv1.ClsFEXRequest { Id = 1, Fecha_cbte = fecha, Cbte_Tipo = 19, Punto_vta = 1, Cbte_nro = 1,
+                    Tipo_expo = 1, Cliente = "Cliente", Moneda_Id = "DOL", Moneda_ctz = 1, Imp_total = 10,
+                    Items = new[] { new WSFEXv1.Item { Pro_codigo = "A", Pro_ds = "Articulo", Pro_qty = 1, Pro_precio_uni = 10, Pro_total_item = 10 } } });
+
+            string res = srv.DoCAE_wsfexv1_Consulta(ajustes, "CAE", 19, 1, 1);
+
+            Assert.Contains(";" + fecha + ";", res);
+        }
+
+        /// <summary>
         /// Writes the lines as a new folder's LOTEERROR.txt, runs DoCAE's file mode on it against
         /// the AFIP stand-in and returns the lines of LOTEEXITO.txt; entrada is the input folder.
         /// </summary>

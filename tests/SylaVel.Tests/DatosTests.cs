@@ -140,6 +140,33 @@ namespace SylaVel.Tests
         }
 
         [Fact]
+        public void HojaRuta_ElEstadoSeBuscaEnElCatalogoDeEstadosDeHoja()
+        {
+            using (Entorno en = NuevoEntorno())
+            {
+                en.Conectar();
+                short numero = (short)(9000 + DateTime.Now.Ticks % 900);
+                string err = "";
+                Assert.True(new ESTADOS_HOJA_RUTA(en) { NUMERO_ = numero, NOMBRE_ = "En reparto" }.Agregar(false, ref err), err);
+                try
+                {
+                    // The lookup of the status column: the table named by its key, searched by the field in its value.
+                    DataColumn estado = new HOJAS_RUTA(en).Columns["ESTADO_"];
+                    string tabla = estado.ExtendedProperties.Keys.Cast<string>().Single();
+                    ESTADOS_HOJA_RUTA catalogo = Assert.IsType<ESTADOS_HOJA_RUTA>(Sistema.GetTabla(tabla, en));
+                    Assert.Equal("NUMERO_", estado.ExtendedProperties[tabla]);
+                    catalogo.NUMERO_ = numero;
+                    Assert.True(catalogo.Validar());
+                    Assert.Equal("En reparto", catalogo.NOMBRE_);
+                }
+                finally
+                {
+                    new ESTADOS_HOJA_RUTA(en) { NUMERO_ = numero }.Eliminar("", false, ref err);
+                }
+            }
+        }
+
+        [Fact]
         public void SetUser_ConLaClaveDelSeed_DaUsuarioYEmpresa()
         {
             using (Entorno en = NuevoEntorno())

@@ -152,10 +152,10 @@ namespace SylaVel
             };
 
             // Each extended property names the lookup table and its key field: the driver in
-            // NU_PERSONAL_, the status in ESTADOV_, the user in USUARIOS and the vehicle in
+            // NU_PERSONAL_, the status in ESTADOS_HOJA_RUTA, the user in USUARIOS and the vehicle in
             // TB_VEHICU, all by NUMERO_.
             this.Columns[Campos.CHOFER_].ExtendedProperties.Add(Comunes.Tablas.NU_PERSONAL_, Campos.NUMERO_);
-            this.Columns[Campos.ESTADO_].ExtendedProperties.Add(Comunes.Tablas.ESTADOV_, Campos.NUMERO_);
+            this.Columns[Campos.ESTADO_].ExtendedProperties.Add(Comunes.Tablas.ESTADOS_HOJA_RUTA, Campos.NUMERO_);
             this.Columns[Campos.USUARI_].ExtendedProperties.Add(Comunes.Tablas.USUARIOS, Campos.NUMERO_);
             this.Columns[Campos.VEHICU_].ExtendedProperties.Add(Comunes.Tablas.TB_VEHICU, Campos.NUMERO_);
         }

@@ -427,6 +427,7 @@ namespace BE_Stock
 
 
                 string FiltroDescrip = SQLPreparadas.condicionInicial;
+                var valoresDescrip = new List<object>();
                 if (FuncionesComunes.Trim(txtobserv) != SQLPreparadas.condicionInicial)
                 {
                     FiltroDescrip = SQLPreparadas.condicionInicial;
@@ -436,14 +437,16 @@ namespace BE_Stock
                     {
                         if (vFil[i] != SQLPreparadas.condicionInicial)
                         {
-                            FiltroDescrip = FiltroDescrip + " OR A.INTERNO CAMINOCONTAINING( " + vFil[i] + " )";
+                            FiltroDescrip = FiltroDescrip + "A.INTERNO CONTAINING( ? ) OR ";
+                            valoresDescrip.Add(FuncionesComunes.Ucase(vFil[i]));
                         }
                     }
-                    FiltroDescrip = FuncionesComunes.Ucase((FuncionesComunes.Left(FiltroDescrip, FuncionesComunes.Len(FiltroDescrip) - 4)));
+                    FiltroDescrip = FuncionesComunes.Ucase((" (" + FuncionesComunes.Left(FiltroDescrip, FuncionesComunes.Len(FiltroDescrip) - 4) + " )"));
                 }
 
 
                 string FiltroFAvr = SQLPreparadas.condicionInicial;
+                var valoresFAvr = new List<object>();
                 if (FuncionesComunes.Trim(FiltroCom) != SQLPreparadas.condicionInicial)  //--FILTRO Por buscador de Obsservacion
                 {
                     var split = FiltroCom.Split(';');
@@ -451,7 +454,8 @@ namespace BE_Stock
                     {
                         if (split[i] != SQLPreparadas.condicionInicial)
                         {
-                            FiltroFAvr = FiltroFAvr + " OR A.INTERNO CAMINOCONTAINING( " + split[i] + " )";
+                            FiltroFAvr = FiltroFAvr + "A.INTERNO CONTAINING( ? ) OR ";
+                            valoresFAvr.Add(FuncionesComunes.Ucase(split[i]));
                         }
                     }
 
@@ -481,7 +485,7 @@ namespace BE_Stock
                 query.LeftJoin(SQLPreparadas.AgPedidoTectoUsuariosMail, SQLPreparadas.AgPedidoParaModificarMailsTipoAccion, SQLPreparadas.AgPedidoParaModificarMailsUsuarioCodigo, SQLPreparadas.AgLeftJoinKeyword);
 
                 query.WhereRaw(SQLPreparadas.AgPedidoWhere);
-                query.WhereRaw(FiltroFAvr);
+                query.WhereRaw(FiltroFAvr, valoresFAvr.ToArray());
 
                 if (SoloPicking)
                 {
@@ -504,7 +508,7 @@ namespace BE_Stock
                     }
                     if (filtros.ContainsKey(SQLPreparadas.AgPedidoOptionalKeyAlt))
                     {
-                        query.WhereRaw(FiltroDescrip);
+                        query.WhereRaw(FiltroDescrip, valoresDescrip.ToArray());
                     }
 
                     if (filtros.ContainsKey(SQLPreparadas.AgPedidoOptionalKeyAlt2a))

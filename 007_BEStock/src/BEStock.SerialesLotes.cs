@@ -482,7 +482,7 @@ namespace BE_Stock
                 // The provider fragment is appended only when Provee is non-zero. The PROVEE
                 // parameter is still bound in every case, and Q.FOR_READ always closes the
                 // statement.
-                string sql = Q.INGArticulos.ConsStkSer + FuncionesComunes.NNString(FuncionesComunes.IIf(Provee != 0, Q.N.PROVEE, Tx.Nules)) + Q.FOR_READ;
+                string sql = Q.INGArticulos.ConsStkSer + FuncionesComunes.NNString(FuncionesComunes.IIf(Provee != 0, " AND " + Q.N.PROVEE + " = " + Context.DB.GP() + Q.N.PROVEE, Tx.Nules)) + Q.FOR_READ;
 
                 Context.DB.ClearAllParameters();
                 Context.DB.AddParameter<string>(Q.N.CODART, CodArt);

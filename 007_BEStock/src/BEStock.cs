@@ -267,9 +267,9 @@ namespace BE_Stock
                     // Supplier prices and components are deleted wholesale for the article. They
                     // are rewritten in full from dtPro and dtComp below, so any row not present in
                     // those tables is lost.
-                    if (!ArtProve.Eliminar(StringTable.뀒() + Articles.CODIGO_ + StringTable.꿼(), false, ref Mens))
+                    if (!ArtProve.Eliminar(StringTable.뀒() + Articles.CODIGO_?.Replace("'", "''") + StringTable.꿼(), false, ref Mens))
                         throw new Exception(StringTable.뀪() + Mens);
-                    if (!GrArt.Eliminar(StringTable.끅() + Articles.CODIGO_ + StringTable.꿼(), false, ref Mens))
+                    if (!GrArt.Eliminar(StringTable.끅() + Articles.CODIGO_?.Replace("'", "''") + StringTable.꿼(), false, ref Mens))
                         throw new Exception(StringTable.끠() + Mens);
 
                     // Applications and families are not wiped wholesale. Only the rows listed as
@@ -303,15 +303,15 @@ namespace BE_Stock
                 // pointing at a missing article. Supplier rows are not deleted in this branch.
                 if (sOpera == StringTable.끣())
                 {
-                    if (!GrArt.Eliminar(StringTable.끅() + Articles.CODIGO_ + StringTable.꿼(), false, ref Mens))
+                    if (!GrArt.Eliminar(StringTable.끅() + Articles.CODIGO_?.Replace("'", "''") + StringTable.꿼(), false, ref Mens))
                         throw new Exception(StringTable.끠() + Mens);
-                    if (!PrListaPre.Eliminar(StringTable.뀿() + Articles.CODIGO_ + StringTable.꿼(), false, ref Mens))
+                    if (!PrListaPre.Eliminar(StringTable.뀿() + Articles.CODIGO_?.Replace("'", "''") + StringTable.꿼(), false, ref Mens))
                         throw new Exception(StringTable.뀦() + Mens);
-                    if (!ArtApl.Eliminar(StringTable.뀿() + Articles.CODIGO_ + StringTable.꿼(), false, ref Mens))
+                    if (!ArtApl.Eliminar(StringTable.뀿() + Articles.CODIGO_?.Replace("'", "''") + StringTable.꿼(), false, ref Mens))
                         throw new Exception(StringTable.뀯() + Mens);
-                    if (!FamiliasXArt.Eliminar(StringTable.끋() + Articles.CODIGO_ + StringTable.꿼(), false, ref Mens))
+                    if (!FamiliasXArt.Eliminar(StringTable.끋() + Articles.CODIGO_?.Replace("'", "''") + StringTable.꿼(), false, ref Mens))
                         throw new Exception(StringTable.뀘() + Mens);
-                    if (!AtributosXArticulo.Eliminar(StringTable.뀿() + Articles.CODIGO_ + StringTable.꿼(), false, ref Mens))
+                    if (!AtributosXArticulo.Eliminar(StringTable.뀿() + Articles.CODIGO_?.Replace("'", "''") + StringTable.꿼(), false, ref Mens))
                         throw new Exception(StringTable.끃() + Mens);
 
                     if (!Articles.Eliminar(StringTable.뀭(), false, ref Mens))

@@ -42,7 +42,7 @@ namespace BE_Tesoreria
                 }
                 else
                 {
-                    string sql = "SELECT REGLON, CHEQUE,NUMERO FROM DETMOVBANCOS WHERE ASIENT=@ASIENT AND NUMERO=@NUMERO AND REGLON<>@REGLON ORDER BY REGLON";
+                    string sql = "SELECT REGLON, CHEQUE,NUMERO,NROCHE,ASIENT FROM DETMOVBANCOS WHERE ASIENT=@ASIENT AND NUMERO=@NUMERO AND REGLON<>@REGLON ORDER BY REGLON";
                     DataTable dt = Environment.Query(sql);
                     if (dt.Rows.Count > 0)
                     {

@@ -1250,7 +1250,7 @@ namespace Comunes
             int SMTPPort = 587;
 
             string SMTPUser = "servicios@melvaza.example";
-            string SMTPPass = "<SMTP_PASSWORD>";
+            string SMTPPass = CONFIGS.GetConfigValue(EGruposConfigFile.AplicationSettings, "#SMTP_PASSWORD");
             bool SMTPEnableSsl = true;
 
             using (MailMessage mailMessage = new MailMessage())

@@ -34,6 +34,7 @@ namespace Wisej.Hybrid {
             // throws before the event is raised and leaves earlier fields already updated.
             this.Width = (double)Double.Parse(info.width, CultureInfo.InvariantCulture);
             this.Height = (double)Double.Parse(info.height, CultureInfo.InvariantCulture);
+            this.Density = (double)Double.Parse(info.density, CultureInfo.InvariantCulture);
             this.RefreshRate = (float)float.Parse(info.refreshRate, CultureInfo.InvariantCulture);
             // Rotation and orientation come as integer codes cast straight to the enums; unknown
             // codes are kept as undefined enum values.

@@ -91,7 +91,7 @@ namespace BE_Comprobantes
 							Deta.CbteFch = _CMCon.FECHA_.ToString("yyyyMMdd");
 							Deta.Concepto = new Sistema(EN).GetPrimerTipoProducto(_CMCon.ASIENT_);
 							Deta.CAEA = _CMCon.NROCAE_;
-							Deta.CbteFchHsGen = _CMCon.FECHA_.ToString("yyyyMMdd") + _Asientos.HORA_.ToString("HHmmss");
+							Deta.CbteFchHsGen = _CMCon.FECHA_.ToString("yyyyMMdd") + _Asientos.HORA_.ToString("hhmmss");
 							// A zero product type is sent as 1, and only types above 1 carry
 							// payment-due and service dates below.
 							if (Deta.Concepto == 0) Deta.Concepto = 1;

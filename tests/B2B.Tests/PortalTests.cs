@@ -151,6 +151,36 @@ namespace B2B.Tests
         }
 
         [Fact]
+        public void Cada_Pagina_Pone_La_Cultura_Argentina_En_Su_Sesion()
+        {
+            new BaseControls.BasePage();
+            // A later session starts with its browser's culture.
+            Wisej.Web.Application.CurrentCulture = System.Globalization.CultureInfo.InvariantCulture;
+            new BaseControls.BasePage();
+            Assert.Equal("dd/MM/yyyy", Wisej.Web.Application.CurrentCulture.DateTimeFormat.ShortDatePattern);
+        }
+
+        [Fact]
+        public void Dialogo_Se_Muestra_Toma_Sus_Parametros_Y_Cierra_Con_Cancelar()
+        {
+            var pop = new BaseControls.DialogPopup();
+            pop.DP.Items.Add("CODIGO", "Código", TiposDeControl.TC_Texto, 0, true, null, typeof(string));
+            pop.DP.ReCrearControles();
+            pop.DPParams["CODIGO"] = "A1";
+            pop.ShowPopup();
+            Assert.Equal("A1", pop.DP.Items["CODIGO"].ValorPK);
+
+            var dialogo = new BaseControls.Dialog();
+            dialogo.Mostrar("Datos", 300, 200);
+            bool cerrado = false;
+            dialogo.pop.Closed += (s, e) => cerrado = true;
+            dialogo.pop.BTOpciones.Items.Add("btnCancelar", "Cancelar", TiposDeControl.TC_Boton, 0, true);
+            dialogo.pop.BTOpciones.ReCrearControles();
+            dialogo.pop.BTOpciones.Items["btnCancelar"].Control.PerformClick();
+            Assert.True(cerrado);
+        }
+
+        [Fact]
         public void ValidarPage_Envia_Y_Verifica_El_Codigo()
         {
             SignIn("cliente@demo.local", "cliente123");

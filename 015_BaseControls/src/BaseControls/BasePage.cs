@@ -8,8 +8,8 @@ namespace BaseControls
     public class BasePage : Wisej.Web.Page
     {
         /// <summary>
-        /// Shared by all pages; only the first page created builds it and sets it as the
-        /// application culture.
+        /// Shared by all pages; only the first page created builds it, and every page sets it as
+        /// its session's culture.
         /// </summary>
         public static CultureInfo CulturaArgento;
         private System.ComponentModel.IContainer components;
@@ -23,8 +23,8 @@ namespace BaseControls
                 // whatever the culture's defaults are.
                 CulturaArgento.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy";
                 CulturaArgento.DateTimeFormat.ShortTimePattern = "HH:mm";
-                Wisej.Web.Application.CurrentCulture = CulturaArgento;
             }
+            Wisej.Web.Application.CurrentCulture = CulturaArgento;
         }
         public virtual void Iniciar() { }
 

@@ -455,8 +455,8 @@ namespace BaseControls
 
         /// <summary>
         /// Creates a fresh popup, applies size and title, and wires only the option buttons, the DP
-        /// default-value and check events, the FP query event and KeyDown; the other relays here
-        /// are not attached by this method.
+        /// default-value and check events, the FP query event and KeyDown, then shows it; the other
+        /// relays here are not attached by this method.
         /// </summary>
         public void Mostrar(string titulo = "", int ancho = 0, int alto = 0, ModoDialog modo = ModoDialog.Dialogo)
         {
@@ -492,6 +492,7 @@ namespace BaseControls
             pop.DP.HizoCheck += DP_HizoCheck;
             pop.FP.Consultar += FP_Consultar;
             pop.KeyDown += FrmKeyDown;
+            pop.ShowPopup();
         }
     }
 }

@@ -91,6 +91,8 @@ namespace BaseControls
             }
 
             Tex = new TextBoxModel();            
+            BTOpciones.btnClicked += n => Bt_HizoClick(BTOpciones.Items[n]);
+            Load += DialogPopup_Shown;
         }
 
         /// <summary>

@@ -274,7 +274,7 @@ Public Class FrmABMobj
                 ' filter.
                 If Tbl.TableName = "LIQVEND" Then dr("CUIT_") = NNString(dr("CUIT_")).Replace("-", "")
                 If Tbl.TableName = "CHEQUES_" Then
-                    Dim clave As String = NNString(DG.FilaSeleccionada("NUMERO_"))
+                    Dim clave As String = NNString(DG.FilaSeleccionada("CLAVEV_"))
                     If clave <> NNString(dr("CLAVEV_")) Then
                         dr("CLAVEV_") = Comunes.EncriptadorWS.EncriptarCadena(NNString(dr("CLAVEV_")))
                     Else

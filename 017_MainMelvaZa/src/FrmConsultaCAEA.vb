@@ -263,9 +263,9 @@ Public Class FrmConsultaCAEA
                 Dim modali As Short = NNInt16(If(NNString(filtros(Constantes.CAEAModalidad)) = Constantes.ElectronicoAComision, 1, 2))
 
                 result = ARCA.WSFE_ConsultaCAEA(nro, modali)
-                ' A request goes out only when the query reply does not contain the NoExisteCAEA
-                ' text; otherwise the query reply itself is what the user is shown.
-                If Not result.Contains(Constantes.NoExisteCAEA) Then
+                ' A request goes out only when the query reply contains the NoExisteCAEA text;
+                ' otherwise the query reply itself is what the user is shown.
+                If result.Contains(Constantes.NoExisteCAEA) Then
                     'solicita uno
                     result = ARCA.WSFE_SolicitaCAEA(nro, modali)
                 End If

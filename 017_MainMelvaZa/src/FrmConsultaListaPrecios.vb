@@ -776,12 +776,12 @@ Public Class FrmConsultaListaPrecios
                 .Items.Add("DETALLE_", "Descripcion", 31, "")
 
                 If FP.Items("SINPREUNI").ValBoolean Then
-                    If Dialog.DP.items("NOMOSTRARMON").ValBoolean Then
+                    If Not Dialog.DP.items("NOMOSTRARMON").ValBoolean Then
                         .Items.Add("MONA", "PU Mon. Act.", 10, "MONEDA")
                     Else
                         .Items.Add("RUBRODESCR", "Nombre de Categoria", 18, "")
                     End If
-                    If Dialog.DP.items("NOMOSTRARPR").ValBoolean Then
+                    If Not Dialog.DP.items("NOMOSTRARPR").ValBoolean Then
                         .Items.Add("CANTIDAD", "Proveedor", 10, "MONEDA")
                     End If
                     If FP.Items("SINPREFOT").ValBoolean = False Then
@@ -789,13 +789,13 @@ Public Class FrmConsultaListaPrecios
                     End If
                 Else
                     If FP.Items("SINPREFOT").ValBoolean Then
-                        If Dialog.DP.items("NOMOSTRARMON").ValBoolean Then
+                        If Not Dialog.DP.items("NOMOSTRARMON").ValBoolean Then
                             .Items.Add("MONA", "PU Mon. Act.", 10, "MONEDA")
                         End If
                     Else
                         .Items.Add("PRECIO", "Precio Final", 10, "")
                     End If
-                    If Dialog.DP.items("NOMOSTRARPR").ValBoolean Then
+                    If Not Dialog.DP.items("NOMOSTRARPR").ValBoolean Then
                         .Items.Add("CANTIDAD", "Proveedor", 10, "MONEDA")
                     End If
                     .Items.Add("NETO", "Precio Unitario", 10, "")

@@ -68,6 +68,17 @@ Public Class FrmNegociaciones1
         End Try
     End Sub
 
+    Protected Friend Overrides Sub FP_NecesitoComboBox(d As DataItem, ByRef cbo As Krypton.Toolkit.KryptonComboBox)
+        Select Case d.Nombre
+            Case Enumerados.FilterPanels.Negociaciones_Vendedores
+                Dim Dt As New DataTable
+                Call New VENDEDORES(Ent2).Consultar(Dt)
+                cbo.DataSource = Dt
+                cbo.ValueMember = NameOf(VENDEDORES.NUMERO_)
+                cbo.DisplayMember = NameOf(VENDEDORES.NOMBRE_)
+        End Select
+    End Sub
+
     Protected Friend Overrides Sub FP_Consultar(CriteriosDePrefiltrado As Dictionary(Of String, Object))
         Me.Consultar()
     End Sub
@@ -244,7 +255,7 @@ Public Class FrmNegociaciones1
             .PH = Me.Ent.PH
             .Height = 100
             .Items.Add(Enumerados.FilterPanels.Negociaciones_Articulos.ToString, GFriendlyName.CodigoArticulo, TiposDeControl.BuscadorLinea, 0, True, Nothing, GetType(String))
-            .Items.Add(Enumerados.FilterPanels.Negociaciones_Vendedores.ToString, Comunes.CasosUsos.Vendedor, TiposDeControl.DateTimePicker, 0, True, Nothing, GetType(DateTime))
+            .Items.Add(Enumerados.FilterPanels.Negociaciones_Vendedores.ToString, Comunes.CasosUsos.Vendedor, TiposDeControl.ComboBox, 0, True, Nothing, GetType(Integer))
             .Items.Add(Enumerados.FilterPanels.Negociaciones_General.ToString, GFriendlyName.NegSinNumNegPorVen, TiposDeControl.CheckBox, 0, False, Nothing, GetType(Boolean))
             .Items.Add(Enumerados.FilterPanels.Clientes_Numero_de_Negociacion_Desde.ToString, Mensajes.FP_NDN_DS, TiposDeControl.NumericUpDown, 0, True, Nothing, GetType(Integer))
             .Items.Add(Enumerados.FilterPanels.Articulos_Sin_Negociacion.ToString, GFriendlyName.ArticulosSinNegociacion2, TiposDeControl.DateTimePicker, 0, True, Nothing, GetType(DateTime))

@@ -282,7 +282,7 @@ Partial Public Class FrmPtoVtaSuper
             End If
 
             ' This is checked after any automatic cut, so a shift opened above counts here.
-            If comproConHelper.TurnoCaja <> 0 AndAlso Not comproConHelper.CajaAbierta Then
+            If comproConHelper.TurnoCaja = 0 OrElse Not comproConHelper.CajaAbierta Then
                 errores = "No hay turno de caja abierto!"
                 Return False
             ElseIf Not comproConHelper.CajasHabili Is Nothing AndAlso comproConHelper.CajasHabili.Length > 0 Then

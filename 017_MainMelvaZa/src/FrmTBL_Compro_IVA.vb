@@ -118,8 +118,12 @@ Public Class FrmTBL_Compro_IVA
                 ' CODIGO_ is read as Int16, unlike the other two fields, which are read as
                 ' strings.
                 Me.tabla.CODIGO_ = Me.DP.items("CODIGO_").ValInt16
-                Me.tabla.Agregar()
-                ' As with delete, the grid is reloaded unfiltered after Agregar.
+                If Me.DP.Estado = BaseForms.EstadosPanel.modoEditar Then
+                    Me.tabla.Modificar()
+                Else
+                    Me.tabla.Agregar()
+                End If
+                ' As with delete, the grid is reloaded unfiltered after saving.
                 Me.tabla.Consultar(Me.tabla.dt)
                 With Me.DG
                     .DSource = Me.tabla.dt

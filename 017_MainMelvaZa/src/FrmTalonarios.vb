@@ -257,6 +257,7 @@ Public Class FrmTalonarios
             ' The company search is supplied by FP_NecesitoBuscadorHelper.
             .Items.Add(cEmpresa, "Empresa", TiposDeControl.cuc_Buscador, 0, False, Nothing, Nothing, Nothing, Nothing, False, 0, 0, cNulo, True, cNulo, Nothing)
             .Items.Add(cTodos, cListarTodo, TiposDeControl.cuc_CheckBox, 0, False, Nothing, Nothing, Nothing, Nothing, False, 0, 0, cNulo, True, cNulo, Nothing)
+            .Items.Add(cTipoComprobante, "Comprobante", TiposDeControl.cuc_TextBox, 0, True, Nothing, Nothing, Nothing, Nothing, False, 0, 0, cNulo, True, cNulo, Nothing)
             .ReCrearControles()
 
         End With
@@ -366,6 +367,7 @@ Public Class FrmTalonarios
         DiccionarioFP = FP.Filtros
 
         CCon.Codigo = FP.Items(cEmpresa).ValString
+        If FP.Items(cTipoComprobante).ValString <> cNulo Then CCon.Codigo = FP.Items(cTipoComprobante).ValString
         VerTodos = FP.Items(cTodos).ValBoolean
 
         ' BackgroundWorker.RunWorkerAsync throws InvalidOperationException while a run is in

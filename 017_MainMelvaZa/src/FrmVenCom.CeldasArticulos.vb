@@ -22,9 +22,9 @@ Partial Public Class FrmVenCom
         ' de los muchos que se disparan por no ser esta una 
         ' grilla ligada a una DataView
 
-        Try
+        If cambiando Then Exit Sub
 
-            If cambiando Then Exit Sub
+        Try
 
             ' Marking the placeholder row dirty and entering edit mode makes the grid treat it
             ' as an edited row before it is mapped to a DataRow.

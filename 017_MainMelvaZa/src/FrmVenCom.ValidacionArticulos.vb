@@ -103,8 +103,8 @@ Partial Public Class FrmVenCom
         Select Case Campo
             Case eo.꾊꽺()
 
-                ' Rule checks use the text after the replacement. The safe-mode comparison below
-                ' parses the raw formatted value instead.
+                ' Rule checks and the safe-mode comparison below use the text after the
+                ' replacement.
                 Dim Cantidad As Decimal = NNDecimal(e.FormattedValue.ToString.Replace(eo.꾆꾤(), eo.꿔꿟()))
                 If Not PermitirCantidadPorRegla(FilaDeLaGrilla(row), Cantidad) Then
                     e.Cancel = True
@@ -118,7 +118,7 @@ Partial Public Class FrmVenCom
                 ' without a password or a log entry.
                 If Not ComproConHelper.EsModoSeguro Then Exit Sub
                 Dim CantidadActual As Decimal = NNDecimal(row.Cells(Campo).Value)
-                Dim CantidadNueva As Decimal = NNDecimal(e.FormattedValue)
+                Dim CantidadNueva As Decimal = Cantidad
                 If CantidadNueva < CantidadActual Then
                     ' Silent safe mode skips the password but still writes the log entry below.
                     If Not ComproConHelper.EsModoSeguroSilencioso Then

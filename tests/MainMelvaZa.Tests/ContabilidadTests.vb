@@ -57,4 +57,55 @@ Partial Public Class PruebasMainSabio
         t.Stop()
     End Sub
 
+    ''' <summary>
+    ''' The vouchers that discriminate VAT (VEN11): a row added and then edited is updated in place,
+    ''' not added a second time.
+    ''' </summary>
+    <Fact>
+    Public Sub ComprobantesConIvaEditadosSeModifican()
+        Dim avisos As New List(Of String)
+        Dim t As Timer = ResponderAvisos(avisos)
+        Using frm As FrmMainSabio = Sesion(avisos)
+            Dim f As FrmTBL_Compro_IVA = AbrirComoElMenu(Of FrmTBL_Compro_IVA)(frm, "VEN11")
+            Dim dp As BaseForms.DataPanel = CType(Miembro(f, "DP"), BaseForms.DataPanel)
+            Dim abm As BaseForms.Botonera = CType(Miembro(f, "btABM"), BaseForms.Botonera)
+            Dim ok As BaseForms.Botonera = CType(Miembro(f, "btAceptarSalir"), BaseForms.Botonera)
+            Dim dg As BaseForms.Grilla = CType(Miembro(f, "DG"), BaseForms.Grilla)
+            Dim cod As String = "Z" & Guid.NewGuid().ToString("N").Substring(0, 2).ToUpper
+            Pulsar(abm, "Nuevo")
+            dp.items("CODCOM_").Valor = cod
+            dp.items("LETRA_").Valor = "A"
+            dp.items("CODIGO_").Valor = "1"
+            Pulsar(ok, "Aceptar")
+            dg.Buscar(cod, "CODCOM_")
+            Pulsar(abm, "Editar")
+            dp.items("CODIGO_").Valor = "6"
+            Pulsar(ok, "Aceptar")
+            Dim codigos As String() = CType(Miembro(f, "tabla"), TBL_COMPRO_IVA).dt.Select("CODCOM_ = '" & cod & "'").Select(Function(r) r("CODIGO_").ToString).ToArray()
+            dg.Buscar(cod, "CODCOM_")
+            Pulsar(abm, "Borrar")
+            Assert.Equal({"6"}, codigos)
+            f.Close()
+        End Using
+        t.Stop()
+    End Sub
+
+    ''' <summary>
+    ''' The invoice's article grid (FrmVenCom): a cell change raised while the change handler is
+    ''' still running leaves at once and keeps the guard set for the running handler.
+    ''' </summary>
+    <Fact>
+    Public Sub VentasCambioDeCeldaAnidadoConservaLaGuarda()
+        Dim avisos As New List(Of String)
+        Dim t As Timer = ResponderAvisos(avisos)
+        Using frm As FrmMainSabio = Sesion(avisos)
+            Using f As New FrmVenCom
+                GetType(FrmVenCom).GetField("cambiando", Flags).SetValue(f, True)
+                Llamar(f, "DGArt_CambioCelda", Nothing, "CODIGO_", Nothing)
+                Assert.True(CBool(Miembro(f, "cambiando")))
+            End Using
+        End Using
+        t.Stop()
+    End Sub
+
 End Class

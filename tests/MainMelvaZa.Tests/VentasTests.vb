@@ -35,6 +35,21 @@ Partial Public Class PruebasMainSabio
         t.Stop()
     End Sub
 
+    ''' <summary>The negotiations' seller filter (VEN08) is a list of the sellers.</summary>
+    <Fact>
+    Public Sub NegociacionesFiltranPorVendedor()
+        Dim avisos As New List(Of String)
+        Dim t As Timer = ResponderAvisos(avisos)
+        Using frm As FrmMainSabio = Sesion(avisos)
+            Dim f As FrmNegociaciones1 = AbrirComoElMenu(Of FrmNegociaciones1)(frm, "VEN08")
+            Dim fp As BaseForms.FilterPanel = CType(Miembro(f, "FP"), BaseForms.FilterPanel)
+            Dim cbo As ComboBox = CType(fp.Items("Negociaciones_Vendedores").Control, ComboBox)
+            Assert.Contains("Vendedor Demo", cbo.Items.Cast(Of Object)().Select(Function(i) cbo.GetItemText(i)))
+            f.Close()
+        End Using
+        t.Stop()
+    End Sub
+
     ''' <summary>
     ''' The entry of a voucher, opened as the voucher query opens it (FrmConsultaCom: NumAsi and the
     ''' grid's title), lists its lines: the seeded invoice's entry 1 debits 1210 and credits 1000

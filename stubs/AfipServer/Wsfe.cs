@@ -233,7 +233,7 @@ namespace AfipServer
                 if (solicitar) return result(new object[] { X.Into(XElement.Parse(xml), n), Errors(n, (15008, "Ya existe un CAEA otorgado para el periodo y orden")) });
                 return result(new object[] { X.Into(XElement.Parse(xml), n) });
             }
-            if (!solicitar) return result(new object[] { Errors(n, (602, "No existe CAEA para el periodo y orden indicados")) });
+            if (!solicitar) return result(new object[] { Errors(n, (602, "No existe el CAEA solicitado.")) });
             var desde = new DateTime(anio, mes, orden == 1 ? 1 : 16);
             var hasta = orden == 1 ? new DateTime(anio, mes, 15) : new DateTime(anio, mes, DateTime.DaysInMonth(anio, mes));
             var g = new XElement("ResultGet",

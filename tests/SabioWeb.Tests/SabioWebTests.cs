@@ -73,6 +73,33 @@ namespace SabioWeb.Tests
         }
 
         [Fact]
+        public async Task EliminarUnServicio_LoSacaDelPlanificador()
+        {
+            var ajustes = new Ajustes();
+            ajustes.GetAppSettings().Settings.Servicios = new() { ["job7"] = new Servicio { Nombre = "job7", CRON = "0 0 * * * ?" } };
+            var planificador = new JobSchedulerService(new StdSchedulerFactory(), NullLogger<JobSchedulerService>.Instance);
+            await planificador.AddOrUpdateJobAsync("job7", "0 0 * * * ?");
+            var pagina = new SabioWeb.Components.Pages.Admin.Services();
+            var tipo = pagina.GetType();
+            const System.Reflection.BindingFlags privado = System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance;
+            tipo.GetProperty("AppSettingsService", privado).SetValue(pagina, ajustes);
+            tipo.GetProperty("JobSchedulerService", privado).SetValue(pagina, planificador);
+            await (Task)tipo.GetMethod("OnInitializedAsync", privado).Invoke(pagina, null);
+
+            await (tipo.GetMethod("RemoveService", privado).Invoke(pagina, new object[] { "job7" }) as Task ?? Task.CompletedTask);
+            Assert.Empty(ajustes.GetAppSettings().Settings.Servicios);
+            Assert.False(await (await new StdSchedulerFactory().GetScheduler()).CheckExists(new Quartz.JobKey("job7")));
+        }
+
+        [Fact]
+        public async Task LaCabecera_SinAjustesDelSitio_TomaElColorPorDefecto()
+        {
+            var cabecera = new SabioWeb.Shared.Components.SabioCabecera { AppSettings = new AppSettings { Settings = null } };
+            await (Task)cabecera.GetType().GetMethod("OnInitializedAsync", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).Invoke(cabecera, null);
+            Assert.Equal("#0078d4", cabecera.AppSettings.Settings.ColorPrimario);
+        }
+
+        [Fact]
         public async Task UnServicio_SeProgramaArrancaYSeDetiene()
         {
             var planificador = new JobSchedulerService(new StdSchedulerFactory(), NullLogger<JobSchedulerService>.Instance);

@@ -20,8 +20,6 @@ namespace SabioWeb.Shared.Components
         protected override async Task OnInitializedAsync()
         {
             primaryColor = "#0078d4";
-            // Settings is dereferenced without a null check in the else branch, so Settings must
-            // be non-null when the component initializes.
             if (AppSettings.Settings?.ColorPrimario != null)
             {
                 primaryColor = AppSettings.Settings.ColorPrimario;
@@ -30,7 +28,7 @@ namespace SabioWeb.Shared.Components
             {
                 // Writes the default back so later reads of ColorPrimario in OnLoaded, ToggleTheme
                 // and OnAfterRenderAsync get the same color.
-                AppSettings.Settings.ColorPrimario = primaryColor;
+                (AppSettings.Settings ??= new Settings()).ColorPrimario = primaryColor;
             }
 
             if (User is null)

@@ -233,9 +233,10 @@ public class Services : ComponentBase
     /// <summary>
     /// Removing an absent key is a no-op for Dictionary, but the settings are still saved.
     /// </summary>
-    private void RemoveService(string key)
+    private async Task RemoveService(string key)
     {
         servicios.Remove(key);
+        await JobSchedulerService.RemoveJobAsync(key);
         SaveAppSettings();
     }
 

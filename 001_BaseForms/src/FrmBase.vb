@@ -567,7 +567,7 @@ Public Class FrmBase
             If tipo <> MsgBoxStyle.Critical And
                tipo <> MsgBoxStyle.Exclamation And
                tipo <> MsgBoxStyle.Information Then
-                If tipo = (MsgBoxStyle.YesNo Or MsgBoxStyle.Question) Or MsgBoxStyle.YesNoCancel Then
+                If tipo = (MsgBoxStyle.YesNo Or MsgBoxStyle.Question) Or tipo = MsgBoxStyle.YesNo Or tipo = MsgBoxStyle.YesNoCancel Then
                     .Icon = Krypton.Toolkit.KryptonMessageBoxIcon.Exclamation
                     .CommonButtons = Krypton.Toolkit.TaskDialogButtons.Yes Or Krypton.Toolkit.TaskDialogButtons.No '12
                     .DefaultButton = Krypton.Toolkit.TaskDialogButtons.Yes
@@ -591,7 +591,7 @@ Public Class FrmBase
         If tipo <> MsgBoxStyle.Critical And
            tipo <> MsgBoxStyle.Exclamation And
            tipo <> MsgBoxStyle.Information Then
-            If tipo = (MsgBoxStyle.YesNo Or MsgBoxStyle.Question) Or MsgBoxStyle.YesNoCancel Then
+            If tipo = (MsgBoxStyle.YesNo Or MsgBoxStyle.Question) Or tipo = MsgBoxStyle.YesNo Or tipo = MsgBoxStyle.YesNoCancel Then
                 Dim RespYes As DialogResult = Krypton.Toolkit.KryptonMessageBox.Show(cuerpo, Maintitulo, Krypton.Toolkit.KryptonMessageBoxButtons.YesNo, , , , , , ContentAlignment.MiddleLeft)
                 Return RespYes.GetHashCode
             End If

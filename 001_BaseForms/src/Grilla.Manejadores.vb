@@ -263,13 +263,15 @@ Partial Public Class Grilla
                                     ' one group separator is parsed as es-AR; anything else uses
                                     ' the current culture. Under en-US, "1.5" has one "." and
                                     ' parses as 1.5 in the current culture, while "1,5" has no "."
-                                    ' and one ",", so es-AR reads it as 1.5 too. Text that does
-                                    ' not parse leaves valorDecimal at 0.
-                                    Decimal.TryParse(textoEditado, Globalization.NumberStyles.Any, If(cantSeparadoresDecimales = 0 And (cantSeparadoresMiles = 0 Or cantSeparadoresMiles = 1), Globalization.CultureInfo.CreateSpecificCulture("es-AR"), Globalization.CultureInfo.CurrentCulture), valorDecimal)
-                                    ' The editor text is rewritten from the parsed Decimal, so the
-                                    ' value the grid commits is the normalized number, not what
-                                    ' was typed.
-                                    ctrlEdicion.Text = valorDecimal
+                                    ' and one ",", so es-AR reads it as 1.5 too. Empty text
+                                    ' becomes 0; other text that does not parse is left to the
+                                    ' grid, whose DataError keeps the cell in edit.
+                                    If Decimal.TryParse(textoEditado, Globalization.NumberStyles.Any, If(cantSeparadoresDecimales = 0 And (cantSeparadoresMiles = 0 Or cantSeparadoresMiles = 1), Globalization.CultureInfo.CreateSpecificCulture("es-AR"), Globalization.CultureInfo.CurrentCulture), valorDecimal) OrElse String.IsNullOrWhiteSpace(textoEditado) Then
+                                        ' The editor text is rewritten from the parsed Decimal, so
+                                        ' the value the grid commits is the normalized number, not
+                                        ' what was typed.
+                                        ctrlEdicion.Text = valorDecimal
+                                    End If
                                 End If
                             End If
                         End If

@@ -81,8 +81,8 @@ Partial Public Class Grilla
             End If
         Else
             ' With list set, the binding is not a DataTable, so rows are hidden one by one instead
-            ' of filtered. Empty text is ignored here, so rows stay as last filtered.
-            If txtBuscador.Text <> "" & "" Then FiltrarDataGridView(txtBuscador.Text)
+            ' of filtered. Empty text shows every row again.
+            FiltrarDataGridView(txtBuscador.Text)
         End If
 
     End Sub
@@ -91,6 +91,10 @@ Partial Public Class Grilla
         Try
             ' Verificar si el DataGridView tiene un origen de datos
             If DG.DataSource IsNot Nothing AndAlso DG.Rows.Count > 0 Then
+                ' The bound list's current row cannot be made invisible, so it is hidden after the
+                ' loop, once a shown row has become current. With no other row shown, it stays.
+                Dim filaActual As DataGridViewRow = DG.CurrentRow
+                Dim ocultarActual As Boolean = False
                 ' Recorrer las filas del DataGridView
                 For Each row As DataGridViewRow In DG.Rows
                     ' Variable para almacenar si la fila contiene el texto de filtro
@@ -118,8 +122,17 @@ Partial Public Class Grilla
                     Next
 
                     ' Mostrar u ocultar la fila en función de si contiene el texto de filtro
-                    row.Visible = contieneTexto
+                    If row Is filaActual AndAlso Not contieneTexto Then
+                        ocultarActual = True
+                    Else
+                        row.Visible = contieneTexto
+                    End If
                 Next
+                Dim otraFila As DataGridViewRow = DG.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) r.Visible AndAlso r IsNot filaActual)
+                If ocultarActual AndAlso otraFila IsNot Nothing Then
+                    DG.CurrentCell = otraFila.Cells(DG.CurrentCellAddress.X)
+                    filaActual.Visible = False
+                End If
             End If
         Catch ex As Exception
             ' Manejar cualquier excepción si ocurre durante el filtrado

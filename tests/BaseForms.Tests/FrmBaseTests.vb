@@ -38,4 +38,13 @@ Public Class FrmBaseTests
         Assert.Equal(1, consultas)
     End Sub
 
+    ' A style with no Yes/No in it, such as Question alone, keeps the single OK button.
+    <Fact>
+    Public Sub UnMensajeDePreguntaSolaNoPideSiONo()
+        Using v As New Ventana(New Label)
+            v.CerrandoDialogos(Sub() FrmBase.MsgBox1("Listo", MsgBoxStyle.Question))
+            Assert.Equal(Krypton.Toolkit.TaskDialogButtons.OK, FrmBase.KMbox.CommonButtons)
+        End Using
+    End Sub
+
 End Class

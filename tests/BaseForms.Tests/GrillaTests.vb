@@ -76,6 +76,26 @@ Public Class GrillaTests
         End Using
     End Sub
 
+    ' A list-bound grid hides the rows, the current one included, whose cells lack the search
+    ' text; clearing the box shows them all again.
+    <Fact>
+    Public Sub FiltraUnaListaAunqueLaFilaActualNoCoincida()
+        Dim g = NuevaGrilla()
+        Using v As New Ventana(g)
+            g.list = Enumerable.Range(1, 4).Select(Function(i) CObj(New With {.CODIGO = i, .NOMBRE = If(i Mod 2 = 0, "Ana", "Luis")})).ToList()
+            g.MostrarBuscador = True
+            g.SetearGrilla()
+            Dim visibles = Function() g.DG.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Visible).ToArray()
+
+            g.txtBuscador.Text = "ana"
+            g.TxtBuscador_KeyUp(g.txtBuscador, EventArgs.Empty)
+            Assert.Equal({False, True, False, True}, visibles())
+
+            g.btnLimpiarFiltros.PerformClick()
+            Assert.Equal({True, True, True, True}, visibles())
+        End Using
+    End Sub
+
     ' An editable column's header keeps the grid's own painting (background, caption) under the
     ' orange icon that marks it.
     <Fact>

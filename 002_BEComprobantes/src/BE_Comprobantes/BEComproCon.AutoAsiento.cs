@@ -314,6 +314,7 @@ namespace BE_Comprobantes {
 													} else {
 														COM.PREUNI_ = FuncionesComunes.NNDecimal(renglonH["PRECIOV"]);
 													}
+													COM.PREUNI_ = Math.Round(COM.PREUNI_ * this.Cab.TASA_, 6);
 													COM.CANTID_ = FuncionesComunes.NNDecimal(renglonH["CANTIDAD"]);
 													// With SignoHijosOpuesto set, child quantities are
 													// stored with the opposite sign of the parent.

@@ -470,7 +470,7 @@ namespace BE_Comprobantes
                         }
                         else
                         {
-                            row2[(int)dd.CANTIDAD] = Cantidad * NNDecimal(row[22]);
+                            row2[(int)dd.CANTIDAD] = Cantidad * StockHelper.Art.CANTID_;
                             row2[(int)dd.CANTUNI] = Cantidad;
                             row2[(int)dd.PRESENT] = row2[(int)dd.CANTIDAD];
                         }

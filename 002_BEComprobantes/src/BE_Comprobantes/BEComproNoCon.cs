@@ -2943,6 +2943,7 @@ namespace BE_Comprobantes
                             d.PESO_ = Funcion.NNDecimal(row2[Textos.ColCompPeso()]);
                             if (this.EsCompras) d.PREUNI_ = Funcion.NNDecimal(row2[Textos.ColCosRep()]);
                             else d.PREUNI_ = Funcion.NNDecimal(row2[Textos.ColCompPrecioVenta()]);
+                            d.PREUNI_ = Math.Round(d.PREUNI_ * this.Cab.TASA_, 4);
                             d.CANTID_ = Funcion.NNDecimal(row2[Textos.ColCompCantidad()]);
                             if (this.SignoHijosOpuesto) d.CANTID_ *= -1;
 

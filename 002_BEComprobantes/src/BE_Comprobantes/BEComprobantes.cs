@@ -1602,12 +1602,15 @@ namespace BE_Comprobantes {
                     queryData = NNString(NNString(cp[WhereExtra.ComproRestriccion])).Trim(new char[] { ' ' });
                     intCont = 0;
                     string QFiltro = nul.S;
-                    // At most ten restricting codes are applied. Anything after the tenth in the
-                    // text is ignored.
+                    List<object> codigos = new List<object>();
+                    // At most ten restricting codes are applied, any one of them matching. Anything
+                    // after the tenth in the text is ignored.
                     while (!string.IsNullOrEmpty(queryData) && intCont <= 9) {
-                        query.WhereRaw($" {QFiltro} V.COMPRO = ?", ExtractValor(ref queryData));
+                        QFiltro += (intCont == 0 ? nul.S : " OR ") + "V.COMPRO = ?";
+                        codigos.Add(ExtractValor(ref queryData));
                         intCont++;
                     }
+                    query.WhereRaw($"({QFiltro})", codigos.ToArray());
                 }
 
                 if (cp.ContainsKey(QueryComprobantes.Where.Desde)) {

@@ -364,11 +364,11 @@ namespace BE_Comprobantes
                     EN.AddParameter(dd.끄뀄(), nPeriodo);
                     EN.AddParameter(dd.끄뀕(), nOrden);
                     Int32 nExiste = EN.GetNumber(sql);
-                    // An existing assignment only raises an error event; execution still continues
-                    // and writes the entry again.
+                    // An existing assignment raises an error event and assigns nothing.
                     if (nExiste > 0) {
                         // Ya se modifico una vez.
                         HayError?.Invoke(dd.끄뀁(), string.Format(dd.끄꿷(), nPeriodo, nOrden));
+                        return false;
                     }
 
                     CAEA_X_MOVCONTABLES regCXM = new CAEA_X_MOVCONTABLES(EN) {

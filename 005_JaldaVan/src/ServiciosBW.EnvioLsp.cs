@@ -81,7 +81,7 @@ namespace JaldaVan
             Int16 intCodCaracter = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "CodigoCaracter", "5"));
             Int16 intCodCarcterCli = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "CodigoCaracterCliente", "2"));
             Int16 intMotivoOpe = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "MotivoOperacion", "1"));
-            Int16 intNumPlanta = FuncionesComunes.NNInt16(LeerValorServicio(sPath, Tarea, "NumeroPlanta", "555666777"));
+            Int32 intNumPlanta = FuncionesComunes.NNInt32(LeerValorServicio(sPath, Tarea, "NumeroPlanta", "555666777"));
             MOVCONTABLES maesmovi = new MOVCONTABLES(EN);
             COMPROBANTES maescomp = new COMPROBANTES(EN);
             CUENTAS maesclie = new CUENTAS(EN);

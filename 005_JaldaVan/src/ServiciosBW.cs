@@ -533,7 +533,7 @@ namespace JaldaVan
                         // "Agregar" transaction for the same REGISTRO_ and EMP_.
                         if (PKDEST == 0)
                         {
-                            ENr.DB.AddParameter("@TABLA_", ModulosAlderaBW.OriRecuperaTab.ASI);
+                            ENr.DB.AddParameter("@TABLA_", ModulosAlderaBW.OriRecuperaTab.Contable);
 
                             ENr.DB.AddParameter("@ACCION_", ModulosAlderaBW.TransacAcciones.Agregar);
                             ENr.DB.AddParameter("@REGISTRO_", r["REGISTRO_"]);

@@ -46,5 +46,35 @@ namespace JaldaVan.Tests
                 Lugar.Ejecutar("DELETE FROM GRL_TRANSACCIONES WHERE NUMERO_ IN (@p0, @p1)", reciente, vieja);
             }
         }
+
+        /// <summary>
+        /// A delete of an accounting entry with no destination key takes the key of the entry's
+        /// accounting add (TABLA_ CON) and goes on to delete that entry in the destination.
+        /// </summary>
+        [Fact]
+        public void BorrarContableSinClaveTomaLaDelAltaContable()
+        {
+            int alta = new Random().Next(100000, 900000), asiento = 900000000 + alta;
+            Lugar.Ejecutar("INSERT INTO GRL_TRANSACCIONES (NUMERO_, ORIGEN_, TABLA_, ACCION_, REGISTRO_, EMP_, PKDEST_, ESTADO_) VALUES (@p0, 'CON', 'CON', 'A', @p0, 1, @p1, 2)", alta, asiento);
+            var en = new Entorno(Comunes.FuncionesComunes.EMotores.Firebird) { EntornoUnico = true, ConPool = false, Server = "127.0.0.1", Port = 3050, Base = Lugar.Fuente, User = Lugar.Usuario, Pass = Lugar.Clave };
+            en.Conectar();
+            try
+            {
+                var t = new DataTable();
+                foreach (string c in new[] { "NUMERO_", "ORIGEN_", "ACCION_", "REGISTRO_", "EMP_", "PKDEST_" }) t.Columns.Add(c, typeof(object));
+                DataRow baja = t.Rows.Add(alta + 1, "CON", "B", alta, 1, 0);
+                string observ = "";
+
+                new ServiciosBW().DoTransacContable(en, baja, ref observ, en);
+
+                // The key is found, so the delete is not held back as an add not yet copied.
+                Assert.DoesNotContain("falta copiar Asiento", observ);
+            }
+            finally
+            {
+                en.DesConectar();
+                Lugar.Ejecutar("DELETE FROM GRL_TRANSACCIONES WHERE NUMERO_ = @p0", alta);
+            }
+        }
     }
 }

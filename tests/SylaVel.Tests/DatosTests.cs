@@ -1,6 +1,10 @@
 using System;
 using System.Data;
+using System.IO;
 using System.Linq;
+using System.Net;
+using System.Net.Sockets;
+using System.Threading.Tasks;
 using SylaVel;
 using Xunit;
 
@@ -212,6 +216,49 @@ namespace SylaVel.Tests
                 DataTable nodos = cli.GetNodos();
                 Assert.Contains(nodos.Rows.Cast<DataRow>(), r => (string)r["FORMUL"] == "PedidoFarmaPanel");
                 Assert.DoesNotContain(nodos.Rows.Cast<DataRow>(), r => (string)r["FORMUL"] == "FrmVenCom");
+            }
+        }
+
+        /// <summary>
+        /// A changed group is sent to the portal as Publicar sends it, and the portal's empty
+        /// answer gives success.
+        /// </summary>
+        [Fact]
+        public void Actualizar_EnviaElGrupoAlPortal()
+        {
+            using (Entorno en = NuevoEntorno())
+            {
+                en.Conectar();
+                en.Empresa.CUIT_ = "30711111118";
+                TcpListener libre = new TcpListener(IPAddress.Loopback, 0);
+                libre.Start();
+                int puerto = ((IPEndPoint)libre.LocalEndpoint).Port;
+                libre.Stop();
+                using (HttpListener portal = new HttpListener())
+                {
+                    portal.Prefixes.Add($"http://127.0.0.1:{puerto}/cfg/");
+                    portal.Start();
+                    string recibido = null;
+                    Task atiende = Task.Run(() =>
+                    {
+                        HttpListenerContext ctx = portal.GetContext();
+                        recibido = ctx.Request.HttpMethod + " " + ctx.Request.Url.AbsolutePath + " " + new StreamReader(ctx.Request.InputStream).ReadToEnd();
+                        ctx.Response.Close();
+                    });
+
+                    BEConfiguraciones cfg = new BEConfiguraciones(en) { UrlAPI = $"http://127.0.0.1:{puerto}/cfg/" };
+                    cfg.dtTiposConfig_ = new DataTable();
+                    cfg.dtTiposConfig_.Columns.Add("grupo", typeof(int));
+                    cfg.dtTiposConfig_.Columns.Add("nombreGrupo");
+                    cfg.dtTiposConfig_.Columns.Add("nombre");
+                    cfg.dtTiposConfig_.Rows.Add(1, "Facturacion", "Talonarios");
+
+                    string errores = "";
+                    Assert.True(cfg.Actualizar((Comunes.FuncionesComunes.EGruposConfigERP)1, 1, ref errores), errores);
+                    Assert.True(atiende.Wait(5000));
+                    Assert.StartsWith("POST /cfg/30711111118/1 ", recibido);
+                    Assert.Contains("Talonarios", recibido);
+                }
             }
         }
     }

@@ -1917,8 +1917,8 @@ namespace SylaVel
             return Actualizar(grupo, sucurs, ref errores);
         }
         /// <summary>
-        /// Builds the group payload the same way as Publicar, but sends nothing. The result comes
-        /// only from the local response variable.
+        /// Builds the group payload and sends it the same way as Publicar; an empty answer from
+        /// the portal counts as success.
         /// </summary>
         public bool Actualizar(EGruposConfigERP grupo, int sucurs, ref string errores)
         {
@@ -1931,6 +1931,7 @@ namespace SylaVel
 
                 if (envio == null) { throw new Exception("Config erp vacia."); }
 
+                response = Comunes.FuncionesHTTP.HttpPost(UrlAPI + EN.Empresa.CUIT_ + "/" + sucurs.ToString(), envio);
                 res = string.IsNullOrEmpty(((System.Object)response).ToString());
             }
             catch (Exception ex)

@@ -71,7 +71,7 @@ namespace BE_Tesoreria
                     if (!detAsiento.Eliminar("DELETE FROM DETASIENTOS WHERE ASIENT=@ASIENT", false, ref strErr))
                         throw new Exception("No se pudo eliminar el asiento relacionado: " + strErr);
 
-                    if (!asiento.Eliminar("DELETE FROM DETASIENTOS WHERE ASIENT=@ASIENT", false, ref strErr))
+                    if (!asiento.Eliminar("DELETE FROM ASIENTOS WHERE ASIENT=@ASIENT", false, ref strErr))
                         throw new Exception("No se pudo eliminar el asiento: " + strErr);
                 }
                 Environment.GrabarLog("EliminarCuentaObras", "El Fondo Comun " + FuncionesComunes.NNString(drMovSel["ASIENT"]) + "/" + FuncionesComunes.NNString(drMovSel["REGLON"]), 0, "");

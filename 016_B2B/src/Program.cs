@@ -134,6 +134,22 @@ namespace B2B
                                     Comunes.MyLogger.logger.Warning("Usuario invalido: {mal_user}", user);
                                 }
                             }
+                            if (EnvironmentHelper.SoyVendedor)
+                            {
+                                EnvironmentHelper.Ent.QueTipoSoy = FuncionesComunes.ETiposDeUsuarios.Vendedor;
+                                global::Wisej.Web.Application.Session.LoginEstado = EnvironmentHelper.Ent.SetVendedor(user, null, true);
+                                if (global::Wisej.Web.Application.Session.LoginEstado == "OK")
+                                {
+                                    global::Wisej.Web.AlertBox.Show("Usuario autenticado: " + user);
+                                    if (!string.IsNullOrEmpty(usecasecode))
+                                        ShowUseCase(usecasecode);
+                                }
+                                else
+                                {
+                                    global::Wisej.Web.AlertBox.Show("Usuario inválido o inexistente.");
+                                    Comunes.MyLogger.logger.Warning("Usuario invalido: {mal_user}", user);
+                                }
+                            }
                             if (EnvironmentHelper.SoyInterno)
                             {
                                 EnvironmentHelper.Ent.QueTipoSoy = FuncionesComunes.ETiposDeUsuarios.INTERNO;

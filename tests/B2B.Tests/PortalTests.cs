@@ -76,6 +76,16 @@ namespace B2B.Tests
         }
 
         [Fact]
+        public void Vendedor_Entra_Por_Token_Al_Caso_De_Uso()
+        {
+            var claims = new[] { new System.Security.Claims.Claim("Alias", "demo"), new System.Security.Claims.Claim("User", "vendedor@demo.local"), new System.Security.Claims.Claim("TipoUsuario", "2") };
+            var firma = new Microsoft.IdentityModel.Tokens.SigningCredentials(new Microsoft.IdentityModel.Tokens.SymmetricSecurityKey(Encoding.UTF8.GetBytes(EnvironmentHelper.Llave())), Microsoft.IdentityModel.Tokens.SecurityAlgorithms.HmacSha256);
+            string token = new System.IdentityModel.Tokens.Jwt.JwtSecurityTokenHandler().WriteToken(new System.IdentityModel.Tokens.Jwt.JwtSecurityToken(claims: claims, expires: DateTime.UtcNow.AddHours(1), signingCredentials: firma));
+            var state = JsonDocument.Parse(http.GetStringAsync("/wisej/start?hash=" + Uri.EscapeDataString("#token:" + token + ";usecase:DATOS-B2B")).Result).RootElement;
+            Assert.Equal("DatosUsuarioPanel", state.GetProperty("page").GetProperty("children")[0].GetProperty("type").GetString());
+        }
+
+        [Fact]
         public void Clave_Erronea_Es_Rechazada()
         {
             var state = SignIn("cliente@demo.local", "otra");

@@ -58,18 +58,20 @@ namespace B2B.Panels
 
         #region " Inicio "
         /// <summary>
-        /// ConfigurarControles runs inside the constructor. It reads Tipo, FijoCategoria,
-        /// FiltraNroInt, the Con* flags and the Numer/Boole/Texto/Asiste settings at that moment.
-        /// Values assigned after construction do not change the filters, columns or fields built
-        /// here.
+        /// ConfigurarControles runs on Load, after the base panel has applied Parametros. It reads
+        /// UseCase, Tipo, FijoCategoria, FiltraNroInt, the Con* flags and the Numer/Boole/Texto/Asiste
+        /// settings that the caller set after creating the panel.
         /// </summary>
         public frmABMCtas()
         {
             InitializeComponent();
-            ConfigurarControles();
-            // Filters once at construction with whatever filter values ConfigurarControles left,
-            // including the preset account number when FiltraNroInt is set.
-            FP.Filtrar();
+            Load += (s, e) =>
+            {
+                ConfigurarControles();
+                // Filters once on Load with whatever filter values ConfigurarControles left,
+                // including the preset account number when FiltraNroInt is set.
+                FP.Filtrar();
+            };
         }
         public void Iniciar()
         {            

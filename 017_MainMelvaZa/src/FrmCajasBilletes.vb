@@ -240,10 +240,9 @@ Public Class FrmCajasBilletes
                 If dtBilletesU.Rows.Count > 0 Then
                     For Each rU As DataRow In dtBilletesU.Rows
                         For Each r As DataRow In dtDatos.Rows
-                            ' Each saved count goes onto every banknote row whose MONE_Id equals
-                            ' the saved row's Caja value; if several saved rows match, the last
-                            ' one read wins.
-                            If NNInt32(r("MONE_Id")) = NNInt32(rU("Caja")) Then
+                            ' Each saved count goes onto the banknote row of its own type (TIPO,
+                            ' the key the closing is saved under with the box).
+                            If NNInt32(r("TIPO")) = NNInt32(rU("TIPO")) Then
                                 r("Cant Billetes") = rU("Cant Billetes")
                                 ' The count times the A_REAL value, as in DG_ValidaCelda,
                                 ' e.g. 5 notes of 100 give 500.

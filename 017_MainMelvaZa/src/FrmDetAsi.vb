@@ -102,9 +102,9 @@ Public Class FrmDetAsi
     Private Sub BTOpciones_HizoClick(ByVal d As BaseForms.DataItem) Handles BTOpciones.HizoClick
         Try
             Select Case d.Nombre
-                Case "ACEPTAR"
+                Case "Aceptar"
                     Call Me.Aceptar()
-                Case "CANCELAR"
+                Case "Cancelar"
                     Me.Close()
             End Select
         Catch ex As Exception
@@ -141,7 +141,7 @@ Public Class FrmDetAsi
         ' ACuenta is only required without a cash box, because with one the first line's account
         ' comes from the combo.
         If Me.ACuenta = "" And Me.NumCaj = 0 Then Err.Raise(1, "Asientos", "Debe indicar la cuenta")
-        ' This must succeed before the rows are built, because TASNUM on both rows is read from
+        ' This must succeed before the rows are built, because TASA_ on both rows is read from
         ' Ent.Parametro.NUMER1_.
         If Not Ent.SetearParametro("TASNUM") Then Err.Raise(6, "Asientos", "Tipo de Asientos")
         ' HABEEN holds the single amount used for both lines, whichever side each one lands on, so
@@ -164,13 +164,13 @@ Public Class FrmDetAsi
         ' The header's PRESUP_ comes from the DISCON_ switch, which defaults to False.
         CAsiento.PRESUP_ = DP.items("DISCON_").ValBoolean
 
-        DS.Columns.Add("CODCTA", System.Type.GetType("System.String"))
-        DS.Columns.Add("UNINEG_", System.Type.GetType("System.String"))
-        DS.Columns.Add("DEBEEN", System.Type.GetType("System.Decimal"))
-        DS.Columns.Add("HABEEN", System.Type.GetType("System.Decimal"))
-        DS.Columns.Add("CONCEP_", System.Type.GetType("System.String"))
-        DS.Columns.Add("COMNRO", System.Type.GetType("System.String"))
-        DS.Columns.Add("TASNUM", System.Type.GetType("System.Decimal"))
+        DS.Columns.Add("CUENTA_", System.Type.GetType("System.String"))
+        DS.Columns.Add("CENCOS_", System.Type.GetType("System.String"))
+        DS.Columns.Add("DEBE_", System.Type.GetType("System.Decimal"))
+        DS.Columns.Add("HABER_", System.Type.GetType("System.Decimal"))
+        DS.Columns.Add("OBSERV_", System.Type.GetType("System.String"))
+        DS.Columns.Add("NROMOV_", System.Type.GetType("System.String"))
+        DS.Columns.Add("TASA_", System.Type.GetType("System.Decimal"))
 
         Dim p1 As New Dictionary(Of String, Object)
         ' With a cash box the lookup key is the combo value; otherwise it is an empty string.
@@ -179,43 +179,43 @@ Public Class FrmDetAsi
 
 
         Dim r As DataRow = DS.NewRow
-        r.Item("TASNUM") = Ent.Parametro.NUMER1_
+        r.Item("TASA_") = Ent.Parametro.NUMER1_
         If NumCaj = 0 Then
-            r.Item("CODCTA") = ACuenta
+            r.Item("CUENTA_") = ACuenta
         Else
             ' With a cash box, the combo value is that box's CAJBAN.UNINEG_, and it is posted here
             ' as the account code.
-            r.Item("CODCTA") = DP.items("UNINEG_").ValString
+            r.Item("CUENTA_") = DP.items("UNINEG_").ValString
         End If
-        ' PRESUP_ picks the side of the first line: checked puts the amount in DEBEEN, unchecked
-        ' in HABEEN. For example, 150 with PRESUP_ checked gives DEBEEN 150 and HABEEN 0.
-        r.Item("DEBEEN") = IIf(DP.items("PRESUP_").ValBoolean, DP.items("HABEEN").ValDouble, 0)
-        r.Item("HABEEN") = IIf(DP.items("PRESUP_").ValBoolean, 0, DP.items("HABEEN").ValDouble)
-        r.Item("CONCEP_") = ""
-        ' COMNRO carries the movement number only for cash-box entries.
-        r.Item("COMNRO") = IIf(NumCaj > 0, NumMov, 0)
+        ' PRESUP_ picks the side of the first line: checked puts the amount in DEBE_, unchecked
+        ' in HABER_. For example, 150 with PRESUP_ checked gives DEBE_ 150 and HABER_ 0.
+        r.Item("DEBE_") = IIf(DP.items("PRESUP_").ValBoolean, DP.items("HABEEN").ValDouble, 0)
+        r.Item("HABER_") = IIf(DP.items("PRESUP_").ValBoolean, 0, DP.items("HABEEN").ValDouble)
+        r.Item("OBSERV_") = ""
+        ' NROMOV_ carries the movement number only for cash-box entries.
+        r.Item("NROMOV_") = IIf(NumCaj > 0, NumMov, 0)
         ' Both lines take the unit from the first matching row, and fall back to unit 1 when
         ' nothing matches.
         If Tabla.Rows.Count > 0 Then
-            r.Item("UNINEG_") = Tabla.Rows(0).Item("NUMER2_")
+            r.Item("CENCOS_") = Tabla.Rows(0).Item("NUMER2_")
         Else
-            r.Item("UNINEG_") = 1
+            r.Item("CENCOS_") = 1
         End If
         DS.Rows.InsertAt(r, DS.Rows.Count)
         DS.AcceptChanges()
         r = DS.NewRow
-        r.Item("TASNUM") = Ent.Parametro.NUMER1_
-        r.Item("CODCTA") = DP.items("CODCTA").ValString
+        r.Item("TASA_") = Ent.Parametro.NUMER1_
+        r.Item("CUENTA_") = DP.items("CODCTA").ValString
         ' NOMCTA picks the side of the counter line on its own, so the balance of the two lines
         ' depends on both checkboxes.
-        r.Item("DEBEEN") = IIf(DP.items("NOMCTA").ValBoolean, DP.items("HABEEN").ValDouble, 0)
-        r.Item("HABEEN") = IIf(DP.items("NOMCTA").ValBoolean, 0, DP.items("HABEEN").ValDouble)
-        r.Item("CONCEP_") = ""
-        r.Item("COMNRO") = IIf(NumCaj > 0, NumMov, 0)
+        r.Item("DEBE_") = IIf(DP.items("NOMCTA").ValBoolean, DP.items("HABEEN").ValDouble, 0)
+        r.Item("HABER_") = IIf(DP.items("NOMCTA").ValBoolean, 0, DP.items("HABEEN").ValDouble)
+        r.Item("OBSERV_") = ""
+        r.Item("NROMOV_") = IIf(NumCaj > 0, NumMov, 0)
         If Tabla.Rows.Count > 0 Then
-            r.Item("UNINEG_") = Tabla.Rows(0).Item("NUMER2_")
+            r.Item("CENCOS_") = Tabla.Rows(0).Item("NUMER2_")
         Else
-            r.Item("UNINEG_") = 1
+            r.Item("CENCOS_") = 1
         End If
         DS.Rows.InsertAt(r, DS.Rows.Count)
         DS.AcceptChanges()

@@ -390,7 +390,7 @@ Partial Public Class FrmNoCon
                 bh = Sis.GetBuscadorHelper(TABLADOMICILIOS, d1)
             Case NUMINT_CENTRO_COSTO
                 Dim s As String = TODOS_LOS_REGISTROS
-                If ComproNoConHelper.FiltraCentrosPorCuenta Then s += _Y + CStr(ComproNoConHelper.NroCuenta)
+                If ComproNoConHelper.FiltraCentrosPorCuenta Then s += _Y + "CUENTA_ = " + CStr(ComproNoConHelper.NroCuenta)
                 ' Sales centres are filtered on TIPOI_ and the rest on TIPOE_.
                 If ComproNoConHelper.FiltraCentrosPorTipo Then s += _Y + IIf(ComproNoConHelper.EsVentas, " TIPOI_ ='I'", " TIPOE_='E'").ToString
                 bh = Sis.GetBuscadorHelperXTabla(TABLACENTROSCTA, CAMPOTID, Nothing, s, 500, NO, NO)

@@ -108,4 +108,20 @@ Partial Public Class PruebasMainSabio
         t.Stop()
     End Sub
 
+    ''' <summary>
+    ''' The manual entry dialog (CON05) answers the buttons of its bar, named as the bar names them:
+    ''' Cancelar closes it.
+    ''' </summary>
+    <Fact>
+    Public Sub AsientoManualSeCierraConCancelar()
+        Dim avisos As New List(Of String)
+        Dim t As Timer = ResponderAvisos(avisos)
+        Using frm As FrmMainSabio = Sesion(avisos)
+            Dim f As FrmDetAsi = AbrirComoElMenu(Of FrmDetAsi)(frm, "CON05")
+            Pulsar(CType(Miembro(f, "BTOpciones"), BaseForms.Botonera), "Cancelar")
+            Assert.True(f.IsDisposed)
+        End Using
+        t.Stop()
+    End Sub
+
 End Class

@@ -52,6 +52,36 @@ namespace SabioWeb.Tests
             Assert.Equal("Catalogo", catalogo.Nodo.Formul);
         }
 
+        /// <summary>The back-end service, accepting the credentials it is given.</summary>
+        private class ApiQueAcepta : ISabioAPIService
+        {
+            public Task<AuthenticationResult> AuthenticateAsync(string nombre, string clave, string alias, int tipousuario) =>
+                Task.FromResult(new AuthenticationResult { Success = true, Token = "token" });
+        }
+
+        [Fact]
+        public async Task UnVendedorAceptadoPorLaApi_PasaLaValidacionDelUsuario()
+        {
+            var ajustes = new Ajustes();
+            var usuario = new UserStateService(ajustes);
+            usuario.AuthUser.Alias = "demo";
+            usuario.AuthUser.LoginType = "Vendedor";
+            usuario.AuthUser.Name = "vendedor@demo.local";
+            usuario.AuthUser.Password = "clave";
+            var pagina = new SabioWeb.Components.Pages.Account.AuthenticationProcessor();
+            var tipo = pagina.GetType();
+            const System.Reflection.BindingFlags privado = System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance;
+            tipo.GetProperty("SabioAPIService", privado).SetValue(pagina, new ApiQueAcepta());
+            tipo.GetProperty("UserStateService", privado).SetValue(pagina, usuario);
+            tipo.GetProperty("AppSettingsService", privado).SetValue(pagina, ajustes);
+            tipo.GetProperty("EntornoFactoryService", privado).SetValue(pagina, new EntornoFactoryService(usuario, ajustes, new CacheService(new MemoryCache(new MemoryCacheOptions()))));
+
+            await pagina.Authenticate();
+
+            // The seller passes the user check and reaches the sign-in, which needs the HTTP context.
+            Assert.Equal("No se pudo obtener el contexto HTTP.", tipo.GetField("errorMessage", privado).GetValue(pagina));
+        }
+
         [Fact]
         public async Task ActualizarUnaEmpresa_LaDejaBajoSuMismoAlias()
         {

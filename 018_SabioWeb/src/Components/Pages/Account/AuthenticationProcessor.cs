@@ -157,8 +157,6 @@ public class AuthenticationProcessor : ComponentBase
         // Ent is disposed when Authenticate returns, so every value read from it must be copied
         // into claims before then.
         using var Ent = EntornoFactoryService.GetNuevoEntorno("");
-        // Kind 2 runs neither SetUser nor SetCliente, so errorMessage is still null when it
-        // reaches the check below.
         if (tipo == 0)
         {
             errorMessage = Ent.SetUser(UserStateService.AuthUser.Name, UserStateService.AuthUser.Password, true);
@@ -169,8 +167,13 @@ public class AuthenticationProcessor : ComponentBase
             errorMessage = Ent.SetCliente(UserStateService.AuthUser.Name, UserStateService.AuthUser.Password, true);
             fullname = Ent.CuentaB2B.NOMBRE_;
         }
-        // SetUser and SetCliente report success only with the exact string "OK"; any other result
-        // is replaced by a generic message.
+        if (tipo == 2)
+        {
+            errorMessage = Ent.SetVendedor(UserStateService.AuthUser.Name, UserStateService.AuthUser.Password, true);
+            fullname = Ent.VendedorB2B.NOMBRE_;
+        }
+        // SetUser, SetCliente and SetVendedor report success only with the exact string "OK"; any
+        // other result is replaced by a generic message.
         if (errorMessage != "OK")
         {
             UserStateService.AuthUser.Name = "";

@@ -92,6 +92,9 @@ namespace SabioAPI.Tests
         {
             Assert.Equal(HttpStatusCode.OK, (await api.Login("admin123")).StatusCode);
             Assert.Equal(HttpStatusCode.BadRequest, (await api.Login("otra")).StatusCode);
+            // A seller signs in by its e-mail and password too, and only with the right one.
+            foreach (var (clave, estado) in new[] { ("vendedor123", HttpStatusCode.OK), ("otra", HttpStatusCode.BadRequest) })
+                Assert.Equal(estado, (await api.Http.PostAsJsonAsync("/cuenta/login", new { NOMBRE = "vendedor@demo.local", CLAVE = clave, ALIAS = "demo", TIPOUSUARIO = 2 })).StatusCode);
             Assert.Equal(HttpStatusCode.Unauthorized, (await api.Http.GetAsync("/cuenta/get")).StatusCode);
         }
 

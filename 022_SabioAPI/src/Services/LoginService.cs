@@ -209,6 +209,28 @@ namespace SabioAPI.Services
                 }
             }
 
+            // Login para el Vendedor
+            else if (dto.TIPOUSUARIO == (int)TipoUsuario.Vendedor)
+            {
+                if (_entorno.SetVendedor(dto.NOMBRE, dto.CLAVE, false) == "OK")
+                {
+                    Map(ref response, dto.ALIAS, dto.NOMBRE, false, (int)TipoUsuario.Vendedor);
+                }
+                else
+                {
+                    response.Success = false;
+                    response.Errors = new ErrorDetailModel
+                    {
+                        Code = 404,
+                        Type = "Not Found",
+                        State = "https://httpstatuses.com/404",
+                        Detail = "El vendedor no existe",
+                        Errors = new List<ErrorModel> { new ErrorModel { Code = 404, Detail = "El vendedor no existe" } }
+                    };
+                    MyLogger.logger.Warning("El vendedor {usuario} no existe", dto.NOMBRE);
+                }
+            }
+
             // The response is created at the start and Map always assigns a new one, so this
             // fallback is reached only if it is ever null.
             if (response == null) response = new AuthenticationResponseDTO

@@ -1274,6 +1274,16 @@ namespace SabioAPI.Services.Transacciones
                     }
                     tbser = null;
                 }
+                EN.DB.AddParameter("@1", mct.ASIENT_); // controla que no se elimine si forma parte de la liquidación
+                // The settlement check runs before the detail is deleted, while its rows can still be
+                // read. Throwing here rolls back the deletes made so far, so a settled entry stays
+                // intact.
+                Q = "select first 1 liq.nrocom from detmovcontables d inner join movcontables liq on d.liqpro=liq.asient where d.asient=@1";
+                string nrocom = EN.DB.GetString(Q);
+                if (!string.IsNullOrEmpty(nrocom))
+                {
+                    throw new Exception("No se puede eliminar porque forma parte de la liquidación: " + nrocom + "\r\n");
+                }
                 EN.DB.AddParameter("@1", mct.ASIENT_);
                 // The detail is deleted before the header, and the header before the entry rows,
                 // in that order.
@@ -1309,15 +1319,6 @@ namespace SabioAPI.Services.Transacciones
                     {
                         throw new Exception($"¡No se pudo anular el contracomprobante de la sobrefacturación!");
                     }
-                }
-                EN.DB.AddParameter("@1", mct.ASIENT_); // controla que no se elimine si forma parte de la liquidación
-                // The settlement check runs after the deletes. Throwing here rolls all of them
-                // back, so a settled entry stays intact.
-                Q = "select first 1 liq.nrocom from detmovcontables d inner join movcontables liq on d.liqpro=liq.asient where d.asient=@1";
-                string nrocom = EN.DB.GetString(Q);
-                if (!string.IsNullOrEmpty(nrocom))
-                {
-                    throw new Exception("No se puede eliminar porque forma parte de la liquidación: " + nrocom + "\r\n");
                 }
                 EN.DB.AddParameter("@1", mct.ASIENT_);
                 // Detail rows that this entry had settled are released by resetting liqpro to 0.

@@ -128,10 +128,12 @@ Partial Public Class Grilla
                         row.Visible = contieneTexto
                     End If
                 Next
-                Dim otraFila As DataGridViewRow = DG.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) r.Visible AndAlso r IsNot filaActual)
-                If ocultarActual AndAlso otraFila IsNot Nothing Then
-                    DG.CurrentCell = otraFila.Cells(DG.CurrentCellAddress.X)
-                    filaActual.Visible = False
+                If ocultarActual Then
+                    Dim otraFila As DataGridViewRow = DG.Rows.Cast(Of DataGridViewRow).FirstOrDefault(Function(r) r.Visible AndAlso r IsNot filaActual)
+                    If otraFila IsNot Nothing Then
+                        DG.CurrentCell = otraFila.Cells(DG.CurrentCellAddress.X)
+                        filaActual.Visible = False
+                    End If
                 End If
             End If
         Catch ex As Exception

@@ -118,26 +118,10 @@ namespace B2B
                     {
                         try
                         {
-                            if (EnvironmentHelper.SoyCliente)
+                            if (EnvironmentHelper.SoyCliente || EnvironmentHelper.SoyVendedor)
                             {
-                                EnvironmentHelper.Ent.QueTipoSoy = FuncionesComunes.ETiposDeUsuarios.CLIENTE;
-                                global::Wisej.Web.Application.Session.LoginEstado = EnvironmentHelper.Ent.SetCliente(user, null, true);
-                                if (global::Wisej.Web.Application.Session.LoginEstado == "OK")
-                                {
-                                    global::Wisej.Web.AlertBox.Show("Usuario autenticado: " + user);
-                                    if (!string.IsNullOrEmpty(usecasecode))
-                                        ShowUseCase(usecasecode);
-                                }
-                                else
-                                {
-                                    global::Wisej.Web.AlertBox.Show("Usuario inválido o inexistente.");
-                                    Comunes.MyLogger.logger.Warning("Usuario invalido: {mal_user}", user);
-                                }
-                            }
-                            if (EnvironmentHelper.SoyVendedor)
-                            {
-                                EnvironmentHelper.Ent.QueTipoSoy = FuncionesComunes.ETiposDeUsuarios.Vendedor;
-                                global::Wisej.Web.Application.Session.LoginEstado = EnvironmentHelper.Ent.SetVendedor(user, null, true);
+                                EnvironmentHelper.Ent.QueTipoSoy = EnvironmentHelper.SoyCliente ? FuncionesComunes.ETiposDeUsuarios.CLIENTE : FuncionesComunes.ETiposDeUsuarios.Vendedor;
+                                global::Wisej.Web.Application.Session.LoginEstado = EnvironmentHelper.SoyCliente ? EnvironmentHelper.Ent.SetCliente(user, null, true) : EnvironmentHelper.Ent.SetVendedor(user, null, true);
                                 if (global::Wisej.Web.Application.Session.LoginEstado == "OK")
                                 {
                                     global::Wisej.Web.AlertBox.Show("Usuario autenticado: " + user);

@@ -353,7 +353,7 @@ Partial Public Class Grilla
         End If
 
         If e.KeyCode = Keys.V AndAlso e.Control AndAlso Tipo = TiposDeGrillas.eEditable Then
-            If Not DG.CurrentCell.ReadOnly Then
+            If DG.CurrentCell IsNot Nothing AndAlso Not DG.CurrentCell.ReadOnly Then
                 For Each f As DataGridViewCell In DG.SelectedCells
                     ' The full clipboard text goes into every selected cell; it is not split
                     ' across rows or columns.

@@ -96,6 +96,19 @@ Public Class GrillaTests
         End Using
     End Sub
 
+    ' Ctrl+V on an editable grid with no current cell (an empty one) pastes nothing and throws nothing.
+    <Fact>
+    Public Sub PegarEnUnaGrillaEditableVaciaNoFalla()
+        Dim g = NuevaGrilla()
+        g.Tipo = TiposDeGrillas.eEditable
+        Using v As New Ventana(g)
+            g.DSource = Pagina(1, 0)
+            g.SetearGrilla()
+            Assert.Null(g.DG.CurrentCell)
+            GetType(Grilla).GetMethod("DG_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, {g.DG, New KeyEventArgs(Keys.Control Or Keys.V)})
+        End Using
+    End Sub
+
     ' An editable column's header keeps the grid's own painting (background, caption) under the
     ' orange icon that marks it.
     <Fact>

@@ -346,6 +346,7 @@ namespace BE_Stock
             }
             catch (Exception ex)
             {
+                throw new System.Exception("Error consultar lista de precios del articulo ", ex);
             }
 
             // Retornar el DataTable con los resultados

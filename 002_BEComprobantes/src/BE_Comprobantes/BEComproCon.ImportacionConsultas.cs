@@ -429,6 +429,7 @@ namespace BE_Comprobantes
             DataTable dtEtapasInfo = new DataTable();
             EN.DB.AddParameter("@PNUME", IDArt);
             EN.DB.AddParameter("@PNUME1", I_Stock);
+            EN.DB.AddParameter("@PFEMI1", Cab.FECHA_);
             dtEtapasInfo = EN.Query(sqlGetStkXItem);
 
             // When the stage query finds nothing, the article is searched by code, then by
@@ -437,7 +438,7 @@ namespace BE_Comprobantes
             if (dtEtapasInfo.Rows.Count == 0)
             {
                 EN.DB.AddParameter("@PSTR", refer);
-                dtEtapasInfo = EN.Query("SELECT CODIGO_ as Codigo,isnull(DESCRI_,'') +' / '+ isnull(DESCRIA,'') as Detalle,cast(isnull(dbo.BuscarSpPrecioArt(CODIGO_),0) as decimal(18,2)) as Precio, dbo.BuscarArticuloStock2(CODIGO_,0,NULL," + EN.DM.fechaS + EN.DM.fechaE + ") as Stock ,dbo.BucarArticuloInhabilitado(CODIGO_) as Bloqueado FROM articulos WHERE CODIGO_ = @PSTR");
+                dtEtapasInfo = EN.Query("SELECT CODIGO_ as Codigo,isnull(DESCRI_,'') +' / '+ isnull(DESCRIA,'') as Detalle,cast(isnull(dbo.BuscarSpPrecioArt(CODIGO_),0) as decimal(18,2)) as Precio, dbo.BuscarArticuloStock2(CODIGO_,0,NULL," + EN.DM.fechaS + "@PFEMI1" + EN.DM.fechaE + ") as Stock ,dbo.BucarArticuloInhabilitado(CODIGO_) as Bloqueado FROM articulos WHERE CODIGO_ = @PSTR");
 
                 if (dtEtapasInfo.Rows.Count == 0)
                 {

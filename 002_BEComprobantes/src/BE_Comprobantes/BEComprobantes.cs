@@ -1413,8 +1413,8 @@ namespace BE_Comprobantes {
         }
 
         /// <summary>
-        /// ConPedidoFriar above zero adds the detail join and its first detail column to the
-        /// result.
+        /// ConPedidoFriar above zero adds the detail join and, for an accounting type, its first
+        /// detail column to the result.
         /// </summary>
         public DataTable ConsultarComprobantesPaginados(Dictionary<string, object> cp, int tipoCta = 0, bool SoloCantidad = false, int nroPagina = 0, int nRegistros = 100, long ConPedidoFriar = 0) {
             string sql;
@@ -1626,7 +1626,7 @@ namespace BE_Comprobantes {
                     query.SelectRaw(Campos);
                 } else {
                     query.Select(nd.ComprobanteID, nd.ComprobanteFecha, nd.Comprobante, nd.NroAsiento, nd.NroReferencia, nd.ClienteNumero, nd.ClienteCuenta, nd.ClienteNombre).SelectRaw($"CASE WHEN vendedor.NOMBRE_ is NULL THEN 'Sin vendedor' ELSE vendedor.NOMBRE_ END VENDEDOR").SelectRaw($"CASE WHEN tipor.ESDECONTADO_ IS NULL THEN 'Sin asignar' WHEN tipor.ESDECONTADO_ = 0 THEN 'Sin asignar' ELSE 'CONTADO' END FORPAG").Select(nd.ClienteDireccion, nd.ClienteCUIT, nd.ClienteLocalidadNombre, nd.ClienteProvinciaNombre, nd.SituacionFiscalDescri).SelectRaw($@"CASE WHEN tipocta.DESCRI_ IS NULL THEN 'Sin asignar' WHEN TIPOCTA.DESCRI_ = '' THEN 'Sin asignar' ELSE tipocta.DESCRI_ END TIPOCTA").Select(nd.MonedaNombre, nd.DepositoNombre, nd.ContramostrarNroComprobanteDestino, nd.ContramostrarFechaDestino, nd.ContramostrarDescriLarga).OrderBy(nd.Comprobante).OrderBy(nd.ComprobanteID).SelectRaw(WhereExtra.VerPedido);
-                    if (ConPedidoFriar > 0) {
+                    if (ConPedidoFriar > 0 && this.EsContable) {
                         query.Select("MOVCONTABLE.DETAL1_");
                     }
                     query.OrderBy(nd.Comprobante).OrderBy(nd.ComprobanteID);

@@ -1274,21 +1274,19 @@ namespace JaldaVan
                         string archivoImportado = item.Substring(pIni);
                         if (archivoImportado.ToUpper().EndsWith(".XML"))
                         {
-                            // Characters 4–11 of a "REMITO_..." name are used as the voucher
-                            // number. With the 4-digit boca prepended they form the 11-character
-                            // NROCOM prefix that is searched for.
-                            string msgFile = archivoImportado.Substring(4, 8);
-                            string remNro = archivoImportado.Substring(13, 8);
-                            string fechaNoti = archivoImportado.Substring(22, 6);
+                            // Characters 7–14 of a "REMITO_..." name, right after the prefix, are
+                            // used as the voucher number. With the 4-digit boca prepended they form
+                            // the 12-character NROCOM prefix that is searched for.
+                            string msgFile = archivoImportado.Substring(7, 8);
+                            string remNro = archivoImportado.Substring(16, 8);
+                            string fechaNoti = archivoImportado.Substring(25, 6);
 
                             if (FuncionesComunes.Val(msgFile) > 0)
                             {
                                 ent.DB.ClearAllParameters();
                                 ent.DB.AddParameter<string>("@1", config.Boca.ToString("0000") + msgFile, null);
                                 ent.DB.AddParameter<string>("@2", config.Compro, null);
-                                // The query filters by LEFT(@1,2) and never uses "@2"
-                                // (config.Compro).
-                                int ctranro = ent.DB.GetNumber("SELECT NUMINT FROM MOVNOCONTABLES WHERE COMPRO=LEFT(@1,2) AND LEFT(NROCOM,11)=@1");
+                                int ctranro = ent.DB.GetNumber("SELECT NUMINT FROM MOVNOCONTABLES WHERE COMPRO=@2 AND LEFT(NROCOM,12)=@1");
                                 if (ctranro != 0)
                                 {
                                     // The download URL here is the bare file name, without

@@ -65,7 +65,7 @@ namespace JaldaVan
         {
             Ent.DB.ClearAllParameters();
 
-            string WhereFecha = "";
+            string WhereFecha = "1=1 AND ";
             string WhereOR = "";
             foreach (string f_key in filtros.Keys)
             {
@@ -109,12 +109,12 @@ namespace JaldaVan
                 }
 
             }
-            // Cuts the trailing "AND " (4 chars), e.g. "A.NUMERO_=@NUMERO_ AND " becomes
-            // "A.NUMERO_=@NUMERO_ ".
+            // Cuts the trailing "AND " (4 chars), e.g. "1=1 AND A.NUMERO_=@NUMERO_ AND " becomes
+            // "1=1 AND A.NUMERO_=@NUMERO_ ", and no filter leaves "1=1 ".
             WhereFecha = FuncionesComunes.Left(WhereFecha, FuncionesComunes.Len(WhereFecha) - 4); //volar ultimo " AND "
             // Cuts the trailing "OR " (3 chars) and wraps the group, e.g. "B.ORIGEN_<>0 OR "
-            // becomes " AND (B.ORIGEN_<>0 )".
-            WhereOR = " AND (" + FuncionesComunes.Left(WhereOR, FuncionesComunes.Len(WhereOR) - 3) + ")"; //volar ultimo " OR "
+            // becomes " AND (B.ORIGEN_<>0 )"; with no OR filter there is no group.
+            WhereOR = WhereOR == "" ? "" : " AND (" + FuncionesComunes.Left(WhereOR, FuncionesComunes.Len(WhereOR) - 3) + ")"; //volar ultimo " OR "
 
             string sSQL =
                 "Select A.NUMERO_ PLANILL_,A.ESTADO_ ESTPLAN,A.EVENTO_ EVPLAN,A.ULTFCH_ FCHPLAN,A.ULTHOR_ HORPLAN,A.OBSERV_ OBPLAN, " +

@@ -47,6 +47,30 @@ namespace JaldaVan.Tests
             }
         }
 
+        /// <summary>A filter on the sheet number alone, with no OR filter, lists that sheet's transactions.</summary>
+        [Fact]
+        public void ConsultarTranSoloPorPlanilla()
+        {
+            int n = new Random().Next(1000, 30000);
+            Lugar.Ejecutar("INSERT INTO GRL_PLANILLAS (TIPO_, NUMINT_, NUMERO_) VALUES (7, @p0, @p0)", n);
+            Lugar.Ejecutar("INSERT INTO GRL_NOVEDADES (TIPO_, NUMERO_, NUMINT_) VALUES (7, @p0, @p0)", n);
+            Lugar.Ejecutar("INSERT INTO GRL_TRANSACCIONES (NUMERO_, TIPO_, NOVEDAD_) VALUES (@p0, 7, @p0)", n);
+            var en = new Entorno(Comunes.FuncionesComunes.EMotores.Firebird) { EntornoUnico = true, ConPool = false, Server = "127.0.0.1", Port = 3050, Base = Lugar.Fuente, User = Lugar.Usuario, Pass = Lugar.Clave };
+            en.Conectar();
+            try
+            {
+                DataTable dt = new ServiciosBW { Ent = en }.ConsultarTran(new System.Collections.Generic.Dictionary<string, object> { { "NUMERO_", n } });
+                Assert.Single(dt.Select("PLANILL_ = " + n));
+            }
+            finally
+            {
+                en.DesConectar();
+                Lugar.Ejecutar("DELETE FROM GRL_TRANSACCIONES WHERE NUMERO_ = @p0", n);
+                Lugar.Ejecutar("DELETE FROM GRL_NOVEDADES WHERE TIPO_ = 7 AND NUMERO_ = @p0", n);
+                Lugar.Ejecutar("DELETE FROM GRL_PLANILLAS WHERE TIPO_ = 7 AND NUMINT_ = @p0", n);
+            }
+        }
+
         /// <summary>
         /// A delete of an accounting entry with no destination key takes the key of the entry's
         /// accounting add (TABLA_ CON) and goes on to delete that entry in the destination.

@@ -171,6 +171,17 @@ namespace SylaVel.Tests
         }
 
         [Fact]
+        public void RelacionesFK_DosColumnasHaciaLaMismaTabla_DanUnaEntrada()
+        {
+            using (Entorno en = NuevoEntorno())
+            {
+                // CUENTA_ and CONTACTO_ both point at the contact table, under the same key.
+                var fk = new CRM_MOV_RELACIONES(en).ObtenerRelacionesFK();
+                Assert.Equal(new[] { "_FK_AGENTE_", "_FK_CONTACTO_", "_FK_ESTADO_", "_FK_ORIGEN_", "_FK_RELACION_" }, fk.Keys.OrderBy(k => k, StringComparer.Ordinal));
+            }
+        }
+
+        [Fact]
         public void SetUser_ConLaClaveDelSeed_DaUsuarioYEmpresa()
         {
             using (Entorno en = NuevoEntorno())

@@ -193,6 +193,7 @@ namespace SylaVel
                         string fieldScale_ori = FuncionesComunes.NNString(drTmp["FIELD_SCALE"]);
                         string fieldPrecision_ori = FuncionesComunes.NNString(drTmp["FIELD_PRECISION"]);
                         string fieldsubType_ori = FuncionesComunes.NNString(drTmp["FIELD_SUB_TYPE"]);
+                        string fieldLength_ori = FuncionesComunes.NNString(drTmp["FIELD_LENGTH"]);
                         string cTDefault = FuncionesComunes.NNString(drTmp["SOURCE_DEFAULT"]).ToUpper();
                         string cTNull = FuncionesComunes.NNString(drTmp["NULL_FLAG"]).ToUpper();
 
@@ -221,9 +222,9 @@ namespace SylaVel
                         if (cTSource == "_USUARIO" || cTSource == "USUARIO")
                             cTSource = "USUARIOS";
 
-                        // The column's DOMAIN_NAME is used as the type when present; otherwise the
-                        // resolved source column is used. NULL_FLAG "1" adds NOT NULL.
-                        string coladd_ori = cname + " " + TypeDDLFB4(tname_Ori, cname, string.IsNullOrEmpty(dname) ? cTSource : dname, fieldsubType_ori, fieldScale_ori, fieldPrecision_ori) + " " + cTDefault + ((cTNull != "1") ? " " : " NOT NULL");
+                        // The resolved source column is the type (DOMAIN_NAME holds the table name
+                        // here). NULL_FLAG "1" adds NOT NULL.
+                        string coladd_ori = cname + " " + TypeDDLFB4(tname_Ori, cname, cTSource, fieldLength_ori, fieldPrecision_ori, fieldScale_ori) + " " + cTDefault + ((cTNull != "1") ? " " : " NOT NULL");
 
                         SQL = SQL + coladd_ori + ", ";
                     }
@@ -1022,6 +1023,7 @@ namespace SylaVel
                         string fieldScale_ori = FuncionesComunes.NNString(drTmp["FIELD_SCALE"]);
                         string fieldPrecision_ori = FuncionesComunes.NNString(drTmp["FIELD_PRECISION"]);
                         string fieldsubType_ori = FuncionesComunes.NNString(drTmp["FIELD_SUB_TYPE"]);
+                        string fieldLength_ori = FuncionesComunes.NNString(drTmp["FIELD_LENGTH"]);
                         string cTDefault = FuncionesComunes.NNString(drTmp["SOURCE_DEFAULT"]).ToUpper();
                         string cTNull = FuncionesComunes.NNString(drTmp["NULL_FLAG"]).ToUpper();
 
@@ -1041,7 +1043,7 @@ namespace SylaVel
                         if (cTSource == "_USUARIO" || cTSource == "USUARIO")
                             cTSource = "USUARIOS";
 
-                        string coladd_ori = cname + " " + TypeDDLFB4(tname_Ori, cname, string.IsNullOrEmpty(dname) ? cTSource : dname, fieldsubType_ori, fieldScale_ori, fieldPrecision_ori) + " " + cTDefault + ((cTNull != "1") ? " " : " NOT NULL");
+                        string coladd_ori = cname + " " + TypeDDLFB4(tname_Ori, cname, cTSource, fieldLength_ori, fieldPrecision_ori, fieldScale_ori) + " " + cTDefault + ((cTNull != "1") ? " " : " NOT NULL");
 
                         SQL = SQL + coladd_ori + ", ";
                     }
@@ -2005,8 +2007,9 @@ namespace SylaVel
         
         /// <summary>
         /// This maps a column's source type to the DDL type text for the target. Arguments are
-        /// positional: callers pass the sub type, scale and precision into taman, preci and escal
-        /// in that order. Types not listed come back unchanged.
+        /// positional: the column calls pass the length, precision and scale into taman, preci and
+        /// escal; the table calls pass the sub type, scale and precision. Types not listed come
+        /// back unchanged.
         /// </summary>
         private string TypeDDLFB4(string tname_Ori, string colum_ori, string dtype, string taman, string preci, string escal)
         {

@@ -284,7 +284,8 @@ namespace SylaVel
                     {
                         string kk = key.ToString().Replace(Cadenas.Valores.ClaveModificar, "");
                         string vv = FuncionesComunes.NNString(Columns[c.ColumnName].ExtendedProperties[key]);
-                        d.Add(kk, vv);
+                        // Two columns may point at the same table under one key: it is listed once.
+                        d[kk] = vv;
                     }
                 }
             }

@@ -37,6 +37,12 @@ namespace B2B.Panels
 
         public int monodroga = 3;
 
+        /// <summary>
+        /// The row whose typed quantity the last leave of a cell added to the cart, so that the
+        /// click on its add button that caused that leave adds nothing more.
+        /// </summary>
+        private DataGridViewRow filaAgregadaAlSalir;
+
         private System.ComponentModel.IContainer components;
         private Wisej.Web.FlowLayoutPanel MainFlow;
         private BaseControls.DataFlowPanel dp1;
@@ -606,10 +612,11 @@ namespace B2B.Panels
             switch (campo)
             {
                 case "AGREGA":
-                    // A quantity of 0 adds one unit, and a negative quantity is refused with a
+                    // A quantity of 0 adds one unit, unless leaving the quantity cell for this
+                    // click has just added the typed one; a negative quantity is refused with a
                     // message.
                     if (Comunes.FuncionesComunes.NNInt32(r["CANTID"].Value) > 0) { AgregarACarrito(r);}
-                    else if (Comunes.FuncionesComunes.NNInt32(r["CANTID"].Value) == 0)
+                    else if (Comunes.FuncionesComunes.NNInt32(r["CANTID"].Value) == 0 && r != filaAgregadaAlSalir)
                     {
                         AgregarACarrito(r, 1);
                     }
@@ -617,6 +624,7 @@ namespace B2B.Panels
                     {
                         MessageBox.Show("La cantidad no puede ser menor a 0.");
                     }
+                    filaAgregadaAlSalir = null;
                     break;
                 case "ELIMIN":
                     EliminarDeCarrito(r);
@@ -645,6 +653,7 @@ namespace B2B.Panels
             }
             // Only a positive quantity is added when leaving a cell, so clearing a cell to 0 adds
             // nothing.
+            filaAgregadaAlSalir = qty > 0 ? row : null;
             if (qty > 0)
                 AgregarACarrito(row);
         }

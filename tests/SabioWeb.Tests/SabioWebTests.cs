@@ -52,6 +52,21 @@ namespace SabioWeb.Tests
             Assert.Equal("Catalogo", catalogo.Nodo.Formul);
         }
 
+        [Fact]
+        public async Task UnMenuQueNoSePudoLeer_NoQuedaGuardado()
+        {
+            var ajustes = new Ajustes();
+            var usuario = new UserStateService(ajustes);
+            usuario.User.Name = "admin";
+            var fabrica = new EntornoFactoryService(usuario, ajustes, new CacheService(new MemoryCache(new MemoryCacheOptions())));
+
+            // No company yet, so no session: the tree and the nodes cannot be read.
+            Assert.Empty(await fabrica.GetMenuAsync());
+
+            usuario.User.Alias = "demo";
+            Assert.Contains(await fabrica.GetMenuAsync(), m => m.Codigo == "WEB");
+        }
+
         /// <summary>The back-end service, accepting the credentials it is given.</summary>
         private class ApiQueAcepta : ISabioAPIService
         {

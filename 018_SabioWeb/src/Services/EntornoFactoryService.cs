@@ -127,8 +127,10 @@ namespace SabioWeb.Services
         {
             // Cached per user name for up to one hour, with a 30-minute sliding window; the key
             // omits the alias, so one user name sees the same tree across companies until it
-            // expires.
-            return await CacheService.GetOrCreateAsync("Arbol_" + UserStateService.User.Name, LoadArbolAsync, TimeSpan.FromHours(1), TimeSpan.FromMinutes(30));
+            // expires. An empty tree, which is what a failed load gives, is not kept.
+            var arbol = await CacheService.GetOrCreateAsync("Arbol_" + UserStateService.User.Name, LoadArbolAsync, TimeSpan.FromHours(1), TimeSpan.FromMinutes(30));
+            if (arbol.Count == 0) await CacheService.RemoveAsync("Arbol_" + UserStateService.User.Name);
+            return arbol;
         }
         private async Task<List<Rama>> LoadArbolAsync()
         {
@@ -149,7 +151,9 @@ namespace SabioWeb.Services
         public async Task<List<Nodo>> GetNodosAsync()
         {
             // Same per-user cache rules as the tree, under its own key.
-            return await CacheService.GetOrCreateAsync("Nodos_" + UserStateService.User.Name, LoadNodosAsync, TimeSpan.FromHours(1), TimeSpan.FromMinutes(30));
+            var nodos = await CacheService.GetOrCreateAsync("Nodos_" + UserStateService.User.Name, LoadNodosAsync, TimeSpan.FromHours(1), TimeSpan.FromMinutes(30));
+            if (nodos.Count == 0) await CacheService.RemoveAsync("Nodos_" + UserStateService.User.Name);
+            return nodos;
         }
         private async Task<List<Nodo>> LoadNodosAsync()
         {

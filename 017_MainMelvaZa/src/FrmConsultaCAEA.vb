@@ -34,18 +34,19 @@ Public Class FrmConsultaCAEA
             ARCA.Modo = ModosCAE.Modo2
         End If
         ' A PtoVta of zero means the caller set none and the first CAEA booklet's point of sale is
-        ' used; a nonzero value must match one of the booklets or the form closes.
+        ' used; a nonzero value must match one of the booklets or the form closes. FirstOrDefault
+        ' gives a zero tuple when no booklet matches, so a zero point of sale means none.
         If PtoVta = 0 Then
             Dim Pto = ARCA.GetTalonariosCAEA?.FirstOrDefault
-            If Not Pto.HasValue Then
+            If Not Pto.HasValue OrElse Pto.Value.Item1 = 0 Then
                 FrmBase.MsgBox("Hubo problemas al intentar obtener los talonarios de CAEA.", MsgBoxStyle.Exclamation, Constantes.Avisos, vbNullString, "", Publicos.Errores.Aceptar, False)
                 Close()
                 Exit Sub
             End If
-            PtoVta = Pto.Value.Item3
+            PtoVta = Pto.Value.Item1
         Else
-            Dim pto = ARCA.GetTalonariosCAEA?.FirstOrDefault(Function(x) x.Item3 = PtoVta)
-            If Not pto.HasValue Then
+            Dim pto = ARCA.GetTalonariosCAEA?.FirstOrDefault(Function(x) x.Item1 = PtoVta)
+            If Not pto.HasValue OrElse pto.Value.Item1 <> PtoVta Then
                 FrmBase.MsgBox("No hay datos CAEA con el Pto. de Venta " & PtoVta.ToString, MsgBoxStyle.Exclamation, Constantes.Avisos, vbNullString, "", Publicos.Errores.Aceptar, False)
                 Close()
                 Exit Sub

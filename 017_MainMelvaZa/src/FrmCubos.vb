@@ -376,7 +376,7 @@ Public Class FrmCubos
                 End If
             Else
                 ' Quotes are doubled for the SQL literal, so "Año 'A'" becomes "Año ''A''".
-                Call New DETCUBOS(Ent).Consultar(dt, DM.WHERE & Replace(NombreDiseño, "'", "''") & DM.AND_NUMERO_ + "<>0")
+                Call New DETCUBOS(Ent).Consultar(dt, DM.NOMBRE_ & " = '" & Replace(NombreDiseño, "'", "''") & DM.AND_NUMERO_ + "<>0")
                 If dt.Rows.Count > 0 Then
                     Dialog.DP.SetError(Dialog.DP.items(DM.NOMBRE_), MESSAGE_YA_EXISTE & NULO)
                     FrmBase.MsgBox(MESSAGE_YA_EXISTE & NULO, MsgBoxStyle.Information, MNS_ATENCION, TXT_CONSULTAR, NULO, 0, False)

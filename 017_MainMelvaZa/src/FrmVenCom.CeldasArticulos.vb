@@ -369,7 +369,7 @@ Partial Public Class FrmVenCom
 
             End Select
         Catch ex As Exception
-
+            ProcesarExcepciones(ex)
         Finally
             ' The Finally also runs on the Exit Sub paths above, so yaCargoClave is cleared
             ' after every change event whichever branch ran.

@@ -74,7 +74,7 @@ Partial Public Class FrmVenCom
                             DPCom.SetError(d, "Ya existe en la Base un Comprobante con esos Datos")
                         End If
                     Else
-                        DPCom.SetError(d, "N")
+                        DPCom.SetError(d, "")
                     End If
                 Case "TIPCAJ"
                     ComproConHelper.TurnoCaja = d.ValInt32
@@ -100,7 +100,7 @@ Partial Public Class FrmVenCom
                             Exit Sub
                         End If
                     Else
-                        DPCom.SetError(d, "N")
+                        DPCom.SetError(d, "")
                     End If
                 Case "FECHA"
                     ComproConHelper.Cab.FECHA_ = d.ValDateTime
@@ -325,7 +325,7 @@ Partial Public Class FrmVenCom
         If SoloLectura Then Exit Sub
         Select Case d.Nombre
             Case "NROTAR1"
-                DPVal.SetError(DPVal.items("IMPTAR1"), "N")
+                DPVal.SetError(DPVal.items("IMPTAR1"), "")
                 ' Choosing card 1 fills its amount with the whole total. Card 2 is only zeroed
                 ' when set to none.
                 If d.ValInt16 = -1 Then
@@ -334,7 +334,7 @@ Partial Public Class FrmVenCom
                     DPVal.items("IMPTAR1").Valor = ComproConHelper.Cab.TOTAL_
                 End If
             Case "NROTAR2"
-                DPVal.SetError(DPVal.items("IMPTAR2"), "N")
+                DPVal.SetError(DPVal.items("IMPTAR2"), "")
                 If d.ValInt16 = -1 Then
                     DPVal.items("IMPTAR2").Valor = 0
                 End If
@@ -346,12 +346,12 @@ Partial Public Class FrmVenCom
         ' Payment fields are not validated while the values page is hidden.
         If SoloLectura Or Not CType(pagValores, Control).Visible Then Exit Sub
         Select Case d.Nombre
-            Case "IMPEFEC"
-                DPVal.SetError(d, "N")
+            Case "IMPTAR1"
+                DPVal.SetError(d, "")
                 ' A selected card requires a positive amount, and no card forbids one. Example:
-                ' NROTAR1 -1 with IMPEFEC 50 gives the first-card error.
+                ' NROTAR1 -1 with IMPTAR1 50 gives the first-card error.
                 If DPVal.items("NROTAR1").ValInt16 <> -1 And d.ValDecimal <= 0 Then
-                    DPVal.SetError(d, "Debe informar el Importe del Efectivo")
+                    DPVal.SetError(d, "Debe informar el Importe de la Tarjeta")
                 ElseIf DPVal.items("NROTAR1").ValInt16 = -1 And d.ValDecimal > 0 Then
                     DPVal.SetError(d, "Debe informar La primer Tarjeta.")
                 End If
@@ -361,11 +361,11 @@ Partial Public Class FrmVenCom
                 If ComproConHelper.Cab.TARCRE_ + ComproConHelper.Cab.TARDEB_ > ComproConHelper.Cab.TOTAL_ Then
                     DPVal.SetError(d, "No puede haber mas de la Tarjeta en un Comprobante")
                 End If
-            Case "IMPTAR1"
-                DPVal.SetError(d, "N")
+            Case "IMPTAR2"
+                DPVal.SetError(d, "")
 
                 If DPVal.items("NROTAR2").ValInt16 <> -1 And d.ValDecimal <= 0 Then
-                    DPVal.SetError(d, "Debe informar el Importe del Efectivo")
+                    DPVal.SetError(d, "Debe informar el Importe de la Tarjeta")
                 ElseIf DPVal.items("NROTAR2").ValInt16 = -1 And d.ValDecimal > 0 Then
                     DPVal.SetError(d, "Debe informar La Segunda Tarjeta.")
                 End If
@@ -384,7 +384,7 @@ Partial Public Class FrmVenCom
     Private Sub DPVal_NecesitoValorPorDefecto(d As BaseForms.DataItem) Handles DPVal.NecesitoValorPorDefecto
         Select Case d.Nombre
             Case "NROTAR1", "NROTAR2"
-                d.Valor = "N"
+                d.Valor = "Ninguna"
             Case "TIPTAR1", "TIPTAR2"
                 d.Valor = "N"
             Case Else

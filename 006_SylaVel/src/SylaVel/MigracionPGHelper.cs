@@ -188,11 +188,9 @@ namespace SylaVel
                     foreach (DataRow drTmp in dsOri.Tables["COLUMNS"].Select("DOMAIN_NAME = '" + tname_Ori + "' "))
                     {
                         string cname = drTmp["COLUMN_NAME"].ToString().ToUpper();
-                        string dname = drTmp["DOMAIN_NAME"].ToString().ToUpper();
                         string cTSource = FuncionesComunes.NNString(drTmp["SOURCE_COLUMN"]).ToUpper();
                         string fieldScale_ori = FuncionesComunes.NNString(drTmp["FIELD_SCALE"]);
                         string fieldPrecision_ori = FuncionesComunes.NNString(drTmp["FIELD_PRECISION"]);
-                        string fieldsubType_ori = FuncionesComunes.NNString(drTmp["FIELD_SUB_TYPE"]);
                         string fieldLength_ori = FuncionesComunes.NNString(drTmp["FIELD_LENGTH"]);
                         string cTDefault = FuncionesComunes.NNString(drTmp["SOURCE_DEFAULT"]).ToUpper();
                         string cTNull = FuncionesComunes.NNString(drTmp["NULL_FLAG"]).ToUpper();
@@ -1018,11 +1016,9 @@ namespace SylaVel
                     foreach (DataRow drTmp in dsOri.Tables["COLUMNS"].Select("DOMAIN_NAME = '" + tname_Ori + "' "))
                     {
                         string cname = drTmp["COLUMN_NAME"].ToString().ToUpper();
-                        string dname = drTmp["DOMAIN_NAME"].ToString().ToUpper();
                         string cTSource = FuncionesComunes.NNString(drTmp["SOURCE_COLUMN"]).ToUpper();
                         string fieldScale_ori = FuncionesComunes.NNString(drTmp["FIELD_SCALE"]);
                         string fieldPrecision_ori = FuncionesComunes.NNString(drTmp["FIELD_PRECISION"]);
-                        string fieldsubType_ori = FuncionesComunes.NNString(drTmp["FIELD_SUB_TYPE"]);
                         string fieldLength_ori = FuncionesComunes.NNString(drTmp["FIELD_LENGTH"]);
                         string cTDefault = FuncionesComunes.NNString(drTmp["SOURCE_DEFAULT"]).ToUpper();
                         string cTNull = FuncionesComunes.NNString(drTmp["NULL_FLAG"]).ToUpper();
